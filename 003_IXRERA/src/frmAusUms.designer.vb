@@ -1,0 +1,49 @@
+Partial Class frmAusUms
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SqlDataAdapter1 As System.Data.SqlClient.SqlDataAdapter
+    Friend WithEvents SqlSelectCommand1 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlInsertCommand1 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlUpdateCommand1 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlDeleteCommand1 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlConnection1 As System.Data.SqlClient.SqlConnection
+    Friend WithEvents DsVonProjekt1 As IXRERA.dsVonProjekt
+    Friend WithEvents SqlDataAdapter2 As System.Data.SqlClient.SqlDataAdapter
+    Friend WithEvents SqlSelectCommand2 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlInsertCommand2 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlUpdateCommand2 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlDeleteCommand2 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents DsBisProjekt1 As IXRERA.dsBisProjekt
+    Friend WithEvents rbSortHon As System.Windows.Forms.RadioButton
+    Friend WithEvents rbSortPro As System.Windows.Forms.RadioButton
+    Friend WithEvents cbAllePro As System.Windows.Forms.CheckBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents cbAkonto As System.Windows.Forms.CheckBox
+    Friend WithEvents lblProGru As System.Windows.Forms.Label
+    Friend WithEvents lblBisProNr As System.Windows.Forms.Label
+    Friend WithEvents lblvonProNr As System.Windows.Forms.Label
+    Friend WithEvents lblbPro As System.Windows.Forms.Label
+    Friend WithEvents lblvonPro As System.Windows.Forms.Label
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents cbDirekt As System.Windows.Forms.CheckBox
+    Friend WithEvents cbnverr As System.Windows.Forms.CheckBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents rbAuf As System.Windows.Forms.RadioButton
+    Friend WithEvents rbAb As System.Windows.Forms.RadioButton
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents btnQuit As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnOK As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cmbBisProNr As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmbVonProNr As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmbBisPro As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmbVonPro As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents dtpBisDat As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents dtpVonDat As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents cmbAbteilung As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmbVonMit As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmbBisMit As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmbZust As Infragistics.Win.UltraWinEditors.UltraComboEditor
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmBenutzer
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,50 @@
+Partial Class frmOutlookSync
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblVonProjekt As System.Windows.Forms.Label
+    Friend WithEvents lblKurzz As System.Windows.Forms.Label
+    Friend WithEvents lblbispronr As System.Windows.Forms.Label
+    Friend WithEvents lblvonpronr As System.Windows.Forms.Label
+    Friend WithEvents lblBisProjekt As System.Windows.Forms.Label
+    Friend WithEvents lblbis As System.Windows.Forms.Label
+    Friend WithEvents lblzeit As System.Windows.Forms.Label
+    Friend WithEvents lblabt As System.Windows.Forms.Label
+    Friend WithEvents lblrappjahr As System.Windows.Forms.Label
+    Friend WithEvents lblAdrGru As System.Windows.Forms.Label
+    Friend WithEvents lblkurzz2 As System.Windows.Forms.Label
+    Friend WithEvents lblprogru As System.Windows.Forms.Label
+    Friend WithEvents DsBisProjekt1 As IXRERA.dsBisProjekt
+    Friend WithEvents DsVonProjekt1 As IXRERA.dsVonProjekt
+    Friend WithEvents cbErinnerung As System.Windows.Forms.CheckBox
+    Friend WithEvents SqlDataAdapter3 As System.Data.SqlClient.SqlDataAdapter
+    Friend WithEvents SqlCommand1 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlCommand2 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlCommand3 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlCommand4 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlDataAdapter4 As System.Data.SqlClient.SqlDataAdapter
+    Friend WithEvents SqlCommand5 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlCommand6 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlCommand7 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents SqlCommand8 As System.Data.SqlClient.SqlCommand
+    Friend WithEvents rbTermine As System.Windows.Forms.RadioButton
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents lblErrMinuten As System.Windows.Forms.Label
+    Friend WithEvents lblOrdner As System.Windows.Forms.Label
+    Friend WithEvents cbmitGeburi As System.Windows.Forms.CheckBox
+    Friend WithEvents cbmitFax As System.Windows.Forms.CheckBox
+    Friend WithEvents txtOrdner As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents cmbSubfolder As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents btnNeu As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnQuit As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnOK As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cmbBisProNr As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmbVonProNr As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmbBisPro As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmbVonPro As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents dtpBisDat As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents dtpVonDat As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents cmbAbteilung As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmbVonMit As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmbBisMit As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents txtJahr As Infragistics.Win.UltraWinEditors.UltraTextEditor
+End Class

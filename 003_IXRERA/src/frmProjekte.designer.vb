@@ -1,0 +1,49 @@
+Partial Class frmProjekte
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents btnAdresse As System.Windows.Forms.Button
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents btnProGru As System.Windows.Forms.Button
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents btnAlle2 As System.Windows.Forms.Button
+    Friend WithEvents lblCode2 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents btnLeistungen As System.Windows.Forms.Button
+    Friend WithEvents lblProjektNr As System.Windows.Forms.Label
+    Friend WithEvents lblProjektNr2 As System.Windows.Forms.Label
+    Friend WithEvents lblProjekt2 As System.Windows.Forms.Label
+    Friend WithEvents lblProGru As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents lblAdresse As System.Windows.Forms.Label
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents lbProjektGruppen As System.Windows.Forms.ListBox
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents lbProjektLeistungen As System.Windows.Forms.ListBox
+    Friend WithEvents btnDrucken As System.Windows.Forms.Button
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents KnopfSesamPK As System.Windows.Forms.Button
+    Private WithEvents txtProjektNummer As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents txtProjektCode As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Private WithEvents txtProCode As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Private WithEvents txtFibu As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Private WithEvents txtPersKonto As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Private WithEvents txtProNr As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Private WithEvents txtBemerkung4 As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Private WithEvents txtBemerkung3 As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Private WithEvents txtBemerkung2 As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Private WithEvents txtBemerkung1 As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Private WithEvents txtAnsatzBetrag As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+End Class

@@ -1,0 +1,51 @@
+Partial Class frmRapportePendenzenListe
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents btnQuit1 As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnCopy1 As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnDelete1 As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cmbKurzzeichen As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents btnPrint1 As System.Windows.Forms.Button
+    Friend WithEvents lblKurzz As System.Windows.Forms.Label
+    Friend WithEvents PanelBearbeiten As System.Windows.Forms.Panel
+    Friend WithEvents lbEingangBis As System.Windows.Forms.Label
+    Friend WithEvents cmbEingangBis As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents lbErfasstBis As System.Windows.Forms.Label
+    Friend WithEvents cmbErfasstBis As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents dtpDatErfasst As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents lbDatErfasst As System.Windows.Forms.Label
+    Friend WithEvents lbWiederholungMte As System.Windows.Forms.Label
+    Friend WithEvents dtpDatMut As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents dtpDatNeu As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents dtpDatErledigt As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents lbDatErledigt As System.Windows.Forms.Label
+    Friend WithEvents dtpDatFrist As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents lbDatFrist As System.Windows.Forms.Label
+    Friend WithEvents uneFallNr As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents lbFallNr As System.Windows.Forms.Label
+    Friend WithEvents lbBezeichnung As System.Windows.Forms.Label
+    Friend WithEvents cmbArt As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents uneJahr As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents cmbProjekteNummer As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents cmbProjekteCode As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents uneWiederholung As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents dtpDatEingang As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents lbWiederholung As System.Windows.Forms.Label
+    Friend WithEvents lbJahr As System.Windows.Forms.Label
+    Friend WithEvents lblProjektNr As System.Windows.Forms.Label
+    Friend WithEvents lblProjekt As System.Windows.Forms.Label
+    Friend WithEvents lbDatEingang As System.Windows.Forms.Label
+    Friend WithEvents btnQuit As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnNeuSave As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents cmbSachbearbeiter As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents txtUpdatedBy As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents cmTop As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmDatumEingang As System.Windows.Forms.ToolStripMenuItem
+End Class

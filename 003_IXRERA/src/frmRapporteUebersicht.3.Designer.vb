@@ -1,0 +1,50 @@
+Partial Class frmRapporteUebersicht
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents mnuTageszeitEinAus As System.Windows.Forms.MenuItem
+    Friend WithEvents txtSaldoTageszeiten As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents lblFakturiert As System.Windows.Forms.Label
+    Friend WithEvents lblRapportArt As System.Windows.Forms.Label
+    Friend WithEvents mnuTextkonserven As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents pbLimite As System.Windows.Forms.ProgressBar
+    Friend WithEvents lblLim As System.Windows.Forms.Label
+    Friend WithEvents lblBudget As System.Windows.Forms.Label
+    Friend WithEvents pbBudget As System.Windows.Forms.ProgressBar
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents txtZeit4b As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtZeit4v As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtZeit3b As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents txtZeit3v As Infragistics.Win.UltraWinMaskedEdit.UltraMaskedEdit
+    Friend WithEvents AppStylistRuntime1 As Infragistics.Win.AppStyling.Runtime.AppStylistRuntime
+    Friend WithEvents mnuProVorschau As System.Windows.Forms.MenuItem
+    Friend WithEvents btnProSuchen As System.Windows.Forms.Button
+    Friend WithEvents cmsKommentar As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmsKommentar1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsKommentar2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsKommentar3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnAnhang As System.Windows.Forms.Button
+    Friend WithEvents btnAnhangNeu As System.Windows.Forms.Button
+    Friend WithEvents lblVisum1abgegeben As System.Windows.Forms.Label
+    Friend WithEvents uneProAnzahl As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents lblProAnz As System.Windows.Forms.Label
+    Friend WithEvents uneRabatt As Infragistics.Win.UltraWinEditors.UltraNumericEditor
+    Friend WithEvents lblRabatt As System.Windows.Forms.Label
+    Friend WithEvents btnValidieren As System.Windows.Forms.Button
+    Friend WithEvents txtKommentar As System.Windows.Forms.RichTextBox
+    Friend WithEvents btnEinstellungen As System.Windows.Forms.Button
+    Friend WithEvents UltraSpellChecker As Infragistics.Win.UltraWinSpellChecker.UltraSpellChecker
+    Friend WithEvents cmsGrid As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuRapporteId As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAnsatzNummer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLeistungenFaktor As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuBetrag As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFakturenNummer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRabatt As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuProAnzahl As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cbRapportFensterProgrammStartAus As Infragistics.Win.UltraWinEditors.UltraCheckEditor
+End Class

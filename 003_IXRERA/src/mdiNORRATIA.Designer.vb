@@ -1,0 +1,51 @@
+Partial Class mdiNORRATIA
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuFakExpFibuZah As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHilfeStarten As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuExtAdrExp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuExtAdrImp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuExtOutSync As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuExtAdmin As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusDat As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusSta As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusRap As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusFak As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuAusArb As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusSollIst As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStuMit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStuPro As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusUms As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuAusLogin As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusArbMit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusArbPro As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusArbGesamt As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusFakUeO As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusFakDetO As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusFakUeF As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusFakDetF As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusFakMahn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusDatFirma As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaAdressen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaMitarbeiter As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaProjekte As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaLeistungen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaBenutzer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaBen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaZugriff As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaAdr As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaAdrGru As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaDok As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaMit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaSoll As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaPro As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaProGru As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaLei As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaMWST As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAusStaText As System.Windows.Forms.ToolStripMenuItem
+End Class

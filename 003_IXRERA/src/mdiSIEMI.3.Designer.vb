@@ -1,0 +1,4 @@
+Partial Class mdiSIEMI
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -3,8 +3,7 @@ Imports System.Data.SqlClient
 Partial Public Class frmProjekte
     Inherits System.Windows.Forms.Form
 
-    Private intSortExpression As Short,
-            strSortDirection As String
+    Private intSortExpression As Short
 
     Public Function DatenLeistungenSpeichern() As Boolean
         '================================================================================

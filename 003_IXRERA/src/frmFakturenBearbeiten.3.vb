@@ -2101,7 +2101,7 @@ Partial Public Class frmFakturenBearbeiten
                                             ' but carries floating-point residue from producing an
                                             ' empty subtotal line. Example: 0.1 + 0.2 - 0.3 gives
                                             ' about 5.6E-17.
-                                            If Not cbHonorarSpesen.Checked AndAlso Math.Abs(tverrL0) > 0.0001 AndAlso Not bolOhneNurEinZwischentotal Then
+                                            If Not cbHonorarSpesen.Checked AndAlso System.Math.Abs(tverrL0) > 0.0001 AndAlso Not bolOhneNurEinZwischentotal Then
                                                 ZeileSchreibenXMLleer(AnzZvGT)
                                                 InsertTotal(tverrL0, TtverrL0, strCode)
                                                 If AnzZvMWST > 0 Then ZeileSchreibenXMLleer(AnzZvMWST)
@@ -2188,7 +2188,7 @@ Partial Public Class frmFakturenBearbeiten
                                         tverrL1 = tverrL1 + tverrL11 + tverrL21 + tverrL31 + tverrL41 + tverrL51 + tverrL61 + tverrL71 + tverrL81 + tverrL91 + tverrL101 + tverrL111 + tverrL121
 
                                         If (tverrL1 <> Nothing) Then
-                                            If Not cbHonorarSpesen.Checked AndAlso Math.Abs(tverrL1) > 0.0001 AndAlso Not bolOhneNurEinZwischentotal Then
+                                            If Not cbHonorarSpesen.Checked AndAlso System.Math.Abs(tverrL1) > 0.0001 AndAlso Not bolOhneNurEinZwischentotal Then
                                                 InsertTotal(tverrL1, TtverrL1, strCode)
                                                 If AnzZvMWST > 0 Then ZeileSchreibenXMLleer(AnzZvMWST)
                                                 iZaehler += 1
@@ -2274,7 +2274,7 @@ Partial Public Class frmFakturenBearbeiten
                                         tverrL2 = tverrL2 + tverrL12 + tverrL22 + tverrL32 + tverrL42 + tverrL52 + tverrL62 + tverrL72 + tverrL82 + tverrL92 + tverrL102 + tverrL112 + tverrL122
 
                                         If (tverrL2 <> Nothing) Then
-                                            If Not cbHonorarSpesen.Checked AndAlso Math.Abs(tverrL2) > 0.0001 AndAlso Not bolOhneNurEinZwischentotal Then
+                                            If Not cbHonorarSpesen.Checked AndAlso System.Math.Abs(tverrL2) > 0.0001 AndAlso Not bolOhneNurEinZwischentotal Then
                                                 ZeileSchreibenXMLleer(AnzZvGT)
                                                 InsertTotal(tverrL2, TtverrL2, strCode)
                                                 iZaehler += 1
@@ -2739,13 +2739,13 @@ Partial Public Class frmFakturenBearbeiten
                                         + fncConvertToDec05(tMWST1X) _
                                         + fncConvertToDec05(tMWST2X)) - dblBetragDB
 
-                                    If Math.Abs(dblRdf) > 0.0# And Math.Abs(dblRdf) < 0.06 Then
+                                    If System.Math.Abs(dblRdf) > 0.0# And System.Math.Abs(dblRdf) < 0.06 Then
 
 
                                         If tMWST2 > tMWST2X Then
-                                            tMWST2 = Math.Round(fncConvertToDec05(tMWST2), 2) - dblRdf
+                                            tMWST2 = System.Math.Round(fncConvertToDec05(tMWST2), 2) - dblRdf
                                         Else
-                                            tMWST2X = Math.Round(fncConvertToDec05(tMWST2X), 2) - dblRdf
+                                            tMWST2X = System.Math.Round(fncConvertToDec05(tMWST2X), 2) - dblRdf
                                         End If
                                     End If
 
@@ -2813,7 +2813,7 @@ Partial Public Class frmFakturenBearbeiten
 
                                 ' The 3/5 lines require an absolute amount above 0.0001; the 2/4
                                 ' lines are written for any non-zero amount.
-                                If (tMWST2 <> Nothing) AndAlso (Math.Abs(tMWST2) > 0.0001) Then
+                                If (tMWST2 <> Nothing) AndAlso (System.Math.Abs(tMWST2) > 0.0001) Then
                                     If (TaxPer3_5 <> Nothing) AndAlso (TaxPer3_5 <> 0.0#) Then
                                         tMWST2On = fncConvertToDec05(tverrL2) + fncConvertToDec05(tbar2) + fncConvertToDec05(takonto2) + fncConvertToDec05(tRabSak2)
                                         tMWST2On = tMWST2On - fncConvertToDec05(tverrL2X)
@@ -2834,7 +2834,7 @@ Partial Public Class frmFakturenBearbeiten
                                     InsertUnterstreichen(TtMwst1, 2)
                                 End If
 
-                                If (tMWST2X <> Nothing) AndAlso (Math.Abs(tMWST2X) > 0.0001) Then
+                                If (tMWST2X <> Nothing) AndAlso (System.Math.Abs(tMWST2X) > 0.0001) Then
                                     If (TaxPer3_5X <> Nothing) AndAlso (TaxPer3_5X <> 0.0#) Then
                                         tMWST2XOn = fncConvertToDec05(tverrL2X)
                                     End If
@@ -2873,7 +2873,7 @@ Partial Public Class frmFakturenBearbeiten
                                             ' 500.10 computed against 500.05 booked prints 0.05,
                                             ' then a total of 500.05. The label is fixed German
                                             ' text.
-                                            If Math.Round(tTotalinkl, 2) <> Math.Round(dblBetragDB, 2) Then
+                                            If System.Math.Round(tTotalinkl, 2) <> System.Math.Round(dblBetragDB, 2) Then
 
                                                 ZeileSchreibenXMLleer(AnzZvEBetr)
                                                 InsertTotal(tTotalinkl - dblBetragDB, "Rundungsdifferenz", strCode)
@@ -2886,7 +2886,7 @@ Partial Public Class frmFakturenBearbeiten
                                             ' passes through fncConvertToDec05 before the
                                             ' comparison, instead of being taken as a plain
                                             ' two-decimal value.
-                                            If Math.Round(tTotalinkl, 2) <> fncConvertToDec05(dblBetragDBFW) Then
+                                            If System.Math.Round(tTotalinkl, 2) <> fncConvertToDec05(dblBetragDBFW) Then
 
                                                 ZeileSchreibenXMLleer(AnzZvEBetr)
                                                 InsertTotal(tTotalinkl - dblBetragDBFW, "Rundungsdifferenz", strCode)
@@ -2973,7 +2973,7 @@ Partial Public Class frmFakturenBearbeiten
 
                                     BillingCalculations(MyDs, strFamilieName, takonto3, 0, bolAusland)
 
-                                    tzTotal2 = Math.Round((tTotalinkl + fncConvertToDec05(takonto0 + takonto1 + takonto2 + takonto3)) * 20) / 20
+                                    tzTotal2 = System.Math.Round((tTotalinkl + fncConvertToDec05(takonto0 + takonto1 + takonto2 + takonto3)) * 20) / 20
 
 
                                     If dblBetragDBFW = Nothing Then

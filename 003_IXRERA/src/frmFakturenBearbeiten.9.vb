@@ -49,7 +49,7 @@ Partial Public Class frmFakturenBearbeiten
         If Spaces <> 0 Then
             ' Spaces are scaled by kFakTab and rounded up. For example, 10 spaces give 56.7, which
             ' becomes 57.
-            tbs.Position = CInt(Math.Ceiling(Spaces * kFakTab))
+            tbs.Position = CInt(System.Math.Ceiling(Spaces * kFakTab))
             ' The match is case-sensitive, and any value other than "Decimal" or "Right" gives a
             ' left tab.
             If Alignment = "Decimal" Then

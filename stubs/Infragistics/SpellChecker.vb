@@ -1,0 +1,78 @@
+' Stand-in for Infragistics.Win.UltraWinSpellChecker (Infragistics NetAdvantage for Windows Forms).
+' A plain stand-in: it keeps its settings (dictionaries, mode, language) but checks nothing, so it
+' finds no spelling errors and ShowSpellCheckDialog returns at once. Its dialog captions set through
+' Resources.Customizer are kept.
+Imports System.ComponentModel
+
+Namespace Infragistics.Win.UltraWinSpellChecker
+
+    Public Enum SpellCheckingMode
+        AsYouType = 0
+        Manual
+        MultiDialog
+        AllAtOnce
+    End Enum
+
+    Public Enum LanguageType
+        Text = 0
+        German
+        MultipleLanguages
+    End Enum
+
+    ''' <summary>Language settings of a spell checker.</summary>
+    Public Class SpellOptions
+        Public Property LanguageParser As LanguageType
+    End Class
+
+    ''' <summary>Per-control settings: whether the control is checked.</summary>
+    Public Class SpellCheckerSettings
+        Public Sub New(spellCheckingEnabled As Boolean)
+            Me.SpellCheckingEnabled = spellCheckingEnabled
+        End Sub
+        Public Property SpellCheckingEnabled As Boolean
+    End Class
+
+    ''' <summary>The captions of the spell check dialog.</summary>
+    Public NotInheritable Class Resources
+        Private Shared ReadOnly mCustomizer As New Infragistics.Shared.ResourceCustomizer()
+        Public Shared ReadOnly Property Customizer As Infragistics.Shared.ResourceCustomizer
+            Get
+                Return mCustomizer
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>Spell checker component (checks nothing; see the top of this file).</summary>
+    Public Class UltraSpellChecker
+        Inherits Component
+        Implements ISupportInitialize
+
+        Private ReadOnly mSettings As New Dictionary(Of Control, SpellCheckerSettings)
+        Public Sub New()
+        End Sub
+        Public Sub New(container As IContainer)
+            container?.Add(Me)
+        End Sub
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
+        Public Property ContainingControl As ContainerControl
+        Public Property Dictionary As String = ""
+        Public Property UserDictionary As String = ""
+        Public Property Mode As SpellCheckingMode
+        Public ReadOnly Property SpellOptions As New SpellOptions()
+
+        Public Sub SetSpellCheckerSettings(control As Control, settings As SpellCheckerSettings)
+            mSettings(control) = settings
+        End Sub
+        Public Function GetSpellCheckerSettings(control As Control) As SpellCheckerSettings
+            Dim s As SpellCheckerSettings = Nothing
+            Return If(mSettings.TryGetValue(control, s), s, New SpellCheckerSettings(True))
+        End Function
+        ''' <summary>Finds no errors, so no dialog is shown.</summary>
+        Public Sub ShowSpellCheckDialog(control As Control)
+        End Sub
+    End Class
+
+End Namespace

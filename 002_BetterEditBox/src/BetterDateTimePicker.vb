@@ -198,10 +198,11 @@ Public Class BetterDateTimePicker
 
     End Sub
 
-    Private Sub dtpDate_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpDate.TextChanged
+    Private Sub dtpDate_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpDate.TextChanged, dtpDate.ValueChanged
         Try
 
             ' A date picked from the calendar replaces the text and clears any invalid flag.
+            ' Also on ValueChanged: Mono's DateTimePicker raises no TextChanged when Value is set.
             txtDate.Text = getDTPFormatedValue(CStr(Me.dtpDate.Value))
             strValue = CDate(Me.dtpDate.Value)
             txtDate.ForeColor = Color.Black

@@ -501,10 +501,10 @@ Partial Module ModuleTools
                 Else
                     strAdd = strAdd & Month(Date.Today)
                 End If
-                If Day(Date.Today) < 10 Then ' Tag zweistellig machen
-                    strAdd = strAdd & "0" & Day(Date.Today)
+                If DateAndTime.Day(Date.Today) < 10 Then ' Tag zweistellig machen
+                    strAdd = strAdd & "0" & DateAndTime.Day(Date.Today)
                 Else
-                    strAdd = strAdd & Day(Date.Today)
+                    strAdd = strAdd & DateAndTime.Day(Date.Today)
                 End If
             ElseIf gRapNrVorschlag = 2 Then ' JJJJKW
                 ' The week number gKW is taken as given and padded to two digits, so week 7 gives

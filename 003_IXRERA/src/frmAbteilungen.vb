@@ -736,7 +736,7 @@ Private Sub DataGridAbteilungen_MouseDown(ByVal sender As Object, ByVal e As Sys
         ' column gives "ASC".
         intSortExpression = hti.ColumnIndex
 
-        If DataGridAbteilungen.SortOrder = SortOrder.None Then
+        If DataGridAbteilungen.SortOrder = System.Windows.Forms.SortOrder.None Then
             strSortDirection = "ASC"
         ElseIf DataGridAbteilungen.SortOrder = SortOrder.Ascending Then
             strSortDirection = "DESC"

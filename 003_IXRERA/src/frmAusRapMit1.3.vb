@@ -187,12 +187,12 @@ Projekte:
         If cmbVonLst.SelectedIndex >= 0 Then
             ' The first six characters of the entry are the service code, converted to Integer. An
             ' entry beginning "700200" gives 700200. With no selection the bound is 0.
-            LeiVon = Left$(cmbVonLst.Text, 6)
+            LeiVon = Microsoft.VisualBasic.Left(cmbVonLst.Text, 6)
         Else
             LeiVon = 0
         End If
         If cmbBisLst.SelectedIndex >= 0 Then
-            LeiBis = Left$(cmbBisLst.Text, 6)
+            LeiBis = Microsoft.VisualBasic.Left(cmbBisLst.Text, 6)
         Else
             LeiBis = 0
         End If

@@ -22,7 +22,7 @@ Public Class frmBenutzerfreigabe
         Dim myConnection As New SqlConnection()
         Dim myCommand As New SqlCommand
 
-        If txtPW.Text = CStr((Year(Today) + Month(Today) + Day(Today)) * ((Year(Today) + Month(Today))) * 3) Then
+        If txtPW.Text = CStr((Year(Today) + Month(Today) + DateAndTime.Day(Today)) * ((Year(Today) + Month(Today))) * 3) Then
             If Not StartDBSQL() Then
                 MsgBox("Datenbank konnte nicht gestartet werden!", MsgBoxStyle.Critical)
                 Application.Exit()

@@ -315,7 +315,7 @@ Public Class frmRapporteAuswahlKopieren
                             ' the current culture. For example, 15.3.2023 with -1 gives
                             ' "15.3.2022". 29.2.2020 with +1 gives "29.2.2021", which fails to
                             ' parse, so the date is kept and the loop goes on.
-                            Dim strHelp As String = Day(strDatum) & "." & Microsoft.VisualBasic.Month(strDatum) & "." & Year(strDatum) + uneJahr.Value
+                            Dim strHelp As String = DateAndTime.Day(strDatum) & "." & Microsoft.VisualBasic.Month(strDatum) & "." & Year(strDatum) + uneJahr.Value
                             Try
                                 strDatum = CType(strHelp, Date)
                             Catch ex As Exception

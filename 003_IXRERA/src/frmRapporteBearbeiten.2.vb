@@ -225,7 +225,7 @@ NoRegystryValue:
                     ' Takes the first six characters of the "code - description" text as the
                     ' service code, e.g. "450123 - text" gives 450123. CInt throws if those
                     ' characters are not numeric.
-                    Dim lngLstCode As Integer = CInt(Left(cmbLeistungscode.Text, 6))
+                    Dim lngLstCode As Integer = CInt(Microsoft.VisualBasic.Left(cmbLeistungscode.Text, 6))
                     If Not bolFakturiert Then
                         ' Foreign amount and currency can only be edited for codes from 400000 to
                         ' 699999.

@@ -263,7 +263,7 @@ Partial Public Class frmRapporteBearbeiten
             intL = 0
         Else
             ' The first six characters of the code must be digits, or CInt throws.
-            intL = CInt(Left(cmbLeistungscode.Text, 6))
+            intL = CInt(Microsoft.VisualBasic.Left(cmbLeistungscode.Text, 6))
         End If
 
         If mnuZeitStdMin.Checked = True Then

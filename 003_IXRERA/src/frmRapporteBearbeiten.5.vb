@@ -329,7 +329,7 @@ Partial Public Class frmRapporteBearbeiten
                 ' The two texts are compared as times of the same day. An end at or before the
                 ' start gives a span of zero or less, which still ends at the first step, 3 min or
                 ' 0.05.
-                Zeit = DateDiff(DateInterval.Second, txtZeitVon.Text, txtZeitBis.Text)
+                Zeit = DateDiff(DateInterval.Second, CDate(txtZeitVon.Text), CDate(txtZeitBis.Text))
                 Dim Value As Integer = 3
                 Dim intZeitLimit As Integer
                 Dim stop1 = True

@@ -118,10 +118,10 @@ Partial Public Class frmRapporteBearbeiten
         Dim intBerichtsRelevanz As Integer
         If cmbLeistungsbezeichnung.Text.Trim.Length > 0 Then
             cmbLeistungscode.Text = LeistungenCodeBezLesen(cmbLeistungsbezeichnung.Text.Trim())
-            LeistungenAnsaetzeLesen(Left(cmbLeistungscode.Text, 6))
-            lblEinheit.Text = LeistungenEinheitLesen((Left(cmbLeistungscode.Text, 6)))
+            LeistungenAnsaetzeLesen(Microsoft.VisualBasic.Left(cmbLeistungscode.Text, 6))
+            lblEinheit.Text = LeistungenEinheitLesen((Microsoft.VisualBasic.Left(cmbLeistungscode.Text, 6)))
             BerechnenL()
-            intBerichtsRelevanz = Left(cmbLeistungscode.Text, 6)
+            intBerichtsRelevanz = Microsoft.VisualBasic.Left(cmbLeistungscode.Text, 6)
             If gFWAusEin Then
                 ' The first six characters of the service code, read as a number, give its
                 ' category. Codes 400000–699999 take a foreign-currency amount when gFWAusEin is
@@ -163,8 +163,8 @@ Partial Public Class frmRapporteBearbeiten
             ProjekteStdAns_Nr_Lesen(cmbProjekteCode.Text.Trim())
             If cmbLeistungsbezeichnung.Text.Trim.Length > 0 Then
                 cmbLeistungscode.Text = LeistungenCodeBezLesen(cmbLeistungsbezeichnung.Text.Trim())
-                LeistungenAnsaetzeLesen(Left(cmbLeistungscode.Text, 6))
-                lblEinheit.Text = LeistungenEinheitLesen((Left(cmbLeistungscode.Text, 6)))
+                LeistungenAnsaetzeLesen(Microsoft.VisualBasic.Left(cmbLeistungscode.Text, 6))
+                lblEinheit.Text = LeistungenEinheitLesen((Microsoft.VisualBasic.Left(cmbLeistungscode.Text, 6)))
                 BerechnenL()
                 AnzeigeAnpassenLeistungen()
                 Seite1Geaendert()
@@ -261,7 +261,7 @@ Partial Public Class frmRapporteBearbeiten
             intLeistungscodeSelected = 0
             If cmbLeistungscode.Text.Trim.Length > 0 Then
                 If LeistungenCodeOK(cmbLeistungscode.Text, "") Then
-                    intLeistungscodeSelected = Left(cmbLeistungscode.Text, 6)
+                    intLeistungscodeSelected = Microsoft.VisualBasic.Left(cmbLeistungscode.Text, 6)
                 End If
             End If
             Dim dblAnzahl As Double = uneAnzahl.Value

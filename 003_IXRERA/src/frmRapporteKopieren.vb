@@ -330,7 +330,7 @@ Public Class frmRapporteKopieren
                         ' 22.3.2025, and with -20 days gives 23.2.2025. CDate parses the text with
                         ' the current culture. A day that does not exist in the target year, such
                         ' as 29.2 in a non-leap year, fails here.
-                        strDatum = Day(dtDate) & "." & Month(dtDate) & "." & uneJahr.Value
+                        strDatum = DateAndTime.Day(dtDate) & "." & Month(dtDate) & "." & uneJahr.Value
                         Try
                             dtDate = CDate(strDatum)
                             NachTage = uneTage.Value

@@ -385,7 +385,17 @@ Namespace Infragistics.Win.UltraWinEditors
             e.KeyChar = CaseChar(e.KeyChar, CharacterCasing)
             MyBase.OnKeyPress(e)
         End Sub
+        ''' <summary>Typed text that is an item's text selects that item.</summary>
+        Private Sub SelectTypedItem()
+            Dim i = If(MyBase.Text = "", -1, FindStringExact(MyBase.Text))
+            If i >= 0 AndAlso i <> MyBase.SelectedIndex Then MyBase.SelectedIndex = i
+        End Sub
+        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+            If e.KeyCode = Keys.Enter Then SelectTypedItem()
+            MyBase.OnKeyDown(e)
+        End Sub
         Protected Overrides Sub OnLeave(e As EventArgs)
+            SelectTypedItem()
             If LimitToList AndAlso MyBase.Text <> "" AndAlso Not IsItemInList() Then
                 Dim it = SelectedItem
                 Text = If(it Is Nothing, "", it.DisplayText)
@@ -681,26 +691,20 @@ Namespace Infragistics.Win.UltraWinEditors
         Private mPattern As String
         Private mMaskInput As String = ""
         Private mLastValue As Object
-        Private WithEvents mButton As New Button()
+        Private WithEvents mButton As New DropButton()
         Private WithEvents mCalendar As New MonthCalendar()
-        Private WithEvents mDrop As ToolStripDropDown
+        Private WithEvents mDrop As Form
         Public Event ValueChanged As EventHandler
         Public Event AfterCloseUp As EventHandler
         Public Event AfterEnterEditMode As EventHandler
 
         Public Sub New()
             SetPattern("")
-            mButton.Text = "▾"
             mButton.Dock = DockStyle.Right
             mButton.Width = 16
-            mButton.TabStop = False
             mButton.Cursor = Cursors.Default
-            mButton.FlatStyle = FlatStyle.Flat
-            mButton.FlatAppearance.BorderSize = 0
             Controls.Add(mButton)
             mCalendar.MaxSelectionCount = 1
-            mDrop = New ToolStripDropDown() With {.Padding = Padding.Empty}
-            mDrop.Items.Add(New ToolStripControlHost(mCalendar) With {.Margin = Padding.Empty, .Padding = Padding.Empty})
         End Sub
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
@@ -777,19 +781,45 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Private Sub mButton_Click(sender As Object, e As EventArgs) Handles mButton.Click
             If Not Enabled OrElse Me.ReadOnly Then Exit Sub
+            If mDrop Is Nothing Then
+                mDrop = New Form() With {.FormBorderStyle = FormBorderStyle.None, .ShowInTaskbar = False, .StartPosition = FormStartPosition.Manual, .TopMost = True}
+                mDrop.Controls.Add(mCalendar)
+            End If
             Dim v = Value
             mCalendar.SetDate(If(v Is Nothing, Date.Today, CDate(v)))
-            mDrop.Show(Me, New Point(0, Height))
+            mDrop.ClientSize = mCalendar.Size
+            mDrop.Location = PointToScreen(New Point(0, Height))
+            mDrop.Show(FindForm())
             mCalendar.Focus()
         End Sub
         Private Sub mCalendar_DateSelected(sender As Object, e As DateRangeEventArgs) Handles mCalendar.DateSelected
             Value = e.Start
-            mDrop.Close()
+            CloseUp()
         End Sub
-        Private Sub mDrop_Closed(sender As Object, e As ToolStripDropDownClosedEventArgs) Handles mDrop.Closed
+        Private Sub mCalendar_KeyDown(sender As Object, e As KeyEventArgs) Handles mCalendar.KeyDown
+            If e.KeyCode = Keys.Escape Then CloseUp()
+        End Sub
+        Private Sub mDrop_Deactivate(sender As Object, e As EventArgs) Handles mDrop.Deactivate
+            CloseUp()
+        End Sub
+        Private Sub CloseUp()
+            If mDrop Is Nothing OrElse Not mDrop.Visible Then Exit Sub
+            mDrop.Hide()
             Focus()
             RaiseEvent AfterCloseUp(Me, EventArgs.Empty)
         End Sub
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing AndAlso mDrop IsNot Nothing Then mDrop.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
+
+        ''' <summary>The drop-down arrow at the right of the box.</summary>
+        Private Class DropButton
+            Inherits Control
+            Protected Overrides Sub OnPaint(e As PaintEventArgs)
+                ControlPaint.DrawComboButton(e.Graphics, ClientRectangle, If(Enabled, ButtonState.Normal, ButtonState.Inactive))
+            End Sub
+        End Class
 
         Protected Overrides Sub OnTextChanged(e As EventArgs)
             MyBase.OnTextChanged(e)

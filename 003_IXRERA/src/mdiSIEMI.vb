@@ -304,6 +304,8 @@ failedR_load:
 
         ' The user is removed from the login list before the application exits.
         BenutzerLoginListeAus("IXRERA", gBenutzerName)
+        ' Mono's Application.Exit raises Closing again for this form: leave this handler first so it runs once.
+        RemoveHandler Me.Closing, AddressOf mdiSIEMI_Closing
         Application.Exit()
     End Sub
 

@@ -1,0 +1,117 @@
+Imports System.Reflection
+Imports SqlServerStandIn
+
+''' <summary>
+''' Test helper: starts the SQL Server stand-in with a fresh database made from 003_IXRERA/Datenbank and
+''' sets the session globals of Module1 as a successful login sets them, so that tests begin behind the
+''' licence check (which stays in force for every start of the program).
+''' </summary>
+Public Class ProgramSession
+    Implements IDisposable
+    Public ReadOnly Server As TdsServer
+    Public ReadOnly DataFolder As String = Path.Combine(Path.GetTempPath(), "ixrera-test-" & Guid.NewGuid().ToString("N"))
+    Public Shared ReadOnly SourceFolder As String = FindSourceFolder()
+
+    Public Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-CH")
+        Server = New TdsServer(0, DataFolder)
+        Server.SchemaFolder = Path.Combine(SourceFolder, "..", "Datenbank")
+        Server.Start()
+        myServer = "127.0.0.1," & Server.Port
+        myDB = "IXRERA_Test"
+        Assert.True(StartDBSQL())
+        gVersionDB = "2018" : gVersionAkutell = "2018 1.084"
+        gFirma = 1 : gFirmaName = "Musterfirma" : gAnzMit = "5" : gLeitWaehrung = "CHF"
+        gUserId = 1 : gStatus = 1 : gStatusName = "Administrator" : gBenutzerName = "admin" : gKurzz = "ADM"
+        gBeginnGeschaeftsJahr = #1/1/2018# : gSIEMISperrenBis = #12/31/2099# : gSIEMI = True
+        gProjektBezeichnungMZ = "Projekte" : gProjektBezeichnungEZ = "Projekt" : gProjektBezeichnungEW = "Projekt"
+        gPfadAnwendung = SourceFolder & Path.DirectorySeparatorChar
+    End Sub
+
+    Private Shared Function FindSourceFolder() As String
+        Dim dir = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not Directory.Exists(Path.Combine(dir.FullName, "003_IXRERA", "src"))
+            dir = dir.Parent
+        End While
+        Return Path.Combine(dir.FullName, "003_IXRERA", "src")
+    End Function
+
+    ''' <summary>Runs a query on the test database and gives its first value.</summary>
+    Public Function Scalar(sql As String, ParamArray args As Object()) As Object
+        Using c As New SqlConnection(myConnectionString), cmd As New SqlCommand(sql, c)
+            For i = 0 To args.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, args(i))
+            Next
+            c.Open()
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    Private mainWindow As mdiSIEMI
+
+    ''' <summary>The main window as the login opens it (closing it ends the program: leave it open).</summary>
+    Public ReadOnly Property Main As mdiSIEMI
+        Get
+            If mainWindow Is Nothing OrElse mainWindow.IsDisposed Then
+                mainWindow = New mdiSIEMI
+                mainWindow.Show()
+                mainWindow.Zugriffsrechte()
+                Application.DoEvents()
+            End If
+            Return mainWindow
+        End Get
+    End Property
+
+    ''' <summary>Opens a form as a child of the main window, as the menus do.</summary>
+    Public Function ShowChild(Of T As {Form, New})() As T
+        Dim f As New T
+        f.MdiParent = Main
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>Clicks a button as the user does and lets the form handle what follows.</summary>
+    Public Shared Sub Click(b As Button)
+        b.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Server.Stop()
+    End Sub
+End Class
+
+<CollectionDefinition("Program")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of ProgramSession)
+End Class
+
+''' <summary>
+''' Test helper: answers the program's message boxes while a test runs (they are modal) and keeps their texts.
+''' </summary>
+Public Class MessageBoxes
+    Implements IDisposable
+    Public ReadOnly Texts As New List(Of String)
+    Public Answer As DialogResult = DialogResult.Yes
+    Private ReadOnly timer As New Timer With {.Interval = 50}
+    Private Shared ReadOnly textField As FieldInfo = GetType(Form).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm").GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+
+    Public Sub New()
+        AddHandler timer.Tick, AddressOf Tick
+        timer.Start()
+    End Sub
+
+    Private Sub Tick(sender As Object, e As EventArgs)
+        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.GetType() Is textField.DeclaringType Then
+                Texts.Add(CStr(textField.GetValue(f)))
+                f.DialogResult = Answer
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        timer.Dispose()
+    End Sub
+End Class

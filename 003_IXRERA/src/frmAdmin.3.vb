@@ -278,7 +278,8 @@ Partial Public Class frmAdmin
 
         ' Opens the file with the program associated with its extension, after the delete has been
         ' attempted.
-        Process.Start(fileToWrite)
+        ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
+        Try : Process.Start(fileToWrite) : Catch ex As System.ComponentModel.Win32Exception : End Try
 
     End Sub
 End Class

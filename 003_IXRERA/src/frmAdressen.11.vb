@@ -153,6 +153,7 @@ Partial Public Class frmAdressen
         Next
         If gIntRow >= 0 Then
             DataGridAdressen.ActiveRowScrollRegion.ScrollRowIntoView(DataGridAdressen.Rows(gIntRow))
+            DataGridAdressen.ActiveRow = DataGridAdressen.Rows(gIntRow)
             DataGridAdressen.Rows(gIntRow).Selected = True
         End If
     End Sub

@@ -234,11 +234,13 @@ Partial Public Class frmAdressen
         btnNext1.Enabled = False
         btnLast1.Enabled = False
         btnCopy2.Enabled = False
+        btnAnsprechpersonen.Enabled = False
     End Sub
 
     Private Sub Seite1Sperren()
         btnNeu1.Text = "&Neu"
-        If gWoher = "Mitarbeiter" Or gWoher = "Projekte" Then
+        ' Einfügen nur als Dialog von Mitarbeiter/Projekte (gWoher ändert sich auch anderswo, z.B. Zusatzfelder)
+        If (gWoher = "Mitarbeiter" Or gWoher = "Projekte") And Me.Modal Then
             btnClose1.Text = "&Einfügen"
         Else
             btnClose1.Text = "&Schliessen"
@@ -249,6 +251,8 @@ Partial Public Class frmAdressen
         btnNext1.Enabled = True
         btnLast1.Enabled = True
         btnCopy2.Enabled = True
+        ' Ansprechpersonen gibt es nur zu einer gespeicherten Adresse
+        btnAnsprechpersonen.Enabled = intAdressenId > 0
         strModeA = ""
     End Sub
 
@@ -1065,6 +1069,7 @@ Partial Public Class frmAdressen
         btnPrev5.Enabled = False
         btnNext5.Enabled = False
         btnLast5.Enabled = False
+        btnAdresse5.Enabled = True
     End Sub
 
     Private Sub Seite5Sperren()
@@ -1076,6 +1081,7 @@ Partial Public Class frmAdressen
         btnPrev5.Enabled = True
         btnNext5.Enabled = True
         btnLast5.Enabled = True
+        btnAdresse5.Enabled = False
         strModeA5 = "Edit"
         ' btnChange5 setzt strModeA auf "Edit"; die Detailseite bleibt davon unberührt
         If btnNeu1.Text <> "&Speichern" Then strModeA = ""
@@ -1115,6 +1121,8 @@ Partial Public Class frmAdressen
         fAdrGruppen.strCode = ""
         fAdrGruppen.DatenLoeschen()
         fAdrGruppen.ToolStripStatusLabel1.Text = "Neu"
+        ' Die Stelle ist nur für eine neue Gruppe frei (wie bei den Projektgruppen)
+        fAdrGruppen.txtStelle.Enabled = True
         If fAdrGruppen.ShowDialog(Me) = DialogResult.OK Then
             PopulateAdressengruppen()
             ZeileMarkierenAdressenGruppen(fAdrGruppen.strCode)

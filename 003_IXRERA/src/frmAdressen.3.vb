@@ -477,7 +477,7 @@ L1:
 
                 'column2 - UnterAdressenId
                 .Columns(2).HeaderText = "UnterAdressenId"
-                .Columns(2).Width = 0
+                .Columns(2).Width = .Columns(2).MinimumWidth
                 .Columns(2).Visible = False
             End If
         End With
@@ -491,7 +491,7 @@ L1:
             If DataGridAdressenGruppen.ColumnCount > 0 Then
 
                 'column0 - AdressenGruppenZuordnungenId
-                .Columns(0).Width = 0
+                .Columns(0).Width = .Columns(0).MinimumWidth
                 .Columns(0).Visible = False
 
                 'column1 - Code

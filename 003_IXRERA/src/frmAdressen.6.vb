@@ -296,9 +296,9 @@ Partial Public Class frmAdressen
 
             Dim dataTable As New System.Data.DataTable()
             dataTable.Locale = CultureInfo.InvariantCulture
-            DataGridUnterAdressen.DataSource = dataTable
 
             Dim intdatatable As Integer = mySqlDataAdapter.Fill(dataTable)
+            DataGridUnterAdressen.DataSource = dataTable
 
             If intdatatable = 0 Then
                 ToolStripStatusLabel2.Text = "Keine Einträge gefunden"
@@ -380,9 +380,9 @@ Partial Public Class frmAdressen
 
             Dim dataTable As New System.Data.DataTable()
             dataTable.Locale = CultureInfo.InvariantCulture
-            DataGridAdressenGruppen.DataSource = dataTable
 
             Dim intdatatable As Integer = mySqlDataAdapter.Fill(dataTable)
+            DataGridAdressenGruppen.DataSource = dataTable
 
             If intdatatable = 0 Then
                 ToolStripStatusLabel2.Text = "Keine Einträge gefunden"
@@ -474,9 +474,9 @@ Partial Public Class frmAdressen
 
                 Dim dataTable As New System.Data.DataTable()
                 dataTable.Locale = CultureInfo.InvariantCulture
-                DataGridBemerkung.DataSource = dataTable
 
                 Dim intdatatable As Integer = mySqlDataAdapter.Fill(dataTable)
+                DataGridBemerkung.DataSource = dataTable
 
                 If intdatatable = 0 Then
                     ToolStripStatusLabel2.Text = "Keine Einträge gefunden"

@@ -163,12 +163,12 @@ Weiter1:
             ' Populate a new data table and bind it to the DataGrid
             Dim dataTable As New DataTable
             dataTable.Locale = CultureInfo.InvariantCulture
-            DataGridAnsprechpersonen.DataSource = dataTable
 
             Dim iNumRows As Integer
             ' Fill opens the connection itself when it finds it closed and closes it again
             ' afterwards.
             iNumRows = da.Fill(dataTable)
+            DataGridAnsprechpersonen.DataSource = dataTable
 
             ' Singular and plural messages differ, so exactly one row gets its own wording.
             If iNumRows = 0 Then
@@ -273,7 +273,7 @@ Weiter1:
         ' Before the first binding the grid has no columns, and indexing them would throw.
         If DataGridAnsprechpersonen.ColumnCount > 0 Then
             dg.Columns.Item(0).HeaderText = "AnsprechpersonId"
-            dg.Columns.Item(0).Width = intSpalten(0)
+            dg.Columns.Item(0).Width = Math.Max(intSpalten(0), dg.Columns.Item(0).MinimumWidth)
             dg.Columns.Item(0).Visible = False
 
 

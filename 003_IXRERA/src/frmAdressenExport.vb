@@ -1055,7 +1055,8 @@ L0:
         Catch ex As Exception
             swData.Close()
         End Try
-        System.Diagnostics.Process.Start(strPfadName)
+        ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
+        Try : System.Diagnostics.Process.Start(strPfadName) : Catch ex As System.ComponentModel.Win32Exception : End Try
 
     End Sub
 

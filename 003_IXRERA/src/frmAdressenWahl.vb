@@ -260,13 +260,13 @@ MyEXIT:
             Dim mySQLDataTable As New DataTable
             mySQLDataTable.Locale = CultureInfo.InvariantCulture
 
-            DataGridAdressen.DataSource = mySQLDataTable
 
             ' Fill the DataTable.
             Dim intFillCount As Integer
             ' Fill opens the connection itself if it is closed and closes it again afterwards; it
             ' returns the number of rows loaded.
             intFillCount = mySqlDataAdapter.Fill(mySQLDataTable)
+            DataGridAdressen.DataSource = mySQLDataTable
 
             ' Zero, one and several matches each get their own wording in the status bar.
             If intFillCount = 0 Then

@@ -139,10 +139,10 @@ Gelesen:
             objAdapter.SelectCommand.Connection.Close()
             DataTable1 = New DataTable()
             DataTable1.Locale = System.Globalization.CultureInfo.InvariantCulture
-            DataGridSQLSuchen.DataSource = DataTable1
             ' Fill returns the number of rows added. It opens the closed connection itself and
             ' closes it again.
             intRowCount = objAdapter.Fill(DataTable1)
+            DataGridSQLSuchen.DataSource = DataTable1
             ' A count of one takes the singular wording; zero has its own message.
             If intRowCount = 0 Then
                 ToolStripStatusLabel2.Text = "Keine Einträge gefunden"
@@ -220,7 +220,7 @@ Gelesen:
             If DataGridSQLSuchen.ColumnCount > 0 Then
                 .Columns(0).HeaderText = "FunktionenId"
                 ' The id stays in the table for reference but is never shown.
-                .Columns(0).Width = 0
+                .Columns(0).Width = .Columns(0).MinimumWidth
                 .Columns(0).Visible = False
                 .Columns(1).HeaderText = "Bezeichnung" : .Columns(1).Width = intSpalten(1)
                 ' The text column is headed with the window title.

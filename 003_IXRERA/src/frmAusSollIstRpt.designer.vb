@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports CrystalDecisions.CrystalReports.Engine
 Imports System.Windows.Forms
 
-Partial Class frmAusSollIstRpt
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class frmAusSollIstRpt
     Inherits System.Windows.Forms.Form
 
     'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.

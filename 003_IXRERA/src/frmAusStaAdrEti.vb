@@ -337,7 +337,7 @@ defaultwert:
         If Directory.Exists(strDirectory) = False Then
             ' This relative path resolves against the current working directory, not the program
             ' folder.
-            strDirectory = "..\CrystalReportEt"
+            strDirectory = "..\CrystalReportET"
         End If
 
         strDocPath = strDirectory & "\" & strVorlage

@@ -161,7 +161,7 @@ L1:
 
         ' The lower-case ".bak" still finds the ".BAK" file written by the backup, because Windows
         ' file names ignore case.
-        strDatei = txtOrdner.Text.Trim & myDB & ".bak"
+        strDatei = txtOrdner.Text.Trim & myDB & ".BAK"
         txtDatenbank.Text = strDatei
         If File.Exists(strDatei) Then
             dtmZeit = File.GetLastWriteTime(strDatei)

@@ -955,7 +955,7 @@ RegNotUpdate:
         End Try
 
         If blnSicherungCheck = True Then
-            Dim SicherungsPfad As String = RegSicherungPfad.Trim & myDB & ".bak"
+            Dim SicherungsPfad As String = RegSicherungPfad.Trim & myDB & ".BAK"
             If IO.File.Exists(SicherungsPfad) Then
                 Dim CurrentDateTime As Date = IO.File.GetLastWriteTime(SicherungsPfad)
                 If CurrentDateTime < DateAdd(DateInterval.Day, -2, Today) Then

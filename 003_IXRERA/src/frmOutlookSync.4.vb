@@ -855,7 +855,8 @@ Partial Public Class frmOutlookSync
         fsAdress.Close()
         swAdress = Nothing
         fsAdress = Nothing
-        Process.Start(strFileName)
+        ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
+        Try : Process.Start(strFileName) : Catch ex As System.ComponentModel.Win32Exception : End Try
 
 
         inttest = 0

@@ -596,7 +596,8 @@ Partial Public Class frmOutlookSync
 
         ' Runs only after the writer and stream are closed, so the log is fully flushed before it
         ' is opened with the program associated with .txt files.
-        Process.Start(SavePfad)
+        ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
+        Try : Process.Start(SavePfad) : Catch ex As System.ComponentModel.Win32Exception : End Try
 
         Cursor.Current = Cursors.Default
 

@@ -322,7 +322,8 @@ Partial Public Class frmOutlookSync
         fsExportTxt = Nothing
 
         ' Starting the .txt path opens the log with the program associated with that file type.
-        Process.Start(strVerzeichnis)
+        ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
+        Try : Process.Start(strVerzeichnis) : Catch ex As System.ComponentModel.Win32Exception : End Try
         System.Windows.Forms.Cursor.Current = Cursors.Default
 
 

@@ -383,7 +383,8 @@ Partial Public Class frmOutlookSync
         SWlog = Nothing
         FS = Nothing
         ' This opens the log with the program Windows associates with .txt files.
-        Process.Start(logFileName)
+        ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
+        Try : Process.Start(logFileName) : Catch ex As System.ComponentModel.Win32Exception : End Try
         Cursor.Current = Cursors.Default
 
     End Sub

@@ -143,8 +143,8 @@ L1:
             Dim intAnzahl As Integer
 
             DataSet.Locale = CultureInfo.InvariantCulture
-            DataGridPLZOrt.DataSource = DataSet
             intAnzahl = Myadapter.Fill(DataSet)
+            DataGridPLZOrt.DataSource = DataSet
             'Statusleiste aktualisieren
 
             If intAnzahl = 0 Then
@@ -294,7 +294,7 @@ L1:
             If DataGridPLZOrt.ColumnCount > 0 Then
 
                 .Columns(0).HeaderText = "ID"
-                .Columns(0).Width = intSpalten(0)
+                .Columns(0).Width = Math.Max(intSpalten(0), .Columns(0).MinimumWidth)
                 .Columns(0).Visible = False
                 .Columns(1).HeaderText = "PLZ"
                 .Columns(1).Width = intSpalten(1)

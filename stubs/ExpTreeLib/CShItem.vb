@@ -95,7 +95,7 @@ Namespace ExpTreeLib
             Dim list As New ArrayList
             If Not bFileSystem Then
                 For Each d In DriveInfo.GetDrives()
-                    If d.IsReady Then list.Add(New CShItem(d.RootDirectory.FullName, d.Name, True, True, True))
+                    If d.IsReady Then list.Add(New CShItem(d.RootDirectory.FullName, "Lokaler Datenträger (" & d.Name.TrimEnd("\"c) & ")", True, True, True)) ' shown as the shell names a disk
                 Next
             ElseIf bFolder AndAlso Directory.Exists(mPath) Then
                 For Each d In New DirectoryInfo(mPath).GetDirectories()

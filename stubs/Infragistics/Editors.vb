@@ -335,6 +335,7 @@ Namespace Infragistics.Win.UltraWinEditors
             End Get
             Set(value As String)
                 If value Is Nothing Then value = ""
+                If value = MyBase.Text Then Exit Property ' the same text changes nothing
                 Dim i = If(value = "", -1, FindStringExact(value))
                 If i >= 0 Then
                     MyBase.SelectedIndex = i
@@ -776,6 +777,19 @@ Namespace Infragistics.Win.UltraWinEditors
                 Else
                     MyBase.Text = CDate(value).ToString(mPattern, CultureInfo.CurrentCulture)
                 End If
+            End Set
+        End Property
+
+        ''' <summary>The text; an editor with no digit entered (no date) reads "" rather than the mask's
+        ''' literals and prompts.</summary>
+        Public Overrides Property Text As String
+            Get
+                Dim p = MaskedTextProvider
+                If p IsNot Nothing AndAlso mPattern IsNot Nothing AndAlso p.AssignedEditPositionCount = 0 Then Return ""
+                Return MyBase.Text
+            End Get
+            Set(value As String)
+                MyBase.Text = value
             End Set
         End Property
 

@@ -63,6 +63,12 @@ Namespace Infragistics.Win.UltraWinGrid
     ''' <summary>The grid control. Its DataGridView child fills it.</summary>
     Public Class UltraGrid
         Inherits Control
+        Implements ISupportInitialize
+
+        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements ISupportInitialize.EndInit
+        End Sub
 
         Friend ReadOnly View As New DataGridView()
         Private ReadOnly _layout As UltraGridLayout
@@ -73,6 +79,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Private ReadOnly _rowCache As New Dictionary(Of Object, UltraGridRow)
         Private _sortingByCode As Boolean
         Private _binding As Boolean
+        Private _listChanging As Boolean
         Private _boundList As IBindingList
 
         Public Event AfterColPosChanged As EventHandler
@@ -95,7 +102,7 @@ Namespace Infragistics.Win.UltraWinGrid
             Controls.Add(View)
             AddHandler View.DoubleClick, Sub(s, e) OnDoubleClick(e)
             AddHandler View.KeyPress, Sub(s, e) OnKeyPress(e)
-            AddHandler View.SelectionChanged, Sub(s, e) If Not _binding Then RaiseEvent AfterSelectChange(Me, EventArgs.Empty)
+            AddHandler View.SelectionChanged, Sub(s, e) If Not _binding AndAlso Not _listChanging Then RaiseEvent AfterSelectChange(Me, EventArgs.Empty)
             AddHandler View.Sorted, Sub(s, e) If Not _sortingByCode Then RaiseEvent AfterSortChange(Me, EventArgs.Empty)
             AddHandler View.ColumnDisplayIndexChanged, Sub(s, e) If MouseButtons = MouseButtons.Left Then RaiseEvent AfterColPosChanged(Me, EventArgs.Empty)
             AddHandler View.ColumnWidthChanged, Sub(s, e) If MouseButtons = MouseButtons.Left Then RaiseEvent AfterColPosChanged(Me, EventArgs.Empty)
@@ -109,9 +116,13 @@ Namespace Infragistics.Win.UltraWinGrid
                 Return View.DataSource
             End Get
             Set(value As Object)
-                If _boundList IsNot Nothing Then RemoveHandler _boundList.ListChanged, AddressOf BoundList_ListChanged
+                If _boundList IsNot Nothing Then RemoveHandler _boundList.ListChanged, AddressOf BoundList_ListChanged : RemoveHandler _boundList.ListChanged, AddressOf BoundList_ListChanging
                 _columns.Clear()
                 _rowCache.Clear()
+                ' The grid's own rows follow a refilled list before BoundList_ListChanged runs; the selection
+                ' they move on the way is no user's select change (BoundList_ListChanging runs first).
+                Dim before = TryCast(ListBindingHelper.GetList(value, View.DataMember), IBindingList)
+                If before IsNot Nothing Then AddHandler before.ListChanged, AddressOf BoundList_ListChanging
                 Rebind(value)
                 ' A table bound before it is filled gets its columns later: the grid rebuilds its
                 ' columns when the bound list reports a schema change.
@@ -171,7 +182,12 @@ Namespace Infragistics.Win.UltraWinGrid
             View.Focus()
         End Sub
 
+        Private Sub BoundList_ListChanging(sender As Object, e As ListChangedEventArgs)
+            _listChanging = True
+        End Sub
+
         Private Sub BoundList_ListChanged(sender As Object, e As ListChangedEventArgs)
+            _listChanging = False
             Select Case e.ListChangedType
                 Case ListChangedType.PropertyDescriptorAdded, ListChangedType.PropertyDescriptorDeleted, ListChangedType.PropertyDescriptorChanged
                     Dim props = ListBindingHelper.GetListItemProperties(_boundList)

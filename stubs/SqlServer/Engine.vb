@@ -17,11 +17,12 @@ Namespace SqlServerStandIn
         Public Sub New(file As String, catalog As String, server As TdsServer)
             Me.FilePath = file : Me.Catalog = catalog : Me.server = server
             RegisterFunctions()
-            con = New SqliteConnection("Data Source=" & file & ";Version=3;")
+            con = New SqliteConnection("Data Source=" & file & ";Version=3;Journal Mode=WAL;")
             con.Open()
             Exec("PRAGMA journal_mode=WAL")
             Exec("PRAGMA busy_timeout=30000")
-            Exec("CREATE TABLE IF NOT EXISTS _procs(name TEXT COLLATE CI)")
+            ' Only when missing: even IF NOT EXISTS takes the write lock, which a writing session may hold.
+            If Query("SELECT name FROM sqlite_master WHERE name = '_procs'").Count = 0 Then Exec("CREATE TABLE IF NOT EXISTS _procs(name TEXT COLLATE CI)")
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
@@ -44,6 +45,13 @@ Namespace SqlServerStandIn
         End Sub
         Public Sub Rollback()
             Exec("ROLLBACK")
+        End Sub
+        ''' <summary>A pooled connection is reset before reuse: what its last user left open is rolled back.</summary>
+        Public Sub ResetConnection()
+            Try
+                Rollback()
+            Catch ex As SqliteException ' no transaction was open
+            End Try
         End Sub
 
         ''' <summary>Runs a schema/seed file; throws on the first error.</summary>

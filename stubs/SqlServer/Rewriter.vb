@@ -120,6 +120,10 @@ Namespace SqlServerStandIn
                                 Next
                             End If
                         End If
+                    Case TypeOf n Is CreateViewStatement
+                        ' SQLite takes no parentheses around a view's query: CREATE VIEW v AS (SELECT ...).
+                        Dim q = CType(n, CreateViewStatement).SelectStatement.QueryExpression
+                        If TypeOf q Is QueryParenthesisExpression Then Add(q)
                     Case TypeOf n Is AssignmentSetClause
                         Dim a = CType(n, AssignmentSetClause)
                         If a.Column IsNot Nothing Then CoerceTo(ExprType(a.Column), a.NewValue)
@@ -192,6 +196,8 @@ Namespace SqlServerStandIn
                 Case TypeOf f Is BinaryExpression
                     Dim b = CType(f, BinaryExpression)
                     Return R(b.FirstExpression) & " || " & R(b.SecondExpression)
+                Case TypeOf f Is QueryParenthesisExpression
+                    Return R(CType(f, QueryParenthesisExpression).QueryExpression)
                 Case TypeOf f Is ConvertCall
                     Dim c = CType(f, ConvertCall)
                     Return "ts_convert('" & Engine.DataTypeText(c.DataType) & "', " & R(c.Parameter) & ")"

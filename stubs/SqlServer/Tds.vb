@@ -96,6 +96,7 @@ Namespace SqlServerStandIn
                 Dim h = ReadExact(8)
                 If h Is Nothing Then Return Nothing
                 type = h(0)
+                If (h(1) And &H8) <> 0 AndAlso eng IsNot Nothing Then eng.ResetConnection() : tranId = 0
                 Dim len = (CInt(h(2)) << 8) Or h(3)
                 Dim body = ReadExact(len - 8)
                 If body Is Nothing Then Return Nothing

@@ -12,8 +12,12 @@ Public Class ProgramSession
     Public ReadOnly DataFolder As String = Path.Combine(Path.GetTempPath(), "ixrera-test-" & Guid.NewGuid().ToString("N"))
     Public Shared ReadOnly SourceFolder As String = FindSourceFolder()
 
+    ''' <summary>Exceptions that escaped the program's event handlers (the tests assert on them).</summary>
+    Public Shared ReadOnly Errors As New List(Of Exception)
+
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-CH")
+        AddHandler Application.ThreadException, Sub(sender, e) Errors.Add(e.Exception)
         Server = New TdsServer(0, DataFolder)
         Server.SchemaFolder = Path.Combine(SourceFolder, "..", "Datenbank")
         Server.Start()
@@ -28,12 +32,8 @@ Public Class ProgramSession
         gPfadAnwendung = SourceFolder & Path.DirectorySeparatorChar
     End Sub
 
-    Private Shared Function FindSourceFolder() As String
-        Dim dir = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not Directory.Exists(Path.Combine(dir.FullName, "003_IXRERA", "src"))
-            dir = dir.Parent
-        End While
-        Return Path.Combine(dir.FullName, "003_IXRERA", "src")
+    Private Shared Function FindSourceFolder(<Runtime.CompilerServices.CallerFilePath> Optional thisFile As String = "") As String
+        Return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(thisFile), "..", "..", "003_IXRERA", "src"))
     End Function
 
     ''' <summary>Runs a query on the test database and gives its first value.</summary>
@@ -78,7 +78,12 @@ Public Class ProgramSession
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' Pooled connections end first, so that the stand-in's sessions close their databases.
+        SqlConnection.ClearAllPools()
         Server.Stop()
+        ' Mono's registry flushes unclosed keys in finalizers; run them now, not at shutdown, where they hang.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
     End Sub
 End Class
 

@@ -1,0 +1,500 @@
+Imports System.Reflection
+
+''' <summary>
+''' Stammdaten › Adressen (ST-01) and the address pickers, run through the forms' own code behind the login.
+''' </summary>
+<Collection("Program")>
+Public Class AdressenTests
+    Private ReadOnly session As ProgramSession
+    Public Sub New(s As ProgramSession)
+        session = s
+    End Sub
+
+    ''' <summary>Opens the address form as mdiSIEMI's menu Stammdaten › Adressen does.</summary>
+    Private Function AdressenOeffnen() As frmAdressen
+        gWoher = ""
+        Dim f = session.ShowChild(Of frmAdressen)()
+        f.GitterFormatieren()
+        Return f
+    End Function
+
+    ''' <summary>Clicks a tab as the user does (the form reacts on TabControl1.Click).</summary>
+    Private Shared Sub AdressenTab(f As frmAdressen, index As Integer)
+        f.TabControl1.SelectedIndex = index
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.TabControl1, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Runs an action on the modal dialog T as soon as it is shown.</summary>
+    Private Shared Sub AdressenDialog(Of T As Form)(action As Action(Of T))
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso x.Modal)
+                                If d Is Nothing Then Exit Sub
+                                tm.Stop() : tm.Dispose()
+                                Try
+                                    action(d)
+                                Finally
+                                    If d.Visible Then d.Close()
+                                End Try
+                            End Sub
+        tm.Start()
+    End Sub
+
+    ''' <summary>Enters a new address on the Detail tab (Übersicht › Neu) and saves it.</summary>
+    Private Shared Sub AdresseErfassen(f As frmAdressen, key As String, name As String)
+        AdressenTab(f, 0)
+        ProgramSession.Click(f.UltraButton3)
+        f.txtSuchschluessel.Text = key
+        f.txtName.Text = name
+        f.txtVorname.Text = "Hans"
+        f.txtStrasse.Text = "Bahnhofstrasse 1"
+        f.txtPLZ.Text = "8001"
+        f.txtOrt.Text = "Zürich"
+        ProgramSession.Click(f.btnNeu1)
+    End Sub
+
+    ''' <summary>Übersicht › Schliessen; pending changes are not saved.</summary>
+    Private Shared Sub Schliessen(f As frmAdressen, boxes As MessageBoxes)
+        boxes.Answer = DialogResult.No
+        AdressenTab(f, 0)
+        ProgramSession.Click(f.btnClose)
+        Assert.True(f.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub NeueAdresseWirdGespeichertUndGeaendert()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "p2 neu eins", "Neumann")
+            Assert.Equal("Neumann", session.Scalar("SELECT Name FROM mAdressen WHERE Suchschluessel = @p0", "P2 NEU EINS"))
+            Assert.Equal("&Neu", f.btnNeu1.Text)
+            ' a change of a field switches to editing; Speichern writes it
+            f.txtName.Text = "Neumann-Meier"
+            Assert.Equal("&Speichern", f.btnNeu1.Text)
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal("Neumann-Meier", session.Scalar("SELECT Name FROM mAdressen WHERE Suchschluessel = @p0", "P2 NEU EINS"))
+            Assert.Empty(boxes.Texts)
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SpeichernVerlangtSuchschluesselUndEindeutigenSchluessel()
+        Using boxes As New MessageBoxes
+            boxes.Answer = DialogResult.No
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "", "Ohneschluessel")
+            AdresseErfassen(f, "p2 doppelt", "Erster")
+            AdresseErfassen(f, "p2 doppelt", "Zweiter")
+            Assert.Equal({"Bitte Suchschlüssel erfassen!", "Adresse mit diesem Suchschlüssel bereits vorhanden!"}, boxes.Texts.Where(Function(t) Not t.StartsWith("Änderungen")))
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mAdressen WHERE Suchschluessel = @p0", "P2 DOPPELT"))
+            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mAdressen WHERE Name = @p0", "Ohneschluessel"))
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    Private Function Anzahl(key As String) As Integer
+        Return CInt(session.Scalar("SELECT COUNT(*) FROM mAdressen WHERE Suchschluessel = @p0", key))
+    End Function
+
+    <Fact>
+    Public Sub UebersichtSuchtUndWaehltAdresse()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "P2 SUCHE A", "Alpha")
+            AdresseErfassen(f, "P2 SUCHE B", "Beta")
+            AdressenTab(f, 0)
+            f.txtSucheSuchschluessel.Text = "P2 SUCHE B"
+            Assert.Equal(1, UebersichtZeilen(f))
+            ProgramSession.Click(f.btnOK)
+            Assert.Equal("Beta", f.txtName.Text)
+            AdressenTab(f, 0)
+            f.txtSucheSuchschluessel.Text = "P2 SUCHE KEINE"
+            ProgramSession.Click(f.btnOK)
+            Assert.Equal({"Bitte eine Adresse wählen!"}, boxes.Texts)
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BlaetternZeigtNaechsteUndVorherigeAdresse()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "P2 NAV A", "Erste")
+            AdresseErfassen(f, "P2 NAV B", "Zweite")
+            ProgramSession.Click(f.btnPrev1)
+            Assert.Equal("P2 NAV A", f.txtSuchschluessel.Text)
+            ProgramSession.Click(f.btnNext1)
+            Assert.Equal("Zweite", f.txtName.Text)
+            ProgramSession.Click(f.btnLast1)
+            Assert.Equal(session.Scalar("SELECT MAX(Suchschluessel) FROM mAdressen WHERE Gesperrt <> '1'"), f.txtSuchschluessel.Text)
+            Assert.Empty(boxes.Texts)
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LoeschenUeberUebersichtUndDetail()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "P2 WEG A", "Weg")
+            AdresseErfassen(f, "P2 WEG B", "Weg")
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(0, Anzahl("P2 WEG B"))
+            AdressenTab(f, 0)
+            f.txtSucheSuchschluessel.Text = "P2 WEG A"
+            ProgramSession.Click(f.btnDel)
+            Assert.Equal(0, Anzahl("P2 WEG A"))
+            Assert.Equal({"Soll die Adresse 'P2 WEG B' definitiv gelöscht werden?", "Soll die Adresse 'P2 WEG A' definitiv gelöscht werden?"}, boxes.Texts)
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub KopieAlsNeueZAdresse()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "P2 KOPIE", "Kopiert")
+            ProgramSession.Click(f.btnCopy2)
+            Assert.Equal("Kopiert", session.Scalar("SELECT Name FROM mAdressen WHERE Suchschluessel = @p0", "P2 KOPIE".PadRight(29) & "Z"))
+            Assert.Equal(1, Anzahl("P2 KOPIE"))
+            ProgramSession.Click(f.btnCopy)
+            Assert.Contains("Bahnhofstrasse 1", Clipboard.GetText())
+            Assert.Empty(boxes.Texts)
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ProjektErstellenUndLoeschsperre()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "P2 PROJEKT", "Bauherr")
+            ProgramSession.Click(f.btnProBearbeiten)
+            Assert.Equal("Keine Projekte zu dieser Adresse definiert!", boxes.Texts.Single())
+            ProgramSession.Click(f.btnProErstellen)
+            ProgramSession.Click(f.btnProBearbeiten)
+            Assert.Equal({"", "**DIVERSE**"}, session.Main.MdiChildren.OfType(Of frmProjekte)().Select(Function(p) p.txtProjektCode.Text))
+            Assert.Equal(session.Scalar("SELECT AdressenId FROM mAdressen WHERE Suchschluessel = @p0", "P2 PROJEKT"), session.Scalar("SELECT AdressenId FROM mProjekte WHERE ProjekteCode = @p0", "P2 PROJEKT"))
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(1, Anzahl("P2 PROJEKT"))
+            Assert.Contains("Adresse wird in den Projekte noch verwendet und kann nicht gelöscht werden!", boxes.Texts)
+            ProgramSession.Click(f.btnNeu1)
+            ProgramSession.Click(f.btnProErstellen)
+            Assert.Equal("Bitte zuerst Adresse speichern!", boxes.Texts.Last())
+            Schliessen(f, boxes)
+            For Each p In session.Main.MdiChildren.OfType(Of frmProjekte)().ToList()
+                p.Close()
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BemerkungSpeichernUndLoeschsperre()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "P2 BEMERKT", "Notiz")
+            AdressenTab(f, 3)
+            f.txtBemerkung.Text = "Nur vormittags anrufen"
+            ProgramSession.Click(f.btnSpeichern3)
+            Assert.Equal("Nur vormittags anrufen", session.Scalar("SELECT b.Bemerkung FROM mAdressenBemerkung b JOIN mAdressen a ON a.AdressenId = b.AdressenId WHERE a.Suchschluessel = @p0", "P2 BEMERKT"))
+            AdressenTab(f, 1)
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(1, Anzahl("P2 BEMERKT"))
+            Assert.Contains("Adresse hat noch Bemerkungen und kann nicht gelöscht werden!", boxes.Texts)
+            AdressenTab(f, 3)
+            ProgramSession.Click(f.btnDelete3)
+            AdressenTab(f, 1)
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(0, Anzahl("P2 BEMERKT"))
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    Private Function AdressenId(key As String) As Integer
+        Return CInt(session.Scalar("SELECT AdressenId FROM mAdressen WHERE Suchschluessel = @p0", key))
+    End Function
+
+    <Fact>
+    Public Sub UnteradresseUeberAdressenWahl()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "P2 FILIALE", "Filiale")
+            AdresseErfassen(f, "P2 HAUPTSITZ", "Hauptsitz")
+            AdressenTab(f, 5)
+            ProgramSession.Click(f.btnNeu5)
+            ProgramSession.Click(f.btnNeu5)
+            Assert.Equal({"Bitte Unteradresse wählen!"}, boxes.Texts)
+            AdressenDialog(Of frmAdressenWahl)(Sub(d)
+                                                   d.txtSucheSuchschluessel.Text = "P2 FILIALE"
+                                                   ProgramSession.Click(d.btnOK)
+                                               End Sub)
+            ProgramSession.Click(f.btnAdresse5)
+            f.txtCode5.Text = "fil"
+            ProgramSession.Click(f.btnNeu5)
+            Assert.Equal("FIL", session.Scalar("SELECT UnterAdressenCode FROM mAdressenUnterAdressen WHERE HauptID = @p0 AND UnterID = @p1", AdressenId("P2 HAUPTSITZ"), AdressenId("P2 FILIALE")))
+            AdressenTab(f, 1)
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal("Adresse hat noch Unteradressen und kann nicht gelöscht werden!", boxes.Texts.Last())
+            AdressenTab(f, 0)
+            f.txtSucheSuchschluessel.Text = "P2 FILIALE"
+            Assert.Equal(1, UebersichtZeilen(f))
+            f.cboUAdressen.Checked = True
+            Assert.Equal(0, UebersichtZeilen(f))
+            f.cboUAdressen.Checked = False
+            f.txtSucheSuchschluessel.Text = "P2 HAUPTSITZ"
+            AdressenTab(f, 5)
+            ProgramSession.Click(f.btnDelete5)
+            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mAdressenUnterAdressen WHERE HauptID = @p0", AdressenId("P2 HAUPTSITZ")))
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AdressgruppeErfassenUndZuweisen()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdressenTab(f, 6)
+            AdressenDialog(Of frmAdressenGruppen)(Sub(d)
+                                                      d.txtStelle.Text = "41" : d.txtCode.Text = "q" : d.txtBeschreibung.Text = "P2 Gruppe"
+                                                      ProgramSession.Click(d.btnSpeichern)
+                                                      d.txtStelle.Text = "37"
+                                                      ProgramSession.Click(d.btnSpeichern)
+                                                  End Sub)
+            ProgramSession.Click(f.btnNeu6)
+            Assert.Equal({"Stelle muss zwischen 1 und 40 liegen!"}, boxes.Texts)
+            Assert.Equal("P2 Gruppe", session.Scalar("SELECT Beschreibung FROM mAdressenGruppen WHERE Code = '37Q'"))
+            AdresseErfassen(f, "P2 GRUPPIERT", "Gruppe")
+            AdressenDialog(Of frmAdressgruppen)(Sub(d)
+                                                    d.lbAll.SelectedIndex = d.lbAll.FindString("37Q")
+                                                    ProgramSession.Click(d.btnSelOne)
+                                                    ProgramSession.Click(d.btnOK)
+                                                End Sub)
+            ProgramSession.Click(f.btnAdresse)
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal(New String("."c, 36) & "Q...", session.Scalar("SELECT AdressenGruppen FROM mAdressen WHERE Suchschluessel = 'P2 GRUPPIERT'"))
+            AdressenTab(f, 6)
+            f.txtSucheCode.Text = "37Q"
+            ProgramSession.Click(f.btnDelete6)
+            Assert.Equal("Code wird noch verwendet und kann nicht gelöscht werden!", boxes.Texts.Last())
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mAdressenGruppen WHERE Code = '37Q'"))
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ZusatzfeldDefinierenUndErfassen()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "P2 ZUSATZ", "Zusatz")
+            AdressenTab(f, 2)
+            AdressenDialog(Of frmAdressenZusatzdefinition)(Sub(d)
+                                                               Dim frei = Enumerable.Range(1, 20).Select(Function(i) CType(d.Controls.Find("txtZusDef" & i, True)(0), Control)).First(Function(c) c.Text = "")
+                                                               frei.Text = "P2 Hobby"
+                                                               ProgramSession.Click(d.btnSpeichern)
+                                                           End Sub)
+            ProgramSession.Click(f.btnZusatzfelderDefinieren)
+            Dim nr = Enumerable.Range(1, 20).First(Function(i) f.Controls.Find("lblZusatz" & i, True)(0).Text = "P2 Hobby")
+            f.Controls.Find("txtZus" & nr, True)(0).Text = "Segeln"
+            ProgramSession.Click(f.btnSpeichern2)
+            Assert.Equal("Segeln", session.Scalar("SELECT d.DetailText FROM mAdressenDetail d JOIN mAdressenZusatz z ON z.AdressenZusatzId = d.AdressenZusatzId WHERE d.AdressenId = @p0 AND z.Bezeichnung = 'P2 Hobby'", AdressenId("P2 ZUSATZ")))
+            AdressenTab(f, 1)
+            Assert.Equal("&Schliessen", f.btnClose1.Text)
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal("Adresse hat noch Details und kann nicht gelöscht werden!", boxes.Texts.Last())
+            AdressenTab(f, 2)
+            ProgramSession.Click(f.btnDelete2)
+            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mAdressenDetail WHERE AdressenId = @p0", AdressenId("P2 ZUSATZ")))
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnsprechpersonErfassen()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "P2 KONTAKT", "Kontakt AG")
+            AdressenDialog(Of frmAdressenAnsprechpersonen)(Sub(d)
+                                                               ProgramSession.Click(d.btnSpeichern)
+                                                               d.txtCode.Text = "mm"
+                                                               ProgramSession.Click(d.btnSpeichern)
+                                                               d.txtName.Text = "Maria Muster"
+                                                               ProgramSession.Click(d.btnSpeichern)
+                                                               d.Close()
+                                                           End Sub)
+            ProgramSession.Click(f.btnAnsprechpersonen)
+            Assert.Equal("Maria Muster", session.Scalar("SELECT Name FROM mAdressenAnsprechpersonen WHERE AdressenId = @p0", AdressenId("P2 KONTAKT")))
+            Assert.Equal("Bitte Name der Ansprechperson erfassen!", boxes.Texts.Single())
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal("Adresse hat noch Ansprechperson(en) und kann nicht gelöscht werden!", boxes.Texts.Last())
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DokumenteOrdnerUndDateien()
+        Dim pfad = Path.Combine(session.DataFolder, "Dokumente") & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(pfad)
+        session.Scalar("UPDATE mFirma2012 SET PfadDokumente = @p0 WHERE FirmaId = 1", pfad)
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "P2 DOKU", "Dokumente")
+            AdressenTab(f, 4)
+            ProgramSession.Click(f.btnNeu4)
+            f.txtOrdner.Text = "Briefe"
+            ProgramSession.Click(f.btnNeu4)
+            Assert.True(Directory.Exists(Path.Combine(pfad, "P2 DOKU", "Briefe")))
+            ProgramSession.Click(f.btnNeu4)
+            Assert.EndsWith("P2 DOKU bereits vorhanden!", boxes.Texts.Single())
+            ' Datei kopieren und einfügen (als "-Kopie" im selben Ordner), dann löschen
+            File.WriteAllText(Path.Combine(pfad, "P2 DOKU", "Notiz.txt"), "Notiz")
+            ProgramSession.Click(f.Button1)
+            ProgramSession.Click(f.btnDateiEinfuegen)
+            Assert.Equal("Bitte zuerst eine Datei kopieren!", boxes.Texts.Last())
+            f.lv1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Notiz.txt").Selected = True
+            ProgramSession.Click(f.btnDateiKopieren)
+            ProgramSession.Click(f.btnDateiEinfuegen)
+            Assert.True(File.Exists(Path.Combine(pfad, "P2 DOKU", "Notiz-Kopie.txt")))
+            f.lv1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Notiz-Kopie.txt").Selected = True
+            ProgramSession.Click(f.btnDelDatei)
+            Assert.False(File.Exists(Path.Combine(pfad, "P2 DOKU", "Notiz-Kopie.txt")))
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TwixTelAdresseAusZwischenablage()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            ProgramSession.Click(f.UltraButton3)
+            Clipboard.SetText("Herr" & vbCrLf & "Tester Fritz" & vbCrLf & "Seeweg 5" & vbCrLf & "3000 Bern" & vbCrLf & "Tel. 031 123 45 67")
+            ProgramSession.Click(f.btnTwixTel)
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal("Bern", session.Scalar("SELECT Ort FROM mAdressen WHERE Suchschluessel = 'TESTER FRITZ' AND Strasse = 'Seeweg 5' AND Tel1 = '031 123 45 67'"))
+            Assert.Empty(boxes.Texts)
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AuswahlBedingungSpeichernUndWiederWaehlen()
+        Using boxes As New MessageBoxes
+            Dim liste As New List(Of String)
+            AdressenDialog(Of frmAdressenWahlSQL)(Sub(d)
+                                                      d.ListBoxAuswahl.Items.Clear()
+                                                      ProgramSession.Click(d.btnNeu)
+                                                      d.cbUNDODER.SelectedIndex = 1
+                                                      d.cbFeld.SelectedIndex = d.cbFeld.FindStringExact("Name")
+                                                      d.txtArgument.Text = "Meier"
+                                                      ProgramSession.Click(d.btnSave)
+                                                      ProgramSession.Click(d.btnOK)
+                                                      d.txtBezFunk.Text = "P2 Meier"
+                                                      ProgramSession.Click(d.btnSaveFunk)
+                                                      d.ListBoxAuswahl.Items.Clear()
+                                                      AdressenDialog(Of frmAdressenWahlSQLSuchen)(Sub(w)
+                                                                                                      w.txtBezeichnung.Text = "P2 Meier"
+                                                                                                      ProgramSession.Click(w.btnOK)
+                                                                                                  End Sub)
+                                                      ProgramSession.Click(d.btnWahl)
+                                                      liste.AddRange(d.ListBoxAuswahl.Items.Cast(Of String)())
+                                                      ProgramSession.Click(d.btnQuit)
+                                                  End Sub)
+            Using f As New frmAdressenWahlSQL
+                f.ShowDialog(session.Main)
+            End Using
+            Assert.Equal({"Erste Verknüpfungsart muss immer UND sein!"}, boxes.Texts)
+            Assert.Contains("Meier", CStr(session.Scalar("SELECT Text FROM mFunktionen WHERE Bezeichnung = 'P2 Meier'")))
+            Assert.Contains("Meier", liste.Single())
+        End Using
+    End Sub
+
+    Private Shared Sub Verlassen(c As Control)
+        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub PlzMitMehrerenOrtenWaehltOrtschaft()
+        session.Scalar("INSERT INTO dPost (PLZ, Ort, Land) VALUES ('3999', 'P2 Oberdorf', 'CH'), ('3999', 'P2 Unterdorf', 'CH')")
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            ProgramSession.Click(f.UltraButton3)
+            f.txtPLZ.Text = "3999"
+            AdressenDialog(Of frmPLZOrtWahl)(Sub(d)
+                                                 d.DataGridPLZOrt.CurrentCell = d.DataGridPLZOrt.Rows(1).Cells(2)
+                                                 ProgramSession.Click(d.btnOK)
+                                             End Sub)
+            Verlassen(f.txtPLZ)
+            Assert.Equal("P2 Unterdorf", f.txtOrt.Text)
+            Assert.Empty(boxes.Texts)
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AbbrechenEMailUndDrucken()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "P2 ABBRUCH", "Bleibt")
+            f.txtName.Text = "Verworfen"
+            Assert.Equal("&Abbrechen", f.btnClose1.Text)
+            ProgramSession.Click(f.btnClose1)
+            Assert.Equal("Bleibt", f.txtName.Text)
+            Assert.Equal("Bleibt", session.Scalar("SELECT Name FROM mAdressen WHERE Suchschluessel = 'P2 ABBRUCH'"))
+            ProgramSession.Click(f.btnEmail1)
+            Assert.Equal({"Bitte geben Sie eine korrekte E-Mail-Adresse ein!"}, boxes.Texts)
+            ProgramSession.Click(f.btnDrucken)
+            Dim druck = session.Main.MdiChildren.OfType(Of frmAusStaAdr)().Single()
+            Assert.Equal({"P2 ABBRUCH", "P2 ABBRUCH"}, {druck.cmbVonAdr.Text, druck.cmbBisAdr.Text})
+            druck.Close()
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EinfuegenGibtAdresseAnProjekteZurueck()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdresseErfassen(f, "P2 EINFUEGEN", "Bauherrin")
+            Schliessen(f, boxes)
+            gWoher = "Projekte"
+            Using wahl As New frmAdressen
+                AdressenDialog(Of frmAdressen)(Sub(d)
+                                                   d.txtSucheSuchschluessel.Text = "P2 EINFUEGEN"
+                                                   ProgramSession.Click(d.btnOK)
+                                                   ProgramSession.Click(d.btnClose1)
+                                               End Sub)
+                Assert.Equal(DialogResult.OK, wahl.ShowDialog(session.Main))
+                Assert.Equal(AdressenId("P2 EINFUEGEN"), wahl.intAdressenId)
+            End Using
+            gWoher = ""
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    Private Shared Function UebersichtZeilen(f As frmAdressen) As Integer
+        Return f.TabPage1.Controls.OfType(Of Infragistics.Win.UltraWinGrid.UltraGrid)().Single().Rows.Count
+    End Function
+
+    <Fact>
+    Public Sub GesperrteAdresseNurMitHaekchen()
+        Using boxes As New MessageBoxes
+            Dim f = AdressenOeffnen()
+            AdressenTab(f, 0)
+            ProgramSession.Click(f.UltraButton3)
+            f.txtSuchschluessel.Text = "P2 GESPERRT" : f.txtName.Text = "Alt"
+            f.cbAdresseGesperrt.Checked = True
+            ProgramSession.Click(f.btnNeu1)
+            AdressenTab(f, 0)
+            f.cbMitGesp.Checked = False
+            f.txtSucheSuchschluessel.Text = "P2 GESPERRT"
+            Assert.Equal(0, UebersichtZeilen(f))
+            f.cbMitGesp.Checked = True
+            Assert.Equal(1, UebersichtZeilen(f))
+            f.cbMitGesp.Checked = False
+            Assert.Empty(boxes.Texts)
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+End Class

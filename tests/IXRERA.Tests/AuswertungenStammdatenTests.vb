@@ -1,0 +1,457 @@
+''' <summary>Jobs A-01..A-18 (Auswertungen › Datei/Stammdaten, Rapporte Mitarbeiter/Projekte): each report as its menu opens it.</summary>
+<Collection("Program")>
+Public Class AuswertungenStammdatenTests
+    Implements IDisposable
+    Private ReadOnly session As ProgramSession
+    Public Sub New(s As ProgramSession)
+        session = s
+    End Sub
+
+    ''' <summary>Closes what a failed test left open, so that the next one finds the menus as a user does.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) TypeOf x IsNot mdiSIEMI).Reverse().ToList()
+                f.Dispose()
+            Next
+        End Using
+    End Sub
+
+    ' A-01: the company sheet shows the firm of the session.
+    <Fact>
+    Public Sub FirmaReportShowsTheCompany()
+        Using boxes As New MessageBoxes
+            Dim rpt = OpenFromMenu(session.Main.mnuAusDatFirma).Single()
+            Assert.Equal("Musterfirma", RptTables(rpt).Single(Function(t) t.TableName = "Firma").Rows(0)("FirmaName"))
+            rpt.Close()
+        End Using
+    End Sub
+
+    ' A-03, A-06, A-08, A-10, A-11, A-12, A-14, A-15, A-16: the reports that load themselves show the rows entered.
+    <Theory>
+    <InlineData("mnuAusStaAdrGru", "INSERT INTO mAdressenGruppen (Code, Beschreibung, FirmaID, UpdatedBy, UpdatedDate) VALUES ('38Q', @p0, 1, 1, GETDATE())", "AdrGru", "Beschreibung")>
+    <InlineData("mnuAusStaSoll", "INSERT INTO mSollZeit (SollZeitCode, FirmaId, Month1, Status, UpdatedBy, UpdatedDate) VALUES (@p0, 1, 160, 0, 1, GETDATE())", "SollZeit", "SollZeitCode")>
+    <InlineData("mnuAusStaProGru", "INSERT INTO mProjekteGruppen (Code, Beschreibung, FirmaID, UpdatedBy, UpdatedDate) VALUES ('38Q', @p0, 1, 1, GETDATE())", "ProGru", "Beschreibung")>
+    <InlineData("mnuAusStaMWST", "INSERT INTO dMWST (MWSTId, MWSTCode, Bezeichnung, Satz, FirmaId, UpdatedBy, UpdatedDate) VALUES (9, 9, @p0, 2.6, 1, 1, GETDATE())", "MWST", "Bezeichnung")>
+    <InlineData("mnuAusStaText", "INSERT INTO mTextkonserven (Code, Text, FirmaId, UpdatedBy, UpdatedDate) VALUES (@p0, 'Besprechung', 1, 1, GETDATE())", "TextKonserven", "Code")>
+    <InlineData("mnuAusStaWaehrung", "INSERT INTO mWaehrung (Code, Faktor, FirmaId, WaehrungFlag, UpdatedBy, UpdatedDate) VALUES (@p0, 0.9, 1, 0, 1, GETDATE())", "Waehrung", "Code")>
+    <InlineData("mnuAusStaBen", "INSERT INTO mBenutzer (BenutzerName, FirmaId, MitarbeiterId, Passwort, StatusFlag, StatusId) VALUES (@p0, 1, 1, '', 1, 2)", "UserPrint", "BenutzerName")>
+    <InlineData("mnuAusStaZugriff", "UPDATE mMenu2 SET Anzeige = @p0 WHERE MenuName = 'mnuAusStaZugriff'", "UserRightsPrint", "Anzeige")>
+    <InlineData("mnuAusStaPendenzArten", "INSERT INTO mPendenzArten (Art, UpdatedBy, UpdatedDate) VALUES (@p0, 1, GETDATE())", "PendenzArten", "Art")>
+    Public Sub SelfLoadingReportShowsTheEnteredRow(menu As String, insert As String, table As String, column As String)
+        Dim value = "P6" & menu.Substring(6, 4) & Guid.NewGuid().ToString("N").Substring(0, 4)
+        session.Scalar(insert, value)
+        gPendenzenverwaltung = True
+        session.Main.Zugriffsrechte()
+        Using boxes As New MessageBoxes
+            Dim rpt = OpenFromMenu(CType(session.Main.GetType().GetProperty(menu, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(session.Main), ToolStripMenuItem)).Single()
+            Dim rows = RptTables(rpt).Single(Function(t) t.TableName = table).Rows.Cast(Of DataRow)
+            Assert.Contains(value, rows.Select(Function(r) CStr(r(column))))
+            Assert.Contains("Zeile1: Musterfirma", RptText(rpt))
+            rpt.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    ' A-02: each list type of the address report shows the addresses of the chosen range, in its own layout.
+    <Theory>
+    <InlineData("rbListeTelefon", "adr1")>
+    <InlineData("rbListeAdressen", "adr2")>
+    <InlineData("rbListeDetail", "adr3")>
+    <InlineData("rbListeSteuerkunden", "adr4")>
+    <InlineData("rbListeSteuerkunden2", "adr4K")>
+    <InlineData("rbListeGeburtstag", "adr5")>
+    Public Sub AdressenReportListsTheChosenRange(liste As String, bericht As String)
+        Dim key = "P6ADR" & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+        NewAddress(key & "A") : NewAddress(key & "B") : NewAddress(key & "C")
+        Using boxes As New MessageBoxes
+            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaAdr).Single(), frmAusStaAdr)
+            CType(f.GetType().GetProperty(liste, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), RadioButton).Checked = True
+            f.cbmitAnsprechpersonen.Checked = False : f.cbFrau.Checked = False : f.cbDirekt.Checked = False
+            f.cmbVonAdr.Text = key & "A" : f.cmbBisAdr.Text = key & "B"
+            Dim rpt = ClickOK(f)
+            Assert.Contains("Bericht " & bericht & vbLf, RptText(rpt) & vbLf)
+            Assert.Equal({key & "A", key & "B"}, RptTables(rpt).Single(Function(t) t.TableName = "AddressPrintRpt").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Suchschluessel"))).OrderBy(Function(x) x))
+            rpt.Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    ' A-05: the employee report lists the employees of the range with their address.
+    <Fact>
+    Public Sub MitarbeiterReportListsTheRange()
+        Dim k = "Q" & Guid.NewGuid().ToString("N").Substring(0, 3).ToUpper()
+        session.Scalar("INSERT INTO mMitarbeiter (FirmaId, AdressenId, Kurzzeichen, Status, Funktion, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p1, '0', 'Leiter', 1, GETDATE())", NewAddress("P6MIT" & k), k)
+        Using boxes As New MessageBoxes
+            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaMit).Single(), frmAusStaMit)
+            f.rbUeber.Checked = True : f.cbDirekt.Checked = False
+            f.cmbVonMit.Text = k : f.cmbBisMit.Text = k
+            Dim rpt = ClickOK(f)
+            Dim row = RptTables(rpt).Single(Function(t) t.TableName = "MitDrucken").Rows.Cast(Of DataRow).Single()
+            Assert.Equal({k, "Leiter", "P6MIT" & k}, {row("Kurzzeichen"), row("Funktion"), row("Suchschluessel")})
+            Assert.Contains("Bericht MitDrucken1", RptText(rpt))
+            rpt.Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    ''' <summary>A new address (German) with this search key; gives its id.</summary>
+    Private Function NewAddress(key As String) As Integer
+        Return CInt(session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, SpracheId, PLZ, Ort, Geburtstag, Gesperrt, AdressenGruppen, UpdatedBy, UpdatedDate) VALUES (1, @p0, 'Hans', @p0, 1, '8004', 'Zürich', '1970-05-04', '0', '........................................', 1, GETDATE()); SELECT CAST(SCOPE_IDENTITY() AS int)", key))
+    End Function
+
+    ''' <summary>Clicks the selection form's OK and gives the report window it opened.</summary>
+    Private Shared Function ClickOK(f As Form) As Form
+        Dim before = Application.OpenForms.Cast(Of Form).ToList()
+        ProgramSession.Click(CType(f.Controls.Find("btnOK", True).Single(), Button))
+        Return Application.OpenForms.Cast(Of Form).Except(before).Single()
+    End Function
+
+    ' A-07: the project overview lists the projects of the range with their address and currency.
+    <Fact>
+    Public Sub ProjekteReportListsTheRange()
+        Dim k = "P6PRO" & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+        Dim adr = NewAddress(k)
+        For Each code In {k & "A", k & "B"}
+            session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, WaehrungId, Zustaendig, Gesperrt, Status, ProjekteGruppen, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p0, @p1, 1, 1, '0', '0', '', 1, GETDATE())", code, adr)
+        Next
+        Using boxes As New MessageBoxes
+            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaPro).Single(), frmAusStaPro)
+            f.rbUeber.Checked = True : f.cbDirekt.Checked = False
+            f.cmbVonPro.Text = k & "A" : f.cmbBisPro.Text = k & "A"
+            Dim rpt = ClickOK(f)
+            Dim row = RptTables(rpt).Single(Function(t) t.TableName = "ProjektPrintRpt").Rows.Cast(Of DataRow).Single()
+            Assert.Equal({k & "A", k}, {row("ProjekteCode"), row("Suchschluessel")})
+            rpt.Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    ' A-09: the service overview lists the services of the code range.
+    <Fact>
+    Public Sub LeistungenReportListsTheRange()
+        Dim code = 900000 + New Random().Next(99999)
+        For Each c In {code, code + 1}
+            session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, MWSTId, Gesperrt, StundenAnsatz1, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p1, 1, '0', 150, 1, GETDATE())", c, "P6LEI" & c)
+        Next
+        Using boxes As New MessageBoxes
+            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaLei).Single(), frmAusStaLeistung)
+            f.rbUeber.Checked = True : f.cbDirekt.Checked = False
+            f.cmbVonLst.Text = CStr(code) : f.cmbBisLst.Text = CStr(code)
+            Dim rpt = ClickOK(f)
+            Dim row = RptTables(rpt).Single(Function(t) t.TableName = "LeistDruck").Rows.Cast(Of DataRow).Single()
+            Assert.Equal("P6LEI" & code, row("Bezeichnung"))
+            Assert.Contains("Bericht lei_dr1", RptText(rpt))
+            rpt.Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    ' A-13: the service group report lists each group of the range with its services.
+    <Fact>
+    Public Sub LeistungsgruppenReportListsTheGroupsServices()
+        Dim code = 800000 + New Random().Next(99999)
+        Dim g = "P6GRU" & code
+        Dim lei = CInt(session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, MWSTId, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, @p0, 'Planung', 1, '0', 1, GETDATE()); SELECT CAST(SCOPE_IDENTITY() AS int)", code))
+        Dim grp = CInt(session.Scalar("INSERT INTO mLeistungenGruppen (Bezeichnung, UpdatedBy, UpdatedDate) VALUES (@p0, 1, GETDATE()); SELECT CAST(SCOPE_IDENTITY() AS int)", g))
+        session.Scalar("INSERT INTO mLeistungenGruppenLeistungen (LeistungenGruppenId, LeistungenId, UpdatedBy, UpdatedDate) VALUES (@p0, @p1, 1, GETDATE())", grp, lei)
+        Using boxes As New MessageBoxes
+            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaLstGruppen).Single(), frmAusStaLeistungsGruppen)
+            f.cbDirekt.Checked = False
+            f.cmbVonLstGru.Text = g : f.cmbBisLstGru.Text = g
+            Dim rpt = ClickOK(f)
+            Dim row = RptTables(rpt).Single(Function(t) t.TableName = "LeistDruck").Rows.Cast(Of DataRow).Single()
+            Assert.Equal(code, CInt(row("LeistungenCode")))
+            rpt.Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    ' A-17: the employee report lists the employee's entries of the date range with their amounts.
+    <Fact>
+    Public Sub RapporteMitarbeiterReportListsTheEntriesOfTheRange()
+        Dim k = NewRapporte()
+        Using boxes As New MessageBoxes
+            Dim f = CType(OpenFromMenu(session.Main.mnuAusRapMit).Single(), frmAusRapMit1)
+            f.rbOhneBetr.Checked = True : f.rbAlle.Checked = True : f.rbZeitbereich.Checked = True : f.cbDirekt.Checked = False : f.cbVisum1.Checked = False
+            f.cmbVonMit.Text = k : f.cmbBisMit.Text = k
+            f.dtpVonDat.Value = #3/1/2024# : f.dtpBisDat.Value = #3/31/2024#
+            Dim rpt = ClickOK(f)
+            Dim rows = RptTables(rpt).Single(Function(t) t.TableName = "EmployeePrintRpt").Rows.Cast(Of DataRow).ToList()
+            Assert.Equal({216.0, 360.0}, rows.Select(Function(r) CDbl(r("Betrag"))).OrderBy(Function(x) x))
+            Assert.Contains("Bericht rap_md1", RptText(rpt))
+            rpt.Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    ' A-17: "Rapport abgegeben" marks the employee's entries up to the end of the range as handed in.
+    <Fact>
+    Public Sub RapporteMitarbeiterMarksTheEntriesAsHandedIn()
+        Dim k = NewRapporte()
+        Using boxes As New MessageBoxes
+            Dim f = CType(OpenFromMenu(session.Main.mnuAusRapMit).Single(), frmAusRapMit1)
+            f.rbOhneBetr.Checked = True : f.rbAlle.Checked = True : f.rbZeitbereich.Checked = True : f.cbDirekt.Checked = False : f.cbVisum1.Checked = True
+            f.cmbVonMit.Text = k : f.cmbBisMit.Text = k
+            f.dtpVonDat.Value = #3/1/2024# : f.dtpBisDat.Value = #3/31/2024#
+            ClickOK(f).Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+        Assert.Equal(2, CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte r JOIN mMitarbeiter m ON m.MitarbeiterId = r.MitarbeiterId WHERE m.Kurzzeichen = @p0 AND r.Visum1 = 1", k)))
+    End Sub
+
+    ' A-17 (issue 10): closing the form keeps the chosen list, the next opening restores it, Abbrechen closes.
+    <Fact>
+    Public Sub RapporteMitarbeiterKeepsTheChosenListForTheNextOpening()
+        Using boxes As New MessageBoxes
+            Dim f = CType(OpenFromMenu(session.Main.mnuAusRapMit).Single(), frmAusRapMit1)
+            f.rbMitZeit.Checked = True : f.rbFakturierte.Checked = True
+            ProgramSession.Click(f.btnQuit)
+            Assert.True(f.IsDisposed)
+            f = CType(OpenFromMenu(session.Main.mnuAusRapMit).Single(), frmAusRapMit1)
+            Assert.True(f.rbMitZeit.Checked And f.rbFakturierte.Checked)
+            f.rbOhneBetr.Checked = True : f.rbAlle.Checked = True
+            f.Close()
+        End Using
+    End Sub
+
+    ''' <summary>A new employee (gives its Kurzzeichen) with a project and three entries: two in March 2024 (216 and 360 CHF), one in April.</summary>
+    Private Function NewRapporte() As String
+        Dim k = "R" & Guid.NewGuid().ToString("N").Substring(0, 3).ToUpper()
+        Dim adr = NewAddress("P6RAP" & k)
+        Dim mit = CInt(session.Scalar("INSERT INTO mMitarbeiter (FirmaId, AdressenId, Kurzzeichen, Status, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p1, '0', 1, GETDATE()); SELECT CAST(SCOPE_IDENTITY() AS int)", adr, k))
+        Dim pro = CInt(session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, WaehrungId, Gesperrt, Status, ProjekteGruppen, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p0, @p1, 1, '0', '0', '', 1, GETDATE()); SELECT CAST(SCOPE_IDENTITY() AS int)", "P6RAP" & k, adr))
+        Dim lei = CInt(session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, MWSTId, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, @p0, 'Beratung', 1, '0', 1, GETDATE()); SELECT CAST(SCOPE_IDENTITY() AS int)", 100000 + New Random().Next(99999)))
+        For Each e In {New Object() {#3/5/2024#, 2, 10}, New Object() {#3/20/2024#, 3, 0}, New Object() {#4/2/2024#, 1, 0}}
+            session.Scalar("INSERT INTO mRapporte (MitarbeiterId, ProjekteId, LeistungenId, RapporteDatum, RapporteNummer, Anzahl, LeistungenFaktor, AnsatzBetrag, ProAnzahl, Rabatt, FakturenArt, Visum1, WaehrungId, WaehrungFaktor, UpdatedBy, UpdatedDate) VALUES (@p0, @p1, @p2, @p3, '1', @p4, 1, 120, 1, @p5, '0', 0, 1, 1, 1, GETDATE())", mit, pro, lei, e(0), e(1), e(2))
+        Next
+        Return k
+    End Function
+
+    ' A-18: the project report lists the project's entries of the date range with their amounts.
+    <Fact>
+    Public Sub RapporteProjekteReportListsTheProjectsEntries()
+        Dim k = NewRapporte()
+        Using boxes As New MessageBoxes
+            Dim f = OpenRapPro("P6RAP" & k, False)
+            Dim rpt = ClickOK(f)
+            Dim rows = RptTables(rpt).Single(Function(t) t.TableName = "RapportePrintProjectRpt").Rows.Cast(Of DataRow).ToList()
+            Assert.Equal({216.0, 360.0}, rows.Select(Function(r) CDbl(r("Betrag"))).OrderBy(Function(x) x))
+            Assert.Contains("Bericht rap_pd2", RptText(rpt))
+            rpt.Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    ' A-18: "direkt auf Drucker" prints the report (no printer here: the printer stand-in writes it as a PDF).
+    <Fact>
+    Public Sub RapporteProjektePrintsDirectly()
+        Dim k = NewRapporte()
+        Dim folder = Path.Combine(session.DataFolder, "Druck-" & k)
+        Environment.SetEnvironmentVariable("IXRERA_PRINT_DIR", folder)
+        Try
+            Using boxes As New MessageBoxes
+                Dim f = OpenRapPro("P6RAP" & k, True)
+                ProgramSession.Click(f.btnOK)
+                f.Close()
+                Assert.Empty(boxes.Texts)
+            End Using
+            Assert.StartsWith("%PDF", File.ReadAllText(Directory.GetFiles(folder, "rap_pd2_*.pdf").Single()))
+        Finally
+            Environment.SetEnvironmentVariable("IXRERA_PRINT_DIR", Nothing)
+        End Try
+    End Sub
+
+    ''' <summary>Opens Auswertungen › Rapporte › Projekte for one project in March 2024, report "mit CHF" without grouping.</summary>
+    Private Function OpenRapPro(code As String, direkt As Boolean) As frmAusRapPro1
+        Dim f = CType(OpenFromMenu(session.Main.mnuAusRapPro).Single(), frmAusRapPro1)
+        f.rbmitBetr.Checked = True : f.rbGruppeKeine.Checked = True : f.rbAlle.Checked = True : f.cbDetailQuer.Checked = False : f.cbDirekt.Checked = direkt
+        f.cmbVonPro.Text = code : f.cmbBisPro.Text = code
+        f.dtpVonDat.Value = #3/1/2024# : f.dtpBisDat.Value = #3/31/2024#
+        Return f
+    End Function
+
+    ' A-04 (and issue 6): the document search finds a word in a .docx (through the Word stand-in) and in a text file below the chosen folder.
+    <Fact>
+    Public Sub DokumenteSearchFindsTheWordInTheFiles()
+        Dim root = Path.Combine(session.DataFolder, "Dok-" & Guid.NewGuid().ToString("N").Substring(0, 6)) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(Path.Combine(root, "Meier"))
+        Using doc = DocumentFormat.OpenXml.Packaging.WordprocessingDocument.Create(Path.Combine(root, "Meier", "Offerte.docx"), DocumentFormat.OpenXml.WordprocessingDocumentType.Document)
+            doc.AddMainDocumentPart().Document = New DocumentFormat.OpenXml.Wordprocessing.Document(New DocumentFormat.OpenXml.Wordprocessing.Body(New DocumentFormat.OpenXml.Wordprocessing.Paragraph(New DocumentFormat.OpenXml.Wordprocessing.Run(New DocumentFormat.OpenXml.Wordprocessing.Text("Gesuch für die Baubewilligung")))))
+        End Using
+        File.WriteAllText(Path.Combine(root, "Notiz.txt"), "Baubewilligung erteilt")
+        File.WriteAllText(Path.Combine(root, "Meier", "Andere.txt"), "nichts")
+        Using boxes As New MessageBoxes
+            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaDok).Single(), frmAusStaDok)
+            f.txtPfadDokumente.Text = root : f.cmbVonAdr.Text = "alle" : f.txtSuchText.Text = "baubewilligung"
+            ProgramSession.Click(f.btnOK)
+            Assert.Equal({"Meier/Offerte.docx", "Notiz.txt"}, f.lstDateien.Items.Cast(Of Object).Select(Function(x) CStr(x).Replace("\", "/")).OrderBy(Function(x) x))
+            Assert.Empty(boxes.Texts)
+            f.Close()
+        End Using
+    End Sub
+
+    ' A-04: a search term shorter than 3 characters and a missing folder are refused.
+    <Fact>
+    Public Sub DokumenteSearchRefusesShortTermAndMissingFolder()
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaDok).Single(), frmAusStaDok)
+            f.cmbVonAdr.Text = "alle"
+            f.txtPfadDokumente.Text = session.DataFolder : f.txtSuchText.Text = " ab "
+            ProgramSession.Click(f.btnOK)
+            f.txtPfadDokumente.Text = Path.Combine(session.DataFolder, "fehlt") & "/" : f.txtSuchText.Text = "Offerte"
+            ProgramSession.Click(f.btnOK)
+            Assert.Equal({"Bitte Suchbegriff mit mindestens 3 Zeichen eingeben!", "Das ausgewählte Verzeichnis ist nicht vorhanden!"}, boxes.Texts)
+            f.Close()
+        End Using
+    End Sub
+
+    ' A-02 "8. Etiketten": the label dialog takes all addresses of the range and shows one label per address.
+    <Fact>
+    Public Sub AdressenEtikettenShowOneLabelPerAddress()
+        Dim key = "P6ETI" & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+        NewAddress(key & "A") : NewAddress(key & "B")
+        Dim rpt As Form = Nothing
+        Using boxes As New MessageBoxes, t As New Timer With {.Interval = 100}
+            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaAdr).Single(), frmAusStaAdr)
+            f.rbListeEtiketten.Checked = True : f.cbDirekt.Checked = False
+            f.cmbVonAdr.Text = key & "A" : f.cmbBisAdr.Text = key & "B"
+            AddHandler t.Tick, Sub()
+                                   Dim eti = Application.OpenForms.OfType(Of frmAusStaAdrEti).FirstOrDefault()
+                                   If eti Is Nothing Then Return
+                                   t.Stop()
+                                   Dim before = Application.OpenForms.Cast(Of Form).ToList()
+                                   eti.uneAnzahl.Value = 1
+                                   ProgramSession.Click(eti.btnAlle)
+                                   ProgramSession.Click(eti.btnOK)
+                                   rpt = Application.OpenForms.Cast(Of Form).Except(before).FirstOrDefault()
+                                   eti.Close()
+                               End Sub
+            t.Start()
+            ' The program runs in its bin folder (start.sh) and finds the label templates at ..\CrystalReportET.
+            Dim cwd = Environment.CurrentDirectory
+            Environment.CurrentDirectory = Path.Combine(ProgramSession.SourceFolder, "CrystalReportsSQL")
+            Try
+                ProgramSession.Click(f.btnOK)
+            Finally
+                Environment.CurrentDirectory = cwd
+            End Try
+            Assert.True(rpt IsNot Nothing, String.Join("|", boxes.Texts))
+            Assert.Equal({key & "A", key & "B"}, RptTables(rpt).Single(Function(x) x.TableName = "AdressenEti").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Suchschluessel"))).OrderBy(Function(x) x))
+            rpt.Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    ' The selection forms refuse a range that holds no data (each message once: A-02, A-05, A-17, A-18).
+    <Theory>
+    <InlineData("mnuAusStaAdr", "cmbVonAdr", "cmbBisAdr", "Keine Daten zu den gewählten Kriterien gefunden!")>
+    <InlineData("mnuAusStaMit", "cmbVonMit", "cmbBisMit", "Keine Daten vorhanden!")>
+    <InlineData("mnuAusRapMit", "cmbVonPro", "cmbBisPro", "Keine Leistungen zu den gewählten Kriterien vorhanden! ")>
+    <InlineData("mnuAusRapPro", "cmbVonPro", "cmbBisPro", "Keine Projekte mit diesen Kriterien vorhanden!")>
+    Public Sub SelectionFormRefusesARangeWithoutData(menu As String, von As String, bis As String, message As String)
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = OpenFromMenu(CType(session.Main.GetType().GetProperty(menu, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(session.Main), ToolStripMenuItem)).Single()
+            f.Controls.Find(von, True).Single().Text = "000000"
+            f.Controls.Find(bis, True).Single().Text = "000001"
+            Dim before = Application.OpenForms.Count
+            ProgramSession.Click(CType(f.Controls.Find("btnOK", True).Single(), Button))
+            Assert.Equal(before, Application.OpenForms.Count)
+            Assert.Equal({message}, boxes.Texts)
+            f.Close()
+        End Using
+    End Sub
+
+    ' A-17: leaving an emptied "von Mitarbeiter" asks for one and takes the first employee; an emptied "bis Mitarbeiter" takes the "von" one.
+    <Fact>
+    Public Sub RapporteMitarbeiterAsksForAnEmptiedEmployeeOnLeave()
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = CType(OpenFromMenu(session.Main.mnuAusRapMit).Single(), frmAusRapMit1)
+            f.Activate()
+            f.cmbVonMit.Focus() : Application.DoEvents()
+            f.cmbVonMit.Text = ""
+            f.cmbBisMit.Focus() : Application.DoEvents()
+            f.cmbBisMit.Text = ""
+            f.cmbVonMit.Focus() : Application.DoEvents()
+            Assert.Equal({"Bitte von Mitarbeiter wählen!", "Bitte bis Mitarbeiter wählen!"}, boxes.Texts)
+            Assert.Equal({0, 0}, {f.cmbVonMit.SelectedIndex, f.cmbBisMit.SelectedIndex})
+            f.Close()
+        End Using
+    End Sub
+
+    ' A-02: an address group chosen through "Adressgruppen wählen" keeps only the addresses of that group.
+    <Fact>
+    Public Sub AdressenReportKeepsTheChosenGroup()
+        Dim key = "P6GRP" & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+        session.Scalar("INSERT INTO mAdressenGruppen (Code, Beschreibung, FirmaID, UpdatedBy, UpdatedDate) VALUES ('37G', 'Gönner', 1, 1, GETDATE())")
+        Dim a = NewAddress(key & "A") : NewAddress(key & "B")
+        session.Scalar("UPDATE mAdressen SET AdressenGruppen = @p0 WHERE AdressenId = @p1", New String("."c, 36) & "G...", a)
+        Using boxes As New MessageBoxes, t As New Timer With {.Interval = 100}
+            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaAdr).Single(), frmAusStaAdr)
+            f.rbListeAdressen.Checked = True : f.cbDirekt.Checked = False : f.cbmitAnsprechpersonen.Checked = False
+            f.cmbVonAdr.Text = key & "A" : f.cmbBisAdr.Text = key & "B"
+            AddHandler t.Tick, Sub()
+                                   Dim dlg = Application.OpenForms.OfType(Of frmAdressgruppen).FirstOrDefault()
+                                   If dlg Is Nothing Then Return
+                                   t.Stop()
+                                   dlg.lbAll.SelectedItem = dlg.lbAll.Items.Cast(Of Object).First(Function(x) CStr(x).StartsWith("37G"))
+                                   ProgramSession.Click(dlg.btnSelOne)
+                                   ProgramSession.Click(dlg.btnOK)
+                               End Sub
+            t.Start()
+            ProgramSession.Click(f.btnAdrGru)
+            Assert.Single(f.lbAdressgruppen.Items)
+            Dim rpt = ClickOK(f)
+            Assert.Equal(key & "A", RptTables(rpt).Single(Function(x) x.TableName = "AddressPrintRpt").Rows.Cast(Of DataRow).Single()("Suchschluessel"))
+            rpt.Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    ' A-02: the chosen sort order orders the rows handed to the report.
+    <Fact>
+    Public Sub AdressenReportSortsAsChosen()
+        Dim key = "P6SRT" & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+        session.Scalar("UPDATE mAdressen SET PLZ = '9000' WHERE AdressenId = @p0", NewAddress(key & "A"))
+        session.Scalar("UPDATE mAdressen SET PLZ = '1000' WHERE AdressenId = @p0", NewAddress(key & "B"))
+        Using boxes As New MessageBoxes
+            For Each sortPlz In {True, False}
+                Dim f = CType(OpenFromMenu(session.Main.mnuAusStaAdr).Single(), frmAusStaAdr)
+                f.rbListeAdressen.Checked = True : f.cbDirekt.Checked = False : f.cbmitAnsprechpersonen.Checked = False
+                If sortPlz Then f.rbSortPLZ.Checked = True Else f.rbSortSuchschl.Checked = True
+                f.cmbVonAdr.Text = key & "A" : f.cmbBisAdr.Text = key & "B"
+                Dim rpt = ClickOK(f)
+                Assert.Equal(If(sortPlz, {key & "B", key & "A"}, {key & "A", key & "B"}), RptTables(rpt).Single(Function(x) x.TableName = "AddressPrintRpt").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Suchschluessel"))))
+                rpt.Close() : f.Close()
+            Next
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    ''' <summary>Clicks a menu item as the user does and gives the windows it opened.</summary>
+    Private Shared Function OpenFromMenu(item As ToolStripMenuItem) As List(Of Form)
+        Dim before = Application.OpenForms.Cast(Of Form).ToList()
+        Assert.True(item.Enabled, item.Name & " gesperrt")
+        item.PerformClick()
+        Application.DoEvents()
+        Return Application.OpenForms.Cast(Of Form).Except(before).ToList()
+    End Function
+
+    ''' <summary>The tables the report viewer (Crystal stand-in) shows.</summary>
+    Private Shared Function RptTables(f As Form) As List(Of DataTable)
+        Return RptControls(f).OfType(Of DataGridView).Select(Function(g) TryCast(g.DataSource, DataTable)).Where(Function(t) t IsNot Nothing).ToList()
+    End Function
+
+    ''' <summary>The report's text lines (name and parameters) as the viewer shows them.</summary>
+    Private Shared Function RptText(f As Form) As String
+        Return String.Join(vbLf, RptControls(f).OfType(Of Label).Select(Function(l) l.Text))
+    End Function
+
+    Private Shared Iterator Function RptControls(c As Control) As IEnumerable(Of Control)
+        For Each x As Control In c.Controls
+            Yield x
+            For Each y In RptControls(x)
+                Yield y
+            Next
+        Next
+    End Function
+End Class

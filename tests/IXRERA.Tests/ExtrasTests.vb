@@ -1,0 +1,264 @@
+<Collection("Program")>
+Public Class ExtrasTests
+    Private ReadOnly session As ProgramSession
+    Private Shared ReadOnly ExtrasFolder As String = Path.Combine(Path.GetTempPath(), "ixrera-extras-" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New(s As ProgramSession)
+        session = s
+        Directory.CreateDirectory(ExtrasFolder)
+    End Sub
+
+    ''' <summary>Writes a ;-separated address file in the Adressliste layout (header + rows of 19 fields).</summary>
+    Private Shared Function ExtrasAdressDatei(name As String, ParamArray rows As String()) As String
+        Dim file = Path.Combine(ExtrasFolder, name)
+        IO.File.WriteAllLines(file, {"Suchschluessel;Anrede;Name;Vorname;Zusatz1;Zusatz2;Strasse;Postfach;Land;PLZ;Ort;Briefanrede1;Briefanrede2;Kurzadresse;FrauName;FrauVorname;Sprache;x;y"}.Concat(rows), Text.Encoding.Default)
+        Return file
+    End Function
+
+    ''' <summary>Opens an Extras form through its menu item, as the user does.</summary>
+    Private Function ExtrasMenu(Of T As Form)() As T
+        Dim m = session.Main
+        Dim item = If(GetType(T) Is GetType(frmAdressenImport), m.mnuExtAdrImp, If(GetType(T) Is GetType(frmAdressenExport), m.mnuExtAdrExp, If(GetType(T) Is GetType(frmOutlookSync), m.mnuExtOutSync, m.mnuExtAdmin)))
+        item.PerformClick()
+        Application.DoEvents()
+        Return m.MdiChildren.OfType(Of T)().Single()
+    End Function
+
+    ''' <summary>Enters addresses as the user does through Extras > Adressen importieren (Adressliste).</summary>
+    Private Function ExtrasImport(ParamArray rows As String()) As List(Of String)
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdressenImport)()
+            f.rbAdresse.Checked = True : f.rbAscii.Checked = True
+            f.txtFileName.Text = ExtrasAdressDatei("adr-" & Guid.NewGuid().ToString("N") & ".csv", rows)
+            ProgramSession.Click(f.btnOK)
+            f.Close()
+            Return boxes.Texts
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub AddressImportInsertsAndUpdatesAndExportWritesThem()
+        Assert.Contains("Total 2 Adressen importiert.", ExtrasImport("P8IMP1;Herr;Muster;Hans;;;Weg 1;;CH;8000;Zuerich;Lieber Hans;;Muster Hans;;;;;", "P8IMP2;Frau;Beispiel;Eva;;;Gasse 2;;CH;3000;Bern;;;;;;;;"))
+        Assert.Equal("Zuerich", session.Scalar("SELECT Ort FROM mAdressen WHERE Suchschluessel=@p0", "P8IMP1"))
+        Dim lines As String()
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdressenExport)()
+            f.rbAdresse.Checked = True : f.rbAscii.Checked = True
+            f.cmbVonAdr.Text = "P8IMP1" : f.cmbBisAdr.Text = "P8IMP2"
+            f.txtVerzeichnis.Text = ExtrasFolder : f.txtDateiName.Text = "export"
+            ProgramSession.Click(f.btnOK)
+            lines = IO.File.ReadAllLines(Path.Combine(ExtrasFolder, "export.TXT"), Text.Encoding.Default)
+            Assert.Equal(3, lines.Length)
+            Assert.StartsWith("Suchschluessel", lines(0))
+            Assert.StartsWith("P8IMP1;Herr;Muster;Hans;", lines(1))
+            f.Close()
+        End Using
+        ' The exported file read back: with "Mutieren" the existing address is updated.
+        Dim back = Path.Combine(ExtrasFolder, "zurueck.csv")
+        IO.File.WriteAllLines(back, {lines(0), lines(1).Replace("Zuerich", "Winterthur")}, Text.Encoding.Default)
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdressenImport)()
+            f.rbAdresse.Checked = True : f.rbAscii.Checked = True : f.cbMutieren.Checked = True
+            f.txtFileName.Text = back
+            ProgramSession.Click(f.btnOK)
+            f.cbMutieren.Checked = False
+            ProgramSession.Click(f.btnOK)
+            f.Close()
+            Assert.Equal({"Total 1 Adressen importiert.", "Suchschlüssel <P8IMP1> bereits vorhanden!", "Total 0 Adressen importiert."}, boxes.Texts)
+            Assert.Equal("Winterthur", session.Scalar("SELECT Ort FROM mAdressen WHERE Suchschluessel=@p0", "P8IMP1"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OutlookSyncExportsAContactIntoANewFolderAndImportsAContactFromTheStore()
+        Dim store = Path.Combine(ExtrasFolder, "outlook")
+        Environment.SetEnvironmentVariable("IXRERA_OUTLOOK_STORE", store)
+        ExtrasImport("P8OUT1;Herr;Kontakt;Karl;;;Weg 9;;CH;4000;Basel;;;;;;;;")
+        ' The firm's documents folder (Datei > Firma bearbeiten) takes the sync's log files.
+        Dim before = session.Scalar("SELECT PfadDokumente FROM mFirma2012 WHERE FirmaId=1")
+        session.Scalar("UPDATE mFirma2012 SET PfadDokumente=@p0 WHERE FirmaId=1", ExtrasFolder & "\")
+        Using boxes As New MessageBoxes
+            boxes.Answer = DialogResult.OK
+            Dim f = ExtrasMenu(Of frmOutlookSync)()
+            f.rbExport.Checked = True : f.rbKontakte.Checked = True
+            f.txtOrdner.Text = "P8Ordner"
+            ProgramSession.Click(f.btnNeu)
+            Assert.True(Directory.Exists(Path.Combine(store, "Contacts", "P8Ordner")))
+            Assert.Equal("P8Ordner", f.cmbSubfolder.Text)
+            f.cmbVonAdr.Text = "P8OUT1" : f.cmbBisAdr.Text = "P8OUT1"
+            ProgramSession.Click(f.btnOK)
+            Dim saved = Directory.GetFiles(Path.Combine(store, "Contacts", "P8Ordner"), "*.xml").Select(Function(x) IO.File.ReadAllText(x)).ToList()
+            Assert.Single(saved)
+            Assert.Contains("Basel", saved(0))
+
+            Dim ol = New OfficeStandIns.Outlook.Application()
+            Dim c As Object = ol.CreateItem(Microsoft.Office.Interop.Outlook.OlItemType.olContactItem)
+            c.FileAs = "P8OLIN" : c.LastName = "Aussen" : c.FirstName = "Olga" : c.MailingAddressCity = "Chur"
+            c.Save()
+            f.rbImport.Checked = True
+            f.cmbSubfolder.Text = "Kein Unterordner"
+            ProgramSession.Click(f.btnOK)
+            Assert.Equal("Aussen", session.Scalar("SELECT Name FROM mAdressen WHERE Suchschluessel=@p0", "P8OLIN"))
+            f.Close()
+        End Using
+        session.Scalar("UPDATE mFirma2012 SET PfadDokumente=@p0 WHERE FirmaId=1", before)
+    End Sub
+
+    <Fact>
+    Public Sub UpdateRoutineUpgradesTheDatabaseAndASecondRunChangesNothing()
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdmin)()
+            f.TabControl1.SelectedTab = f.tpUpdate
+            ProgramSession.Click(f.btnUpdate)
+            IO.File.WriteAllText(Path.Combine(ExtrasFolder, "update0.txt"), f.txtInfo.Text & String.Join(vbLf, boxes.Texts))
+            Assert.Contains("Update SIEMI erfolgreich abgeschlossen.", f.txtInfo.Text)
+            Dim first = f.txtInfo.Text
+            ProgramSession.Click(f.btnUpdate)
+            Assert.Contains("Update SIEMI erfolgreich abgeschlossen.", f.txtInfo.Text)
+            Assert.Empty(boxes.Texts.Where(Function(t) t.StartsWith("Fehler")))
+            IO.File.WriteAllText(Path.Combine(ExtrasFolder, "update1.txt"), first & vbLf & "-----" & vbLf & f.txtInfo.Text)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TransferFlagsOfAnInvoiceRangeAreSetAndTheirInputIsChecked()
+        ' Two invoices as the invoicing leaves them (not yet transferred to the Fibu).
+        For Each nr In {880001, 880002}
+            session.Scalar("INSERT INTO mRechnung (FakturenNummer, ProjekteId, BuchungFibu, ZahlungFibu) VALUES (@p0, 1, '0', '0')", nr)
+        Next
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdmin)()
+            f.TabControl1.SelectedTab = f.tpDiverses
+            f.cmbVonFakNr.Text = "" : f.cmbBisFakNr.Text = ""
+            ProgramSession.Click(f.btnFlagEinAus)
+            f.cmbVonFakNr.Text = "880001" : f.cmbBisFakNr.Text = "880002"
+            f.rbSetFlag.Checked = True : f.cbLeistungen.Checked = False : f.cbZahlungen.Checked = False
+            ProgramSession.Click(f.btnFlagEinAus)
+            f.cbLeistungen.Checked = True
+            ProgramSession.Click(f.btnFlagEinAus)
+            Assert.Equal({"Bitte zuerst von/bis Fakturen-Nr. auswählen!", "Bitte Leistungen und/oder Zahlungen wählen!"}, boxes.Texts.Take(2))
+            Assert.Equal(2, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer IN (880001, 880002) AND BuchungFibu = '1' AND ZahlungFibu = '0'")))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExtrasFormsRefuseMissingOrWrongInput()
+        Dim wrong = Path.Combine(ExtrasFolder, "falsch.csv")
+        IO.File.WriteAllText(wrong, "Name;Ort" & vbLf & "X;Y" & vbLf)
+        Using boxes As New MessageBoxes
+            Dim exp = ExtrasMenu(Of frmAdressenExport)()
+            exp.txtDateiName.Text = ""
+            ProgramSession.Click(exp.btnOK)
+            exp.Close()
+            Dim imp = ExtrasMenu(Of frmAdressenImport)()
+            imp.rbAscii.Checked = True
+            imp.txtFileName.Text = Path.Combine(ExtrasFolder, "fehlt.csv")
+            ProgramSession.Click(imp.btnOK)
+            imp.txtFileName.Text = wrong
+            ProgramSession.Click(imp.btnOK)
+            imp.Close()
+            Dim ol = ExtrasMenu(Of frmOutlookSync)()
+            ol.rbExport.Checked = True : ol.rbKontakte.Checked = True
+            ol.txtOrdner.Text = " "
+            ProgramSession.Click(ol.btnNeu)
+            ol.Close()
+            Assert.Equal({"Bitte Speicherort und Dateiname angeben!",
+                          "Datei " & Path.Combine(ExtrasFolder, "fehlt.csv") & " kann nicht gelesen werden!",
+                          "Datei " & wrong & " hat das falsche Format und kann nicht gelesen werden!",
+                          "Bitte Ordnername eingeben!"}, boxes.Texts)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RapporteExportMovesTheEntriesOfTheRangeIntoTheFile()
+        session.Scalar("INSERT INTO mRapporte (RapporteNummer, MitarbeiterId, RapporteDatum, ProjekteId, AnsatzNummer, AnsatzBetrag, LeistungenId, LeistungenFlag, LeistungenFaktor, Jahr, Anzahl, WaehrungId, Kommentar, FakturenArt, UpdatedBy, UpdatedDate) " &
+                       "VALUES ('P8RAP', 1, @p0, 1, 1, 120, 1, '0', 1, '2030', 2.5, 1, @p1, '0', 1, @p0)", #3/15/2030#, "Zeile 1" & vbCrLf & "Zeile 2")
+        ' Rapporte exportieren is open on a station only (the login sets gSIEMIStation there).
+        gSIEMIStation = True
+        Try
+            Using boxes As New MessageBoxes
+                Dim f = ExtrasMenu(Of frmAdmin)()
+                f.TabControl1.SelectedTab = f.tpRapExport
+                f.txtVerzExport.Text = ExtrasFolder & "/" : f.txtDateiExport.Text = "rapporte"
+                f.dtpVonRapDat.Value = #3/15/2030# : f.dtpBisRapDat.Value = #3/15/2030#
+                ProgramSession.Click(f.btnOKRapExport)
+                Dim lines = IO.File.ReadAllLines(Path.Combine(ExtrasFolder, "rapporte.TXT"), Text.Encoding.Default)
+                Assert.Equal(2, lines.Length)
+                Assert.StartsWith("RapporteId", lines(0))
+                Assert.Contains("P8RAP", lines(1))
+                Assert.Contains("Zeile 1##Zeile 2", lines(1))
+                Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte WHERE RapporteNummer = 'P8RAP'")))
+                ' The same range again: the entries are gone, nothing is exported.
+                ProgramSession.Click(f.btnOKRapExport)
+                Assert.Equal({"Wollen Sie die Datei '" & ExtrasFolder & "/rapporte.TXT' überschreiben?", "Keine Daten im gewählten Zeitbereich vorhanden! Es wurden keine Daten exportiert!"}, boxes.Texts)
+                gSIEMIStation = False
+                f.Close()
+            End Using
+        Finally
+            gSIEMIStation = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AdminSettingsAreKeptWhenTheFormClosesAndOutOfRangeValuesFallBack()
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdmin)()
+            f.txtKW.Value = 1 : f.txtDPI.Value = 200 : f.txtZoom.Value = 80 : f.cbDicAus.Checked = True
+            f.Close()
+            Application.DoEvents()
+            f = ExtrasMenu(Of frmAdmin)()
+            Try
+                Assert.Equal({1, 96, 80}, {CInt(f.txtKW.Value), CInt(f.txtDPI.Value), CInt(f.txtZoom.Value)})
+                Assert.True(f.cbDicAus.Checked)
+            Finally
+                f.txtKW.Value = 0 : f.txtZoom.Value = 2 : f.cbDicAus.Checked = False
+                f.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DataIntegrityFillsMissingValuesAndDeletedTasksAreRemoved()
+        session.Scalar("INSERT INTO mRapporte (RapporteNummer, RapporteDatum, FakturenArt) VALUES ('P8INT', @p0, '0')", #4/1/2031#)
+        session.Scalar("INSERT INTO mPendenzenliste (MitarbeiterId, PendenzArtenId, Status, UpdatedBy, UpdatedDate, Dauer) VALUES (1, 1, '1', 1, @p0, 88.5)", #4/1/2031#)
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdmin)()
+            f.TabControl1.SelectedTab = f.tpUpdate
+            ProgramSession.Click(f.btnDBrefresh)
+            Assert.Contains("Überprüfung der Datenintegrität erfolgreich abgeschlossen!", f.txtInfo.Text)
+            Assert.Equal("0/1", session.Scalar("SELECT CAST(Rabatt AS varchar(5)) + '/' + CAST(ProAnzahl AS varchar(5)) FROM mRapporte WHERE RapporteNummer = 'P8INT'").ToString().Replace(".0", ""))
+            ProgramSession.Click(f.btnDelDef)
+            Assert.Contains("Die gelöschten Daten wurden definitiv entfernt!", f.txtInfo.Text)
+            Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mPendenzenliste WHERE Dauer = 88.5")))
+            Assert.Empty(boxes.Texts.Where(Function(t) t.StartsWith("Fehler")))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SageDebtorsAreImportedAsAddressesAndAWrongClientIsRefused()
+        ' A Sage 50 client (the stand-in's store) with one debtor and one creditor.
+        Dim client = Path.Combine(ExtrasFolder, "sage", "P8Mandant")
+        Directory.CreateDirectory(client)
+        IO.File.WriteAllLines(Path.Combine(client, "PK.txt"), {"PkNr=1001" & vbTab & "AdressID=7" & vbTab & "KontoNr=1100" & vbTab & "Bezeichnung=P8SAGEPRO" & vbTab & "KundenNr=K7" & vbTab & "IstKredi=False",
+                                                                "PkNr=2001" & vbTab & "AdressID=8" & vbTab & "KontoNr=2000" & vbTab & "Bezeichnung=P8KREDI" & vbTab & "IstKredi=True"})
+        IO.File.WriteAllLines(Path.Combine(client, "Adressen.txt"), {"ID=7" & vbTab & "Firma=P8 Sage AG" & vbTab & "Strasse=Seeweg 3" & vbTab & "PLZ=6000" & vbTab & "Ort=Luzern" & vbTab & "Land=CH",
+                                                                      "ID=8" & vbTab & "Firma=P8 Lieferant" & vbTab & "Ort=Olten"})
+        Environment.SetEnvironmentVariable("IXRERA_SAGE50", Path.GetDirectoryName(client))
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdmin)()
+            f.TabControl1.SelectedTab = f.tpDiverses
+            f.lblSage50Mandant.Text = "C:\Sage\Fehlt"
+            ProgramSession.Click(f.btnSageDebi)
+            f.lblSage50Mandant.Text = "C:\Sage\P8Mandant" : f.cbnurAdressen.Checked = True
+            ProgramSession.Click(f.btnSageDebi)
+            Assert.Equal("Sage50 Mandant konnte nicht geöffnet werden!", boxes.Texts.First())
+            Assert.Contains("- Neue Adresse: P8 SAGE AG", f.txtInfo2.Text)
+            Assert.Equal("Luzern", session.Scalar("SELECT Ort FROM mAdressen WHERE Suchschluessel = 'P8 SAGE AG'"))
+            Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mAdressen WHERE Ort = 'Olten'")))
+            f.Close()
+        End Using
+    End Sub
+End Class

@@ -618,7 +618,8 @@ RegNotUpdate:
 
         RegKey = Nothing
         If gWoher <> "Hauptmenu" Then
-            If StopIt = True Then Application.Exit()
+            ' Mono's Application.Exit raises Closing again for this form: leave this handler first so it runs once.
+            If StopIt = True Then RemoveHandler Me.Closing, AddressOf frmLogin_Closing : Application.Exit()
         End If
 
     End Sub

@@ -6,13 +6,14 @@ Public Class FormsTests
     End Sub
 
     ' Every form of the program can be created and shown: its designer finds its resources (icons,
-    ' images, texts) and its controls initialise.
+    ' images, texts) and its controls initialise. (Closing the main window or the login ends the
+    ' program; StartTests opens those.)
     <Fact>
     Public Sub EveryFormOpensWithItsResources()
         Dim failed As New List(Of String)
         Using boxes As New MessageBoxes
             boxes.Answer = DialogResult.No
-            For Each t In GetType(mdiSIEMI).Assembly.GetTypes().Where(Function(x) GetType(Form).IsAssignableFrom(x) AndAlso x.GetConstructor(Type.EmptyTypes) IsNot Nothing AndAlso x IsNot GetType(mdiSIEMI))
+            For Each t In GetType(mdiSIEMI).Assembly.GetTypes().Where(Function(x) GetType(Form).IsAssignableFrom(x) AndAlso x.GetConstructor(Type.EmptyTypes) IsNot Nothing AndAlso x IsNot GetType(mdiSIEMI) AndAlso x IsNot GetType(frmLogin))
                 Dim f As Form = Nothing
                 Try
                     f = CType(Activator.CreateInstance(t), Form)

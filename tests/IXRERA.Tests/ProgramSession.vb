@@ -25,7 +25,7 @@ Public Class ProgramSession
         myDB = "IXRERA_Test"
         Assert.True(StartDBSQL())
         gVersionDB = "2018" : gVersionAkutell = "2018 1.084"
-        gFirma = 1 : gFirmaName = "Musterfirma" : gAnzMit = "5" : gLeitWaehrung = "CHF"
+        gFirma = 1 : gFirmaName = "Musterfirma" : gAnzMit = "100" : gLeitWaehrung = "CHF"
         gUserId = 1 : gStatus = 1 : gStatusName = "Administrator" : gBenutzerName = "admin" : gKurzz = "ADM"
         gBeginnGeschaeftsJahr = #1/1/2018# : gSIEMISperrenBis = #12/31/2099# : gSIEMI = True
         gProjektBezeichnungMZ = "Projekte" : gProjektBezeichnungEZ = "Projekt" : gProjektBezeichnungEW = "Projekt"

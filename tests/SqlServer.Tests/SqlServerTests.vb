@@ -8,13 +8,13 @@ Public Class ServerFixture
 
     Public Sub New()
         Server = New TdsServer(0, DataFolder)
-        Dim dir = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While dir IsNot Nothing AndAlso Not Directory.Exists(Path.Combine(dir.FullName, "003_IXRERA", "Datenbank"))
-            dir = dir.Parent
-        End While
-        If dir IsNot Nothing Then Server.SchemaFolder = Path.Combine(dir.FullName, "003_IXRERA", "Datenbank")
+        Server.SchemaFolder = SchemaFolder()
         Server.Start()
     End Sub
+
+    Private Shared Function SchemaFolder(<Runtime.CompilerServices.CallerFilePath> Optional thisFile As String = "") As String
+        Return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(thisFile), "..", "..", "003_IXRERA", "Datenbank"))
+    End Function
 
     Public Function Open(Optional db As String = "SIEMI_Test") As SqlConnection
         Dim c As New SqlConnection("data source=127.0.0.1," & Server.Port & ";initial catalog=" & db & ";Current Language=GERMAN;User ID=SIEMI;Password=x;Pooling=false")

@@ -1,0 +1,206 @@
+Imports System.Reflection
+Imports DocumentFormat.OpenXml.Packaging
+Imports W = DocumentFormat.OpenXml.Wordprocessing
+
+''' <summary>
+''' Stammdaten › Adressen (ST-01f vCard, ST-01g e-mail/homepage, ST-01k documents tab), run through the form's own code behind the login.
+''' </summary>
+<Collection("Program")>
+Public Class AdressenMoreTests
+    Private ReadOnly session As ProgramSession
+    Private ReadOnly dokumente As String
+    Public Sub New(s As ProgramSession)
+        session = s
+        dokumente = Path.Combine(session.DataFolder, "q3Dokumente") & Path.DirectorySeparatorChar
+    End Sub
+
+    ''' <summary>Opens the address form as mdiSIEMI's menu Stammdaten › Adressen does.</summary>
+    Private Function Oeffnen() As frmAdressen
+        gWoher = ""
+        Dim f = session.ShowChild(Of frmAdressen)()
+        f.GitterFormatieren()
+        Return f
+    End Function
+
+    ''' <summary>Clicks a tab as the user does (the form reacts on TabControl1.Click).</summary>
+    Private Shared Sub Tab(f As frmAdressen, index As Integer)
+        f.TabControl1.SelectedIndex = index
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.TabControl1, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Schliessen(f As frmAdressen, boxes As MessageBoxes)
+        boxes.Answer = DialogResult.No
+        Tab(f, 0)
+        ProgramSession.Click(f.btnClose)
+        Assert.True(f.IsDisposed)
+    End Sub
+
+    ''' <summary>Runs an action on the modal dialog T as soon as it is shown.</summary>
+    Private Shared Sub Dialog(Of T As Form)(action As Action(Of T))
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso x.Modal)
+                                If d Is Nothing Then Exit Sub
+                                tm.Stop() : tm.Dispose()
+                                Try
+                                    action(d)
+                                Finally
+                                    If d.Visible Then d.Close()
+                                End Try
+                            End Sub
+        tm.Start()
+    End Sub
+
+    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+    Private Shared ReadOnly dialogFormType As Type = GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic)
+
+    ''' <summary>Answers the next Open/Save file dialog (Mono's own form) with a file name, or cancels it (Nothing).</summary>
+    Private Shared Sub DateiDialogBeantworten(datei As String)
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType() Is dialogFormType AndAlso x.Visible)
+                                If d Is Nothing Then Exit Sub
+                                tm.Stop() : tm.Dispose()
+                                Dim fd = dialogFormType.GetField("owner", Flags).GetValue(d)
+                                If datei Is Nothing Then
+                                    CType(GetType(FileDialog).GetField("cancelButton", Flags).GetValue(fd), Button).PerformClick()
+                                Else
+                                    CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(fd), ComboBox).Text = datei
+                                    CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(fd), Button).PerformClick()
+                                End If
+                            End Sub
+        tm.Start()
+    End Sub
+
+    <Fact>
+    Public Sub VCardFuelltNeueAdresse()
+        Dim vcf = Path.Combine(session.DataFolder, "q3-muster.vcf")
+        File.WriteAllText(vcf, String.Join(vbCrLf, {"BEGIN:VCARD", "VERSION:2.1", "FN:Hanna Qdrei", "N:Qdrei;Hanna", "TITLE:Architektin",
+            "TEL;WORK;VOICE:044 111 22 33", "TEL;WORK;FAX:044 111 22 34", "ADR;WORK:;;Seestrasse 5;Küsnacht;;8700;Schweiz",
+            "URL;WORK:http://www.qdrei.ch", "END:VCARD", ""}))
+        Using boxes As New MessageBoxes
+            Dim f = Oeffnen()
+            ProgramSession.Click(f.UltraButton3)
+            DateiDialogBeantworten(vcf)
+            ProgramSession.Click(f.btnvCard)
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Empty(boxes.Texts)
+            Using c As New SqlConnection(myConnectionString), cmd As New SqlCommand("SELECT Name, VorName, Strasse, PLZ, Ort, Tel1B, Tel1, Tel2B, Tel2, Homepage, Zusatz1 FROM mAdressen WHERE Suchschluessel = 'QDREI HANNA'", c)
+                c.Open()
+                Using r = cmd.ExecuteReader()
+                    Assert.True(r.Read())
+                    Assert.Equal({"Qdrei", "Hanna", "Seestrasse 5", "8700", "Küsnacht", "G", "044 111 22 33", "F", "044 111 22 34", "www.qdrei.ch", "Architektin"},
+                                 Enumerable.Range(0, r.FieldCount).Select(Function(i) CStr(r(i))))
+                End Using
+            End Using
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LeereVCardUndLeereHomepageWerdenAbgelehnt()
+        Dim vcf = Path.Combine(session.DataFolder, "q3-leer.vcf")
+        File.WriteAllText(vcf, "")
+        Using boxes As New MessageBoxes
+            Dim f = Oeffnen()
+            ProgramSession.Click(f.UltraButton3)
+            DateiDialogBeantworten(vcf)
+            ProgramSession.Click(f.btnvCard)
+            Assert.Equal({"vCard konnte nicht gelesen werden!"}, boxes.Texts)
+            DateiDialogBeantworten(Nothing)
+            ProgramSession.Click(f.btnvCard)
+            Assert.Equal("", f.txtName.Text)
+            ' ST-01g: an empty homepage cannot be opened
+            ProgramSession.Click(f.btnHomepage)
+            Assert.Equal("Bitte geben Sie eine korrekte Hompepage ein!", boxes.Texts.Last())
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+    ''' <summary>Writes a .docx with the given title; each text is a page.</summary>
+    Private Shared Sub Docx(datei As String, titel As String, ParamArray seiten As String())
+        Using doc = WordprocessingDocument.Create(datei, DocumentFormat.OpenXml.WordprocessingDocumentType.Document)
+            Dim body As New W.Body
+            For i = 0 To seiten.Length - 1
+                If i > 0 Then body.AppendChild(New W.Paragraph(New W.Run(New W.Break With {.Type = W.BreakValues.Page})))
+                body.AppendChild(New W.Paragraph(New W.Run(New W.Text(seiten(i)))))
+            Next
+            doc.AddMainDocumentPart().Document = New W.Document(body)
+            doc.PackageProperties.Title = titel
+        End Using
+    End Sub
+
+    ''' <summary>Documents folder with the templates Vorlagen\SIEMI.DOCX and Offerte.DOCX; a new address with its folder, shown on the Dokumente tab.</summary>
+    Private Function DokumenteVorbereiten(key As String) As frmAdressen
+        Directory.CreateDirectory(Path.Combine(dokumente, "Vorlagen"))
+        Docx(Path.Combine(dokumente, "Vorlagen", "SIEMI.DOCX"), "SIEMI", "Vorlage")
+        Docx(Path.Combine(dokumente, "Vorlagen", "Offerte.DOCX"), "Q3 Offerte", "Offerte Seite 1", "Seite 2", "Seite 3")
+        session.Scalar("UPDATE mFirma2012 SET PfadDokumente = @p0 WHERE FirmaId = 1", dokumente)
+        Dim f = Oeffnen()
+        ProgramSession.Click(f.UltraButton3)
+        f.txtSuchschluessel.Text = key
+        f.txtName.Text = "Dokumente"
+        ProgramSession.Click(f.btnNeu1)
+        Tab(f, 4)
+        ProgramSession.Click(f.btnNeu4)
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub WordDokumentAusVorlage()
+        Using boxes As New MessageBoxes
+            Dim f = DokumenteVorbereiten("Q3 WORD")
+            Dim auswahl As New List(Of String)
+            Dialog(Of frmWordvorlagen)(Sub(d)
+                                           auswahl.AddRange(d.lbVorlagen.Items.Cast(Of Object)().Select(Function(i) CStr(i)))
+                                           ProgramSession.Click(d.btnOK)
+                                           d.lbVorlagen.SelectedIndex = d.lbVorlagen.FindStringExact("Offerte.DOCX")
+                                           ProgramSession.Click(d.btnOK)
+                                           d.txtDateiName.Text = "Offerte Muster"
+                                           ProgramSession.Click(d.btnOK)
+                                       End Sub)
+            ProgramSession.Click(f.btnWord)
+            Assert.Equal({"Offerte.DOCX", "SIEMI.DOCX"}, auswahl.OrderBy(Function(x) x))
+            Assert.Equal({"Bitte zuerst eine Vorlage wählen!", "Bitte zuerst einen Dateinamen eingeben!"}, boxes.Texts.Take(2))
+            Dim neu = Path.Combine(dokumente, "Q3 WORD", "Offerte Muster.DOCX")
+            Assert.Equal(File.ReadAllBytes(Path.Combine(dokumente, "Vorlagen", "Offerte.DOCX")), File.ReadAllBytes(neu))
+            ProgramSession.Click(f.Button1)
+            Dim item = f.lv1.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "Offerte Muster.DOCX")
+            Assert.Equal("Q3 Offerte", item.SubItems(4).Text)
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RechnungsvorschauZeigtSeiten()
+        Using boxes As New MessageBoxes
+            Dim f = DokumenteVorbereiten("Q3 VORSCHAU")
+            Docx(Path.Combine(dokumente, "Q3 VORSCHAU", "RE4711.docx"), "Rechnung", "Rechnung 4711", "Seite 2")
+            Docx(Path.Combine(dokumente, "Q3 VORSCHAU", "RE4712.docx"), "Lang", Enumerable.Range(1, 9).Select(Function(i) "Seite " & i).ToArray())
+            File.WriteAllText(Path.Combine(dokumente, "Q3 VORSCHAU", "Notiz.txt"), "Notiz")
+            ProgramSession.Click(f.Button1)
+            ProgramSession.Click(f.btnAnhang)
+            f.cbVorschau.Checked = True
+            Waehlen(f, "RE4711.docx")
+            Assert.Equal({"1", "2"}, f.ucSeite.Items.Cast(Of Object)().Select(Function(i) i.ToString()))
+            Dim seite1 = f.UltraPictureBoxPreview.Image
+            Assert.NotNull(seite1)
+            f.ucSeite.SelectedIndex = 1
+            Application.DoEvents()
+            Assert.NotSame(seite1, f.UltraPictureBoxPreview.Image)
+            Waehlen(f, "Notiz.txt")
+            Assert.Null(f.UltraPictureBoxPreview.Image)
+            Assert.Equal("Keine Vorschau möglich!", f.ulKeinDokument.Text)
+            Waehlen(f, "RE4712.docx")
+            Assert.Equal(8, f.ucSeite.Items.Count)
+            Assert.Equal({"Bitte zuerst eine Rechnung wählen!", "Es können max. 8 Seiten angezeigt werden!"}, boxes.Texts)
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    Private Shared Sub Waehlen(f As frmAdressen, name As String)
+        f.lv1.SelectedItems.Clear()
+        f.lv1.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = name).Selected = True
+        Application.DoEvents()
+    End Sub
+End Class

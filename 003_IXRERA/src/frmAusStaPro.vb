@@ -1162,6 +1162,7 @@ Standardfilter:
         Dim wert As Integer
         Dim x As Integer = 0
 
+        If cmbVonProNr.SelectedItem Is Nothing Then Exit Sub ' typed text that is in no project
         wert = CInt(cmbVonProNr.SelectedItem.DataValue)
 
         While cmbVonPro.Items(x).DataValue <> wert
@@ -1177,6 +1178,7 @@ Standardfilter:
         Dim wert As Integer
         Dim x As Integer = 0
 
+        If cmbVonPro.SelectedItem Is Nothing Then Exit Sub ' typed text that is in no project
         wert = CInt(cmbVonPro.SelectedItem.DataValue)
 
         While cmbVonProNr.Items(x).DataValue <> wert
@@ -1192,6 +1194,7 @@ Standardfilter:
         Dim wert As Integer
         Dim x As Integer = 0
 
+        If cmbBisProNr.SelectedItem Is Nothing Then Exit Sub ' typed text that is in no project
         wert = CInt(cmbBisProNr.SelectedItem.DataValue)
 
         While cmbBisPro.Items(x).DataValue <> wert
@@ -1207,6 +1210,7 @@ Standardfilter:
         Dim wert As Integer
         Dim x As Integer = 0
 
+        If cmbBisPro.SelectedItem Is Nothing Then Exit Sub ' typed text that is in no project
         wert = CInt(cmbBisPro.SelectedItem.DataValue)
 
         While cmbBisProNr.Items(x).DataValue <> wert

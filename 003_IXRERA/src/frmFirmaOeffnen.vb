@@ -19,8 +19,9 @@ Public Class frmFirmaOeffnen
             Me.Height = pnlStammdaten.Location.Y + pnlStammdaten.Size.Height + txtServer.Size.Height + txtServer.Size.Height
         Else
             pnlStammdaten.Visible = False
-            ' 71 + 21 + 21 = 113, below MinimumSize height 180, so the form stays 180 high.
-            Me.Height = txtServer.Location.Y + txtServer.Size.Height + txtServer.Size.Height
+            ' 71 + 21 + 21 = 113, below MinimumSize height 180, so the form stays 180 high
+            ' (Mono's Form does not hold a Height set in code to MinimumSize: Math.Max does).
+            Me.Height = Math.Max(MinimumSize.Height, txtServer.Location.Y + txtServer.Size.Height + txtServer.Size.Height)
 
         End If
 

@@ -80,9 +80,9 @@ Partial Module ModuleTools
             Exit Function
         End If
 
-        ' Only the last backslash segment is kept as DateiName, so a merged file is stored under
+        ' Only the last path segment is kept as DateiName, so a merged file is stored under
         ' its Temp name, not the caller's name.
-        files = Split(strDateiName, "\")
+        files = strDateiName.Split("\"c, "/"c)
         If files.Length > 0 Then
             strFileName = files(files.Length - 1)
         Else

@@ -242,7 +242,7 @@ Public Class frmRapLstAnp
     ''' WHERE condition (with its parameters added to cmd) for the open report entries of the
     ''' given ranges: project numbers when they are active and set, else project codes; employee
     ''' short names; service codes (skipped when both are 0); report date; Rapportzusatz when
-    ''' entered. Entries before the company's lock date (gSIEMISperrenBis) are left out.
+    ''' entered. Entries before the company's lock date (gSIEMISperrenBis) are left out for users with status > 2.
     ''' </summary>
     Friend Shared Function RapporteAuswahl(ByVal cmd As SqlCommand, ByVal cmbVonPro As Control, ByVal cmbBisPro As Control, ByVal cmbVonProNr As Control, ByVal cmbBisProNr As Control,
                                            ByVal cmbVonMit As Control, ByVal cmbBisMit As Control, ByVal intVonLst As Integer, ByVal intBisLst As Integer,
@@ -269,7 +269,7 @@ Public Class frmRapLstAnp
         End If
         strWhere &= " AND mRapporte.RapporteDatum >= @VonDat AND mRapporte.RapporteDatum <= @BisDat"
         Dim dtVon As Date = CDate(dtpVon.Value).Date
-        If dtVon < gSIEMISperrenBis Then dtVon = gSIEMISperrenBis
+        If dtVon < gSIEMISperrenBis AndAlso gStatus > 2 Then dtVon = gSIEMISperrenBis
         cmd.Parameters.Add("@VonDat", SqlDbType.DateTime).Value = dtVon
         cmd.Parameters.Add("@BisDat", SqlDbType.DateTime).Value = CDate(dtpBis.Value).Date.AddDays(1).AddSeconds(-1)
         If txtRapZusatz.Visible AndAlso txtRapZusatz.Text.Trim.Length > 0 Then

@@ -266,7 +266,8 @@ Namespace Infragistics.Win.UltraWinEditors
                 MyBase.Items.AddRange(Items.ToArray())
                 EndUpdate()
                 Dim idx = If(sel IsNot Nothing, Items.IndexOf(sel), -1)
-                If idx >= 0 Then MyBase.SelectedIndex = idx Else If MyBase.Text <> txt Then MyBase.Text = txt
+                ' A selected item that left the list takes its text with it; a typed text stays.
+                If idx >= 0 Then MyBase.SelectedIndex = idx Else If sel IsNot Nothing Then MyBase.Text = "" Else If MyBase.Text <> txt Then MyBase.Text = txt
             Finally
                 mUpdating -= 1
             End Try

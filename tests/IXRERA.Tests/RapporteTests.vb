@@ -178,9 +178,9 @@ Public Class RapporteTests
     End Sub
 
     ' R-04: the service factor of open services in the ranges is changed from the old to the new value; entries
-    ' outside the period or before the firm's lock date (Sperren bis) stay.
+    ' outside the period stay.
     <Fact>
-    Public Sub R04_FactorChangedInRangesAfterLockDate()
+    Public Sub R04_FactorChangedInRanges()
         RapEntry("P4A", 41, #6/7/2021#, "P4-Beta", 194001, 4, 150)
         RapEntry("P4A", 41, #7/7/2021#, "P4-Beta", 194001, 4, 150)
         RapEntry("P4A", 41, #6/2/2021#, "P4-Beta", 194001, 4, 150)
@@ -190,9 +190,10 @@ Public Class RapporteTests
                 RapRanges(f, "P4-Beta", "P4-Beta", "P4A", #6/1/2021#, #6/30/2021#)
                 RapType(f.txtFaktorAlt, 1) : RapType(f.txtFaktorNeu, 1.5, f.btnOK)
                 ProgramSession.Click(f.btnOK)
-                Assert.Contains("Leistungsfaktor bei 1 Leistungen angepasst!", boxes.Texts)
+                ' The administrator's change passes the lock date (RapporteMoreTests checks the rule).
+                Assert.Contains("Leistungsfaktor bei 2 Leistungen angepasst!", boxes.Texts)
                 Assert.Equal(1.5, CDbl(session.Scalar("SELECT LeistungenFaktor FROM mRapporte WHERE RapporteNummer = '41' AND RapporteDatum = @p0", #6/7/2021#)))
-                Assert.Equal(2, CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte WHERE RapporteNummer = '41' AND LeistungenFaktor = 1")))
+                Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte WHERE RapporteNummer = '41' AND LeistungenFaktor = 1")))
             Finally
                 f.Close()
             End Try

@@ -112,8 +112,8 @@ GO
 
 CREATE TABLE mAbteilung (
   [AbteilungId] int IDENTITY(1,1) PRIMARY KEY NOT NULL,
-  [AbteilungName] varchar(14) NULL,
   [FirmaId] int NULL,
+  [AbteilungName] varchar(14) NULL,
   [Kommentar] varchar(50) NULL,
   [Status] int NULL,
   [UpdatedBy] int NULL,
@@ -724,6 +724,7 @@ GO
 
 CREATE TABLE mSollZeit (
   [SollZeitId] int IDENTITY(1,1) PRIMARY KEY NOT NULL,
+  [SollZeitCode] varchar(6) NULL,
   [FirmaId] int NULL,
   [Month1] float NULL,
   [Month10] float NULL,
@@ -737,7 +738,6 @@ CREATE TABLE mSollZeit (
   [Month7] float NULL,
   [Month8] float NULL,
   [Month9] float NULL,
-  [SollZeitCode] varchar(6) NULL,
   [Status] int NULL,
   [UpdatedBy] int NULL,
   [UpdatedDate] datetime NULL

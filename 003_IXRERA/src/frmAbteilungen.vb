@@ -194,8 +194,8 @@ Private Sub PopulateDataGridAbteilungen()
 
         dtAbteilungen = New DataTable()
         dtAbteilungen.Locale = System.Globalization.CultureInfo.InvariantCulture
-        DataGridAbteilungen.DataSource = dtAbteilungen
         iCount = myDataAdapter.Fill(dtAbteilungen)
+        DataGridAbteilungen.DataSource = dtAbteilungen
 
         If iCount = 0 Then
             ToolStripStatusLabel2.Text = "Keine Einträge gefunden"

@@ -227,11 +227,11 @@ weiter:
 
             Dim ResultDataTable As New DataTable
             ResultDataTable.Locale = Globalization.CultureInfo.InvariantCulture
-            DataGridBanken.DataSource = ResultDataTable
             Try
                 ' Fill opens the connection itself when it is closed, and closes it again
                 ' afterwards.
                 iRows = ResultDataAdapter.Fill(ResultDataTable)
+                DataGridBanken.DataSource = ResultDataTable
             Catch ex As Exception
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "SIEMI")
             Finally

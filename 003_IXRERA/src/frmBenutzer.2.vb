@@ -234,8 +234,8 @@ Fehler:
             ' user's locale.
             myDataTable.Locale = System.Globalization.CultureInfo.InvariantCulture
 
-            DataGridBenutzer.DataSource = myDataTable
             intRecords = myDataAdapter.Fill(myDataTable)
+            DataGridBenutzer.DataSource = myDataTable
             ' The status text uses the singular only for exactly one record.
             If intRecords = 0 Then
                 ToolStripStatusLabel2.Text = "Keine Einträge gefunden"

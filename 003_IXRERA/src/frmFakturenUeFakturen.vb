@@ -193,9 +193,9 @@ Defaults:
             DataTB.Locale = CultureInfo.InvariantCulture
 
             ' The grid is bound before Fill, so the rows appear as the table fills.
-            DataGridFakturen.DataSource = DataTB
             ' Fill opens and closes the connection itself when it is closed.
             RecAnz = SqlComm_Dev.Fill(DataTB)
+            DataGridFakturen.DataSource = DataTB
 
             If RecAnz = 0 Then
                 ToolStripStatusLabel2.Text = "Keine Einträge gefunden"

@@ -190,11 +190,11 @@ L1:
             ' The table is bound before Fill, so the grid columns exist by the time
             ' FormatDataGridLaender runs below. Fill opens the closed connection for the fill and
             ' closes it again.
-            DataGridLaender.DataSource = DataTable1
 
             Dim intAnzahl As Integer
 
             intAnzahl = SqlDataAdapter1.Fill(DataTable1)
+            DataGridLaender.DataSource = DataTable1
 
             If intAnzahl = 0 Then
                 ToolStripStatusLabel2.Text = "Keine Einträge gefunden"

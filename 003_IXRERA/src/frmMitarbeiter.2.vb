@@ -324,12 +324,12 @@ RegNo:
             ' Create a DataTable.
             Dim dtMitarbeiter As New DataTable()
             dtMitarbeiter.Locale = System.Globalization.CultureInfo.InvariantCulture
-            DataGridMitarbeiter.DataSource = dtMitarbeiter
 
             Dim intAntZeilen As Integer
             ' Fill opens the closed connection itself and returns the number of rows added, which
             ' drives the status text.
             intAntZeilen = dta.Fill(dtMitarbeiter)
+            DataGridMitarbeiter.DataSource = dtMitarbeiter
             ' 0 gives "none", 1 gives the singular form, and more than 1 gives the plural form.
             If intAntZeilen = 0 Then
                 ToolStripStatusLabel2.Text = "Keine Einträge gefunden"

@@ -761,10 +761,10 @@ Partial Public Class frmMitarbeiter
             ' user's regional settings.
             mydatatable.Locale = System.Globalization.CultureInfo.InvariantCulture
 
-            DataGridSollZeit.DataSource = mydatatable
             ' Fill opens its command's connection when it is closed and closes it again
             ' afterwards. It returns the number of rows added, which drives the status text.
             intZeilen = myadapter.Fill(mydatatable)
+            DataGridSollZeit.DataSource = mydatatable
 
             ' The status text is only written while the target-time tab is visible. It gives 0 as
             ' "none found", 1 as singular, more as plural.

@@ -285,9 +285,9 @@ Partial Public Class frmMitarbeiter
             ' Invariant culture keeps the table's string sorting and comparisons independent of
             ' the user's regional settings.
             dt1.Locale = Globalization.CultureInfo.InvariantCulture
-            DataGridSollIst.DataSource = dt1
 
             Dim number As Integer = da1.Fill(dt1)
+            DataGridSollIst.DataSource = dt1
 
             sqlConnection1.Close()
 

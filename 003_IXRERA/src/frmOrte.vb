@@ -236,9 +236,9 @@ L0:
             ' Invariant locale keeps string comparisons and sorting inside the table independent
             ' of the user's regional settings.
             dt.Locale = System.Globalization.CultureInfo.InvariantCulture
-            DataGridOrte.DataSource = dt
             ' Fill data set
             count = da.Fill(dt)
+            DataGridOrte.DataSource = dt
             ' 0 rows shows the "none found" text, 1 the singular form, and more shows the count
             ' with the plural.
             If count = 0 Then

@@ -242,8 +242,8 @@ abcd:
             objTable.Locale = System.Globalization.CultureInfo.InvariantCulture
             ' The grid is bound before Fill, so its band columns come from the table schema that
             ' Fill creates.
-            DataGridPendenzArten.DataSource = objTable
             Dim intDatensatz As Integer = objDataAdapter.Fill(objTable)
+            DataGridPendenzArten.DataSource = objTable
             ' The status text distinguishes zero, exactly one, and more than one row.
             If intDatensatz = 0 Then
                 ToolStripStatusLabel2.Text = "Keine Einträge gefunden"

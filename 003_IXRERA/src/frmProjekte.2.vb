@@ -342,8 +342,8 @@ L0:
         ' The invariant culture keeps sorting and comparison in the table independent of the
         ' user's regional settings.
         dtbLocal.Locale = System.Globalization.CultureInfo.InvariantCulture
-        DataGridProjekte.DataSource = dtbLocal
         intErgebnis = cmdSQLSelect.Fill(dtbLocal)
+        DataGridProjekte.DataSource = dtbLocal
 
         ' 0 rows show "Keine", 1 row shows the singular form, and more rows show the plural.
         If intErgebnis = 0 Then

@@ -611,10 +611,10 @@ Partial Public Class frmProjekte
 
         Dim aTable As New DataTable
         aTable.Locale = CultureInfo.InvariantCulture
-        DataGridProjektGruppen.DataSource = aTable
         ' Fill opens a closed connection itself and returns the number of rows loaded. That count
         ' drives the singular or plural status text.
         Dim inty As Integer = aDataAdapter.Fill(aTable)
+        DataGridProjektGruppen.DataSource = aTable
 
         If inty = 0 Then
             ToolStripStatusLabel2.Text = "Keine Einträge gefunden"

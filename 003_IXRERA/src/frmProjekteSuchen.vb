@@ -242,8 +242,8 @@ Standardwerte:
                 DataTable = New DataTable
                 DataTable.Locale = System.Globalization.CultureInfo.InvariantCulture
 
-                DataGridProjekte.DataSource = DataTable
                 intRows = SqlDataAdapter.Fill(DataTable)
+                DataGridProjekte.DataSource = DataTable
 
                 ' The singular text is used only for exactly one row.
                 If intRows = 0 Then

@@ -110,11 +110,10 @@ Partial Public Class frmRapportePendenzenListe
             ' user's regional settings.
             TableData.Locale = CultureInfo.InvariantCulture
 
-            DataGridPendenzenPro.DataSource = TableData
-
             ' Fill opens the closed connection itself and closes it again when done; the return
             ' value is the number of rows added and drives the status text.
             Dim i As Integer = objProcess.Fill(TableData)
+            DataGridPendenzenPro.DataSource = TableData
 
             ' Status text: 0 gives "Keine Einträge gefunden", 1 the singular, e.g. 5 gives "5
             ' Einträge gefunden".
@@ -197,9 +196,8 @@ Partial Public Class frmRapportePendenzenListe
             TableData = New DataTable
             TableData.Locale = CultureInfo.InvariantCulture
 
-            DataGridPendenzenAbt.DataSource = TableData
-
             Dim i As Integer = objProcess.Fill(TableData)
+            DataGridPendenzenAbt.DataSource = TableData
 
             If i = 0 Then
                 ToolStripStatusLabel2.Text = "Keine Einträge gefunden"

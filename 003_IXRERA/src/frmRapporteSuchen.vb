@@ -466,10 +466,9 @@ weiter:
                 Dim dtRapport As New DataTable
 
                 dtRapport.Locale = System.Globalization.CultureInfo.InvariantCulture
-                DataGridRapport.DataSource = dtRapport
-                ' Fill reopens the closed connection and closes it again when done. The table is
-                ' already bound, so the grid shows the filled rows.
+                ' Fill reopens the closed connection and closes it again when done.
                 Dim intCount As Integer = SqlAdapter.Fill(dtRapport)
+                DataGridRapport.DataSource = dtRapport
 
                 ' 0 gives "Keine", 1 the singular and anything above 1 the plural.
                 If intCount = 0 Then

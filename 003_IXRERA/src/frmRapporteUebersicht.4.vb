@@ -71,11 +71,9 @@ Partial Public Class frmRapporteUebersicht
             Dim DataTable1 As New System.Data.DataTable
             DataTable1.Locale = System.Globalization.CultureInfo.InvariantCulture
 
-            DataGridRapport.DataSource = DataTable1
-
-
             ' Fill opens the connection closed above and closes it again when done.
             Dim anzahl As Integer = MyDataAdapter.Fill(DataTable1)
+            DataGridRapport.DataSource = DataTable1
 
             '----------------------------------------------------------------------------
             'Leistungen mit Sonderfakturen kursiv und farbig darstellen

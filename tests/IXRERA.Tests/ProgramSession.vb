@@ -24,6 +24,11 @@ Public Class ProgramSession
         myServer = "127.0.0.1," & Server.Port
         myDB = "IXRERA_Test"
         Assert.True(StartDBSQL())
+        SetLoginGlobals()
+    End Sub
+
+    ''' <summary>The globals a successful login sets (forms such as frmFirmaBearbeiten change some of them).</summary>
+    Public Shared Sub SetLoginGlobals()
         gVersionDB = "2018" : gVersionAkutell = "2018 1.084"
         gFirma = 1 : gFirmaName = "Musterfirma" : gAnzMit = "100" : gLeitWaehrung = "CHF"
         gUserId = 1 : gStatus = 1 : gStatusName = "Administrator" : gBenutzerName = "admin" : gKurzz = "ADM"

@@ -10,6 +10,7 @@ Public Class StartTests
 
     ''' <summary>Puts back the globals the login screens change (server, database, user, caller).</summary>
     Private Sub P1Restore()
+        ProgramSession.SetLoginGlobals()
         myServer = "127.0.0.1," & session.Server.Port : myDB = "IXRERA_Test" : myDatabase = "MSSQL"
         gWoher = "" : gBenutzerName = "admin" : gFirmaName = "Musterfirma" : gSIEMIStation = False
         gStatus = 1 : gStatusName = "Administrator"
@@ -172,6 +173,7 @@ Public Class StartTests
                 Assert.Equal(ort, session.Scalar("SELECT Ort FROM mFirma2012 WHERE FirmaId = 1"))
             Finally
                 f.Close() : f.Dispose()
+                P1Restore() ' closing copies the firm's values (e.g. its licensed staff) into the globals
             End Try
         End Using
     End Sub

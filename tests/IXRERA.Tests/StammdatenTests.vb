@@ -1,0 +1,318 @@
+''' <summary>Jobs of the Stammdaten menu (ST-02..ST-10), run through the forms as a user runs them.</summary>
+<Collection("Program")>
+Public Class StammdatenTests
+    Private ReadOnly session As ProgramSession
+    Public Sub New(s As ProgramSession)
+        session = s
+    End Sub
+
+    ''' <summary>Opens a form as its Stammdaten menu handler does (child of the main window, grid laid out).</summary>
+    Private Function P3Open(Of T As {Form, New})() As T
+        Dim f = session.ShowChild(Of T)()
+        Dim m = GetType(T).GetMethod("GitterFormatieren")
+        If m IsNot Nothing Then m.Invoke(f, Nothing) : Application.DoEvents()
+        Return f
+    End Function
+
+    Private Shared Function P3Unique(prefix As String) As String
+        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+    End Function
+
+    ''' <summary>Runs act on the next modal dialog of type T that opens (the form's own button then blocks until it closes).</summary>
+    Private Shared Function P3OnDialog(Of T As Form)(act As Action(Of T)) As Timer
+        Dim tm As New Timer With {.Interval = 100}
+        AddHandler tm.Tick, Sub()
+                                Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso x.Modal)
+                                If d Is Nothing Then Return
+                                tm.Stop()
+                                act(d)
+                            End Sub
+        tm.Start()
+        Return tm
+    End Function
+
+    ''' <summary>Clicks a tab as the user does: selects it and raises the tab control's Click.</summary>
+    Private Shared Sub P3Tab(tc As TabControl, index As Integer)
+        tc.SelectedIndex = index
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tc, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>An address of this test's own, entered through SQL (addresses are the job of ST-01).</summary>
+    Private Function P3Adresse(key As String) As Integer
+        session.Scalar("INSERT INTO mAdressen (FirmaId, SpracheId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, 1, @p0, 'Test', @p0, '0', 1, @p1)", key, Date.Now)
+        Return CInt(session.Scalar("SELECT AdressenId FROM mAdressen WHERE Suchschluessel=@p0", key))
+    End Function
+
+    ''' <summary>Picks the address with the search key through frmAdressen as "Adresse wählen" opens it.</summary>
+    Private Shared Sub P3AdresseWaehlen(button As Button, key As String)
+        Using P3OnDialog(Of frmAdressen)(Sub(d)
+                                             d.txtSucheSuchschluessel.Text = key
+                                             ProgramSession.Click(d.btnOK)
+                                             ProgramSession.Click(d.btnClose1)
+                                         End Sub)
+            ProgramSession.Click(button)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ST05_AbteilungenNewChangeDeleteAndDuplicateRefused()
+        Using boxes As New MessageBoxes
+            Dim f = P3Open(Of frmAbteilungen)()
+            Dim a = P3Unique("A"), b = P3Unique("B")
+            ProgramSession.Click(f.btnNeu)
+            For Each n In {a, b}
+                If n = b Then ProgramSession.Click(f.btnNeu1)
+                f.txtAbteilungName.Text = n : f.txtKommentar.Text = "K " & n
+                ProgramSession.Click(f.btnNeu1)
+            Next
+            Assert.Equal(2, session.Scalar("SELECT COUNT(*) FROM mAbteilung WHERE AbteilungName IN (@p0,@p1)", a, b))
+            f.txtKommentar.Text = "geaendert"
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal("geaendert", session.Scalar("SELECT Kommentar FROM mAbteilung WHERE AbteilungName=@p0", b))
+            ProgramSession.Click(f.btnNeu1)
+            f.txtAbteilungName.Text = a
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Contains("Abteilung bereits vorhanden!", boxes.Texts)
+            ProgramSession.Click(f.btnClose1)
+            f.txtAbteilungName.Text = b
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mAbteilung WHERE AbteilungName=@p0", b))
+            f.Close()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub ST07_OrteNewChangeDeleteAndDuplicateRefused()
+        Using boxes As New MessageBoxes
+            Dim f = P3Open(Of frmOrte)()
+            Dim a = P3Unique("Ort"), b = P3Unique("Ort")
+            ProgramSession.Click(f.btnNeu)
+            For Each n In {a, b}
+                If n = b Then ProgramSession.Click(f.btnNeu1)
+                f.txtPLZ.Text = "9" & n.Substring(3, 3) : f.txtOrt.Text = n : f.txtLand.Text = "CH"
+                ProgramSession.Click(f.btnNeu1)
+            Next
+            Assert.Equal(2, session.Scalar("SELECT COUNT(*) FROM dPost WHERE Ort IN (@p0,@p1)", a, b))
+            f.txtKanton.Text = "SG"
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal("SG", session.Scalar("SELECT Kanton FROM dPost WHERE Ort=@p0", b))
+            ProgramSession.Click(f.btnNeu1)
+            f.txtPLZ.Text = "9" & a.Substring(3, 3) : f.txtOrt.Text = a
+            ProgramSession.Click(f.btnNeu1)
+            f.txtPLZ.Text = ""
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal({"PLZ/Ort bereits vorhanden!", "Bitte PLZ erfassen!"}, boxes.Texts)
+            ProgramSession.Click(f.btnClose1)
+            f.txtPLZ.Text = "9" & b.Substring(3, 3) : f.txtOrt.Text = b
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM dPost WHERE Ort=@p0", b))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ST08_LaenderNewChangeDeleteAndDuplicateRefused()
+        Using boxes As New MessageBoxes
+            Dim f = P3Open(Of frmLaender)()
+            Dim a = P3Unique("").Substring(0, 3), b = P3Unique("").Substring(0, 3)
+            ProgramSession.Click(f.btnNeu)
+            For Each n In {a, b}
+                If n = b Then ProgramSession.Click(f.btnNeu1)
+                f.txtCode.Text = n : f.cmbSprache.Text = "Deutsch" : f.txtName.Text = "Land " & n
+                ProgramSession.Click(f.btnNeu1)
+            Next
+            Assert.Equal(2, session.Scalar("SELECT COUNT(*) FROM dLand WHERE code IN (@p0,@p1)", a, b))
+            f.txtName.Text = "Neuland"
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal("Neuland", session.Scalar("SELECT name FROM dLand WHERE code=@p0", b))
+            ProgramSession.Click(f.btnNeu1)
+            f.txtCode.Text = a : f.cmbSprache.Text = "Deutsch" : f.txtName.Text = "x"
+            ProgramSession.Click(f.btnNeu1)
+            f.txtName.Text = ""
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal({"Land in der gewählten Sprache bereits vorhanden!", "Bitte Name erfassen!"}, boxes.Texts)
+            ProgramSession.Click(f.btnClose1)
+            f.txtCode.Text = b : f.cmbSprache.Text = "Deutsch" : f.txtName.Text = "Neuland"
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM dLand WHERE code=@p0", b))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ST10_PendenzartenNewChangeDeleteAndDuplicateRefused()
+        Using boxes As New MessageBoxes
+            Dim f = P3Open(Of frmPendenzArten)()
+            Dim a = P3Unique("Art"), b = P3Unique("Art")
+            ProgramSession.Click(f.btnNeu)
+            For Each n In {a, b}
+                If n = b Then ProgramSession.Click(f.btnNeu1)
+                f.txtPendenzArt.Text = n
+                ProgramSession.Click(f.btnNeu1)
+            Next
+            Assert.Equal(2, session.Scalar("SELECT COUNT(*) FROM mPendenzArten WHERE Art IN (@p0,@p1)", a, b))
+            f.cmbPrioritaet.SelectedIndex = 2
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal("B", session.Scalar("SELECT PrioritaetDef FROM mPendenzArten WHERE Art=@p0", b))
+            ProgramSession.Click(f.btnNeu1)
+            f.txtPendenzArt.Text = a
+            ProgramSession.Click(f.btnNeu1)
+            f.txtPendenzArt.Text = ""
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal({"Pendenzart bereits vorhanden!", "Bitte Pendenzart erfassen!"}, boxes.Texts)
+            ProgramSession.Click(f.btnClose1)
+            f.txtPendenzArt.Text = b
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mPendenzArten WHERE Art=@p0", b))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ST06_BankenNewChangeDeleteIbanCheckAndFirstBanksKept()
+        Using boxes As New MessageBoxes
+            Dim f = P3Open(Of frmBanken)()
+            Dim names = {P3Unique("Bank"), P3Unique("Bank"), P3Unique("Bank")}
+            ProgramSession.Click(f.btnNeu)
+            For Each n In names
+                If n <> names(0) Then ProgramSession.Click(f.btnNeu1)
+                f.txtBankNummer.Text = "30-" & n.Substring(4) : f.txtKonto.Text = "1020" : f.txtBank.Text = n
+                ProgramSession.Click(f.btnNeu1)
+            Next
+            Assert.Equal(3, session.Scalar("SELECT COUNT(*) FROM dBank WHERE Bank IN (@p0,@p1,@p2)", names(0), names(1), names(2)))
+            ProgramSession.Click(f.btnLast1)
+            f.txtIBAN.Text = "CH93 0076 2011 6238 5295 7"
+            f.txtIBAN.Focus() : f.txtBankOrt.Focus() : Application.DoEvents()
+            Assert.False(f.lblIBAN.Visible)
+            f.txtIBAN.Text = "CH94 0076 2011 6238 5295 7"
+            f.txtIBAN.Focus() : f.txtBankOrt.Focus() : Application.DoEvents()
+            Assert.True(f.lblIBAN.Visible)
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal("CH94 0076 2011 6238 5295 7", session.Scalar("SELECT IBAN FROM dBank WHERE Bank=@p0", names(2)))
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM dBank WHERE Bank=@p0", names(2)))
+            ProgramSession.Click(f.btnFirst1)
+            ProgramSession.Click(f.btnDelete1)
+            ProgramSession.Click(f.btnNeu1)
+            f.txtBankNummer.Text = "30-1" : f.txtBank.Text = "ohne Konto"
+            ProgramSession.Click(f.btnNeu1)
+            ProgramSession.Click(f.btnClose1)
+            Assert.Equal({"Die ersten drei Banken können nicht gelöscht werden!", "Bitte Fibukonto erfassen!"}, boxes.Texts.Where(Function(t) Not t.StartsWith("Wollen")))
+            f.Close()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub ST04_LeistungenNewChangeDeleteAndChecks()
+        Using boxes As New MessageBoxes
+            Dim f = P3Open(Of frmLeistungen)()
+            Dim a = P3Unique("L"), b = P3Unique("L")
+            Dim codeA = 100000 + New Random().Next(800000), codeB = codeA + 1
+            ProgramSession.Click(f.btnNeu)
+            For Each n In {a, b}
+                If n = b Then ProgramSession.Click(f.btnNeu1)
+                f.txtCode.Value = If(n = a, codeA, codeB) : f.txtBezeichnung.Text = n : f.txtEinheit.Text = "h"
+                ProgramSession.Click(f.btnNeu1)
+            Next
+            Assert.Equal(2, session.Scalar("SELECT COUNT(*) FROM mLeistungen WHERE Bezeichnung IN (@p0,@p1)", a, b))
+            f.txtAnsatz1.Value = 150.5
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal(150.5, CDbl(session.Scalar("SELECT StundenAnsatz1 FROM mLeistungen WHERE Bezeichnung=@p0", b)))
+            f.txtCode.Value = codeA
+            ProgramSession.Click(f.btnNeu1)
+            f.txtCode.Value = 99
+            ProgramSession.Click(f.btnNeu1)
+            f.txtCode.Value = codeB : f.txtBezeichnung.Text = ""
+            ProgramSession.Click(f.btnNeu1)
+            f.txtBezeichnung.Text = b
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mLeistungen WHERE Bezeichnung=@p0", b))
+            Assert.Equal({"Leistungscode bereits vorhanden!", "Bitte einen Leistungscode (100000-999999) erfassen!", "Bitte Bezeichnung erfassen!"}, boxes.Texts.Where(Function(t) Not t.StartsWith("Wollen")))
+            f.Close()
+        End Using
+    End Sub
+    <Fact>
+    Public Sub ST02_MitarbeiterNewChangeDeleteAndChecks()
+        Using boxes As New MessageBoxes
+            Dim key = P3Unique("MA"), a = P3Unique("M").Substring(0, 5), b = P3Unique("N").Substring(0, 5)
+            Dim adr = P3Adresse(key)
+            Dim f = P3Open(Of frmMitarbeiter)()
+            ProgramSession.Click(f.btnNeu)
+            For Each n In {a, b}
+                If n = b Then ProgramSession.Click(f.btnNeu1)
+                f.txtKurzzeichen.Text = n : f.txtFunktion.Text = "Tester"
+                P3AdresseWaehlen(f.btnAdresse, key)
+                ProgramSession.Click(f.btnNeu1)
+            Next
+            Assert.Equal(2, session.Scalar("SELECT COUNT(*) FROM mMitarbeiter WHERE AdressenId=@p0", adr))
+            f.txtFunktion.Text = "Chef"
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal("Chef", session.Scalar("SELECT Funktion FROM mMitarbeiter WHERE Kurzzeichen=@p0", b))
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mMitarbeiter WHERE Kurzzeichen=@p0", b))
+            ProgramSession.Click(f.btnNeu1)
+            f.txtKurzzeichen.Text = P3Unique("X").Substring(0, 5)
+            ProgramSession.Click(f.btnNeu1)
+            f.txtKurzzeichen.Text = a
+            P3AdresseWaehlen(f.btnAdresse, key)
+            ProgramSession.Click(f.btnNeu1)
+            ProgramSession.Click(f.btnClose1)
+            Assert.Equal({"Bitte Adresse wählen!", "Mitarbeiter konnte nicht gespeichert werden!", "Kurzzeichen bereits vorhanden!", "Mitarbeiter konnte nicht gespeichert werden!"},
+                         boxes.Texts.Where(Function(t) Not t.StartsWith("Soll ")))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ST02a_SollzeitAndSollIstPerYearWithCarryOver()
+        Using boxes As New MessageBoxes
+            Dim key = P3Unique("MS"), kurz = P3Unique("S").Substring(0, 5), code = "2025"
+            P3Adresse(key)
+            Dim f = P3Open(Of frmMitarbeiter)()
+            P3Tab(f.TabControl1, 2)
+            ' Sollzeit code (named after its year, as the carry-over reads it) through frmSollzeit, then the same code once more (refused)
+            For i = 1 To 2
+                Using P3OnDialog(Of frmSollzeit)(Sub(d)
+                                                     d.txtCode.Text = code : d.uneMonat1.Value = 160 : d.uneMonat2.Value = 150
+                                                     ProgramSession.Click(d.btnSpeichern)
+                                                     If d.Visible Then d.Close()
+                                                 End Sub)
+                    ProgramSession.Click(f.btnNeu2)
+                End Using
+            Next
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mSollZeit WHERE SollZeitCode=@p0", code))
+            Assert.Equal(160.0, CDbl(session.Scalar("SELECT Month1 FROM mSollZeit WHERE SollZeitCode=@p0", code)))
+            ' the employee, and on its detail page its Soll/Ist per business year
+            P3Tab(f.TabControl1, 0)
+            ProgramSession.Click(f.btnNeu)
+            f.txtKurzzeichen.Text = kurz
+            P3AdresseWaehlen(f.btnAdresse, key)
+            ProgramSession.Click(f.btnNeu1)
+            Dim id = CInt(session.Scalar("SELECT MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen=@p0", kurz))
+            ' Soll/Ist for business year 2025 with that code, and the same year again (refused)
+            For i = 1 To 2
+                Using P3OnDialog(Of frmMitarbeiterSollIst)(Sub(d)
+                                                               d.txtGJahr.Text = "2025" : d.cmbSollZeit.Text = code
+                                                               d.uneAnstellung1.Value = 100 : d.uneFerien.Value = 25
+                                                               ProgramSession.Click(d.btnSpeichern)
+                                                               If d.Visible Then d.Close()
+                                                           End Sub)
+                    ProgramSession.Click(f.btnNeuSI)
+                End Using
+            Next
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mMitarbeiterSollIst WHERE MitarbeiterId=@p0 AND GJahr='2025'", id))
+            ' Neues GJ: next year from the selected one, with the balances carried over
+            Dim jahr = "", ferienVJ As Object = Nothing
+            Using P3OnDialog(Of frmMitarbeiterSollIst)(Sub(d)
+                                                           jahr = d.txtGJahr.Text : ferienVJ = d.uneFerienVJ.Value
+                                                           ProgramSession.Click(d.btnSpeichern)
+                                                       End Sub)
+                ProgramSession.Click(f.btnNeuSIVJ)
+            End Using
+            Assert.Equal("2026", jahr)
+            Assert.Equal(25.0, CDbl(ferienVJ))
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mMitarbeiterSollIst WHERE MitarbeiterId=@p0 AND GJahr='2026'", id))
+            Assert.Equal({"Code für Sollzeit bereits vorhanden!", "Geschäftsjahr für gewählten Mitarbeiter bereits vorhanden!"}, boxes.Texts)
+            f.Close()
+        End Using
+    End Sub
+End Class

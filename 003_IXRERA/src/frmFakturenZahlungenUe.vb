@@ -709,7 +709,7 @@ weiter:
         With DataGridZa
             If DataGridZa.ColumnCount > 0 Then
                 .Columns(0).HeaderText = "Fakturen-ID"
-                .Columns(0).Width = 0
+                .Columns(0).Width = .Columns(0).MinimumWidth ' Mono refuses a width below MinimumWidth
                 .Columns(0).Visible = False
                 .Columns(1).HeaderText = "Datum"
                 .Columns(1).Width = intSpalten(1)

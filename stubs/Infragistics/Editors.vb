@@ -266,6 +266,7 @@ Namespace Infragistics.Win.UltraWinEditors
                 MyBase.Items.AddRange(Items.ToArray())
                 EndUpdate()
                 Dim idx = If(sel IsNot Nothing, Items.IndexOf(sel), -1)
+                If idx < 0 AndAlso sel IsNot Nothing Then idx = Items.IndexOfDataValue(sel.DataValue) ' rebuilt from the data source
                 ' A selected item that left the list takes its text with it; a typed text stays.
                 If idx >= 0 Then MyBase.SelectedIndex = idx Else If sel IsNot Nothing Then MyBase.Text = "" Else If MyBase.Text <> txt Then MyBase.Text = txt
             Finally

@@ -32,6 +32,7 @@ Public Class FormsTests
                 End Try
             Next
         End Using
+        ProgramSession.SetLoginGlobals() ' closing frmFirmaBearbeiten copies the firm's values into them
         Assert.True(failed.Count = 0, String.Join(Environment.NewLine, failed))
     End Sub
 End Class

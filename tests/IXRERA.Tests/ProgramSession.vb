@@ -34,6 +34,8 @@ Public Class ProgramSession
         gUserId = 1 : gStatus = 1 : gStatusName = "Administrator" : gBenutzerName = "admin" : gKurzz = "ADM"
         gBeginnGeschaeftsJahr = #1/1/2018# : gSIEMISperrenBis = #12/31/2099# : gSIEMI = True
         gProjektBezeichnungMZ = "Projekte" : gProjektBezeichnungEZ = "Projekt" : gProjektBezeichnungEW = "Projekt"
+        gRapportJahr = 0 : gRapportZusatz = "Rapportjahr" : gRapNrVorschlag = 0 : gDebiOderFibu = 0
+        gRapProAnzahl = False : gRapRabatt = False : gProjektNrAktiv = False : gBudgetProjektdauer = False
         gPfadAnwendung = SourceFolder & Path.DirectorySeparatorChar
     End Sub
 

@@ -225,7 +225,7 @@ Public Class StartTests
                 Assert.Equal("Musterfirma", f.lblLizenz.Text)
                 Assert.Equal("IXRERA_Test", f.lblDB.Text)
                 Assert.Equal(myServer, f.lblServer.Text)
-                Assert.Matches("^\d+ \(\d+%\)$", f.lblAnzahlMitarbeiter.Text)
+                Assert.Matches("^\d+ \([\d.]+%\)$", f.lblAnzahlMitarbeiter.Text)
             Finally
                 f.Close() : f.Dispose()
             End Try

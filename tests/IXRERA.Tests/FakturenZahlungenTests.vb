@@ -1,0 +1,247 @@
+''' <summary>Fakturen jobs F-02 (Akontofakturen) and F-05 (ESR-Datei einlesen, V11 and camt.054), run behind the login on data of their own (projects "R2-...").</summary>
+<Collection("Program")>
+Public Class FakturenZahlungenTests
+    Private ReadOnly session As ProgramSession
+    Public Sub New(s As ProgramSession)
+        session = s
+    End Sub
+
+    ' ---- F-02 -------------------------------------------------------------------------------
+
+    <Fact>
+    Public Sub F02_AkontofakturaMitNormalsatz()
+        Dim pro = R2Projekt("R2-F02")
+        Dim nr As Integer
+        Using mb As New MessageBoxes
+            Dim f = R2Akonto("R2-F02", "800000")
+            nr = CInt(f.uneFakNr.Value)
+            f.uneAnzahl.Value = 1000
+            ProgramSession.Click(f.btnOK)
+            R2Schliessen()
+            Assert.Equal({"Wollen Sie die Akontofaktura definitiv erstellen?", "Faktur-Nr. " & nr & " wurde erfolgreich erstellt!"}, mb.Texts)
+        End Using
+        ' 1000 net plus 8.1 % (seed "Normalsatz", VAT code 2, rate of today) into MWSTB1
+        Assert.Equal(1081.0, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND ProjekteId = @p1 AND FakturenArt = '2'", nr, pro)), 2)
+        Assert.Equal(81.0, CDbl(session.Scalar("SELECT MWSTB1 FROM mRechnung WHERE FakturenNummer = @p0", nr)), 2)
+        Assert.Equal("2", session.Scalar("SELECT FakturenArt FROM mRapporte WHERE ProjekteId = @p0 AND FakturenNummer = @p1", pro, nr))
+    End Sub
+
+    <Fact>
+    Public Sub F02_AkontofakturaReduzierterSatzUndPruefungen()
+        Dim pro = R2Projekt("R2-F02B")
+        Dim vorhanden = R2AkontoFaktura("R2-F02B", 100)
+        Dim nr As Integer
+        Using mb As New MessageBoxes
+            Dim f = R2Akonto("R2-F02B", "800100")
+            f.uneAnzahl.Value = Nothing
+            ProgramSession.Click(f.btnOK)
+            f.uneAnzahl.Value = 200
+            f.uneFakNr.Value = vorhanden
+            mb.Answer = DialogResult.No
+            ProgramSession.Click(f.btnOK)
+            mb.Answer = DialogResult.Yes
+            ProgramSession.Click(f.btnOK)
+            nr = CInt(session.Scalar("SELECT MAX(FakturenNummer) FROM mRechnung"))
+            R2Schliessen()
+            Assert.Equal({"Bitte einen Betrag für die Akontofaktura erfassen!", "Wollen Sie die Akontofaktura definitiv erstellen?", "Wollen Sie die Akontofaktura definitiv erstellen?",
+                          "Faktura-Nr. bereits vorhanden => neue Faktura-Nr. generiert!", "Faktur-Nr. " & nr & " wurde erfolgreich erstellt!"}, mb.Texts)
+        End Using
+        ' a taken number gets the next free one; 200 net plus 2.6 % (seed "Reduzierter Satz", VAT code 3) into MWSTB2
+        Assert.NotEqual(vorhanden, nr)
+        Assert.Equal(205.2, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND ProjekteId = @p1 AND FakturenArt = '2'", nr, pro)), 2)
+        Assert.Equal(5.2, CDbl(session.Scalar("SELECT MWSTB2 FROM mRechnung WHERE FakturenNummer = @p0", nr)), 2)
+        Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0", vorhanden)))
+    End Sub
+
+    ' ---- F-05 -------------------------------------------------------------------------------
+
+    <Fact>
+    Public Sub F05_V11DateiBuchtZahlungNachReferenz()
+        Dim pro = R2Projekt("R2-F05V")
+        Dim nr = R2AkontoFaktura("R2-F05V", 1000)
+        Dim datei = R2V11({R2V11Zahlung(nr, pro, 500), R2V11Zahlung(99999998, pro, 20)})
+        Using mb As New MessageBoxes
+            Dim f = R2Esr(datei, 0)
+            ProgramSession.Click(f.btnOK)
+            R2Schliessen()
+            Assert.Empty(mb.Texts)
+        End Using
+        Assert.Equal(500.0, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3' AND ProjekteId = @p1 AND BankId = @p2", nr, pro, R2BankId)), 2)
+        Assert.Equal("Zahlung Konto", CStr(session.Scalar("SELECT FakturenText FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)).Trim())
+        Dim log = File.ReadAllText(Path.Combine(R2Ordner, "Temp", "logBesr.txt"), Text.Encoding.Default)
+        Assert.Contains("Protokoll ESR-Datei (V11)", log)
+        Assert.Contains("Faktura-Nr. 99999998 nicht vorhanden!", log)
+        Assert.Contains("1 Zahlungen nicht eingelesen!", log)
+        Assert.False(File.Exists(datei))
+        Assert.True(File.Exists(datei & "_eingelesen_am_" & Date.Today.ToString("dd.MM.yyyy")))
+    End Sub
+
+    <Fact>
+    Public Sub F05_Camt054DateiBuchtZahlungNachReferenz()
+        Dim pro = R2Projekt("R2-F05C")
+        Dim nr = R2AkontoFaktura("R2-F05C", 1000)
+        Dim datei = R2Camt(nr, pro, 400, "xml")
+        Using mb As New MessageBoxes
+            Dim f = R2Esr(datei, 1)
+            ProgramSession.Click(f.btnOK)
+            R2Schliessen()
+            Assert.Empty(mb.Texts)
+        End Using
+        ' the payment's VAT share follows the invoice: 400 * 81 / 1081 = 29.97 -> 29.95
+        Assert.Equal(400.0, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3' AND ProjekteId = @p1", nr, pro)), 2)
+        Assert.Equal(29.95, CDbl(session.Scalar("SELECT MWSTB1 FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)), 2)
+        Dim log = File.ReadAllText(Path.Combine(R2Ordner, "Temp", "logESR.txt"), Text.Encoding.Default)
+        Assert.Contains("Protokoll ESR-Datei (camt.054)", log)
+        Assert.Contains("Transfer OK!", log)
+        Assert.False(File.Exists(datei))
+        Assert.True(File.Exists(datei & "_eingelesen_am_" & Date.Today.ToString("dd.MM.yyyy") & ".xml"))
+    End Sub
+
+    <Fact>
+    Public Sub F05_EsrVerweigertUndFragtBeiUeberzahlung()
+        Dim pro = R2Projekt("R2-F05R")
+        Dim nr = R2AkontoFaktura("R2-F05R", 100)     ' 108.10 open
+        Dim v11 = R2V11({R2V11Zahlung(nr, pro, 50)})
+        Dim hoch = R2V11({R2V11Zahlung(nr, pro, 500)})
+        Using mb As New MessageBoxes
+            Dim f = R2Esr("", 0)
+            Dim bank = f.cmbBanken.Text
+            ProgramSession.Click(f.btnOK)
+            f.txtFileName.Text = v11 & ".fehlt"
+            ProgramSession.Click(f.btnOK)
+            f.txtFileName.Text = v11 : f.rbFormat.Items.ValueList.SelectedIndex = 1
+            ProgramSession.Click(f.btnOK)
+            f.rbFormat.Items.ValueList.SelectedIndex = 0 : f.cbVorschau.Checked = True
+            ProgramSession.Click(f.btnOK)                       ' preview: nothing booked, file stays
+            Assert.True(File.Exists(v11))
+            f.cbVorschau.Checked = False : f.txtFileName.Text = hoch
+            mb.Answer = DialogResult.No
+            ProgramSession.Click(f.btnOK)
+            R2Schliessen()
+            Assert.Equal({"Datei für die gewählte Bank nicht gefunden : " & bank, "Zahlungsdatei nicht vorhanden! Bitte eine gültige Zahlungsdatei wählen.",
+                          "Die camt.054 Datei muss die Endung XML haben!", "Die Zahlung ist höher als der offene Betrag der Faktura-Nr. " & nr & "!" & vbCr & "Soll die Zahlung trotzdem eingelesen werden?"}, mb.Texts)
+        End Using
+        Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)))
+        Assert.Contains("* 1 Zahlungen wurden nicht eingelesen!", File.ReadAllText(Path.Combine(R2Ordner, "Temp", "logBesr.txt"), Text.Encoding.Default))
+    End Sub
+
+    ' ---- helpers ----------------------------------------------------------------------------
+
+    ''' <summary>Closes the Fakturen windows a test opened (an Akontofaktura opens Fakturen bearbeiten after it).</summary>
+    Private Sub R2Schliessen()
+        For Each c In session.Main.MdiChildren.Where(Function(x) x.Name.StartsWith("frmFakturen")).ToList()
+            c.Close()
+        Next
+        Application.DoEvents()
+    End Sub
+
+    Private ReadOnly Property R2Ordner As String
+        Get
+            Dim p = Path.Combine(session.DataFolder, "r2esr")
+            Directory.CreateDirectory(p)
+            Return p
+        End Get
+    End Property
+
+    Private Const R2Esr1 As String = "00010012345"     ' the bank's ESR participant; columns 4-12 of a V11 record hold its chars 3-11
+    Private Const R2EsrId As String = "123456"         ' the bank's ESR id: the first digits of the reference
+
+    Private ReadOnly Property R2BankId As Integer
+        Get
+            If CInt(session.Scalar("SELECT COUNT(*) FROM dBank WHERE BankCode = 77")) = 0 Then
+                session.Scalar("INSERT INTO dBank (Bank, BankCode, BankFlag, BankNummer, ESR, ESR1, FirmaId, UpdatedBy, UpdatedDate) VALUES ('R2 Bank', 77, '0', '7700', @p0, @p1, 1, 1, GETDATE())", R2EsrId, R2Esr1)
+            End If
+            Return CInt(session.Scalar("SELECT BankId FROM dBank WHERE BankCode = 77"))
+        End Get
+    End Property
+
+    ''' <summary>Opens Fakturen > Akontofakturen as its menu does and chooses the project and the service code.</summary>
+    Private Function R2Akonto(code As String, leistung As String) As frmFakturenAkonto
+        session.Main.mnuFakAko.PerformClick()
+        Application.DoEvents()
+        Dim f = session.Main.MdiChildren.OfType(Of frmFakturenAkonto)().Single()
+        f.cmbProjekteCode.Text = code
+        f.cmbMitarbeiter.SelectedIndex = 0
+        f.cmbLeistungsCode.Text = f.cmbLeistungsCode.Items.Cast(Of Object)().Select(Function(x) x.ToString()).First(Function(x) x.StartsWith(leistung))
+        f.uneRapNr.Value = 1
+        f.dtpFakDat.Value = Date.Today       ' the stand-in's date editor starts empty
+        Return f
+    End Function
+
+    ''' <summary>An Akontofaktura (normal VAT) of the amount through the form; returns its number.</summary>
+    Private Function R2AkontoFaktura(code As String, betrag As Double) As Integer
+        Using mb As New MessageBoxes
+            Dim f = R2Akonto(code, "800000")
+            R2AkontoFaktura = CInt(f.uneFakNr.Value)
+            f.uneAnzahl.Value = betrag
+            ProgramSession.Click(f.btnOK)
+            R2Schliessen()
+        End Using
+        Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '2'", R2AkontoFaktura)))
+    End Function
+
+    ''' <summary>Opens Fakturen > ESR-Datei einlesen as its menu does, with the test bank, the file and the format (0 V11, 1 camt.054).</summary>
+    Private Function R2Esr(datei As String, format As Integer) As frmFakturenZahlungenESR
+        session.Scalar("UPDATE mFirma2012 SET PfadDokumente = @p0 WHERE FirmaId = 1", R2Ordner & "\")
+        Dim bank = R2BankId
+        session.Main.mnuFakZahESR.PerformClick()
+        Application.DoEvents()
+        Dim f = session.Main.MdiChildren.OfType(Of frmFakturenZahlungenESR)().Single()
+        f.cmbBanken.Text = f.cmbBanken.Items.Cast(Of Object)().Select(Function(x) x.ToString()).First(Function(x) x.StartsWith("77 "))
+        f.txtFileName.Text = datei
+        f.rbFormat.Items.ValueList.SelectedIndex = format
+        f.cbVorschau.Checked = False
+        Return f
+    End Function
+
+    ''' <summary>The 27-digit ESR reference: bank ESR id, zeros, invoice number (8), project id (6), check digit.</summary>
+    Private Shared Function R2Referenz(nr As Integer, pro As Integer) As String
+        Return (R2EsrId & New String("0"c, 6) & nr.ToString("00000000") & pro.ToString("000000") & "0")
+    End Function
+
+    ''' <summary>A V11 credit record (type 002) of 126 characters.</summary>
+    Private Shared Function R2V11Zahlung(nr As Integer, pro As Integer, betrag As Double) As String
+        Dim heute = Date.Today.ToString("yyMMdd")
+        Return ("002" & R2Esr1.Substring(2, 9) & R2Referenz(nr, pro) & CLng(betrag * 100).ToString("0000000000") & "0000000000" & heute & heute & heute).PadRight(126)
+    End Function
+
+    ''' <summary>Writes a V11 file of the records plus its total record (999), each 126 characters and CRLF.</summary>
+    Private Function R2V11(zeilen As String()) As String
+        Dim total = zeilen.Sum(Function(z) CLng(z.Substring(39, 10)))
+        Dim ende = ("999" & R2Esr1.Substring(2, 9) & New String("9"c, 27) & total.ToString("000000000000") & zeilen.Length.ToString("000000000000") & Date.Today.ToString("yyMMdd")).PadRight(126)
+        Dim datei = Path.Combine(R2Ordner, "esr-" & Guid.NewGuid().ToString("N") & ".v11")
+        File.WriteAllText(datei, String.Join(vbCrLf, zeilen.Concat({ende})) & vbCrLf)
+        Return datei
+    End Function
+
+    ''' <summary>Writes a camt.054 notification with one entry and one transaction for the invoice.</summary>
+    Private Function R2Camt(nr As Integer, pro As Integer, betrag As Double, endung As String) As String
+        Dim amt = betrag.ToString("0.00", Globalization.CultureInfo.InvariantCulture)
+        Dim tag = Date.Today.ToString("yyyy-MM-dd")
+        Dim xml = "<?xml version=""1.0"" encoding=""UTF-8""?><Document xmlns=""urn:iso:std:iso:20022:tech:xsd:camt.054.001.04""><BkToCstmrDbtCdtNtfctn>" &
+            "<GrpHdr><MsgId>R2-" & nr & "</MsgId><CreDtTm>" & tag & "T08:00:00</CreDtTm></GrpHdr><Ntfctn><Ntry><Amt Ccy=""CHF"">" & amt & "</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &
+            "<ValDt><Dt>" & tag & "</Dt></ValDt><NtryDtls><TxDtls><Amt Ccy=""CHF"">" & amt & "</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &
+            "<BkTxCd><Domn><Cd>PMNT</Cd><Fmly><Cd>RCDT</Cd><SubFmlyCd>VCOM</SubFmlyCd></Fmly></Domn></BkTxCd>" &
+            "<RmtInf><Strd><CdtrRefInf><Tp><CdOrPrtry><Prtry>ISR Reference</Prtry></CdOrPrtry></Tp><Ref>" & R2Referenz(nr, pro) & "</Ref></CdtrRefInf></Strd></RmtInf>" &
+            "</TxDtls></NtryDtls></Ntry></Ntfctn></BkToCstmrDbtCdtNtfctn></Document>"
+        Dim datei = Path.Combine(R2Ordner, "camt-" & Guid.NewGuid().ToString("N") & "." & endung)
+        File.WriteAllText(datei, xml)
+        Return datei
+    End Function
+
+    ''' <summary>
+    ''' A project with its own address (VAT on) and the Akonto service codes 800000 (seed VAT id 2,
+    ''' "Normalsatz") and 800100 (seed VAT id 3, "Reduzierter Satz"); returns the project id.
+    ''' </summary>
+    Private Function R2Projekt(code As String) As Integer
+        For Each l In {New With {.Code = 800000, .Mwst = 2}, New With {.Code = 800100, .Mwst = 3}}
+            If CInt(session.Scalar("SELECT COUNT(*) FROM mLeistungen WHERE LeistungenCode = @p0", l.Code)) = 0 Then
+                session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Deutsch, Einheit, Faktor, MWSTId, Gesperrt, Status, FibuKonto) VALUES (1, @p0, @p1, @p1, 'Fr.', 1, @p2, '0', '0', 3200)", l.Code, "Akonto " & l.Code, l.Mwst)
+            End If
+        Next
+        session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Strasse, PLZ, Ort, SpracheId, Gesperrt) VALUES (1, @p0, 'Test', @p0, 'Weg 1', '8000', 'Zürich', 1, '0')", code)
+        Dim adr = CInt(session.Scalar("SELECT AdressenId FROM mAdressen WHERE Suchschluessel = @p0", code))
+        session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, RechId, WaehrungId, MWSTBerechnen, Gesperrt, Status, RabattLeistungen, RabattRechnungen) VALUES (1, @p0, @p0, @p1, @p1, 1, '0', '0', '0', 0, 0)", code, adr)
+        Return CInt(session.Scalar("SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = @p0", code))
+    End Function
+End Class

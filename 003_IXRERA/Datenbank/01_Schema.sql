@@ -685,7 +685,7 @@ CREATE TABLE mRechnung (
   [FakturenId] int IDENTITY(1,1) PRIMARY KEY NOT NULL,
   [AdressenId] int NULL,
   [BankId] int NULL,
-  [BuchungFibu] varchar(50) NULL,
+  [BuchungFibu] varchar(50) NULL DEFAULT '0',
   [DatumBis] datetime NULL,
   [DatumVon] datetime NULL,
   [DebitorenKonto] int NULL,
@@ -705,7 +705,7 @@ CREATE TABLE mRechnung (
   [UpdatedBy] int NULL,
   [UpdatedDate] datetime NULL,
   [WaehrungId] int NULL,
-  [ZahlungFibu] varchar(50) NULL
+  [ZahlungFibu] varchar(50) NULL DEFAULT '0'
 )
 GO
 

@@ -696,7 +696,11 @@ Partial Public Class frmFakturenBearbeiten
                             System.IO.File.Copy(strVarPfad, strSavePathPdf)
 
                             Call CopyDocxToDocx(strSavePath, strSavePathPdf)
-                            Process.Start(strSavePathPdf)
+                            Try
+                                Process.Start(strSavePathPdf)
+                            Catch ex As Exception
+                                MsgBox("Fehler beim Öffnen des Dokumentes " & strSavePathPdf & " : " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+                            End Try
 
                         Else
 

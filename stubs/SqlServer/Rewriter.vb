@@ -127,6 +127,8 @@ Namespace SqlServerStandIn
                     Case TypeOf n Is AssignmentSetClause
                         Dim a = CType(n, AssignmentSetClause)
                         If a.Column IsNot Nothing Then CoerceTo(ExprType(a.Column), a.NewValue)
+                        ' SQLite takes no table name before a column in SET: UPDATE t SET t.c = 1.
+                        If a.Column IsNot Nothing AndAlso a.Column.MultiPartIdentifier IsNot Nothing AndAlso a.Column.MultiPartIdentifier.Count > 1 Then Add(a.Column)
                 End Select
             Next
             Return Render(st.FirstTokenIndex, st.LastTokenIndex)
@@ -204,6 +206,8 @@ Namespace SqlServerStandIn
                 Case TypeOf f Is CastCall
                     Dim c = CType(f, CastCall)
                     Return "ts_convert('" & Engine.DataTypeText(c.DataType) & "', " & R(c.Parameter) & ")"
+                Case TypeOf f Is ColumnReferenceExpression
+                    Return "[" & CType(f, ColumnReferenceExpression).MultiPartIdentifier.Identifiers.Last().Value & "]"
                 Case TypeOf f Is GlobalVariableExpression
                     Select Case CType(f, GlobalVariableExpression).Name.ToUpperInvariant()
                         Case "@@IDENTITY" : Return "last_insert_rowid()"

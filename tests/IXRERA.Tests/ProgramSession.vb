@@ -15,6 +15,24 @@ Public Class ProgramSession
     ''' <summary>Exceptions that escaped the program's event handlers (the tests assert on them).</summary>
     Public Shared ReadOnly Errors As New List(Of Exception)
 
+    ' Closes a message box that no test answers (a test that failed half-way leaves its forms open, and
+    ' closing them later asks questions), so that one failure cannot stop the whole run.
+    Private ReadOnly orphanCloser As New Threading.Timer(AddressOf CloseOrphanMessageBoxes, Nothing, 5000, 5000)
+    Private ReadOnly seenBoxes As New Dictionary(Of Form, Date)
+
+    Private Sub CloseOrphanMessageBoxes(state As Object)
+        Try
+            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                If Not seenBoxes.ContainsKey(f) Then
+                    seenBoxes(f) = Now
+                ElseIf Now - seenBoxes(f) > TimeSpan.FromSeconds(10) Then
+                    f.BeginInvoke(Sub() f.DialogResult = DialogResult.Cancel)
+                End If
+            Next
+        Catch ex As InvalidOperationException ' the list changed while it was read: next time
+        End Try
+    End Sub
+
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-CH")
         AddHandler Application.ThreadException, Sub(sender, e) Errors.Add(e.Exception)
@@ -86,6 +104,7 @@ Public Class ProgramSession
 
     Public Sub Dispose() Implements IDisposable.Dispose
         ' Pooled connections end first, so that the stand-in's sessions close their databases.
+        orphanCloser.Dispose()
         SqlConnection.ClearAllPools()
         Server.Stop()
         ' Mono's registry flushes unclosed keys in finalizers; run them now, not at shutdown, where they hang.

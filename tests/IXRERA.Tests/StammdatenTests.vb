@@ -180,7 +180,12 @@ Public Class StammdatenTests
                 ProgramSession.Click(f.btnNeu1)
             Next
             Assert.Equal(3, session.Scalar("SELECT COUNT(*) FROM dBank WHERE Bank IN (@p0,@p1,@p2)", names(0), names(1), names(2)))
-            ProgramSession.Click(f.btnLast1)
+            ProgramSession.Click(f.btnFirst1)
+            For i = 1 To 50 ' other tests' banks may follow; step to the third new one as a user would
+                If f.txtBank.Text = names(2) Then Exit For
+                ProgramSession.Click(f.btnNext1)
+            Next
+            Assert.Equal(names(2), f.txtBank.Text)
             f.txtIBAN.Text = "CH93 0076 2011 6238 5295 7"
             f.txtIBAN.Focus() : f.txtBankOrt.Focus() : Application.DoEvents()
             Assert.False(f.lblIBAN.Visible)

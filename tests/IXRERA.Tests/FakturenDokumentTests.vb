@@ -1,0 +1,275 @@
+Imports DocumentFormat.OpenXml.Packaging
+
+''' <summary>Fakturen bearbeiten (F-03): the invoice document from the Word template and its INI, E-Mail, attachments.</summary>
+<Collection("Program")>
+Public Class FakturenDokumentTests
+    Private ReadOnly session As ProgramSession
+    Private ReadOnly ordner As String = Path.Combine(Path.GetTempPath(), "r1-fak-" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+    Public Sub New(s As ProgramSession)
+        session = s
+    End Sub
+
+    <Fact>
+    Public Sub F03_RechnungsdokumentAusWordVorlageEnthaeltLeistungenUndTotale()
+        Dim nr = R1Faktura("R1-DOK", 2, 150)
+        Using m As New MessageBoxes
+            Dim f = R1Bearbeiten(nr)
+            ProgramSession.Click(f.btnOK)
+            R1Schliessen()
+            Assert.False(m.Texts.Any(Function(t) t.StartsWith("Fehler beim Erstellen")), String.Join(" | ", m.Texts))
+        End Using
+        Dim doc = ordner & "R1-DOK" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar & "RE" & nr & ".DOCX"
+        Assert.True(File.Exists(doc), doc)
+        Dim text = R1Text(doc)
+        Assert.Contains("Rechnung Nr." & nr, text)
+        Assert.Contains("Leistung 100100", text)
+        Assert.Contains("Total HonorarCHF300.00", text)
+        Assert.Contains("Total inkl. MWSTCHF324.30", text)
+    End Sub
+
+    <Fact>
+    Public Sub F03_VorlageIniWirdNachSektionUndSchluesselGelesen()
+        Dim nr = R1Faktura("R1-INI", 1, 100)
+        Dim vorlagen = ordner & "Vorlagen" & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(vorlagen)
+        ' the Word template named only in [Raender]: [Texte] lacks the key, so no Word template is found
+        File.WriteAllText(vorlagen & "R1Fehlt.ini", "[Raender]" & vbCrLf & "tWordVorlage=SIEMI.DOCX" & vbCrLf & "[Texte]" & vbCrLf & "tRechnung=Rechnung" & vbCrLf)
+        Dim alt = gstrHauptPfad
+        Using m As New MessageBoxes
+            Dim f = R1Bearbeiten(nr)
+            gstrHauptPfad = ordner
+            f.uneVonFakNr.Text = ""
+            ProgramSession.Click(f.btnOK)
+            f.uneVonFakNr.Text = CStr(nr)
+            f.uneVorlage.Text = ""
+            ProgramSession.Click(f.btnOK)
+            f.uneVorlage.Text = "R1Keine.ini"
+            ProgramSession.Click(f.btnOK)
+            f.uneVorlage.Text = "R1Fehlt.ini"
+            ProgramSession.Click(f.btnOK)
+            R1Schliessen()
+            gstrHauptPfad = alt
+            Assert.Equal({"Keine Faktura vorhanden!", "Bitte Vorlage wählen!", "Vorlage '" & gPfadAnwendung & "Vorlagen\R1Keine.ini' nicht vorhanden!"}, m.Texts.Take(3))
+            Assert.Equal("Word-Vorlage " & gPfadAnwendung & "Vorlagen\ nicht vorhanden!", m.Texts(3))
+        End Using
+        Assert.False(File.Exists(ordner & "R1-INI" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar & "RE" & nr & ".DOCX"))
+    End Sub
+
+    <Fact>
+    Public Sub F03_AnhangWirdMitBelegZuEinemPdfZusammengefuegt()
+        Directory.CreateDirectory(ordner)
+        Dim a = R1Pdf(ordner & "a.pdf", 2), b = R1Pdf(ordner & "b.pdf", 1)
+        Dim nr = 7100 + New Random().Next(800)
+        Assert.True(SqlBlobWrite(a, nr, b, "F"))
+        Dim ziel = GetUserDataPath() & "Temp" & Path.DirectorySeparatorChar & "Div_RE_" & nr & ".pdf"
+        Using d = PdfSharp.Pdf.IO.PdfReader.Open(ziel.Replace("\", Path.DirectorySeparatorChar), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+            Assert.Equal(3, d.PageCount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F03a_EMailMitRechnungAnLokalenSmtpServer()
+        Dim nr = R1Faktura("R1-MAIL", 1, 100)
+        session.Scalar("UPDATE mAdressen SET EMail1 = 'kunde@r1.test' WHERE Suchschluessel = 'R1-MAIL'")
+        Dim fak = ordner & "R1-MAIL" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(fak)
+        R1Pdf(fak & "RE" & nr & ".PDF", 1)
+        Dim server As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        server.Start()
+        Dim post As New Text.StringBuilder
+        Dim empfang = Threading.Tasks.Task.Run(Sub() R1Smtp(server, post))
+        Using m As New MessageBoxes
+            Dim f = R1Bearbeiten(nr)
+            Using t = R1Modal(Of frmEMail)(Sub(d)
+                                               Dim an = d.txtTo.Text
+                                               d.txtTo.Text = ""
+                                               ProgramSession.Click(d.btnOK)
+                                               d.txtTo.Text = an
+                                               d.txtFrom.Text = "buero@r1.test" : d.txtBetreff.Text = "Rechnung " & nr : d.txtMessage.Text = "Anbei die Rechnung."
+                                               d.txtHost.Text = "127.0.0.1" : d.txtPort.Text = CStr(CType(server.LocalEndpoint, Net.IPEndPoint).Port)
+                                               d.txtEnableSsl.Text = "false" : d.txtUseDefaultCredentials.Text = "false"
+                                               ProgramSession.Click(d.btnOK)
+                                           End Sub)
+                ProgramSession.Click(f.btnEmail)
+            End Using
+            R1Schliessen()
+            Assert.Equal({"Bitte zuerst eine E-Mail Adresse für An... erfassen!", "E-Mail gesendet!"}, m.Texts)
+        End Using
+        Assert.True(empfang.Wait(5000))
+        server.Stop()
+        Assert.Contains("RCPT TO:<kunde@r1.test>", post.ToString())
+        Assert.Contains("Rechnung " & nr, post.ToString())
+        Assert.Contains("RE" & nr & ".PDF", post.ToString())
+    End Sub
+
+    <Fact>
+    Public Sub F03_DetailZurFakturaZeigtDieLeistungenDerFaktura()
+        Dim nr = R1Faktura("R1-DET", 3, 120)
+        Using m As New MessageBoxes
+            Dim f = R1Bearbeiten(nr)
+            f.btnDetail.PerformClick()
+            Application.DoEvents()
+            Dim d = session.Main.MdiChildren.OfType(Of frmAusFakDetZuFak)().Single()
+            Assert.Equal(CStr(nr), d.cmbVonFakNr.Text)
+            d.cbDirekt.Checked = False
+            ProgramSession.Click(d.btnOK)
+            Application.DoEvents()
+            Dim r = Application.OpenForms.OfType(Of frmAusFakDetZuFakRpt)().SingleOrDefault()
+            Assert.True(r IsNot Nothing, String.Join(" | ", m.Texts))
+            Dim zeile = r.DsAuswertung.Tables(0).Rows.Cast(Of DataRow)().Single()
+            r.Close() : d.Close()
+            R1Schliessen()
+            Assert.Empty(m.Texts)
+            Assert.Equal(360.0, CDbl(zeile("LSTBETRAG")) * CDbl(zeile("ANSATZ_FR")), 2)
+            Assert.Equal("R1-DET", zeile("PROCODE"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub F03_ERechnungMachtPdfKopieUndEinzahlungsscheinAlsPdf()
+        Dim nr = R1Faktura("R1-ESR", 1, 200)
+        Using m As New MessageBoxes
+            Dim f = R1Bearbeiten(nr)
+            f.cbOhneEZ.Checked = True
+            ProgramSession.Click(f.btnOK)
+            R1Schliessen()
+        End Using
+        session.Scalar("INSERT INTO dBank (Bank, BankOrt, ESR, ESR1, Konto, KundenName, KundenOrt, FirmaId) VALUES ('R1 Bank', 'Zürich', '01-99999-1', '01-99999-1', '999', 'Musterfirma', 'Zürich', 1)")
+        Dim vorlagen = ordner & "Vorlagen" & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(vorlagen)
+        File.WriteAllText(vorlagen & "R1ESR.rpt", "")
+        File.WriteAllText(vorlagen & "R1ESR.ini", File.ReadAllText(gPfadAnwendung & "Vorlagen" & Path.DirectorySeparatorChar & "Rechnung.ini", Text.Encoding.GetEncoding(1252)).Replace("BESR=" & vbCrLf & "ESR=" & vbCrLf & "Vorlage=", "BESR=1" & vbCrLf & "ESR=01-99999-1" & vbCrLf & "Vorlage=R1ESR.rpt"), Text.Encoding.GetEncoding(1252))
+        Dim alt = gstrHauptPfad
+        Using m As New MessageBoxes
+            m.Answer = DialogResult.No
+            Dim f = R1Bearbeiten(nr)
+            gstrHauptPfad = ordner
+            f.uneVorlage.Text = "R1ESR.ini"
+            f.cbReplace.Checked = False : f.cbERechnung.Checked = True : f.cbOhneEZ.Checked = False
+            f.uneAnzahl.Value = 1
+            ProgramSession.Click(f.btnOK)
+            R1Schliessen()
+            gstrHauptPfad = alt
+            Assert.False(m.Texts.Any(Function(t) Not t.StartsWith("Fehler beim Öffnen")), String.Join(" | ", m.Texts))
+        End Using
+        Dim fak = ordner & "R1-ESR" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar
+        ' the PDF copy is the PDF template with the invoice document embedded (altChunk)
+        Using d = WordprocessingDocument.Open(fak & "PDF" & nr & ".DOCX", False), s = d.MainDocumentPart.AlternativeFormatImportParts.Single().GetStream(), ms As New MemoryStream
+            s.CopyTo(ms)
+            Using innen = WordprocessingDocument.Open(ms, False)
+                Assert.Contains("Total inkl. MWSTCHF216.20", innen.MainDocumentPart.Document.Body.InnerText)
+            End Using
+        End Using
+        Assert.True(File.Exists(fak & "PDF" & nr & "ES.pdf"), String.Join(", ", Directory.GetFiles(fak)))
+        Assert.Equal(CInt(session.Scalar("SELECT BankId FROM dBank WHERE ESR = '01-99999-1'")), CInt(session.Scalar("SELECT BankId FROM mRechnung WHERE FakturenNummer = @p0", nr)))
+    End Sub
+
+    ' ---- helpers ----------------------------------------------------------------------------
+
+    ''' <summary>Opens Fakturen > Fakturen bearbeiten as its menu does, with the invoice, the template Rechnung.ini and a folder of this test.</summary>
+    Private Function R1Bearbeiten(nr As Integer) As frmFakturenBearbeiten
+        session.Main.mnuFakBea.PerformClick()
+        Application.DoEvents()
+        Dim f = session.Main.MdiChildren.OfType(Of frmFakturenBearbeiten)().Single()
+        f.txtOrdner.Text = ordner
+        f.uneVonFakNr.Text = CStr(nr)
+        f.uneVorlage.Text = "Rechnung.ini"
+        f.cbReplace.Checked = True : f.cbDirekt.Checked = False : f.cbEZ.Checked = False : f.cbERechnung.Checked = False
+        Return f
+    End Function
+
+    Private Shared Function R1Text(doc As String) As String
+        Using d = WordprocessingDocument.Open(doc, False)
+            Return d.MainDocumentPart.Document.Body.InnerText
+        End Using
+    End Function
+
+    Private Shared Function R1Pdf(datei As String, seiten As Integer) As String
+        Using d As New PdfSharp.Pdf.PdfDocument()
+            For i = 1 To seiten : d.AddPage() : Next
+            d.Save(datei)
+        End Using
+        Return datei
+    End Function
+
+    ''' <summary>A plain SMTP receiver on 127.0.0.1: takes one message and keeps the whole dialogue.</summary>
+    Private Shared Sub R1Smtp(server As Net.Sockets.TcpListener, post As Text.StringBuilder)
+        Using c = server.AcceptTcpClient(), s = c.GetStream(), r As New StreamReader(s), w As New StreamWriter(s) With {.AutoFlush = True, .NewLine = vbCrLf}
+            w.WriteLine("220 r1 test")
+            Dim daten = False
+            Do
+                Dim z = r.ReadLine()
+                If z Is Nothing Then Exit Do
+                SyncLock post : post.AppendLine(z) : End SyncLock
+                If daten Then
+                    If z = "." Then daten = False : w.WriteLine("250 OK")
+                ElseIf z.StartsWith("DATA") Then
+                    daten = True : w.WriteLine("354 go")
+                ElseIf z.StartsWith("QUIT") Then
+                    w.WriteLine("221 bye") : Exit Do
+                Else
+                    w.WriteLine("250 OK")
+                End If
+            Loop
+        End Using
+    End Sub
+
+    ''' <summary>Acts on the modal window of type T once it is shown (until disposed).</summary>
+    Private Shared Function R1Modal(Of T As Form)(aktion As Action(Of T)) As IDisposable
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each d In Application.OpenForms.OfType(Of T)().ToList()
+                                       If d.Modal AndAlso d.Tag Is Nothing Then d.Tag = "r1" : Dim ziel = d : d.BeginInvoke(New MethodInvoker(Sub() aktion(ziel)))
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
+
+    Private Sub R1Schliessen()
+        For Each c In session.Main.MdiChildren.Where(Function(x) x.Name.StartsWith("frmFakturen")).ToList()
+            c.Close()
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A project with its own address, one open service (anzahl h at ansatz) invoiced through Fakturen > Fakturieren; returns the invoice number.</summary>
+    Private Function R1Faktura(code As String, anzahl As Double, ansatz As Double) As Integer
+        If CInt(session.Scalar("SELECT COUNT(*) FROM dMWST WHERE Bezeichnung = 'R1 Normalsatz'")) = 0 Then
+            session.Scalar("INSERT INTO dMWST (MWSTId, MWSTCode, Bezeichnung, Satz, Satz2, VonDatumSatz, BisDatumSatz, VonDatumSatz2, BisDatumSatz2, InklExkl, FirmaId) VALUES (61, 2, 'R1 Normalsatz', 7.7, 8.1, @p0, @p1, @p2, @p3, 'E', 1)", #1/1/2018#, #12/31/2023#, #1/1/2024#, #12/31/2099#)
+        End If
+        Dim mwst = CInt(session.Scalar("SELECT MWSTId FROM dMWST WHERE Bezeichnung = 'R1 Normalsatz'"))
+        For Each c In {100100, 700000, 700100, 700200, 700300, 700400}
+            If CInt(session.Scalar("SELECT COUNT(*) FROM mLeistungen WHERE LeistungenCode = @p0", c)) = 0 Then
+                session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Deutsch, Einheit, Faktor, MWSTId, Gesperrt, Status, StundenAnsatz1, FibuKonto) VALUES (1, @p0, @p1, @p1, 'h', @p2, @p3, '0', '0', 150, 3200)", c, "Leistung " & c, If(c = 100100, 1, 0), mwst)
+            End If
+        Next
+        session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Strasse, PLZ, Ort, SpracheId, Gesperrt) VALUES (1, @p0, 'Test', @p0, 'Weg 1', '8000', 'Zürich', 1, '0')", code)
+        Dim adr = CInt(session.Scalar("SELECT AdressenId FROM mAdressen WHERE Suchschluessel = @p0", code))
+        session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, RechId, WaehrungId, MWSTBerechnen, Gesperrt, Status, RabattLeistungen, RabattRechnungen) VALUES (1, @p0, @p0, @p1, @p1, 1, '0', '0', '0', 0, 0)", code, adr)
+        Dim pro = CInt(session.Scalar("SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = @p0", code))
+        Dim lst = CInt(session.Scalar("SELECT LeistungenId FROM mLeistungen WHERE LeistungenCode = 100100"))
+        session.Scalar("INSERT INTO mRapporte (ProjekteId, LeistungenId, MitarbeiterId, RapporteDatum, Anzahl, AnsatzBetrag, LeistungenFaktor, ProAnzahl, Rabatt, FakturenArt, FakturenNummer, MWSTId, WaehrungId, WaehrungFaktor, Jahr, Kommentar) VALUES (@p0, @p1, 1, @p2, @p3, @p4, 1, 1, 0, '0', 0, @p5, 1, 1, '2018', 'P5 Arbeit')", pro, lst, Date.Today.AddDays(-3), anzahl, ansatz, mwst)
+        Using m As New MessageBoxes
+            session.Main.mnuFakFak.PerformClick()
+            Application.DoEvents()
+            Dim f = session.Main.MdiChildren.OfType(Of frmFakturenFakturieren)().Single()
+            f.cmbVonPro.Text = code : f.cmbBisPro.Text = code
+            f.cmbVonLst.SelectedIndex = 0 : f.cmbBisLst.SelectedIndex = f.cmbBisLst.Items.Count - 1
+            f.cmbVonMit.SelectedIndex = 0 : f.cmbBisMit.SelectedIndex = f.cmbBisMit.Items.Count - 1
+            f.dtpVonDat.Value = #1/1/2018#
+            R1Faktura = CInt(f.uneFakNr.Value)
+            Dim t As New Timer With {.Interval = 50}
+            AddHandler t.Tick, Sub()
+                                   For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(x) TypeOf x Is frmFakturenFakturierenUeLst OrElse TypeOf x Is frmFakturenFakturierenProjekte).ToList()
+                                       If d.Modal AndAlso d.Tag Is Nothing Then d.Tag = "r1" : d.BeginInvoke(New MethodInvoker(Sub() ProgramSession.Click(If(TypeOf d Is frmFakturenFakturierenUeLst, DirectCast(d, frmFakturenFakturierenUeLst).btnOK, DirectCast(d, frmFakturenFakturierenProjekte).btnOK))))
+                                   Next
+                               End Sub
+            t.Start()
+            ProgramSession.Click(f.btnOK)
+            t.Dispose()
+            R1Schliessen()
+        End Using
+        Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0", R1Faktura)))
+    End Function
+End Class

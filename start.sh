@@ -6,6 +6,8 @@ set -euo pipefail
 cd "$(dirname "$0")"
 [ -f 003_IXRERA/src/bin/IXRERA.exe ] || dotnet build IXRERA.slnx -v q -nologo
 export MONO_IOMAP=all LANG=de_CH.UTF-8
+# Without a printer system (no lp), printing goes to the printer stand-in (stubs/Printer).
+command -v lp >/dev/null || export PATH="$PWD/stubs/Printer:$PATH"
 port=${IXRERA_SQL_PORT:-1433}
 IXRERA_SQL_SCHEMA=$PWD/003_IXRERA/Datenbank mono stubs/SqlServer/bin/Debug/SqlServer.exe "$port" &
 server=$!

@@ -279,7 +279,7 @@ Partial Public Class frmAdmin
         ' Opens the file with the program associated with its extension, after the delete has been
         ' attempted.
         ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
-        Try : Process.Start(fileToWrite) : Catch ex As System.ComponentModel.Win32Exception : End Try
+        Process.Start(fileToWrite)
 
     End Sub
 End Class

@@ -1056,7 +1056,7 @@ L0:
             swData.Close()
         End Try
         ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
-        Try : System.Diagnostics.Process.Start(strPfadName) : Catch ex As System.ComponentModel.Win32Exception : End Try
+        Process.Start(strPfadName)
 
     End Sub
 

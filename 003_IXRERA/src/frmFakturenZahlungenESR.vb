@@ -1086,7 +1086,7 @@ L1:
 
                                 ' The writer is closed before this call, so the program associated
                                 ' with .txt files opens a complete log.
-                                Try : Process.Start(strFileName) : Catch : End Try              ' log Datei starten (Mono cannot shell-open it; the import goes on)
+                                Process.Start(strFileName)              ' log Datei starten
 
                                 '*********************************************** Datei der Bank umkopieren, damit sie nicht nochmals eingelesen wird
 
@@ -1858,7 +1858,7 @@ L1:
                     sWriter.Close()
                     fs.Close()
                     ' Windows paths ignore case, so this opens the logBesr.txt file written above.
-                    Try : Process.Start(gstrHauptPfad & "Temp\logBESR.txt") : Catch : End Try       ' log Datei starten (Mono cannot shell-open it; the import goes on)
+                    Process.Start(gstrHauptPfad & "Temp\logBESR.txt")       ' log Datei starten
 
                     ' Same rename rule as the camt path, plus the marker 1000: a V11 file refused
                     ' as too large is never renamed. No extension is added after the date here.

@@ -856,7 +856,7 @@ Partial Public Class frmOutlookSync
         swAdress = Nothing
         fsAdress = Nothing
         ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
-        Try : Process.Start(strFileName) : Catch ex As System.ComponentModel.Win32Exception : End Try
+        Process.Start(strFileName)
 
 
         inttest = 0

@@ -323,7 +323,7 @@ Partial Public Class frmOutlookSync
 
         ' Starting the .txt path opens the log with the program associated with that file type.
         ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
-        Try : Process.Start(strVerzeichnis) : Catch ex As System.ComponentModel.Win32Exception : End Try
+        Process.Start(strVerzeichnis)
         System.Windows.Forms.Cursor.Current = Cursors.Default
 
 

@@ -384,7 +384,7 @@ Partial Public Class frmOutlookSync
         FS = Nothing
         ' This opens the log with the program Windows associates with .txt files.
         ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
-        Try : Process.Start(logFileName) : Catch ex As System.ComponentModel.Win32Exception : End Try
+        Process.Start(logFileName)
         Cursor.Current = Cursors.Default
 
     End Sub

@@ -477,7 +477,7 @@ Partial Public Class frmRapporteUebersicht
                             End If
                             ' Opens the file with the program the shell associates with it. If
                             ' SqlBlobWrite returns False, nothing is opened.
-                            System.Diagnostics.Process.Start(strDateiName)
+                            Process.Start(strDateiName)
                             Exit Sub
                         End If
                     End If

@@ -71,7 +71,7 @@ Public Class AuswertungenTests
         Dim folder = Environment.GetEnvironmentVariable("P7SHOT")
         If folder Is Nothing Then Return
         For i = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(50) : Next
-        Process.Start("import", "-window root " & Path.Combine(folder, name & ".png")).WaitForExit()
+        System.Diagnostics.Process.Start("import", "-window root " & Path.Combine(folder, name & ".png")).WaitForExit()
     End Sub
 
     ' Column sum of a table the report shows.

@@ -94,7 +94,7 @@ Public Class PendenzenTests
         Dim dir = Environment.GetEnvironmentVariable("RAP_SHOTS")
         If dir Is Nothing Then Exit Sub
         For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(30) : Next
-        Process.Start("import", "-window root " & Path.Combine(dir, name & ".png")).WaitForExit()
+        System.Diagnostics.Process.Start("import", "-window root " & Path.Combine(dir, name & ".png")).WaitForExit()
     End Sub
 
     ' R-07 tab Projekt: choosing a project code (or its number) shows only that project's tasks and sets the other

@@ -36,6 +36,11 @@ Public Class ProgramSession
     Public Sub New()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-CH")
         AddHandler Application.ThreadException, Sub(sender, e) Errors.Add(e.Exception)
+        ' What the program hands to the desktop's opener goes nowhere unless a test notes it (ShellOpened);
+        ' what it prints goes to the printer stand-in's folder.
+        Environment.SetEnvironmentVariable("BROWSER", "true")
+        Environment.SetEnvironmentVariable("IXRERA_PRINT_DIR", Path.Combine(DataFolder, "Druck"))
+        Environment.SetEnvironmentVariable("PATH", Path.Combine(SourceFolder, "..", "..", "stubs", "Printer") & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
         Server = New TdsServer(0, DataFolder)
         Server.SchemaFolder = Path.Combine(SourceFolder, "..", "Datenbank")
         Server.Start()
@@ -146,3 +151,29 @@ Public Class MessageBoxes
         timer.Dispose()
     End Sub
 End Class
+
+''' <summary>
+''' Test helper: runs an action of the program and returns what it handed to the desktop's opener
+''' (xdg-open, which passes it on to $BROWSER, here a script that notes it), waiting up to 5 s for count targets.
+''' </summary>
+Public Module ShellRecorder
+    Public Function ShellOpened(action As Action, Optional count As Integer = 1) As String()
+        Dim script = IO.Path.Combine(IO.Path.GetTempPath(), "shell-" & Guid.NewGuid().ToString("N"))
+        IO.File.WriteAllText(script & ".sh", "echo ""$@"" >> " & script & ".out" & vbLf)
+        Dim browser0 = Environment.GetEnvironmentVariable("BROWSER")
+        Environment.SetEnvironmentVariable("BROWSER", "sh " & script & ".sh")
+        Try
+            action()
+            Dim lines As String() = {}
+            For i = 1 To 100
+                Application.DoEvents()
+                If IO.File.Exists(script & ".out") Then lines = IO.File.ReadAllLines(script & ".out")
+                If lines.Length >= count Then Exit For
+                Threading.Thread.Sleep(50)
+            Next
+            Return lines
+        Finally
+            Environment.SetEnvironmentVariable("BROWSER", browser0)
+        End Try
+    End Function
+End Module

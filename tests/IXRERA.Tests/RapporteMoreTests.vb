@@ -113,7 +113,7 @@ Public Class RapporteMoreTests
         Dim dir = Environment.GetEnvironmentVariable("RAP_SHOTS")
         If dir Is Nothing Then Exit Sub
         For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(30) : Next
-        Process.Start("import", "-window root " & Path.Combine(dir, name & ".png")).WaitForExit()
+        System.Diagnostics.Process.Start("import", "-window root " & Path.Combine(dir, name & ".png")).WaitForExit()
     End Sub
 
     ' R-01a: Suchen finds the employee's entries; an invoiced one is refused for editing, the open one is edited in

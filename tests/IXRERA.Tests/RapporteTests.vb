@@ -76,7 +76,7 @@ Public Class RapporteTests
         If dir Is Nothing Then Exit Sub
         For Each f In Application.OpenForms.OfType(Of mdiSIEMI)() : f.Bounds = New Rectangle(0, 0, 1600, 1200) : Next
         For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(30) : Next
-        Process.Start("import", "-window root " & Path.Combine(dir, name & ".png")).WaitForExit()
+        System.Diagnostics.Process.Start("import", "-window root " & Path.Combine(dir, name & ".png")).WaitForExit()
     End Sub
 
     ' R-01: a new entry typed in for an employee and day is saved with the service's rate; date and project stay for the next one.

@@ -86,29 +86,10 @@ Public Class StartMoreTests
     End Sub
 
     <Fact>
-    Public Sub H02_OnlinehilfeOpensTheUrlOrSaysSoWhenTheShellCannot()
-        Dim script = IO.Path.Combine(IO.Path.GetTempPath(), "q2-browser-" & Guid.NewGuid().ToString("N"))
-        IO.File.WriteAllText(script & ".sh", "echo ""$@"" > " & script & ".out" & vbLf)
-        Dim browser0 = Environment.GetEnvironmentVariable("BROWSER")
-        ' Should the shell hand the URL to xdg-open, $BROWSER (a script that notes it) stands in for the browser.
-        Environment.SetEnvironmentVariable("BROWSER", "sh " & script & ".sh")
-        Using boxes As New MessageBoxes
-            Try
-                session.Main.mnuOnlineHilfe.PerformClick()
-                Application.DoEvents()
-                Dim opened = False
-                For i = 1 To If(boxes.Texts.Count = 0, 100, 0)
-                    opened = IO.File.Exists(script & ".out") AndAlso IO.File.ReadAllText(script & ".out").Trim() = "http://get.teamviewer.com/your-id"
-                    If opened Then Exit For
-                    Threading.Thread.Sleep(50) : Application.DoEvents()
-                Next
-                ' Mono 6.8 cannot shell-open a URL (Win32Exception): the program's own Catch tells the user.
-                If Not opened Then Assert.Equal({"Bitte geben Sie eine korrekte Hompepage ein!"}, boxes.Texts.ToArray()) Else Assert.Empty(boxes.Texts)
-                Assert.False(session.Main.IsDisposed)
-            Finally
-                Environment.SetEnvironmentVariable("BROWSER", browser0)
-            End Try
-        End Using
+    Public Sub H02_OnlinehilfeHandsTheUrlToTheOpener()
+        Dim opened = ShellOpened(Sub() session.Main.mnuOnlineHilfe.PerformClick())
+        Assert.Equal({"http://get.teamviewer.com/your-id"}, opened)
+        Assert.False(session.Main.IsDisposed)
     End Sub
 
     <Fact>

@@ -1,0 +1,23 @@
+' Mono 6.8 on Linux finds the desktop's opener (xdg-open) for Process.Start with UseShellExecute, but
+' then never starts it, so no document, folder, e-mail or web link opens. The program's
+' Process.Start calls reach this Process first: where the shell start fails that way, it hands the
+' target to xdg-open, or to lp for the verb "print", as the shell does on Windows. Everything else
+' is System.Diagnostics.Process.
+Public Class Process
+    Inherits System.Diagnostics.Process
+
+    Public Shared Shadows Function Start(fileName As String) As Process
+        Return Start(New ProcessStartInfo(fileName))
+    End Function
+
+    Public Shared Shadows Function Start(startInfo As ProcessStartInfo) As Process
+        Dim started As New Process With {.StartInfo = startInfo}
+        Try
+            DirectCast(started, System.Diagnostics.Process).Start()
+        Catch ex As System.ComponentModel.Win32Exception When startInfo.UseShellExecute AndAlso startInfo.Verb <> "runas" AndAlso Environment.OSVersion.Platform = PlatformID.Unix
+            started.StartInfo = New ProcessStartInfo(If(startInfo.Verb = "print", "lp", "xdg-open"), """" & startInfo.FileName & """") With {.UseShellExecute = False}
+            DirectCast(started, System.Diagnostics.Process).Start()
+        End Try
+        Return started
+    End Function
+End Class

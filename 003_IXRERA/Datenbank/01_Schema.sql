@@ -701,7 +701,7 @@ CREATE TABLE mRechnung (
   [MWSTB3] float NULL,
   [MWSTB4] float NULL,
   [ProjekteId] int NULL,
-  [Transfer] bit NULL,
+  [Transfer] bit NULL DEFAULT 0,
   [UpdatedBy] int NULL,
   [UpdatedDate] datetime NULL,
   [WaehrungId] int NULL,

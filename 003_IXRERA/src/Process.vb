@@ -15,7 +15,12 @@ Public Class Process
         Try
             DirectCast(started, System.Diagnostics.Process).Start()
         Catch ex As System.ComponentModel.Win32Exception When startInfo.UseShellExecute AndAlso startInfo.Verb <> "runas" AndAlso Environment.OSVersion.Platform = PlatformID.Unix
-            started.StartInfo = New ProcessStartInfo(If(startInfo.Verb = "print", "lp", "xdg-open"), """" & startInfo.FileName & """") With {.UseShellExecute = False}
+            ' A Windows path (backslashes) that Mono finds through MONO_IOMAP goes on as the file's own path.
+            Dim target = startInfo.FileName
+            If IO.File.Exists(target) OrElse IO.Directory.Exists(target) Then target = IO.Path.GetFullPath(target.Replace("\"c, "/"c))
+            ' A web address without its scheme ("www.…", as a homepage is stored) is a link for the Windows shell.
+            If target.StartsWith("www.", StringComparison.OrdinalIgnoreCase) Then target = "http://" & target
+            started.StartInfo = New ProcessStartInfo(If(startInfo.Verb = "print", "lp", "xdg-open"), """" & target & """") With {.UseShellExecute = False}
             DirectCast(started, System.Diagnostics.Process).Start()
         End Try
         Return started

@@ -293,7 +293,7 @@ Private Sub FormatDataGridAbteilungen()
         If Me.DataGridAbteilungen.ColumnCount > 0 Then
 
             .Columns(0).Visible = False
-            .Columns(0).Width = intSpalten(0)
+            .Columns(0).Width = Math.Max(intSpalten(0), .Columns(0).MinimumWidth)
             .Columns(1).HeaderText = "Abteilung"
             .Columns(1).Width = intSpalten(1)
             .Columns(2).HeaderText = "Kommentar"

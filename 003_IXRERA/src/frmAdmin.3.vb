@@ -278,7 +278,6 @@ Partial Public Class frmAdmin
 
         ' Opens the file with the program associated with its extension, after the delete has been
         ' attempted.
-        ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
         Process.Start(fileToWrite)
 
     End Sub

@@ -1055,7 +1055,6 @@ L0:
         Catch ex As Exception
             swData.Close()
         End Try
-        ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
         Process.Start(strPfadName)
 
     End Sub

@@ -499,7 +499,7 @@ Fehler1:
 
         ' The billing project decides the currency and the foreign flag for the whole invoice,
         ' even when several projects are combined.
-        intProjektWaehrungIdRechnung = ProjekteWaehrungIdLesen(ProjekteIdLesen(intProjektRechIdF))
+        intProjektWaehrungIdRechnung = ProjekteWaehrungIdLesen(ProjekteCodeLesenVonId(intProjektRechIdF))
         bolProjektAuslaender = ProjekteLesenAusland(intProjektRechIdF)
         If intProjektWaehrungIdRechnung <> intWaehrungId Then
             bolKurs = False

@@ -1136,7 +1136,7 @@ L1:
                                 rcmdSql.Dispose()
 
                                 MsgBox("Fehler beim Einlesen der Zahlungen" & err.Message, MsgBoxStyle.Critical, "SIEMI")
-                                Process.Start(gstrHauptPfad & "Temp\logBESR.txt")       ' log Datei starten
+                                Process.Start(gstrHauptPfad & "Temp\logESR.txt")       ' log Datei starten
                                 Exit Sub
                             Finally                                                     ' Mit oder ohne Fehler
                                 ' Runs on success, on error and on Exit Sub. The writer may
@@ -1857,8 +1857,7 @@ L1:
                     sWriter.WriteLine(strZeile)
                     sWriter.Close()
                     fs.Close()
-                    ' Windows paths ignore case, so this opens the logBesr.txt file written above.
-                    Process.Start(gstrHauptPfad & "Temp\logBESR.txt")       ' log Datei starten
+                    Process.Start(gstrHauptPfad & "Temp\logBesr.txt")       ' log Datei starten
 
                     ' Same rename rule as the camt path, plus the marker 1000: a V11 file refused
                     ' as too large is never renamed. No extension is added after the date here.
@@ -1900,7 +1899,7 @@ L1:
 
                     sWriter.Close()
                     fs.Close()
-                    Process.Start(gstrHauptPfad & "Temp\logBESR.txt")       ' log Datei starten
+                    Process.Start(gstrHauptPfad & "Temp\logBesr.txt")       ' log Datei starten
                     Exit Sub
                 End Try
                 End If

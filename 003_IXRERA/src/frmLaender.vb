@@ -325,7 +325,7 @@ L1:
         With DataGridLaender
             If DataGridLaender.ColumnCount > 0 Then
                 .Columns(0).Visible = False
-                .Columns(0).Width = intSpalten(0)
+                .Columns(0).Width = Math.Max(intSpalten(0), .Columns(0).MinimumWidth)
                 .Columns(1).HeaderText = "Code"
                 .Columns(1).Width = intSpalten(1)
                 .Columns(2).HeaderText = "Sprache"
@@ -333,7 +333,7 @@ L1:
                 .Columns(3).HeaderText = "Name"
                 .Columns(3).Width = intSpalten(3)
                 .Columns(4).Visible = False
-                .Columns(4).Width = intSpalten(4)
+                .Columns(4).Width = Math.Max(intSpalten(4), .Columns(4).MinimumWidth)
             End If
         End With
         bolChange = bolSetChange

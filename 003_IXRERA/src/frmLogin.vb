@@ -585,6 +585,8 @@ RegNotUpdate:
             DialogResult = System.Windows.Forms.DialogResult.Abort
         End If
         Me.Close()
+        ' Re-login: the main window closes itself and exits after the dialog (Mono's modal loop would swallow this exit).
+        If gWoher = "Hauptmenu" Then Exit Sub
         Application.Exit()
     End Sub
     '*********************************************************************

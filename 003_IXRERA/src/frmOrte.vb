@@ -367,7 +367,7 @@ L0:
                 ' Column 0 holds the Id. It stays in the grid because the other handlers read the
                 ' Id from cell 0. This block expects the five columns of SqlStringOrte.
                 .Columns(0).Visible = False
-                .Columns(0).Width = intSpalten(0)
+                .Columns(0).Width = Math.Max(intSpalten(0), .Columns(0).MinimumWidth)
 
                 .Columns(1).HeaderText = "PLZ"
                 .Columns(1).Width = intSpalten(1)

@@ -855,7 +855,6 @@ Partial Public Class frmOutlookSync
         fsAdress.Close()
         swAdress = Nothing
         fsAdress = Nothing
-        ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
         Process.Start(strFileName)
 
 

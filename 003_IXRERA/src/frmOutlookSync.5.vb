@@ -596,7 +596,6 @@ Partial Public Class frmOutlookSync
 
         ' Runs only after the writer and stream are closed, so the log is fully flushed before it
         ' is opened with the program associated with .txt files.
-        ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
         Process.Start(SavePfad)
 
         Cursor.Current = Cursors.Default

@@ -322,7 +322,6 @@ Partial Public Class frmOutlookSync
         fsExportTxt = Nothing
 
         ' Starting the .txt path opens the log with the program associated with that file type.
-        ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
         Process.Start(strVerzeichnis)
         System.Windows.Forms.Cursor.Current = Cursors.Default
 

@@ -383,7 +383,6 @@ Partial Public Class frmOutlookSync
         SWlog = Nothing
         FS = Nothing
         ' This opens the log with the program Windows associates with .txt files.
-        ' Mono opens no file that has no program registered for it (Win32Exception): the file stays written.
         Process.Start(logFileName)
         Cursor.Current = Cursors.Default
 

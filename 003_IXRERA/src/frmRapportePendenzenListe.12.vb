@@ -139,12 +139,12 @@ Partial Public Class frmRapportePendenzenListe
 
                             ' An empty strDateiName means a plain new upload. A non-empty one
                             ' means the old PDF was read to that path to be joined with the chosen
-                            ' file, and the result opens from Temp\Beleg_<id>.pdf instead (id 42
-                            ' gives Beleg_42.pdf).
+                            ' file, and the result opens from Temp\Pendenz_<id>.pdf instead (id 42
+                            ' gives Pendenz_42.pdf), the name SqlBlobWrite gives it.
                             If SqlBlobWrite(strAnhangDatei, intPendenzenListeId, strDateiName, "P") Then
                                 If strDateiName.Trim.Length > 0 Then
                                     strAnhangDatei = GetUserDataPath()
-                                    strAnhangDatei = strAnhangDatei & "Temp\" & "Beleg" & "_" & intPendenzenListeId & ".pdf"
+                                    strAnhangDatei = strAnhangDatei & "Temp\" & "Pendenz" & "_" & intPendenzenListeId & ".pdf"
                                 End If
                                 Call Process.Start(strAnhangDatei)
                             End If

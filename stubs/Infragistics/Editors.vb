@@ -703,6 +703,7 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Public Sub New()
             SetPattern("")
+            Value = Date.Today
             mButton.Dock = DockStyle.Right
             mButton.Width = 16
             mButton.Cursor = Cursors.Default
@@ -961,14 +962,23 @@ Namespace Infragistics.Win.UltraWinEditors
                 Controls.Remove(b) : b.Dispose()
             Next
             mButtons.Clear()
-            Dim y = mItemOrigin.Y
+            Dim x = mItemOrigin.X, y = mItemOrigin.Y, columnWidth = 0
             For i = 0 To Items.Count - 1
-                Dim b As New RadioButton() With {.Text = Items(i).DisplayText, .AutoSize = True, .Location = New Point(mItemOrigin.X, y), .Tag = i, .Checked = (i = CheckedIndex)}
+                Dim b As New RadioButton() With {.Text = Items(i).DisplayText, .AutoSize = True, .Tag = i, .Checked = (i = CheckedIndex)}
+                ' Items go down a column while they fit the height, then begin the next column.
+                If y > mItemOrigin.Y AndAlso y + b.PreferredSize.Height > Height Then x += columnWidth + mSpacingH : y = mItemOrigin.Y : columnWidth = 0
+                b.Location = New Point(x, y)
                 AddHandler b.CheckedChanged, AddressOf ButtonCheckedChanged
                 AddHandler b.Click, Sub(s, e) OnClick(e)
                 mButtons.Add(b) : Controls.Add(b)
+                columnWidth = Math.Max(columnWidth, b.PreferredSize.Width)
                 y += b.PreferredSize.Height + mSpacingV
             Next
+        End Sub
+
+        Protected Overrides Sub OnSizeChanged(e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            Relayout()
         End Sub
 
         Private Sub ButtonCheckedChanged(sender As Object, e As EventArgs)

@@ -203,4 +203,63 @@ Public Class AdressenMoreTests
         f.lv1.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = name).Selected = True
         Application.DoEvents()
     End Sub
+
+    <Fact>
+    Public Sub EMailUndHomepageGehenAnDenOeffner()
+        Using boxes As New MessageBoxes
+            Dim f = Oeffnen()
+            ProgramSession.Click(f.UltraButton3)
+            f.txtEmail3.Text = " info@q3.ch " : f.txtHomepage.Text = "www.q3.ch"
+            Dim geoeffnet = ShellOpened(Sub()
+                                            ProgramSession.Click(f.btnEmail3)
+                                            ProgramSession.Click(f.btnHomepage)
+                                        End Sub, 2)
+            Assert.Equal({"http://www.q3.ch", "mailto:info@q3.ch"}, geoeffnet.OrderBy(Function(x) x))
+            Assert.Empty(boxes.Texts)
+            Schliessen(f, boxes)
+        End Using
+    End Sub
+
+    ''' <summary>Answers the next InputBox (under Mono a plain modal Form with a TextBox and an OK button) with a text.</summary>
+    Private Shared Sub EingabeBeantworten(text As String)
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType() Is GetType(Form) AndAlso x.Modal AndAlso x.Controls.OfType(Of TextBox)().Any())
+                                If d Is Nothing Then Exit Sub
+                                tm.Stop() : tm.Dispose()
+                                d.Controls.OfType(Of TextBox)().First().Text = text
+                                d.Controls.OfType(Of Button)().First(Function(b) b.DialogResult = DialogResult.OK).PerformClick()
+                            End Sub
+        tm.Start()
+    End Sub
+
+    <Fact>
+    Public Sub ExcelUndTextdokumentAusVorlageUndDateiOeffnen()
+        Dim vorlagen = Path.Combine(dokumente, "Vorlagen"), ordner = Path.Combine(dokumente, "Q3 EXCEL")
+        Directory.CreateDirectory(vorlagen)
+        Using x = SpreadsheetDocument.Create(Path.Combine(vorlagen, "Liste.XLSX"), DocumentFormat.OpenXml.SpreadsheetDocumentType.Workbook)
+            x.AddWorkbookPart().Workbook = New DocumentFormat.OpenXml.Spreadsheet.Workbook()
+        End Using
+        File.WriteAllText(Path.Combine(vorlagen, "Text.txt"), "Q3 Textvorlage")
+        Using boxes As New MessageBoxes
+            Dim f = DokumenteVorbereiten("Q3 EXCEL")
+            Dialog(Of frmWordvorlagen)(Sub(d)
+                                           d.lbVorlagen.SelectedIndex = d.lbVorlagen.FindStringExact("Liste.XLSX")
+                                           d.txtDateiName.Text = "Budget"
+                                           ProgramSession.Click(d.btnOK)
+                                       End Sub)
+            Assert.Equal({Path.Combine(ordner, "Budget.XLSX")}, ShellOpened(Sub() ProgramSession.Click(f.btnExcel)))
+            ' a double click on the file in the list opens it
+            Waehlen(f, "Budget.XLSX")
+            Assert.Equal({Path.Combine(ordner, "Budget.XLSX")}, ShellOpened(Sub() GetType(Control).GetMethod("OnDoubleClick", Flags).Invoke(f.lv1, {EventArgs.Empty})))
+            ' a text document from Vorlagen\Text.txt under the name typed in; the same name again is refused
+            For i = 1 To 2
+                EingabeBeantworten("Notiz")
+                ProgramSession.Click(f.btnText)
+            Next
+            Assert.Equal("Q3 Textvorlage", File.ReadAllText(Path.Combine(ordner, "Notiz.txt")))
+            Assert.Equal({"Datei mit diesem Namen existiert bereits!"}, boxes.Texts)
+            Schliessen(f, boxes)
+        End Using
+    End Sub
 End Class

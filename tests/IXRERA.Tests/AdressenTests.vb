@@ -333,7 +333,7 @@ Public Class AdressenTests
     End Sub
 
     <Fact>
-    Public Sub DokumenteOrdnerUndDateien()
+    Public Sub DokumenteOrdnerUndDateienAnlegenKopierenLoeschen()
         Dim pfad = Path.Combine(session.DataFolder, "Dokumente") & Path.DirectorySeparatorChar
         Directory.CreateDirectory(pfad)
         session.Scalar("UPDATE mFirma2012 SET PfadDokumente = @p0 WHERE FirmaId = 1", pfad)
@@ -359,6 +359,11 @@ Public Class AdressenTests
             f.lv1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Notiz-Kopie.txt").Selected = True
             ProgramSession.Click(f.btnDelDatei)
             Assert.False(File.Exists(Path.Combine(pfad, "P2 DOKU", "Notiz-Kopie.txt")))
+            ' Ordner löschen: the folder chosen in the list goes with its files
+            File.WriteAllText(Path.Combine(pfad, "P2 DOKU", "Briefe", "Brief.txt"), "Brief")
+            f.lv1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Briefe").Selected = True
+            ProgramSession.Click(f.btnDelete4)
+            Assert.False(Directory.Exists(Path.Combine(pfad, "P2 DOKU", "Briefe")))
             Schliessen(f, boxes)
         End Using
     End Sub

@@ -285,6 +285,9 @@ Public Class AuswertungenStammdatenTests
             f.txtPfadDokumente.Text = root : f.cmbVonAdr.Text = "alle" : f.txtSuchText.Text = "baubewilligung"
             ProgramSession.Click(f.btnOK)
             Assert.Equal({"Meier/Offerte.docx", "Notiz.txt"}, f.lstDateien.Items.Cast(Of Object).Select(Function(x) CStr(x).Replace("\", "/")).OrderBy(Function(x) x))
+            ' A double-click on a found file opens it.
+            f.lstDateien.SelectedItem = f.lstDateien.Items.Cast(Of Object).Single(Function(x) CStr(x).Contains("Offerte"))
+            Assert.Equal({Path.Combine(root, "Meier", "Offerte.docx")}, ShellOpened(Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.lstDateien, {EventArgs.Empty})))
             Assert.Empty(boxes.Texts)
             f.Close()
         End Using

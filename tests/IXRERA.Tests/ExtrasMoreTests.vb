@@ -110,9 +110,9 @@ Public Class ExtrasMoreTests
             f.dtpVonDat.Value = #6/1/2031# : f.dtpBisDat.Value = #6/30/2031#
             f.cbErinnerung.Checked = True : f.cmbErinnerungsZeit.Text = "08:00"
             boxes.Answer = DialogResult.OK
-            ProgramSession.Click(f.btnOK)
+            Assert.Equal({Path.Combine(Q4Folder, "Outlook_Aufgaben_Export.txt")}, ShellOpened(Sub() ProgramSession.Click(f.btnOK)))
             f.rbTermine.Checked = True
-            ProgramSession.Click(f.btnOK)
+            Assert.Equal({Path.Combine(Q4Folder, "Outlook_Termine_Export.txt")}, ShellOpened(Sub() ProgramSession.Click(f.btnOK)))
             f.Close()
             Assert.Empty(boxes.Texts.Where(Function(t) t.StartsWith("Fehler")))
             Dim tasks = Q4StoreItems("Tasks").Where(Function(x) x.Element("Subject").Value = "194401 - Q4 Prüfung").OrderBy(Function(x) x.Element("StartDate").Value).ToList()

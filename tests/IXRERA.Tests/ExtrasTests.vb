@@ -46,7 +46,7 @@ Public Class ExtrasTests
             f.rbAdresse.Checked = True : f.rbAscii.Checked = True
             f.cmbVonAdr.Text = "P8IMP1" : f.cmbBisAdr.Text = "P8IMP2"
             f.txtVerzeichnis.Text = ExtrasFolder : f.txtDateiName.Text = "export"
-            ProgramSession.Click(f.btnOK)
+            Assert.Equal({Path.Combine(ExtrasFolder, "export.TXT")}, ShellOpened(Sub() ProgramSession.Click(f.btnOK)))
             lines = IO.File.ReadAllLines(Path.Combine(ExtrasFolder, "export.TXT"), Text.Encoding.Default)
             Assert.Equal(3, lines.Length)
             Assert.StartsWith("Suchschluessel", lines(0))
@@ -86,7 +86,8 @@ Public Class ExtrasTests
             Assert.True(Directory.Exists(Path.Combine(store, "Contacts", "P8Ordner")))
             Assert.Equal("P8Ordner", f.cmbSubfolder.Text)
             f.cmbVonAdr.Text = "P8OUT1" : f.cmbBisAdr.Text = "P8OUT1"
-            ProgramSession.Click(f.btnOK)
+            ' Each run opens its log: the export's in the temp folder, the import's in the documents folder.
+            Assert.Equal({Path.Combine(Path.GetTempPath(), "Outlook_Adressen_Export.txt")}, ShellOpened(Sub() ProgramSession.Click(f.btnOK)))
             Dim saved = Directory.GetFiles(Path.Combine(store, "Contacts", "P8Ordner"), "*.xml").Select(Function(x) IO.File.ReadAllText(x)).ToList()
             Assert.Single(saved)
             Assert.Contains("Basel", saved(0))
@@ -97,7 +98,7 @@ Public Class ExtrasTests
             c.Save()
             f.rbImport.Checked = True
             f.cmbSubfolder.Text = "Kein Unterordner"
-            ProgramSession.Click(f.btnOK)
+            Assert.Equal({Path.Combine(ExtrasFolder, "Outlook_Adressen_Import.txt")}, ShellOpened(Sub() ProgramSession.Click(f.btnOK)))
             Assert.Equal("Aussen", session.Scalar("SELECT Name FROM mAdressen WHERE Suchschluessel=@p0", "P8OLIN"))
             f.Close()
         End Using
@@ -183,7 +184,7 @@ Public Class ExtrasTests
                 f.TabControl1.SelectedTab = f.tpRapExport
                 f.txtVerzExport.Text = ExtrasFolder & "/" : f.txtDateiExport.Text = "rapporte"
                 f.dtpVonRapDat.Value = #3/15/2030# : f.dtpBisRapDat.Value = #3/15/2030#
-                ProgramSession.Click(f.btnOKRapExport)
+                Assert.Equal({Path.Combine(ExtrasFolder, "rapporte.TXT")}, ShellOpened(Sub() ProgramSession.Click(f.btnOKRapExport)))
                 Dim lines = IO.File.ReadAllLines(Path.Combine(ExtrasFolder, "rapporte.TXT"), Text.Encoding.Default)
                 Assert.Equal(2, lines.Length)
                 Assert.StartsWith("RapporteId", lines(0))

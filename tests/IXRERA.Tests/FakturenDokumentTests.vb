@@ -10,16 +10,25 @@ Public Class FakturenDokumentTests
     End Sub
 
     <Fact>
-    Public Sub F03_RechnungsdokumentAusWordVorlageEnthaeltLeistungenUndTotale()
+    Public Sub F03_RechnungsdokumentAusWordVorlageWirdGedrucktUndGeoeffnet()
         Dim nr = R1Faktura("R1-DOK", 2, 150)
+        Dim doc = ordner & "R1-DOK" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar & "RE" & nr & ".DOCX"
+        Dim gedruckt = Path.Combine(session.DataFolder, "Druck", "RE" & nr & ".DOCX")
         Using m As New MessageBoxes
             Dim f = R1Bearbeiten(nr)
-            ProgramSession.Click(f.btnOK)
+            f.cbDirektDoc.Checked = True
+            ProgramSession.Click(f.btnOK)                      ' built and handed to the printer (lp)
+            f.cbReplace.Checked = False : f.cbDirektDoc.Checked = False
+            Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))   ' the existing document is opened
             R1Schliessen()
-            Assert.False(m.Texts.Any(Function(t) t.StartsWith("Fehler beim Erstellen")), String.Join(" | ", m.Texts))
+            Assert.Empty(m.Texts)
+            Assert.Equal({doc}, geoeffnet)
         End Using
-        Dim doc = ordner & "R1-DOK" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar & "RE" & nr & ".DOCX"
-        Assert.True(File.Exists(doc), doc)
+        For i = 1 To 100
+            If File.Exists(gedruckt) Then Exit For
+            Threading.Thread.Sleep(50)
+        Next
+        Assert.Equal(File.ReadAllBytes(doc), File.ReadAllBytes(gedruckt))
         Dim text = R1Text(doc)
         Assert.Contains("Rechnung Nr." & nr, text)
         Assert.Contains("Leistung 100100", text)
@@ -47,23 +56,33 @@ Public Class FakturenDokumentTests
             ProgramSession.Click(f.btnOK)
             f.uneVorlage.Text = "R1Fehlt.ini"
             ProgramSession.Click(f.btnOK)
+            f.uneVorlage.Text = "Rechnung.ini"                ' "Vorlage bearbeiten": not in the firm's folder, so the program's one
+            Dim vorlage = ShellOpened(Sub() ProgramSession.Click(f.btnVorlageBearbeiten))
             R1Schliessen()
             gstrHauptPfad = alt
             Assert.Equal({"Keine Faktura vorhanden!", "Bitte Vorlage wählen!", "Vorlage '" & gPfadAnwendung & "Vorlagen\R1Keine.ini' nicht vorhanden!"}, m.Texts.Take(3))
             Assert.Equal("Word-Vorlage " & gPfadAnwendung & "Vorlagen\ nicht vorhanden!", m.Texts(3))
+            Assert.Equal(4, m.Texts.Count)
+            Assert.Equal({Path.Combine(gPfadAnwendung, "Vorlagen", "Rechnung.ini")}, vorlage)
         End Using
         Assert.False(File.Exists(ordner & "R1-INI" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar & "RE" & nr & ".DOCX"))
     End Sub
 
     <Fact>
-    Public Sub F03_AnhangWirdMitBelegZuEinemPdfZusammengefuegt()
+    Public Sub F03_AnhangWirdMitBelegZusammengefuegtUndGeoeffnet()
         Directory.CreateDirectory(ordner)
         Dim a = R1Pdf(ordner & "a.pdf", 2), b = R1Pdf(ordner & "b.pdf", 1)
         Dim nr = 7100 + New Random().Next(800)
-        Assert.True(SqlBlobWrite(a, nr, b, "F"))
-        Dim ziel = GetUserDataPath() & "Temp" & Path.DirectorySeparatorChar & "Div_RE_" & nr & ".pdf"
-        Using d = PdfSharp.Pdf.IO.PdfReader.Open(ziel.Replace("\", Path.DirectorySeparatorChar), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
-            Assert.Equal(3, d.PageCount)
+        Assert.True(SqlBlobWrite(a, nr, b, "F"))           ' "Anhang einlesen" with a chosen file appended to the stored one
+        Using m As New MessageBoxes
+            Dim f = R1Bearbeiten(nr)
+            Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnAnhang))   ' "Anhang ansehen"
+            R1Schliessen()
+            Assert.Empty(m.Texts)
+            Assert.Equal({Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Branevo AG", "IXRERA", "Temp", "Div_RE_" & nr & ".pdf")}, geoeffnet)
+            Using d = PdfSharp.Pdf.IO.PdfReader.Open(geoeffnet(0), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+                Assert.Equal(3, d.PageCount)
+            End Using
         End Using
     End Sub
 
@@ -141,16 +160,16 @@ Public Class FakturenDokumentTests
         File.WriteAllText(vorlagen & "R1ESR.ini", File.ReadAllText(gPfadAnwendung & "Vorlagen" & Path.DirectorySeparatorChar & "Rechnung.ini", Text.Encoding.GetEncoding(1252)).Replace("BESR=" & vbCrLf & "ESR=" & vbCrLf & "Vorlage=", "BESR=1" & vbCrLf & "ESR=01-99999-1" & vbCrLf & "Vorlage=R1ESR.rpt"), Text.Encoding.GetEncoding(1252))
         Dim alt = gstrHauptPfad
         Using m As New MessageBoxes
-            m.Answer = DialogResult.No
             Dim f = R1Bearbeiten(nr)
             gstrHauptPfad = ordner
             f.uneVorlage.Text = "R1ESR.ini"
             f.cbReplace.Checked = False : f.cbERechnung.Checked = True : f.cbOhneEZ.Checked = False
             f.uneAnzahl.Value = 1
-            ProgramSession.Click(f.btnOK)
+            Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))
             R1Schliessen()
             gstrHauptPfad = alt
-            Assert.False(m.Texts.Any(Function(t) Not t.StartsWith("Fehler beim Öffnen")), String.Join(" | ", m.Texts))
+            Assert.Empty(m.Texts)
+            Assert.Equal({ordner & "R1-ESR/Fakturen/PDF" & nr & ".DOCX"}, geoeffnet)
         End Using
         Dim fak = ordner & "R1-ESR" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar
         ' the PDF copy is the PDF template with the invoice document embedded (altChunk)

@@ -52,6 +52,38 @@ Public Class FakturenExportTests
         Assert.Contains(zeilen, Function(z) z("KtoID") = "3200" AndAlso z("SteuerID") = "R3N")
     End Sub
 
+    <Fact>
+    Public Sub F06_FakturenFuerUebergabeWaehlenBuchtNurDieGewaehlten()
+        Dim p1 = R3Projekt("R3-W1"), p2 = R3Projekt("R3-W2")
+        R3Leistung(p1, 1, 100) : R3Leistung(p2, 1, 200)
+        Dim n1 = R3Faktura("R3-W1"), n2 = R3Faktura("R3-W2")
+        Using dlg As New R3Dialoge
+            dlg.Formular(Of frmFakturenUeFakturen)(
+                Sub(d)
+                    For i = 0 To d.DataGridFakturen.Rows.Count - 1        ' tick invoice n2 only
+                        Dim zeile = d.DataGridFakturen.Rows(i)
+                        If CInt(zeile.Cells(0).Value) = n2 Then zeile.Cells(1).Value = True
+                    Next
+                    ProgramSession.Click(d.btnOK)
+                End Sub)
+            Dim f = R3Oeffnen(Of frmFakturenExportFibu)(1, Sub(m) m.mnuFakExpFibu.PerformClick())
+            ProgramSession.Click(f.KnopfVerz)
+            f.txtFibuKontoDebi.Text = "1100"
+            ProgramSession.Click(f.btnAuswahl)
+            Dim bereich = f.cmbVonFakNr.Enabled
+            ProgramSession.Click(f.btnOK)
+            Dim protokoll = f.RichTextBox1.Text
+            f.Close()
+            Assert.False(bereich)
+            Assert.Contains("Wollen Sie die Fakturen " & n2 & " an Sage 50 übergeben?", dlg.Texte)
+            Assert.True(protokoll.Contains("...OK"), protokoll & " | " & String.Join(" | ", dlg.Texte))
+        End Using
+        Assert.Equal("1", session.Scalar("SELECT BuchungFibu FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", n2))
+        Assert.Equal("0", session.Scalar("SELECT BuchungFibu FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", n1))
+        Assert.Contains(R3Buchungen(), Function(z) z("Text").Contains("R3-W2") AndAlso CDec(z("Betrag")) = 216.2D)
+        Assert.DoesNotContain(R3Buchungen(), Function(z) z("Text").Contains("R3-W1"))
+    End Sub
+
     ' ---- F-07 -------------------------------------------------------------------------------
 
     <Fact>

@@ -63,11 +63,61 @@ Public Class FakturenTests
             f.dtpVonDat.Value = Date.Today.AddDays(1) : f.dtpBisDat.Value = Date.Today
             ProgramSession.Click(f.btnOK)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #1/31/2018#
+            session.Scalar("UPDATE mLeistungen SET LeistungenCode = 700399 WHERE LeistungenCode = 700300")
+            ProgramSession.Click(f.btnOK)
+            session.Scalar("UPDATE mLeistungen SET LeistungenCode = 700300 WHERE LeistungenCode = 700399")
             ProgramSession.Click(f.btnOK)
             P5Schliessen()
-            Assert.Equal({"Bitte Faktura-Nr. eingeben!", "Von Datum im Zeitbereich ist grösser als bis Datum! Bitte korrigieren.", "Keine offenen Leistungen für P5-F01C vorhanden!"}, dlg.Texte)
+            Assert.Equal({"Bitte Faktura-Nr. eingeben!", "Von Datum im Zeitbereich ist grösser als bis Datum! Bitte korrigieren.",
+                          "Bitte zuerst Leistungscode 700300 für Rabatte erfassen!", "Keine offenen Leistungen für P5-F01C vorhanden!"}, dlg.Texte)
         End Using
         Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = 99999")))
+    End Sub
+
+    <Fact>
+    Public Sub F01_ZuschlagAlsSpezialleistungBeimFakturieren()
+        Dim pro = P5Projekt("P5-F01Z")
+        P5Leistung(pro, 100100, 2, 150)
+        Dim nr As Integer
+        Using dlg As New P5Dialoge
+            dlg.Formular(Of frmFakturenFakturierenUeLstBearbeitenVert)(
+                Sub(d)
+                    d.cmbLeistungscode.Text = d.cmbLeistungscode.Items.Cast(Of Object)().Select(Function(x) x.ToString()).First(Function(x) x.StartsWith("700100"))
+                    d.uneAnzahl.Value = 30
+                    ProgramSession.Click(d.btnSpeichern)
+                End Sub)
+            dlg.Formular(Of frmFakturenFakturierenUeLst)(
+                Sub(d)
+                    ProgramSession.Click(d.btnNeu)                   ' "Neu": a special service line for this invoice
+                    ProgramSession.Click(d.btnOK)
+                End Sub)
+            dlg.Formular(Of frmFakturenFakturierenProjekte)(Sub(d) ProgramSession.Click(d.btnOK))
+            Dim f = P5Fakturieren("P5-F01Z", dlg)
+            nr = CInt(f.uneFakNr.Value)
+            ProgramSession.Click(f.btnOK)
+            P5Schliessen()
+        End Using
+        ' 300.00 + surcharge 30.00 = 330.00 net; VAT 8.1 % = 26.73 (to 0.05: 26.75); total 356.75
+        Assert.Equal(356.75, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", nr)), 2)
+        Assert.Equal(26.73, CDbl(session.Scalar("SELECT MWSTB1 FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", nr)), 2)
+        Assert.Equal(30.0, CDbl(session.Scalar("SELECT r.Anzahl FROM mRapporte r INNER JOIN mLeistungen l ON l.LeistungenId = r.LeistungenId WHERE r.ProjekteId = @p0 AND l.LeistungenCode = 700100 AND r.FakturenNummer = @p1", pro, nr)), 2)
+    End Sub
+
+    <Fact>
+    Public Sub F01_SpesenRabattSkontoUndFremdwaehrung()
+        Dim pro = P5Projekt("P5-F01R")
+        Dim eur = CInt(session.Scalar("SELECT WaehrungId FROM mWaehrung WHERE Code = 'EUR' AND FirmaId = 1"))    ' factor 1.05
+        session.Scalar("UPDATE mProjekte SET WaehrungId = @p1 WHERE ProjekteId = @p0", pro, eur)
+        P5Leistung(pro, 100100, 2, 150)                          ' 300.00 net
+        P5Sonderleistungen(spesen:=3, rabatt:=5, skonto:=2)
+        Dim nr = P5Faktura("P5-F01R")
+        P5Sonderleistungen()
+        ' Spesen 3 % of 300 = 9.00; Rabatt 5 % of 309 = 15.45; Skonto 2 % of 293.55 = 5.87 -> 5.85 (to 0.05): net 287.70;
+        ' VAT 8.1 % of (300 + 9 - 15.45 - 5.85) = 23.30; total 311.00, in EUR 311.00 * 1.05 = 326.55
+        Assert.Equal(311.0, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", nr)), 2)
+        Assert.Equal(23.3, CDbl(session.Scalar("SELECT MWSTB1 FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", nr)), 2)
+        Assert.Equal(326.55, CDbl(session.Scalar("SELECT FakturenBetragFW FROM mRechnung WHERE FakturenNummer = @p0 AND WaehrungId = @p1", nr, eur)), 2)
+        Assert.Equal({9.0, 15.45, 5.85}, {700000, 700300, 700400}.Select(Function(c) CDbl(session.Scalar("SELECT r.Anzahl FROM mRapporte r INNER JOIN mLeistungen l ON l.LeistungenId = r.LeistungenId WHERE r.ProjekteId = @p0 AND l.LeistungenCode = @p1 AND r.FakturenNummer = @p2", pro, c, nr))))
     End Sub
 
     ' ---- F-04 -------------------------------------------------------------------------------
@@ -104,24 +154,65 @@ Public Class FakturenTests
         Assert.Equal(60.0, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)), 2)
     End Sub
 
+    <Fact>
+    Public Sub F04_AbzugMindertSaldoUndZahlungLoeschen()
+        Dim pro = P5Projekt("P5-F04A")
+        P5Leistung(pro, 100100, 1, 100)
+        Dim nr = P5Faktura("P5-F04A")                            ' 108.10 incl. 8.10 VAT
+        Using dlg As New P5Dialoge
+            dlg.Formular(Of frmFakturenZahlungenBearbeiten)(
+                Sub(d)
+                    d.cmbBanken.SelectedIndex = 0
+                    d.cbAbzuege.Checked = True
+                    d.uneAnzahl.Value = 10.81
+                    ProgramSession.Click(d.btnSpeichern)
+                End Sub)
+            session.Main.mnuFakZah.PerformClick()
+            Application.DoEvents()
+            Dim z = session.Main.MdiChildren.OfType(Of frmFakturenZahlungenUe)().Single()
+            z.cmbFakNr.Text = CStr(nr)
+            ProgramSession.Click(z.btnNeu)
+            For i = 1 To 40 : Application.DoEvents() : Threading.Thread.Sleep(25) : Next
+            Dim grid = z.Panel1.Controls.OfType(Of DataGridView)().Single()
+            ' a deduction is stored as a negative payment with its VAT share and lowers the balance as a payment does
+            Assert.Equal(-10.81, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)), 2)
+            Assert.Equal(-0.81, CDbl(session.Scalar("SELECT MWSTB1 FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)), 2)
+            Assert.Equal(97.29, CDbl(grid.Rows(1).Cells(6).Value), 2)
+            grid.CurrentCell = grid.Rows(0).Cells(1)
+            ProgramSession.Click(z.btnDel)                           ' the invoice row: refused
+            grid.CurrentCell = grid.Rows(1).Cells(1)
+            ProgramSession.Click(z.btnDel)
+            P5Schliessen()
+            Assert.Equal({"Die Rechnung kann nicht geändert werden!", "Wollen Sie die Zahlung zur Rechnung-Nr. " & nr & " wirklich löschen?"}, dlg.Texte)
+        End Using
+        Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)))
+        Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0", nr)))
+    End Sub
+
     ' ---- F-09 / F-10 ------------------------------------------------------------------------
 
     <Fact>
     Public Sub F09_ZurueckstellenSetztLeistungenWiederOffen()
         Dim pro = P5Projekt("P5-F09")
         P5Leistung(pro, 100100, 1, 100)
+        P5Sonderleistungen(spesen:=3, rabatt:=5)                  ' the invoice gets a Spesen and a Rabatt line
         Dim nr = P5Faktura("P5-F09")
+        P5Sonderleistungen()
         Using dlg As New P5Dialoge
             session.Main.mnuFakZur.PerformClick()
             Application.DoEvents()
             Dim f = session.Main.MdiChildren.OfType(Of frmFakturenZurueckstellen)().Single()
             f.cmbFakNr.Text = CStr(nr)
+            f.cbSpeDel.Checked = True : f.cbRabSkoDel.Checked = False
             ProgramSession.Click(f.btnOK)
             P5Schliessen()
-            Assert.Equal({"Wollen Sie die Faktura-Nr. " & nr & " wirklich zurückstellen?", "Fakturen wurden erfolgreich zurückgestellt!"}, dlg.Texte)
+            Assert.Equal({"Wollen Sie die Faktura-Nr. " & nr & " wirklich zurückstellen?", "Faktura wurde erfolgreich zurückgestellt!"}, dlg.Texte)
         End Using
         Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0", nr)))
-        Assert.Equal("0", session.Scalar("SELECT FakturenArt FROM mRapporte WHERE ProjekteId = @p0", pro))
+        ' the Spesen line is deleted (box ticked), the service and the Rabatt line are open again, without invoice data
+        Dim offen = From c In {100100, 700000, 700300} Select CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte r INNER JOIN mLeistungen l ON l.LeistungenId = r.LeistungenId WHERE r.ProjekteId = @p0 AND l.LeistungenCode = @p1 AND r.FakturenArt = '0' AND r.FakturenNummer IS NULL AND r.WaehrungFaktor IS NULL", pro, c))
+        Assert.Equal({1, 0, 1}, offen)
+        Assert.Equal(2, CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte WHERE ProjekteId = @p0", pro)))
     End Sub
 
     <Fact>

@@ -62,9 +62,10 @@ Public Class FakturenZahlungenTests
         Dim datei = R2V11({R2V11Zahlung(nr, pro, 500), R2V11Zahlung(99999998, pro, 20)})
         Using mb As New MessageBoxes
             Dim f = R2Esr(datei, 0)
-            ProgramSession.Click(f.btnOK)
+            Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))
             R2Schliessen()
             Assert.Empty(mb.Texts)
+            Assert.Equal({Path.Combine(R2Ordner, "Temp", "logBesr.txt")}, geoeffnet)
         End Using
         Assert.Equal(500.0, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3' AND ProjekteId = @p1 AND BankId = @p2", nr, pro, R2BankId)), 2)
         Assert.Equal("Zahlung Konto", CStr(session.Scalar("SELECT FakturenText FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)).Trim())
@@ -83,9 +84,10 @@ Public Class FakturenZahlungenTests
         Dim datei = R2Camt(nr, pro, 400, "xml")
         Using mb As New MessageBoxes
             Dim f = R2Esr(datei, 1)
-            ProgramSession.Click(f.btnOK)
+            Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))
             R2Schliessen()
             Assert.Empty(mb.Texts)
+            Assert.Equal({Path.Combine(R2Ordner, "Temp", "logESR.txt")}, geoeffnet)
         End Using
         ' the payment's VAT share follows the invoice: 400 * 81 / 1081 = 29.97 -> 29.95
         Assert.Equal(400.0, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3' AND ProjekteId = @p1", nr, pro)), 2)
@@ -103,6 +105,8 @@ Public Class FakturenZahlungenTests
         Dim nr = R2AkontoFaktura("R2-F05R", 100)     ' 108.10 open
         Dim v11 = R2V11({R2V11Zahlung(nr, pro, 50)})
         Dim hoch = R2V11({R2V11Zahlung(nr, pro, 500)})
+        Dim kaputt = Path.Combine(R2Ordner, "camt-" & nr & ".xml")
+        File.WriteAllText(kaputt, "<Document><BkToCstmrDbtCdtNtfctn>")
         Using mb As New MessageBoxes
             Dim f = R2Esr("", 0)
             Dim bank = f.cmbBanken.Text
@@ -117,10 +121,15 @@ Public Class FakturenZahlungenTests
             f.cbVorschau.Checked = False : f.txtFileName.Text = hoch
             mb.Answer = DialogResult.No
             ProgramSession.Click(f.btnOK)
+            f.txtFileName.Text = kaputt : f.rbFormat.Items.ValueList.SelectedIndex = 1
+            Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))     ' an unreadable camt.054 file: its own log is shown
             R2Schliessen()
             Assert.Equal({"Datei für die gewählte Bank nicht gefunden : " & bank, "Zahlungsdatei nicht vorhanden! Bitte eine gültige Zahlungsdatei wählen.",
-                          "Die camt.054 Datei muss die Endung XML haben!", "Die Zahlung ist höher als der offene Betrag der Faktura-Nr. " & nr & "!" & vbCr & "Soll die Zahlung trotzdem eingelesen werden?"}, mb.Texts)
+                          "Die camt.054 Datei muss die Endung XML haben!", "Die Zahlung ist höher als der offene Betrag der Faktura-Nr. " & nr & "!" & vbCr & "Soll die Zahlung trotzdem eingelesen werden?"}, mb.Texts.Take(4))
+            Assert.StartsWith("Fehler beim Einlesen der Zahlungen", mb.Texts(4))
+            Assert.Equal({Path.Combine(R2Ordner, "Temp", "logESR.txt")}, geoeffnet)
         End Using
+        Assert.True(File.Exists(kaputt))
         Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)))
         Assert.Contains("* 1 Zahlungen wurden nicht eingelesen!", File.ReadAllText(Path.Combine(R2Ordner, "Temp", "logBesr.txt"), Text.Encoding.Default))
     End Sub
@@ -164,7 +173,6 @@ Public Class FakturenZahlungenTests
         f.cmbMitarbeiter.SelectedIndex = 0
         f.cmbLeistungsCode.Text = f.cmbLeistungsCode.Items.Cast(Of Object)().Select(Function(x) x.ToString()).First(Function(x) x.StartsWith(leistung))
         f.uneRapNr.Value = 1
-        f.dtpFakDat.Value = Date.Today       ' the stand-in's date editor starts empty
         Return f
     End Function
 

@@ -7,7 +7,7 @@ Public Class FormsTests
 
     ' Every form of the program can be created and shown: its designer finds its resources (icons,
     ' images, texts) and its controls initialise. (Closing the main window or the login ends the
-    ' program; StartTests opens those.)
+    ' program; StartTests and BeendenTests open those.)
     <Fact>
     Public Sub EveryFormOpensWithItsResources()
         Dim failed As New List(Of String)

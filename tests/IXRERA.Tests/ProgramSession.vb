@@ -130,6 +130,8 @@ Public Class MessageBoxes
     Implements IDisposable
     Public ReadOnly Texts As New List(Of String)
     Public Answer As DialogResult = DialogResult.Yes
+    ''' <summary>Where set, answers each box by its text instead of Answer.</summary>
+    Public AnswerFor As Func(Of String, DialogResult)
     Private ReadOnly timer As New Timer With {.Interval = 50}
     Private Shared ReadOnly textField As FieldInfo = GetType(Form).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm").GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
 
@@ -142,7 +144,7 @@ Public Class MessageBoxes
         For Each f In Application.OpenForms.Cast(Of Form)().ToList()
             If f.GetType() Is textField.DeclaringType Then
                 Texts.Add(CStr(textField.GetValue(f)))
-                f.DialogResult = Answer
+                f.DialogResult = If(AnswerFor Is Nothing, Answer, AnswerFor(Texts.Last()))
             End If
         Next
     End Sub
@@ -160,8 +162,10 @@ Public Module ShellRecorder
     Public Function ShellOpened(action As Action, Optional count As Integer = 1) As String()
         Dim script = IO.Path.Combine(IO.Path.GetTempPath(), "shell-" & Guid.NewGuid().ToString("N"))
         IO.File.WriteAllText(script & ".sh", "echo ""$@"" >> " & script & ".out" & vbLf)
-        Dim browser0 = Environment.GetEnvironmentVariable("BROWSER")
+        Dim browser0 = Environment.GetEnvironmentVariable("BROWSER"), dataDirs0 = Environment.GetEnvironmentVariable("XDG_DATA_DIRS")
         Environment.SetEnvironmentVariable("BROWSER", "sh " & script & ".sh")
+        ' No desktop program is found for a file type (text files would go to vim in a terminal), so xdg-open hands every target to $BROWSER.
+        Environment.SetEnvironmentVariable("XDG_DATA_DIRS", script)
         Try
             action()
             Dim lines As String() = {}
@@ -174,6 +178,7 @@ Public Module ShellRecorder
             Return lines
         Finally
             Environment.SetEnvironmentVariable("BROWSER", browser0)
+            Environment.SetEnvironmentVariable("XDG_DATA_DIRS", dataDirs0)
         End Try
     End Function
 End Module

@@ -354,31 +354,100 @@ Public Class RapporteMoreTests
         End Using
     End Sub
 
-    ' R-07 Anhang: "Anhang anzeigen" without an attachment says so; a PDF stored as the task's attachment (what
-    ' "Anhang einlesen" does with the chosen file) is kept under its file name in mAnhangDaten and read back whole.
+    ' Answers the next file dialog (Mono's own form) with a file name, as the user picks a file. The dialog shows the
+    ' temp folder, whose pictures Mono previews on a thread of its own; closing the dialog while that thread waits on
+    ' the window hangs or fails, so the thread is stopped first (from another thread, as it waits for this one) and
+    ' what it still sends is shown before the file is chosen.
+    Private Shared Sub Q1FileDialog(datei As String)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim dialogForm = GetType(CommonDialog).GetNestedType("DialogForm", flags)
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType() Is dialogForm AndAlso x.Visible)
+                                If d Is Nothing Then Exit Sub
+                                Dim fd = dialogForm.GetField("owner", flags).GetValue(d)
+                                Dim view = GetType(FileDialog).GetField("mwfFileView", flags).GetValue(fd)
+                                Dim previews = view.GetType().GetField("thumbCreator", flags)
+                                If previews.GetValue(view) Is Nothing Then Exit Sub ' the folder is not listed yet
+                                tm.Stop() : tm.Dispose()
+                                Dim quiet = Now
+                                Do While previews.GetValue(view) IsNot Nothing OrElse Now < quiet
+                                    If previews.GetValue(view) IsNot Nothing Then
+                                        Dim stopping = Threading.Tasks.Task.Run(Sub() view.GetType().GetMethod("StopThumbnailCreation", flags).Invoke(view, Nothing))
+                                        Do Until stopping.IsCompleted : Application.DoEvents() : Threading.Thread.Sleep(10) : Loop
+                                        quiet = Now.AddMilliseconds(300)
+                                    End If
+                                    Application.DoEvents() : Threading.Thread.Sleep(10)
+                                Loop
+                                CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fd), ComboBox).Text = datei
+                                CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fd), Button).PerformClick()
+                            End Sub
+        tm.Start()
+    End Sub
+
+    Private Shared Function Q1Pdf(name As String, seiten As Integer) As String
+        Dim datei = Path.Combine(Path.GetTempPath(), name)
+        Using d As New PdfSharp.Pdf.PdfDocument()
+            For i = 1 To seiten : d.AddPage() : Next
+            d.Save(datei)
+        End Using
+        Return datei
+    End Function
+
+    Private Shared ReadOnly Q1UserTemp As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Branevo AG", "IXRERA", "Temp")
+
+    ' R-07 Anhang: "Anhang anzeigen" without an attachment says so; "Anhang einlesen" stores the chosen PDF under its
+    ' name and opens it; "Anhang anzeigen" opens it from the user's Temp folder; a PDF appended to it (not replacing
+    ' it) opens as the merged Pendenz_<id>.pdf, stored under that name.
     <Fact>
     Public Sub R07_AttachmentStoredAndReadBack()
         Q1Task("Q1A", "Q1 Pendenz Anhang", #7/31/2022#)
         Dim id = CInt(session.Scalar("SELECT PendenzenListeId FROM mPendenzenListe WHERE Kommentar = 'Q1 Pendenz Anhang'"))
-        Dim pdf = Path.Combine(Path.GetTempPath(), "q1-anhang-" & id & ".pdf")
-        Dim bytes = Text.Encoding.ASCII.GetBytes("%PDF-1.4" & vbLf & "Q1 Anhang" & vbLf & "%%EOF")
-        File.WriteAllBytes(pdf, bytes)
-        Using boxes As New MessageBoxes
+        Dim pdf = Q1Pdf("q1-anhang-" & id & ".pdf", 1)
+        Using boxes As New MessageBoxes With {.AnswerFor = Function(t) If(t.StartsWith("Soll dieser Anhang an"), DialogResult.Yes, DialogResult.No)}
             Dim f = Q1MenuOpen(Of frmRapportePendenzenListe)(session.Main.mnuRapportePendenzenliste)
             Try
                 Q1Type(f.cmbKurzzeichen, "Q1A")
                 Q1SelectRow(f.DataGridPendenzenMit, "Q1 Pendenz Anhang")
                 ProgramSession.Click(f.btnAnhang)
                 Assert.Equal("Kein Anhang zur Pendenz " & id & " vorhanden!", boxes.Texts.Last())
+                Q1FileDialog(pdf)
+                Assert.Equal({pdf}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu)))
+                Assert.Equal(Path.GetFileName(pdf), AnhangDatenLesen(id, "P").Split(";"c)(0))
+                Dim opened = ShellOpened(Sub() ProgramSession.Click(f.btnAnhang))
+                Assert.Equal({Path.Combine(Q1UserTemp, Path.GetFileName(pdf))}, opened)
+                Assert.Equal(File.ReadAllBytes(pdf), File.ReadAllBytes(opened(0)))
+                Q1FileDialog(Q1Pdf("q1-anhang2-" & id & ".pdf", 2))
+                Assert.Equal({Path.Combine(Q1UserTemp, "Pendenz_" & id & ".pdf")}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu)))
+                Assert.Equal("Pendenz_" & id & ".pdf", AnhangDatenLesen(id, "P").Split(";"c)(0))
+                Using merged = PdfSharp.Pdf.IO.PdfReader.Open(Path.Combine(Q1UserTemp, "Pendenz_" & id & ".pdf"), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+                    Assert.Equal(3, merged.PageCount)
+                End Using
             Finally
                 f.Close()
             End Try
         End Using
-        Assert.True(SqlBlobWrite(pdf, id, "", "P"))
-        Dim stored = AnhangDatenLesen(id, "P").Split(";"c)
-        Assert.Equal(Path.GetFileName(pdf), stored(0))
-        Dim back = Path.Combine(Path.GetTempPath(), "q1-back-" & id & ".pdf")
-        SqlBlobRead(CInt(stored(1)), back, False)
-        Assert.Equal(bytes, File.ReadAllBytes(back))
+    End Sub
+
+    ' R-01 Anhang: "Anhang einlesen" stores the chosen PDF as the selected service's attachment and opens it;
+    ' "Anhang anzeigen" opens it from the user's Temp folder.
+    <Fact>
+    Public Sub R01_AttachmentReadInAndShown()
+        Q1Entry("Q1A", 31, #4/6/2020#, "Q1-Alpha", 195001, 1, "Q1 Beleg")
+        Dim pdf = Q1Pdf("q1-beleg-" & Guid.NewGuid().ToString("N") & ".pdf", 1)
+        Using boxes As New MessageBoxes
+            Dim f = Q1MenuOpen(Of frmRapporteUebersicht)(session.Main.mnuRapporteBearbeiten)
+            Try
+                Q1Type(f.cmbKurzzeichen, "Q1A", f.uneRapNr)
+                Q1Type(f.uneRapNr, 31, f.dtpRapDat)
+                Q1SelectRow(Q1Field(Of Infragistics.Win.UltraWinGrid.UltraGrid)(f, "DataGridRapport"), "Q1 Beleg")
+                Q1FileDialog(pdf)
+                Assert.Equal({pdf}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu)))
+                Assert.Equal({Path.Combine(Q1UserTemp, Path.GetFileName(pdf))}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhang)))
+                Assert.Empty(boxes.Texts)
+            Finally
+                f.Close()
+            End Try
+        End Using
     End Sub
 End Class

@@ -170,7 +170,7 @@ Public Class StammdatenMoreTests
     End Sub
 
     <Fact>
-    Public Sub ST03_ProjektNewChecksSpecialCharsChangeAndDelete()
+    Public Sub ST03_ProjektNewChecksSpecialCharsChangePrintAndDelete()
         Dim key = R4Unique("PA"), code = R4Unique("Pro").Insert(3, "-")
         session.Scalar("INSERT INTO mAdressen (FirmaId, SpracheId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, 1, @p0, 'Test', @p0, '0', 1, @p1)", key, Date.Now)
         Using boxes As New MessageBoxes
@@ -185,6 +185,10 @@ Public Class StammdatenMoreTests
             R4C(f, "txtBemerkung1").Text = "geaendert"
             ProgramSession.Click(R4B(f, "btnNeu1"))
             Assert.Equal("geaendert", session.Scalar("SELECT Bemerkungen1 FROM mProjekte WHERE ProjekteCode=@p0", code))
+            ProgramSession.Click(R4B(f, "btnDrucken"))
+            Dim druck = session.Main.MdiChildren.OfType(Of frmAusRapPro1)().Single()
+            Assert.Equal({code.ToUpper(), code.ToUpper()}, {druck.cmbVonPro.Text, druck.cmbBisPro.Text})
+            druck.Close()
             ProgramSession.Click(R4B(f, "btnDelete1"))
             Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mProjekte WHERE ProjekteCode=@p0", code))
             Assert.Equal({"Bitte Bezeichnung erfassen!", "Die Sonderzeichen (''/\;:<>*) wurden aus dem Projekt-Code entfernt!", "Bitte Adresse wählen!"},
@@ -271,6 +275,79 @@ Public Class StammdatenMoreTests
             Next
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mLeistungenGruppenLeistungen gl JOIN mLeistungenGruppen g ON g.LeistungenGruppenId=gl.LeistungenGruppenId JOIN mLeistungen l ON l.LeistungenId=gl.LeistungenId WHERE g.Bezeichnung=@p0 AND l.Bezeichnung=@p1", name, lst))
             Assert.Equal({"Bitte zuerst Bezeichnung erfassen!", "Bitte zuerst Bezeichnung erfassen!", "Bezeichnung bereits vorhanden!", "Bitte zuerst die Leistungsgruppe speichern!", "Bezeichnung bereits vorhanden!"}, boxes.Texts)
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ST03_ProjektNummerUndSageNummernFuerProjektUndAdresse()
+        ' Sage 50 (the stand-in's store): no client at first, then one with a PK, accounts and an address
+        Dim wurzel = Path.Combine(session.DataFolder, "r4sage"), mandant = Path.Combine(wurzel, "R4Mandant")
+        Environment.SetEnvironmentVariable("IXRERA_SAGE50", wurzel)
+        session.Scalar("UPDATE mFirma2012 SET MandantBuchhaltung = 'C:\Sage\R4Mandant' WHERE FirmaId = 1")
+        Dim maxNr = session.Scalar("SELECT MAX(CAST(ProjekteNummer AS int)) FROM mProjekte WHERE FirmaId = 1")
+        gProjektNrAktiv = True ' the firm works with project numbers
+        Using boxes As New MessageBoxes
+            Dim f = R4Open(Of frmProjekte)()
+            gProjektNrAktiv = False
+            ProgramSession.Click(R4B(f, "btnNeu"))
+            ProgramSession.Click(R4B(f, "btnProNr"))
+            Dim nr = CStr(Math.Max(If(IsDBNull(maxNr), 0, CInt(maxNr)), 1) + 1)
+            Assert.Equal(nr, R4C(f, "txtProNr").Text)
+            R4C(f, "txtPersKonto").Text = "010042" : R4C(f, "txtFibu").Text = "01105"
+            ProgramSession.Click(R4B(f, "KnopfSesamPK"))
+            Directory.CreateDirectory(mandant)
+            File.WriteAllLines(Path.Combine(mandant, "Konten.txt"), {"KontoNr=1100", "KontoNr=1105"})
+            File.WriteAllLines(Path.Combine(mandant, "PK.txt"), {"PkNr=10042" & vbTab & "KontoNr=1105"})
+            File.WriteAllLines(Path.Combine(mandant, "Adressen.txt"), {"ID=77" & vbTab & "Firma=R4 AG"})
+            ProgramSession.Click(R4B(f, "KnopfSesamPK"))
+            ProgramSession.Click(R4B(f, "KnopfSesamFibu"))
+            Assert.Equal({"10042", "1105"}, {R4C(f, "txtPersKonto").Text, R4C(f, "txtFibu").Text})
+            boxes.Answer = DialogResult.No
+            ProgramSession.Click(R4B(f, "btnProNr"))
+            f.Close()
+            Dim a = session.ShowChild(Of frmAdressen)()
+            ProgramSession.Click(a.UltraButton3)
+            a.txtFAdressId.Text = "077"
+            ProgramSession.Click(a.KnopfSesamAdr)
+            Assert.Equal("77", a.txtFAdressId.Text)
+            a.Close()
+            Assert.Equal({"Sage Mandant konnte nicht geöffnet werden!", "Wollen Sie die Projekt-Nr. '" & nr & "' wirklich überschreiben?"}, boxes.Texts.Take(2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ST03_SperrenUndLoeschenMitLeistungenAbgelehntSonstMitAdresseGesperrtUndEntsperrt()
+        Dim key = R4Unique("PS"), code = R4Unique("Prs")
+        session.Scalar("INSERT INTO mAdressen (FirmaId, SpracheId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, 1, @p0, 'Test', @p0, '0', 1, @p1)", key, Date.Now)
+        Using boxes As New MessageBoxes
+            Dim f = R4Open(Of frmProjekte)()
+            ProgramSession.Click(R4B(f, "btnNeu"))
+            R4C(f, "txtProCode").Text = code
+            R4AdresseWaehlen(R4B(f, "btnAdresse"), key)
+            ProgramSession.Click(R4B(f, "btnNeu1"))
+            Dim id = CInt(session.Scalar("SELECT ProjekteId FROM mProjekte WHERE ProjekteCode=@p0", code))
+            session.Scalar("INSERT INTO mRapporte (MitarbeiterId, ProjekteId, RapporteDatum, RapporteNummer, Anzahl, FakturenArt, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p1, '1', 2, '0', 1, @p1)", id, Date.Today)
+            Dim gesperrt = CType(R4C(f, "cbProjektGesperrt"), Infragistics.Win.UltraWinEditors.UltraCheckEditor)
+            Dim sperre = Function() CStr(session.Scalar("SELECT p.Gesperrt + a.Gesperrt FROM mProjekte p JOIN mAdressen a ON a.AdressenId = p.AdressenId WHERE p.ProjekteId=@p0", id))
+            ' open services: the lock is refused and the box cleared
+            gesperrt.Checked = True
+            ProgramSession.Click(R4B(f, "btnNeu1"))
+            Assert.False(gesperrt.Checked)
+            Assert.Equal("00", sperre())
+            ' all invoiced: project and, on request, its address are locked, then unlocked again
+            session.Scalar("UPDATE mRapporte SET FakturenArt='1' WHERE ProjekteId=@p0", id)
+            gesperrt.Checked = True
+            ProgramSession.Click(R4B(f, "btnNeu1"))
+            Assert.Equal("11", sperre())
+            gesperrt.Checked = False
+            ProgramSession.Click(R4B(f, "btnNeu1"))
+            Assert.Equal("00", sperre())
+            ' with its services the project is not deleted
+            ProgramSession.Click(R4B(f, "btnDelete1"))
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mProjekte WHERE ProjekteId=@p0", id))
+            Assert.Equal({code & " hat noch offene Leistungen und kann nicht gesperrt werden!", "Soll die Adresse '" & key & "' auch gesperrt werden?", "Soll die Adresse '" & key & "' auch entsperrt werden?",
+                          "Soll '" & code & "' definitiv gelöscht werden?", "Projekt wird in den Rapporten noch verwendet und kann nicht gelöscht werden!"}, boxes.Texts)
             f.Close()
         End Using
     End Sub

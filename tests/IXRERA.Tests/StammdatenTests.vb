@@ -252,6 +252,10 @@ Public Class StammdatenTests
             f.txtFunktion.Text = "Chef"
             ProgramSession.Click(f.btnNeu1)
             Assert.Equal("Chef", session.Scalar("SELECT Funktion FROM mMitarbeiter WHERE Kurzzeichen=@p0", b))
+            ProgramSession.Click(f.btnDrucken)
+            Dim druck = session.Main.MdiChildren.OfType(Of frmAusRapMit1)().Single()
+            Assert.Equal(b, druck.cmbVonMit.Text)
+            druck.Close()
             ProgramSession.Click(f.btnDelete1)
             Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mMitarbeiter WHERE Kurzzeichen=@p0", b))
             ProgramSession.Click(f.btnNeu1)
@@ -268,7 +272,7 @@ Public Class StammdatenTests
     End Sub
 
     <Fact>
-    Public Sub ST02a_SollzeitAndSollIstPerYearWithCarryOver()
+    Public Sub ST02a_SollzeitAndSollIstPerYearWithCarryOverCopyChangeDelete()
         Using boxes As New MessageBoxes
             Dim key = P3Unique("MS"), kurz = P3Unique("S").Substring(0, 5), code = "2025"
             P3Adresse(key)
@@ -316,8 +320,100 @@ Public Class StammdatenTests
             Assert.Equal("2026", jahr)
             Assert.Equal(25.0, CDbl(ferienVJ))
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mMitarbeiterSollIst WHERE MitarbeiterId=@p0 AND GJahr='2026'", id))
-            Assert.Equal({"Code für Sollzeit bereits vorhanden!", "Geschäftsjahr für gewählten Mitarbeiter bereits vorhanden!"}, boxes.Texts)
+            ' the codes: a copy under its own code, changed, then deleted; the code in use is kept
+            P3Tab(f.TabControl1, 2)
+            Dim grid = CType(GetType(frmMitarbeiter).GetField("DataGridSollZeit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), DataGridView)
+            Dim zeile = Sub(c As String) grid.CurrentCell = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = c).Cells(1)
+            Dim monat1 = Function() session.Scalar("SELECT Month1 FROM mSollZeit WHERE SollZeitCode='2025K'")
+            For Each knopf In {f.btnCopy2, f.btnChange2}
+                zeile(If(knopf Is f.btnCopy2, code, "2025K"))
+                Using P3OnDialog(Of frmSollzeit)(Sub(d)
+                                                     If knopf Is f.btnCopy2 Then d.txtCode.Text = "2025K" Else d.uneMonat1.Value = 170
+                                                     ProgramSession.Click(d.btnSpeichern)
+                                                     If d.Visible Then d.Close()
+                                                 End Sub)
+                    ProgramSession.Click(knopf)
+                End Using
+                If knopf Is f.btnCopy2 Then Assert.Equal(160.0, CDbl(monat1()))
+            Next
+            Assert.Equal(170.0, CDbl(monat1()))
+            For Each c In {code, "2025K"}
+                zeile(c) : ProgramSession.Click(f.btnDelete2)
+            Next
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mSollZeit WHERE SollZeitCode IN (@p0, '2025K')", code))
+            Assert.Equal({"Code für Sollzeit bereits vorhanden!", "Geschäftsjahr für gewählten Mitarbeiter bereits vorhanden!", "Sollzeit wird noch verwendet und kann nicht gelöscht werden!"}, boxes.Texts.Where(Function(t) Not t.StartsWith("Wollen")))
             f.Close()
+        End Using
+    End Sub
+
+    ''' <summary>The master data rule: a record still used elsewhere is not deleted (each made through its form, then used).</summary>
+    <Fact>
+    Public Sub LoeschenVerweigertSolangeVerwendet()
+        Dim abt = P3Unique("A"), art = P3Unique("Art"), bank = P3Unique("Bank"), lst = P3Unique("L"), kurz = P3Unique("V").Substring(0, 5), key = P3Unique("MV")
+        P3Adresse(key)
+        Using boxes As New MessageBoxes
+            Dim fa = P3Open(Of frmAbteilungen)()
+            ProgramSession.Click(fa.btnNeu) : fa.txtAbteilungName.Text = abt : ProgramSession.Click(fa.btnNeu1)
+            session.Scalar("INSERT INTO mMitarbeiter (FirmaId, Kurzzeichen, Status, AbteilungId) SELECT 1, @p0, '0', AbteilungId FROM mAbteilung WHERE AbteilungName=@p1", P3Unique("W").Substring(0, 5), abt)
+            ProgramSession.Click(fa.btnDelete1)
+            Dim fp = P3Open(Of frmPendenzArten)()
+            ProgramSession.Click(fp.btnNeu) : fp.txtPendenzArt.Text = art : ProgramSession.Click(fp.btnNeu1)
+            session.Scalar("INSERT INTO mPendenzenListe (PendenzArtenId) SELECT PendenzArtenId FROM mPendenzArten WHERE Art=@p0", art)
+            ProgramSession.Click(fp.btnDelete1)
+            session.Scalar("INSERT INTO mBank (Bank) VALUES ('P3 Platz'), ('P3 Platz')") ' the first three bank codes are kept anyway (ST06)
+            Dim fb = P3Open(Of frmBanken)()
+            ProgramSession.Click(fb.btnNeu) : fb.txtBankNummer.Text = "30-9" : fb.txtKonto.Text = "1020" : fb.txtBank.Text = bank : ProgramSession.Click(fb.btnNeu1)
+            session.Scalar("INSERT INTO mRechnung (BankId) SELECT BankId FROM dBank WHERE Bank=@p0", bank)
+            ProgramSession.Click(fb.btnDelete1)
+            Dim fl = P3Open(Of frmLeistungen)()
+            ProgramSession.Click(fl.btnNeu) : fl.txtCode.Value = 100000 + New Random().Next(800000) : fl.txtBezeichnung.Text = lst : fl.txtEinheit.Text = "h" : ProgramSession.Click(fl.btnNeu1)
+            Dim fm = P3Open(Of frmMitarbeiter)()
+            ProgramSession.Click(fm.btnNeu) : fm.txtKurzzeichen.Text = kurz : P3AdresseWaehlen(fm.btnAdresse, key) : ProgramSession.Click(fm.btnNeu1)
+            session.Scalar("INSERT INTO mRapporte (MitarbeiterId, LeistungenId, RapporteDatum, RapporteNummer, Anzahl, FakturenArt) SELECT m.MitarbeiterId, l.LeistungenId, @p2, '1', 1, '0' FROM mMitarbeiter m, mLeistungen l WHERE m.Kurzzeichen=@p0 AND l.Bezeichnung=@p1", kurz, lst, Date.Today)
+            ProgramSession.Click(fl.btnDelete1)
+            ProgramSession.Click(fm.btnDelete1)
+            gWoher = ""
+            Dim fad = P3Open(Of frmAdressen)()
+            fad.txtSucheSuchschluessel.Text = key
+            ProgramSession.Click(fad.btnDel)
+            Assert.Equal({"Abteilung wird noch in Mitarbeiter verwendet und kann nicht gelöscht werden!", "Pendenzart wird noch in Pendenzenliste verwendet und kann nicht gelöscht werden!",
+                          "Bank wird noch verwendet und kann nicht gelöscht werden!", "Leistung wird noch in Rapporten oder Projekte verwendet und kann nicht gelöscht werden!",
+                          "Mitarbeiter wird in den Rapporten noch verwendet und kann nicht gelöscht werden!", "Adresse wird in den Mitarbeitern noch verwendet und kann nicht gelöscht werden!"}, boxes.Texts.Where(Function(t) t.Contains("verwendet")))
+            Assert.Equal(6, session.Scalar("SELECT (SELECT COUNT(*) FROM mAbteilung WHERE AbteilungName=@p0) + (SELECT COUNT(*) FROM mPendenzArten WHERE Art=@p1) + (SELECT COUNT(*) FROM dBank WHERE Bank=@p2) + (SELECT COUNT(*) FROM mLeistungen WHERE Bezeichnung=@p3) + (SELECT COUNT(*) FROM mMitarbeiter WHERE Kurzzeichen=@p4) + (SELECT COUNT(*) FROM mAdressen WHERE Suchschluessel=@p5)", abt, art, bank, lst, kurz, key))
+            For Each f As Form In {fa, fp, fb, fl, fm, fad} : f.Close() : Next
+        End Using
+    End Sub
+
+    ''' <summary>Übersicht of each master data form: the search narrows the list, Wählen shows the record on the detail page.</summary>
+    <Fact>
+    Public Sub UebersichtSuchenUndWaehlen()
+        Dim n = P3Unique("W"), key = P3Unique("WA"), lst = 100000 + New Random().Next(800000)
+        Dim adr = P3Adresse(key)
+        session.Scalar("INSERT INTO mAbteilung (FirmaId, AbteilungName, Kommentar) VALUES (1, @p0, '')", n)
+        session.Scalar("INSERT INTO mPendenzArten (Art, PrioritaetDef) VALUES (@p0, 'A')", n)
+        session.Scalar("INSERT INTO dPost (PLZ, Ort, Land) VALUES ('9876', @p0, 'CH')", n)
+        session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Gesperrt) VALUES (1, @p0, @p1, '0')", lst, n)
+        session.Scalar("INSERT INTO mMitarbeiter (FirmaId, Kurzzeichen, Status, AdressenId) VALUES (1, @p0, '0', @p1)", n.Substring(0, 5), adr)
+        session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, AdressenId, Gesperrt) VALUES (1, @p0, @p1, '0')", n, adr)
+        Dim waehlen = Function(f As Form, suche As String, text As String, feld As String)
+                          f.Controls.Find(suche, True)(0).Text = text
+                          Application.DoEvents()
+                          ProgramSession.Click(CType(f.Controls.Find("btnOK", True)(0), Button))
+                          Dim wert = f.Controls.Find(feld, True)(0).Text
+                          f.Close()
+                          Return wert
+                      End Function
+        Using boxes As New MessageBoxes
+            boxes.Answer = DialogResult.No
+            Assert.Equal(n, waehlen(P3Open(Of frmAbteilungen)(), "txtSucheAbteilungName", n, "txtAbteilungName"))
+            Assert.Equal(n, waehlen(P3Open(Of frmPendenzArten)(), "txtSucheArt", n, "txtPendenzArt"))
+            Assert.Equal(n, waehlen(P3Open(Of frmOrte)(), "txtSucheOrt", n, "txtOrt"))
+            Assert.Equal("LI", waehlen(P3Open(Of frmLaender)(), "txtSucheName", "Liechtenstein", "txtCode"))
+            Assert.Equal("Postfinance", waehlen(P3Open(Of frmBanken)(), "txtSucheBankenNr", "1", "txtBank"))
+            Assert.Equal(n, waehlen(P3Open(Of frmLeistungen)(), "txtSuche", n, "txtBezeichnung"))
+            Assert.Equal(n.Substring(0, 5), waehlen(P3Open(Of frmMitarbeiter)(), "txtSucheKurzz", n.Substring(0, 5), "txtKurzzeichen"))
+            Assert.Equal(n, waehlen(P3Open(Of frmProjekte)(), "txtSucheCode", n, "txtProCode"))
+            Assert.Empty(boxes.Texts)
         End Using
     End Sub
 End Class

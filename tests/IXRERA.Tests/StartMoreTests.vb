@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-''' <summary>Jobs of issue 12 beyond StartTests: windows the main window opens (M-04, M-06, M-07), Onlinehilfe (H-02),
+''' <summary>Jobs of issue 12 beyond StartTests: windows the main window opens (M-04, M-06, M-07), Firma bearbeiten's tabs (D-01), Onlinehilfe (H-02),
 ''' the login's SIEMI2016 server keys, frmFirmaOeffnen's height under Mono and frmAusStaPro's project combos.</summary>
 <Collection("Program")>
 Public Class StartMoreTests
@@ -81,6 +81,27 @@ Public Class StartMoreTests
                 Assert.Equal({"Sie haben keine Berechtigung für dieses Menu"}, boxes.Texts.ToArray())
             Finally
                 gPendenzenverwaltung = option0 : Q2Restore() : m.Zugriffsrechte()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub D01_LeavingAChangedTabAsksToSaveItAndSaves()
+        Using boxes As New MessageBoxes
+            Q2Restore()
+            Dim f = Q2NewChild(Of frmFirmaBearbeiten)(Sub() session.Main.mnuFirmaBearbeiten.PerformClick())
+            Dim click = GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Try
+                Dim zusatz = "Q2Jahr" & Guid.NewGuid().ToString("N").Substring(0, 4)
+                f.TabControl.SelectedIndex = 1 : click.Invoke(f.TabControl, {EventArgs.Empty})
+                f.txtRapportZusatz.Text = zusatz
+                f.TabControl.SelectedIndex = 0 : click.Invoke(f.TabControl, {EventArgs.Empty})
+                Assert.Equal({"Änderungen in den Grundeinstellungen speichern?"}, boxes.Texts.ToArray())
+                Assert.Equal(zusatz, session.Scalar("SELECT RapportZusatz FROM mFirma2012 WHERE FirmaId = 1"))
+                Assert.False(f.btnSpeichern1.Enabled)
+            Finally
+                f.Close() : f.Dispose()
+                ProgramSession.SetLoginGlobals() : Q2Restore() ' closing copies the firm's values into the globals
             End Try
         End Using
     End Sub

@@ -28,13 +28,23 @@ Public Class StartTests
         IO.File.WriteAllLines(file, lines.Concat({myDB & ";" & myServer & ";MSSQL"}))
     End Sub
 
+    ' Screenshot of the screen for a look at the result (only when START_SHOTS names a folder).
+    Private Shared Sub P1Shot(name As String, Optional menu As ToolStripMenuItem = Nothing)
+        Dim dir = Environment.GetEnvironmentVariable("START_SHOTS")
+        If dir Is Nothing Then Exit Sub
+        If menu IsNot Nothing Then menu.ShowDropDown()
+        For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(30) : Next
+        System.Diagnostics.Process.Start("import", "-window root " & Path.Combine(dir, name & ".png")).WaitForExit()
+        If menu IsNot Nothing Then menu.HideDropDown()
+    End Sub
+
     Private Shared Sub P1Leave(c As Control)
         GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
         Application.DoEvents()
     End Sub
 
     <Fact>
-    Public Sub S01_S02_S06_S07_LoginRefusesWrongPasswordUnlicensedFirmAndUnknownFirm()
+    Public Sub S01_S02_S06_S07_S08_LoginRefusesWrongPasswordUnlicensedFirmAndUnknownFirm()
         Using boxes As New MessageBoxes
             P1RegisterFirm()
             gWoher = "Hauptmenu"
@@ -49,6 +59,8 @@ Public Class StartTests
                     Assert.True(f.Visible)
                 Next
                 Assert.Equal(2, boxes.Texts.Count)
+                GetType(Control).GetMethod("OnHelpRequested", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New HelpEventArgs(Point.Empty)}) ' F1: IXRERA.chm is not shipped
+                Assert.True(f.Visible)
                 f.cbFirma.Text = "GibtEsNicht"
                 P1Leave(f.cbFirma)
                 Assert.Contains("Bitte eine gültige Firma wählen!", boxes.Texts)
@@ -133,6 +145,7 @@ Public Class StartTests
                 Assert.Contains("Musterfirma", m.Text)
                 gStatusName = "ADMIN" : m.Zugriffsrechte()
                 Assert.True(m.mnuDatei.Enabled AndAlso m.mnuFirmaSichern.Enabled AndAlso m.mnuStammdaten.Enabled AndAlso m.mnuInfo.Enabled)
+                P1Shot("mdiSIEMI-ADMIN", m.mnuDatei)
                 Dim status = 900 + New Random().Next(99)
                 session.Scalar("INSERT INTO mStatus (StatusId, StatusName, StatusFlag) VALUES (@p0, 'P1Status', 1)", status)
                 For Each menu In {"mnuDatei", "mnuFirmaBearbeiten"}
@@ -141,6 +154,7 @@ Public Class StartTests
                 gStatus = status : gStatusName = "P1Status" : m.Zugriffsrechte()
                 Assert.True(m.mnuDatei.Enabled AndAlso m.mnuFirmaBearbeiten.Enabled)
                 Assert.False(m.mnuFirmaSichern.Enabled OrElse m.mnuStammdaten.Enabled OrElse m.mnuInfo.Enabled)
+                P1Shot("mdiSIEMI-P1Status", m.mnuDatei)
             Finally
                 P1Restore() : m.Zugriffsrechte()
             End Try
@@ -163,6 +177,7 @@ Public Class StartTests
                 f.txtOrt.Text = ort
                 ProgramSession.Click(f.btnSpeichern)
                 Assert.Equal(ort, session.Scalar("SELECT Ort FROM mFirma2012 WHERE FirmaId = 1"))
+                P1Shot("frmFirmaBearbeiten")
 
                 Dim n As New frmFirmaBearbeitenName
                 n.Show() : Application.DoEvents()
@@ -204,6 +219,7 @@ Public Class StartTests
                 Assert.Contains("Die Datensicherung wurde erfolgreich erstellt!", boxes.Texts)
                 Assert.True(IO.File.Exists(dir & "IXRERA_Test.BAK"))
                 Assert.NotEqual("Datei nicht vorhanden", f.txtDatum.Text)
+                P1Shot("frmFirmaSichern")
             Finally
                 f.Close() : f.Dispose()
             End Try
@@ -226,6 +242,7 @@ Public Class StartTests
                 Assert.Equal("IXRERA_Test", f.lblDB.Text)
                 Assert.Equal(myServer, f.lblServer.Text)
                 Assert.Matches("^\d+ \([\d.]+%\)$", f.lblAnzahlMitarbeiter.Text)
+                P1Shot("frmInfo")
             Finally
                 f.Close() : f.Dispose()
             End Try

@@ -42,6 +42,20 @@ Namespace Global.SesamFibuSDK
             Return 0
         End Function
 
+        ''' <summary>
+        ''' The address list is not shown: the address given is taken as chosen when the client has
+        ''' it (0), otherwise nothing is chosen (1).
+        ''' </summary>
+        Public Function Browser(ByVal AdressID As String) As Short
+            Return Lesen(AdressID)
+        End Function
+
+        ''' <summary>Information on the address read: 0 is its ID ("" when none was read).</summary>
+        Public Function Info(ByVal Index As Integer) As String
+            If Index <> 0 Then Throw New NotSupportedException("Nur Info(0) (ID) ist in der Sage 50 Nachbildung vorhanden.")
+            Return ID
+        End Function
+
         ''' <summary>Saves the fields over the stored address with this ID; 1 when there is none.</summary>
         Public Function Schreiben() As Short Implements Adresse.Schreiben
             Dim lstSaetze = SageAblage.Lesen(_mandant.Ordner, "Adressen.txt")

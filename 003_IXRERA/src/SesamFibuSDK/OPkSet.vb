@@ -52,6 +52,14 @@ Namespace Global.SesamFibuSDK
             Return 0
         End Function
 
+        ''' <summary>
+        ''' The PK list is not shown: the PK given is taken as chosen when the client has it (0, its
+        ''' fields are then loaded), otherwise nothing is chosen (1).
+        ''' </summary>
+        Public Function Browser(ByVal PkNr As Integer) As Short
+            Return Lesen(PkNr)
+        End Function
+
         ''' <summary>Reads in stored order: 0 the first PK, 3 the next one. 1 when there is none.</summary>
         Public Function LesenRel(ByVal Modus As Integer) As Short
             Dim lstSaetze = SageAblage.Lesen(_mandant.Ordner, "PK.txt")

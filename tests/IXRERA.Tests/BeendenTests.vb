@@ -1,0 +1,115 @@
+Imports Microsoft.Win32
+
+''' <summary>
+''' Jobs that end the program (Application.Exit): each has a class, so a process, of its own (see .ci/run).
+''' </summary>
+Friend Module ProgramEnd
+    ''' <summary>Runs the message loop as the program does, does action from it and gives whether the loop ended (within 20 s).</summary>
+    Function EndsTheProgram(c As Control, action As Action) As Boolean
+        Using stuck As New Timer With {.Interval = 20000}
+            AddHandler stuck.Tick, Sub() Application.ExitThread()
+            stuck.Start()
+            c.BeginInvoke(action)
+            Dim clock = Stopwatch.StartNew()
+            Application.Run(New ApplicationContext())
+            Return clock.ElapsedMilliseconds < 20000
+        End Using
+    End Function
+
+    ''' <summary>The firm as frmFirmaOeffnen leaves it: server keys in the registry and a line in Firmen.txt.</summary>
+    Sub RegisterFirm()
+        With Registry.CurrentUser.CreateSubKey("Software\IXRERA\Server")
+            .SetValue("Name", myServer) : .SetValue("Datenbank", myDB) : .SetValue("SQL", "MSSQL") : .SetValue("PwSave", 0)
+        End With
+        Dim firmen = GetUserDataPath() & "Firmen.txt"
+        IO.File.WriteAllLines(firmen, If(IO.File.Exists(firmen), IO.File.ReadAllLines(firmen), {}).Where(Function(l) Not l.StartsWith(myDB & ";")).Concat({myDB & ";" & myServer & ";MSSQL"}))
+    End Sub
+End Module
+
+''' <summary>M-01, M-02, D-04: the main window opens where it was left; Datei › Beenden saves it, leaves the login list and ends the program.</summary>
+<Collection("Program")>
+Public Class BeendenTests
+    Private ReadOnly session As ProgramSession
+    Public Sub New(s As ProgramSession)
+        session = s
+    End Sub
+
+    <Fact>
+    Public Sub M01_M02_D04_MainWindowRestoresItsPlaceAndBeendenSavesItLeavesTheLoginListAndEndsTheProgram()
+        RegisterFirm()
+        With Registry.CurrentUser.CreateSubKey("Software\IXRERA\Hauptmenu")
+            .SetValue("Left", 30) : .SetValue("Top", 40) : .SetValue("Width", 900) : .SetValue("Height", 650) : .SetValue("WindowState", 2) : .SetValue("KW", 0)
+        End With
+        Assert.True(BenutzerLoginListeEin("IXRERA"))
+        Dim m = session.Main
+        Assert.Equal(New Rectangle(30, 40, 900, 650), m.Bounds)
+        Assert.Equal({"Branevo AG", "admin", "2018 1.084"}, {m.ToolStripStatusLabel1.Text, m.ToolStripStatusLabel2.Text, m.ToolStripStatusLabel4.Text})
+        Assert.StartsWith("KW " & DateToWeek(Today) & " ", m.ToolStripStatusLabel5.Text)
+        m.SetBounds(50, 60, 800, 600)
+        m.mnuInfo.PerformClick() : Application.DoEvents()
+        Using boxes As New MessageBoxes
+            Assert.True(EndsTheProgram(m, Sub() m.mnuBeenden.PerformClick()), "the message loop still runs")
+            Assert.Empty(boxes.Texts)
+        End Using
+        Dim k = Registry.CurrentUser.OpenSubKey("Software\IXRERA\Hauptmenu")
+        Assert.Equal({"2", "50", "60", "800", "600"}, {"WindowState", "Left", "Top", "Width", "Height"}.Select(Function(n) CStr(k.GetValue(n))).ToArray())
+        Assert.Equal("admin", Registry.CurrentUser.OpenSubKey("Software\IXRERA\Server").GetValue("user"))
+        Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mLogin WHERE BenutzerName = 'admin'"))
+        Assert.True(m.IsDisposed)
+        Assert.Empty(Application.OpenForms.Cast(Of Form)())
+    End Sub
+End Class
+
+''' <summary>D-02: Datei › Firma öffnen asks for the login again; the licence refuses it, and its Beenden ends the program.</summary>
+<Collection("Program")>
+Public Class FirmaOeffnenTests
+    Private ReadOnly session As ProgramSession
+    Public Sub New(s As ProgramSession)
+        session = s
+    End Sub
+
+    <Fact>
+    Public Sub D02_FirmaOeffnenRefusesTheReloginAndItsBeendenEndsTheProgram()
+        RegisterFirm()
+        Assert.True(BenutzerLoginListeEin("IXRERA"))
+        Dim m = session.Main, listed As Object = Nothing
+        Using input As New Timer With {.Interval = 200}, boxes As New MessageBoxes
+            AddHandler input.Tick, Sub()
+                                       Dim login = Application.OpenForms.OfType(Of frmLogin)().FirstOrDefault()
+                                       If login Is Nothing OrElse Not login.Visible Then Return
+                                       input.Stop() ' the dialog is modal: the user's input comes from its message loop
+                                       listed = session.Scalar("SELECT COUNT(*) FROM mLogin WHERE BenutzerName = 'admin'")
+                                       login.txtBenutzerName.Text = "admin"
+                                       For Each pw In {"falsch", "admin"}
+                                           login.txtPasswort.Text = pw : ProgramSession.Click(login.btnOK)
+                                       Next
+                                       ProgramSession.Click(login.btnQuit)
+                                   End Sub
+            input.Start()
+            Assert.True(EndsTheProgram(m, Sub() m.mnuFirmaOeffnen.PerformClick()), "the message loop still runs")
+            Assert.Equal(Enumerable.Repeat("Benutzername oder Passwort falsch! Bitte nochmals versuchen.", 2), boxes.Texts)
+        End Using
+        Assert.Equal(0, listed)
+        Assert.True(m.IsDisposed)
+        Assert.Empty(ProgramSession.Errors)
+        Assert.Empty(Application.OpenForms.Cast(Of Form)())
+    End Sub
+End Class
+
+''' <summary>S-03: Beenden on the login screen at start ends the program.</summary>
+<Collection("Program")>
+Public Class LoginBeendenTests
+    Public Sub New(s As ProgramSession)
+    End Sub
+
+    <Fact>
+    Public Sub S03_BeendenOnTheLoginEndsTheProgram()
+        RegisterFirm()
+        gWoher = ""
+        Dim f As New frmLogin
+        f.Show() : Application.DoEvents()
+        Assert.True(EndsTheProgram(f, Sub() ProgramSession.Click(f.btnQuit)), "the message loop still runs")
+        Assert.True(f.IsDisposed)
+        Assert.Empty(ProgramSession.Errors)
+    End Sub
+End Class

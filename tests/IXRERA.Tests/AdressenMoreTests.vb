@@ -52,27 +52,6 @@ Public Class AdressenMoreTests
         tm.Start()
     End Sub
 
-    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-    Private Shared ReadOnly dialogFormType As Type = GetType(CommonDialog).GetNestedType("DialogForm", BindingFlags.NonPublic)
-
-    ''' <summary>Answers the next Open/Save file dialog (Mono's own form) with a file name, or cancels it (Nothing).</summary>
-    Private Shared Sub DateiDialogBeantworten(datei As String)
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType() Is dialogFormType AndAlso x.Visible)
-                                If d Is Nothing Then Exit Sub
-                                tm.Stop() : tm.Dispose()
-                                Dim fd = dialogFormType.GetField("owner", Flags).GetValue(d)
-                                If datei Is Nothing Then
-                                    CType(GetType(FileDialog).GetField("cancelButton", Flags).GetValue(fd), Button).PerformClick()
-                                Else
-                                    CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(fd), ComboBox).Text = datei
-                                    CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(fd), Button).PerformClick()
-                                End If
-                            End Sub
-        tm.Start()
-    End Sub
-
     <Fact>
     Public Sub VCardFuelltNeueAdresse()
         Dim vcf = Path.Combine(session.DataFolder, "q3-muster.vcf")
@@ -82,7 +61,7 @@ Public Class AdressenMoreTests
         Using boxes As New MessageBoxes
             Dim f = Oeffnen()
             ProgramSession.Click(f.UltraButton3)
-            DateiDialogBeantworten(vcf)
+            FileDialogs.Answer(vcf)
             ProgramSession.Click(f.btnvCard)
             ProgramSession.Click(f.btnNeu1)
             Assert.Empty(boxes.Texts)
@@ -105,10 +84,10 @@ Public Class AdressenMoreTests
         Using boxes As New MessageBoxes
             Dim f = Oeffnen()
             ProgramSession.Click(f.UltraButton3)
-            DateiDialogBeantworten(vcf)
+            FileDialogs.Answer(vcf)
             ProgramSession.Click(f.btnvCard)
             Assert.Equal({"vCard konnte nicht gelesen werden!"}, boxes.Texts)
-            DateiDialogBeantworten(Nothing)
+            FileDialogs.Answer(Nothing)
             ProgramSession.Click(f.btnvCard)
             Assert.Equal("", f.txtName.Text)
             ' ST-01g: an empty homepage cannot be opened
@@ -220,19 +199,6 @@ Public Class AdressenMoreTests
         End Using
     End Sub
 
-    ''' <summary>Answers the next InputBox (under Mono a plain modal Form with a TextBox and an OK button) with a text.</summary>
-    Private Shared Sub EingabeBeantworten(text As String)
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType() Is GetType(Form) AndAlso x.Modal AndAlso x.Controls.OfType(Of TextBox)().Any())
-                                If d Is Nothing Then Exit Sub
-                                tm.Stop() : tm.Dispose()
-                                d.Controls.OfType(Of TextBox)().First().Text = text
-                                d.Controls.OfType(Of Button)().First(Function(b) b.DialogResult = DialogResult.OK).PerformClick()
-                            End Sub
-        tm.Start()
-    End Sub
-
     <Fact>
     Public Sub ExcelUndTextdokumentAusVorlageUndDateiOeffnen()
         Dim vorlagen = Path.Combine(dokumente, "Vorlagen"), ordner = Path.Combine(dokumente, "Q3 EXCEL")
@@ -251,12 +217,12 @@ Public Class AdressenMoreTests
             Assert.Equal({Path.Combine(ordner, "Budget.XLSX")}, ShellOpened(Sub() ProgramSession.Click(f.btnExcel)))
             ' a double click on the file in the list opens it
             Waehlen(f, "Budget.XLSX")
-            Assert.Equal({Path.Combine(ordner, "Budget.XLSX")}, ShellOpened(Sub() GetType(Control).GetMethod("OnDoubleClick", Flags).Invoke(f.lv1, {EventArgs.Empty})))
+            Assert.Equal({Path.Combine(ordner, "Budget.XLSX")}, ShellOpened(Sub() GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.lv1, {EventArgs.Empty})))
             ' a text document from Vorlagen\Text.txt under the name typed in; the same name again is refused
-            For i = 1 To 2
-                EingabeBeantworten("Notiz")
+            Using New InputBoxAnswer("Notiz")
+                Assert.Equal({Path.Combine(ordner, "Notiz.txt")}, ShellOpened(Sub() ProgramSession.Click(f.btnText)))
                 ProgramSession.Click(f.btnText)
-            Next
+            End Using
             Assert.Equal("Q3 Textvorlage", File.ReadAllText(Path.Combine(ordner, "Notiz.txt")))
             Assert.Equal({"Datei mit diesem Namen existiert bereits!"}, boxes.Texts)
             Schliessen(f, boxes)

@@ -50,41 +50,9 @@ Public Class ExtrasMoreTests
         End Try
     End Function
 
-    ''' <summary>
-    ''' Answers the program's InputBox (under Mono a plain Form with a TextBox and an OK button) with a text, while a
-    ''' test runs.
-    ''' </summary>
-    Private NotInheritable Class Q4InputBoxAnswer
-        Implements IDisposable
-        Public Asked As Integer
-        Private ReadOnly answer As String
-        Private ReadOnly timer As New Timer With {.Interval = 50}
-
-        Public Sub New(text As String)
-            answer = text
-            AddHandler timer.Tick, AddressOf Tick
-            timer.Start()
-        End Sub
-
-        Private Sub Tick(sender As Object, e As EventArgs)
-            For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType() Is GetType(Form) AndAlso x.Modal).ToList()
-                Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
-                Dim ok = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK)
-                If box Is Nothing OrElse ok Is Nothing Then Continue For
-                box.Text = answer
-                Asked += 1
-                ok.PerformClick()
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            timer.Dispose()
-        End Sub
-    End Class
-
     <Fact>
     Public Sub OutlookExportWritesADistributionListOfTheAddressesWithEMail()
-        Using boxes As New MessageBoxes, input As New Q4InputBoxAnswer("Q4 Verteiler")
+        Using boxes As New MessageBoxes, input As New InputBoxAnswer("Q4 Verteiler")
             Dim f = Q4OutlookForm()
             f.rbExport.Checked = True : f.rbVerteilerliste.Checked = True
             f.cmbVonAdr.Text = "Q4VL1" : f.cmbBisAdr.Text = "Q4VL2"
@@ -132,7 +100,7 @@ Public Class ExtrasMoreTests
     <Fact>
     Public Sub OutlookExportRefusesRangesWithoutEmployeesAddressesOrEntries()
         Dim tasks = Q4StoreItems("Tasks").Count + Q4StoreItems("Calendar").Count
-        Using boxes As New MessageBoxes, input As New Q4InputBoxAnswer("Q4 Leer")
+        Using boxes As New MessageBoxes, input As New InputBoxAnswer("Q4 Leer")
             boxes.Answer = DialogResult.OK
             Dim f = Q4OutlookForm()
             f.rbExport.Checked = True : f.rbAufgaben.Checked = True

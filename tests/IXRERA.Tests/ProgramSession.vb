@@ -182,3 +182,74 @@ Public Module ShellRecorder
         End Try
     End Function
 End Module
+
+''' <summary>
+''' Test helper: answers the next file dialog (Mono's own form) with a file name, as the user picks a file, or cancels it (Nothing).
+''' The dialog shows the temp folder, whose pictures Mono previews on a thread of its own; closing the dialog while that
+''' thread waits on the window hangs or fails, so the thread is stopped first (from another thread, as it waits for this
+''' one) and what it still sends is shown before the file is chosen.
+''' </summary>
+Public Module FileDialogs
+    Public Sub Answer(datei As String)
+        Dim flags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim dialogForm = GetType(CommonDialog).GetNestedType("DialogForm", flags)
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType() Is dialogForm AndAlso x.Visible)
+                                If d Is Nothing Then Exit Sub
+                                Dim fd = dialogForm.GetField("owner", flags).GetValue(d)
+                                Dim view = GetType(FileDialog).GetField("mwfFileView", flags).GetValue(fd)
+                                Dim previews = view.GetType().GetField("thumbCreator", flags)
+                                If previews.GetValue(view) Is Nothing Then Exit Sub ' the folder is not listed yet
+                                tm.Stop() : tm.Dispose()
+                                Dim quiet = Now
+                                Do While previews.GetValue(view) IsNot Nothing OrElse Now < quiet
+                                    If previews.GetValue(view) IsNot Nothing Then
+                                        Dim stopping = Threading.Tasks.Task.Run(Sub() view.GetType().GetMethod("StopThumbnailCreation", flags).Invoke(view, Nothing))
+                                        Do Until stopping.IsCompleted : Application.DoEvents() : Threading.Thread.Sleep(10) : Loop
+                                        quiet = Now.AddMilliseconds(300)
+                                    End If
+                                    Application.DoEvents() : Threading.Thread.Sleep(10)
+                                Loop
+                                If datei Is Nothing Then
+                                    CType(GetType(FileDialog).GetField("cancelButton", flags).GetValue(fd), Button).PerformClick()
+                                Else
+                                    CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fd), ComboBox).Text = datei
+                                    CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fd), Button).PerformClick()
+                                End If
+                            End Sub
+        tm.Start()
+    End Sub
+End Module
+
+''' <summary>
+''' Test helper: answers the program's InputBox (under Mono a plain Form with a TextBox and an OK button) with a text,
+''' while a test runs.
+''' </summary>
+Public NotInheritable Class InputBoxAnswer
+    Implements IDisposable
+    Public Asked As Integer
+    Private ReadOnly answer As String
+    Private ReadOnly timer As New Timer With {.Interval = 50}
+
+    Public Sub New(text As String)
+        answer = text
+        AddHandler timer.Tick, AddressOf Tick
+        timer.Start()
+    End Sub
+
+    Private Sub Tick(sender As Object, e As EventArgs)
+        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType() Is GetType(Form) AndAlso x.Modal).ToList()
+            Dim box = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+            Dim ok = f.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK)
+            If box Is Nothing OrElse ok Is Nothing Then Continue For
+            box.Text = answer
+            Asked += 1
+            ok.PerformClick()
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        timer.Dispose()
+    End Sub
+End Class

@@ -354,37 +354,6 @@ Public Class RapporteMoreTests
         End Using
     End Sub
 
-    ' Answers the next file dialog (Mono's own form) with a file name, as the user picks a file. The dialog shows the
-    ' temp folder, whose pictures Mono previews on a thread of its own; closing the dialog while that thread waits on
-    ' the window hangs or fails, so the thread is stopped first (from another thread, as it waits for this one) and
-    ' what it still sends is shown before the file is chosen.
-    Private Shared Sub Q1FileDialog(datei As String)
-        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        Dim dialogForm = GetType(CommonDialog).GetNestedType("DialogForm", flags)
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim d = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType() Is dialogForm AndAlso x.Visible)
-                                If d Is Nothing Then Exit Sub
-                                Dim fd = dialogForm.GetField("owner", flags).GetValue(d)
-                                Dim view = GetType(FileDialog).GetField("mwfFileView", flags).GetValue(fd)
-                                Dim previews = view.GetType().GetField("thumbCreator", flags)
-                                If previews.GetValue(view) Is Nothing Then Exit Sub ' the folder is not listed yet
-                                tm.Stop() : tm.Dispose()
-                                Dim quiet = Now
-                                Do While previews.GetValue(view) IsNot Nothing OrElse Now < quiet
-                                    If previews.GetValue(view) IsNot Nothing Then
-                                        Dim stopping = Threading.Tasks.Task.Run(Sub() view.GetType().GetMethod("StopThumbnailCreation", flags).Invoke(view, Nothing))
-                                        Do Until stopping.IsCompleted : Application.DoEvents() : Threading.Thread.Sleep(10) : Loop
-                                        quiet = Now.AddMilliseconds(300)
-                                    End If
-                                    Application.DoEvents() : Threading.Thread.Sleep(10)
-                                Loop
-                                CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fd), ComboBox).Text = datei
-                                CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fd), Button).PerformClick()
-                            End Sub
-        tm.Start()
-    End Sub
-
     Private Shared Function Q1Pdf(name As String, seiten As Integer) As String
         Dim datei = Path.Combine(Path.GetTempPath(), name)
         Using d As New PdfSharp.Pdf.PdfDocument()
@@ -411,13 +380,13 @@ Public Class RapporteMoreTests
                 Q1SelectRow(f.DataGridPendenzenMit, "Q1 Pendenz Anhang")
                 ProgramSession.Click(f.btnAnhang)
                 Assert.Equal("Kein Anhang zur Pendenz " & id & " vorhanden!", boxes.Texts.Last())
-                Q1FileDialog(pdf)
+                FileDialogs.Answer(pdf)
                 Assert.Equal({pdf}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu)))
                 Assert.Equal(Path.GetFileName(pdf), AnhangDatenLesen(id, "P").Split(";"c)(0))
                 Dim opened = ShellOpened(Sub() ProgramSession.Click(f.btnAnhang))
                 Assert.Equal({Path.Combine(Q1UserTemp, Path.GetFileName(pdf))}, opened)
                 Assert.Equal(File.ReadAllBytes(pdf), File.ReadAllBytes(opened(0)))
-                Q1FileDialog(Q1Pdf("q1-anhang2-" & id & ".pdf", 2))
+                FileDialogs.Answer(Q1Pdf("q1-anhang2-" & id & ".pdf", 2))
                 Assert.Equal({Path.Combine(Q1UserTemp, "Pendenz_" & id & ".pdf")}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu)))
                 Assert.Equal("Pendenz_" & id & ".pdf", AnhangDatenLesen(id, "P").Split(";"c)(0))
                 Using merged = PdfSharp.Pdf.IO.PdfReader.Open(Path.Combine(Q1UserTemp, "Pendenz_" & id & ".pdf"), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
@@ -441,7 +410,7 @@ Public Class RapporteMoreTests
                 Q1Type(f.cmbKurzzeichen, "Q1A", f.uneRapNr)
                 Q1Type(f.uneRapNr, 31, f.dtpRapDat)
                 Q1SelectRow(Q1Field(Of Infragistics.Win.UltraWinGrid.UltraGrid)(f, "DataGridRapport"), "Q1 Beleg")
-                Q1FileDialog(pdf)
+                FileDialogs.Answer(pdf)
                 Assert.Equal({pdf}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu)))
                 Assert.Equal({Path.Combine(Q1UserTemp, Path.GetFileName(pdf))}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhang)))
                 Assert.Empty(boxes.Texts)

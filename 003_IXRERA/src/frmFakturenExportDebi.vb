@@ -55,20 +55,25 @@ Public Class frmFakturenExportDebi
 
     ''' <summary>Not yet transferred invoices (types 1 and 2) of unlocked projects; "0" when none.</summary>
     Private Sub PopulateFakNr()
-        Dim dt As DataTable = frmRapLstAnp.Tabelle("SELECT DISTINCT mRechnung.FakturenNummer FROM mProjekte INNER JOIN mRechnung ON mProjekte.ProjekteId = mRechnung.ProjekteId " &
-            "WHERE mProjekte.FirmaId = @FirmaId AND mProjekte.Gesperrt = '0' AND (mRechnung.FakturenArt = '1' OR mRechnung.FakturenArt = '2') AND mRechnung.BuchungFibu = '0' ORDER BY mRechnung.FakturenNummer ASC", "@FirmaId", gFirma)
-        cmbVonFakNr.Items.Clear()
-        cmbBisFakNr.Items.Clear()
+        FakNrFuellen(cmbVonFakNr, cmbBisFakNr, "SELECT DISTINCT mRechnung.FakturenNummer FROM mProjekte INNER JOIN mRechnung ON mProjekte.ProjekteId = mRechnung.ProjekteId " &
+            "WHERE mProjekte.FirmaId = @FirmaId AND mProjekte.Gesperrt = '0' AND (mRechnung.FakturenArt = '1' OR mRechnung.FakturenArt = '2') AND mRechnung.BuchungFibu = '0' ORDER BY mRechnung.FakturenNummer ASC")
+    End Sub
+
+    ''' <summary>Fills the range boxes with the invoice numbers the query gives for the firm (first to last); "0" when none.</summary>
+    Friend Shared Sub FakNrFuellen(cmbVon As Infragistics.Win.UltraWinEditors.UltraComboEditor, cmbBis As Infragistics.Win.UltraWinEditors.UltraComboEditor, sql As String)
+        Dim dt As DataTable = frmRapLstAnp.Tabelle(sql, "@FirmaId", gFirma)
+        cmbVon.Items.Clear()
+        cmbBis.Items.Clear()
         For Each dr As DataRow In dt.Rows
-            cmbVonFakNr.Items.Add(CStr(dr(0)))
-            cmbBisFakNr.Items.Add(CStr(dr(0)))
+            cmbVon.Items.Add(CStr(dr(0)))
+            cmbBis.Items.Add(CStr(dr(0)))
         Next
-        If cmbVonFakNr.Items.Count = 0 Then
-            cmbVonFakNr.Items.Add("0")
-            cmbBisFakNr.Items.Add("0")
+        If cmbVon.Items.Count = 0 Then
+            cmbVon.Items.Add("0")
+            cmbBis.Items.Add("0")
         End If
-        cmbVonFakNr.SelectedIndex = 0
-        cmbBisFakNr.SelectedIndex = cmbBisFakNr.Items.Count - 1
+        cmbVon.SelectedIndex = 0
+        cmbBis.SelectedIndex = cmbBis.Items.Count - 1
     End Sub
 
     Private Sub cmbFakNr_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbVonFakNr.SelectionChanged, cmbBisFakNr.SelectionChanged

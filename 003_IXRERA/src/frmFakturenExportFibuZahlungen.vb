@@ -58,20 +58,8 @@ Public Class frmFakturenExportFibuZahlungen
 
     ''' <summary>Invoice numbers with payments or credit notes not yet in the ledger; "0" when none.</summary>
     Private Sub PopulateFakNr()
-        Dim dt As DataTable = frmRapLstAnp.Tabelle("SELECT DISTINCT mRechnung.FakturenNummer FROM mProjekte INNER JOIN mRechnung ON mProjekte.ProjekteId = mRechnung.ProjekteId " &
-            "WHERE mProjekte.FirmaId = @FirmaId AND " & strOffen & " ORDER BY mRechnung.FakturenNummer ASC", "@FirmaId", gFirma)
-        cmbVonFakNr.Items.Clear()
-        cmbBisFakNr.Items.Clear()
-        For Each dr As DataRow In dt.Rows
-            cmbVonFakNr.Items.Add(CStr(dr(0)))
-            cmbBisFakNr.Items.Add(CStr(dr(0)))
-        Next
-        If cmbVonFakNr.Items.Count = 0 Then
-            cmbVonFakNr.Items.Add("0")
-            cmbBisFakNr.Items.Add("0")
-        End If
-        cmbVonFakNr.SelectedIndex = 0
-        cmbBisFakNr.SelectedIndex = cmbBisFakNr.Items.Count - 1
+        frmFakturenExportDebi.FakNrFuellen(cmbVonFakNr, cmbBisFakNr, "SELECT DISTINCT mRechnung.FakturenNummer FROM mProjekte INNER JOIN mRechnung ON mProjekte.ProjekteId = mRechnung.ProjekteId " &
+            "WHERE mProjekte.FirmaId = @FirmaId AND " & strOffen & " ORDER BY mRechnung.FakturenNummer ASC")
     End Sub
 
     Private Sub cmbFakNr_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbVonFakNr.SelectionChanged, cmbBisFakNr.SelectionChanged

@@ -69,21 +69,32 @@ Public Class FakturenDokumentTests
     End Sub
 
     <Fact>
-    Public Sub F03_AnhangWirdMitBelegZusammengefuegtUndGeoeffnet()
+    Public Sub F03_AnhangEinlesenErsetzenAnfuegenUndAnsehen()
+        Dim nr = R1Faktura("R1-ANH", 1, 100)
         Directory.CreateDirectory(ordner)
         Dim a = R1Pdf(ordner & "a.pdf", 2), b = R1Pdf(ordner & "b.pdf", 1)
-        Dim nr = 7100 + New Random().Next(800)
-        Assert.True(SqlBlobWrite(a, nr, b, "F"))           ' "Anhang einlesen" with a chosen file appended to the stored one
+        Dim div = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Branevo AG", "IXRERA", "Temp", "Div_RE_" & nr & ".pdf")
         Using m As New MessageBoxes
             Dim f = R1Bearbeiten(nr)
+            FileDialogs.Answer(b)                             ' "Anhang einlesen": stored for the invoice and opened
+            Dim eingelesen = ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu))
+            Assert.Equal("b.pdf", session.Scalar("SELECT DateiName FROM mAnhang WHERE FakturenNummer = @p0", nr))
+            FileDialogs.Answer(a)                             ' replaces b
+            Dim ersetzt = ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu))
+            m.AnswerFor = Function(t) If(t.StartsWith("Soll dieser Anhang an"), DialogResult.Yes, DialogResult.No)
+            FileDialogs.Answer(b)                             ' appended to the stored a
+            Dim angefuegt = ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu))
             Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnAnhang))   ' "Anhang ansehen"
             R1Schliessen()
-            Assert.Empty(m.Texts)
-            Assert.Equal({Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Branevo AG", "IXRERA", "Temp", "Div_RE_" & nr & ".pdf")}, geoeffnet)
-            Using d = PdfSharp.Pdf.IO.PdfReader.Open(geoeffnet(0), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+            Assert.Equal({"Als Anhang wurde die Datei b.pdf eingelesen." & vbCr & "Soll dieser Anhang ersetzt werden?",
+                          "Als Anhang wurde die Datei a.pdf eingelesen." & vbCr & "Soll dieser Anhang ersetzt werden?",
+                          "Soll dieser Anhang an die Datei a.pdf angefügt werden?" & vbCr & "Bitte beachten, dass nur PDF-Dateien zusammengefügt werden können."}, m.Texts)
+            Assert.Equal({b, a, div, div}, eingelesen.Concat(ersetzt).Concat(angefuegt).Concat(geoeffnet))
+            Using d = PdfSharp.Pdf.IO.PdfReader.Open(div, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
                 Assert.Equal(3, d.PageCount)
             End Using
         End Using
+        Assert.Equal("Div_RE_" & nr & ".pdf", session.Scalar("SELECT a.DateiName FROM mAnhang a INNER JOIN mAnhangDaten d ON d.AnhangDatenId = a.AnhangDatenId WHERE a.FakturenNummer = @p0", nr))
     End Sub
 
     <Fact>
@@ -92,11 +103,13 @@ Public Class FakturenDokumentTests
         session.Scalar("UPDATE mAdressen SET EMail1 = 'kunde@r1.test' WHERE Suchschluessel = 'R1-MAIL'")
         Dim fak = ordner & "R1-MAIL" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar
         Directory.CreateDirectory(fak)
-        R1Pdf(fak & "RE" & nr & ".PDF", 1)
+        Dim rechnung = R1Pdf(fak & "RE" & nr & ".PDF", 1), beilage = R1Pdf(ordner & "Beilage.pdf", 2)
+        R1Pdf(fak & "PDF" & nr & "ES.PDF", 1)                ' the payment slip, found as the second attachment
         Dim server As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         server.Start()
         Dim post As New Text.StringBuilder
         Dim empfang = Threading.Tasks.Task.Run(Sub() R1Smtp(server, post))
+        Dim anhang2 = ""
         Using m As New MessageBoxes
             Dim f = R1Bearbeiten(nr)
             Using t = R1Modal(Of frmEMail)(Sub(d)
@@ -104,7 +117,11 @@ Public Class FakturenDokumentTests
                                                d.txtTo.Text = ""
                                                ProgramSession.Click(d.btnOK)
                                                d.txtTo.Text = an
+                                               anhang2 = d.txtAnhang2.Text
+                                               FileDialogs.Answer(beilage)                 ' "Anhang 2 wählen" puts another file in the slip's place
+                                               ProgramSession.Click(d.btnAnhang2)
                                                d.txtFrom.Text = "buero@r1.test" : d.txtBetreff.Text = "Rechnung " & nr : d.txtMessage.Text = "Anbei die Rechnung."
+                                               d.uceEinstellungen.Checked = True
                                                d.txtHost.Text = "127.0.0.1" : d.txtPort.Text = CStr(CType(server.LocalEndpoint, Net.IPEndPoint).Port)
                                                d.txtEnableSsl.Text = "false" : d.txtUseDefaultCredentials.Text = "false"
                                                ProgramSession.Click(d.btnOK)
@@ -116,9 +133,15 @@ Public Class FakturenDokumentTests
         End Using
         Assert.True(empfang.Wait(5000))
         server.Stop()
-        Assert.Contains("RCPT TO:<kunde@r1.test>", post.ToString())
-        Assert.Contains("Rechnung " & nr, post.ToString())
-        Assert.Contains("RE" & nr & ".PDF", post.ToString())
+        Assert.EndsWith("Fakturen\PDF" & nr & "ES.PDF", anhang2)
+        Dim text = post.ToString()
+        Assert.Contains("RCPT TO:<kunde@r1.test>", text)
+        Assert.Contains("Rechnung " & nr, text)
+        ' the invoice PDF and the chosen file travel whole (base64) as attachments
+        Dim inhalt = text.Replace(vbCr, "").Replace(vbLf, "")
+        Assert.Contains("RE" & nr & ".PDF", text)
+        Assert.Contains(Convert.ToBase64String(File.ReadAllBytes(rechnung)), inhalt)
+        Assert.Contains(Convert.ToBase64String(File.ReadAllBytes(beilage)), inhalt)
     End Sub
 
     <Fact>

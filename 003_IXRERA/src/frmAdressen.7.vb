@@ -338,6 +338,7 @@ Partial Public Class frmAdressen
 
         System.Windows.Forms.Cursor.Current = Cursors.AppStarting
         Dim fAdrWahl As New frmAdressenWahl
+        Dim intRow As Integer = gIntRow ' the picker and the address form its Neu opens move this form's row
         fAdrWahl.TopMost = True
         System.Windows.Forms.Cursor.Current = Cursors.Default
         ' The chosen id is taken only on OK. Cancel leaves intUnterId and the label unchanged.
@@ -348,6 +349,7 @@ Partial Public Class frmAdressen
         End If
 
         fAdrWahl.Dispose()
+        gIntRow = intRow
 
     End Sub
 

@@ -435,7 +435,7 @@ Partial Public Class frmMitarbeiter
                 .strGJahr = strGJahr
                 .intMitarbeiterId = intMitarbeiterId
                 .DatenLesen()
-                ToolStripStatusLabel1.Text = "Ändern"
+                .ToolStripStatusLabel1.Text = "Ändern"
 
                 Cursor.Current = Cursors.Default
                 If .ShowDialog(Me) = DialogResult.OK Then   'DlgResult wird auf 'OK' gesetzt

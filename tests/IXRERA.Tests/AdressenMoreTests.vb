@@ -58,13 +58,22 @@ Public Class AdressenMoreTests
         File.WriteAllText(vcf, String.Join(vbCrLf, {"BEGIN:VCARD", "VERSION:2.1", "FN:Hanna Qdrei", "N:Qdrei;Hanna", "TITLE:Architektin",
             "TEL;WORK;VOICE:044 111 22 33", "TEL;WORK;FAX:044 111 22 34", "ADR;WORK:;;Seestrasse 5;Küsnacht;;8700;Schweiz",
             "URL;WORK:http://www.qdrei.ch", "END:VCARD", ""}))
+        Dim leer = Path.Combine(session.DataFolder, "q3-leer.vcf")
+        File.WriteAllText(leer, "")
         Using boxes As New MessageBoxes
             Dim f = Oeffnen()
             ProgramSession.Click(f.UltraButton3)
+            ' an empty card is refused, a cancelled dialog fills nothing
+            FileDialogs.Answer(leer)
+            ProgramSession.Click(f.btnvCard)
+            FileDialogs.Answer(Nothing)
+            ProgramSession.Click(f.btnvCard)
+            Assert.Equal("", f.txtName.Text)
+            Assert.Equal({"vCard konnte nicht gelesen werden!"}, boxes.Texts)
             FileDialogs.Answer(vcf)
             ProgramSession.Click(f.btnvCard)
             ProgramSession.Click(f.btnNeu1)
-            Assert.Empty(boxes.Texts)
+            Assert.Single(boxes.Texts)
             Using c As New SqlConnection(myConnectionString), cmd As New SqlCommand("SELECT Name, VorName, Strasse, PLZ, Ort, Tel1B, Tel1, Tel2B, Tel2, Homepage, Zusatz1 FROM mAdressen WHERE Suchschluessel = 'QDREI HANNA'", c)
                 c.Open()
                 Using r = cmd.ExecuteReader()
@@ -77,25 +86,6 @@ Public Class AdressenMoreTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub LeereVCardUndLeereHomepageWerdenAbgelehnt()
-        Dim vcf = Path.Combine(session.DataFolder, "q3-leer.vcf")
-        File.WriteAllText(vcf, "")
-        Using boxes As New MessageBoxes
-            Dim f = Oeffnen()
-            ProgramSession.Click(f.UltraButton3)
-            FileDialogs.Answer(vcf)
-            ProgramSession.Click(f.btnvCard)
-            Assert.Equal({"vCard konnte nicht gelesen werden!"}, boxes.Texts)
-            FileDialogs.Answer(Nothing)
-            ProgramSession.Click(f.btnvCard)
-            Assert.Equal("", f.txtName.Text)
-            ' ST-01g: an empty homepage cannot be opened
-            ProgramSession.Click(f.btnHomepage)
-            Assert.Equal("Bitte geben Sie eine korrekte Hompepage ein!", boxes.Texts.Last())
-            Schliessen(f, boxes)
-        End Using
-    End Sub
     ''' <summary>Writes a .docx with the given title; each text is a page.</summary>
     Private Shared Sub Docx(datei As String, titel As String, ParamArray seiten As String())
         Using doc = WordprocessingDocument.Create(datei, DocumentFormat.OpenXml.WordprocessingDocumentType.Document)
@@ -188,13 +178,17 @@ Public Class AdressenMoreTests
         Using boxes As New MessageBoxes
             Dim f = Oeffnen()
             ProgramSession.Click(f.UltraButton3)
+            ' empty ones cannot be opened
+            ProgramSession.Click(f.btnEmail1)
+            ProgramSession.Click(f.btnHomepage)
+            Assert.Equal({"Bitte geben Sie eine korrekte E-Mail-Adresse ein!", "Bitte geben Sie eine korrekte Hompepage ein!"}, boxes.Texts)
             f.txtEmail3.Text = " info@q3.ch " : f.txtHomepage.Text = "www.q3.ch"
             Dim geoeffnet = ShellOpened(Sub()
                                             ProgramSession.Click(f.btnEmail3)
                                             ProgramSession.Click(f.btnHomepage)
                                         End Sub, 2)
             Assert.Equal({"http://www.q3.ch", "mailto:info@q3.ch"}, geoeffnet.OrderBy(Function(x) x))
-            Assert.Empty(boxes.Texts)
+            Assert.Equal(2, boxes.Texts.Count)
             Schliessen(f, boxes)
         End Using
     End Sub

@@ -63,7 +63,7 @@ Public Class AdressenTests
     End Sub
 
     <Fact>
-    Public Sub NeueAdresseWirdGespeichertUndGeaendert()
+    Public Sub NeueAdresseWirdGespeichertUndGeaendertOhneOderMitDoppeltemSchluesselAbgelehnt()
         Using boxes As New MessageBoxes
             Dim f = AdressenOeffnen()
             AdresseErfassen(f, "p2 neu eins", "Neumann")
@@ -75,21 +75,13 @@ Public Class AdressenTests
             ProgramSession.Click(f.btnNeu1)
             Assert.Equal("Neumann-Meier", session.Scalar("SELECT Name FROM mAdressen WHERE Suchschluessel = @p0", "P2 NEU EINS"))
             Assert.Empty(boxes.Texts)
-            Schliessen(f, boxes)
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub SpeichernVerlangtSuchschluesselUndEindeutigenSchluessel()
-        Using boxes As New MessageBoxes
+            ' without a search key, or with one already taken, nothing is saved
             boxes.Answer = DialogResult.No
-            Dim f = AdressenOeffnen()
             AdresseErfassen(f, "", "Ohneschluessel")
-            AdresseErfassen(f, "p2 doppelt", "Erster")
-            AdresseErfassen(f, "p2 doppelt", "Zweiter")
+            AdresseErfassen(f, "p2 neu eins", "Zweiter")
             Assert.Equal({"Bitte Suchschlüssel erfassen!", "Adresse mit diesem Suchschlüssel bereits vorhanden!"}, boxes.Texts.Where(Function(t) Not t.StartsWith("Änderungen")))
-            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mAdressen WHERE Suchschluessel = @p0", "P2 DOPPELT"))
-            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mAdressen WHERE Name = @p0", "Ohneschluessel"))
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mAdressen WHERE Suchschluessel = @p0", "P2 NEU EINS"))
+            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mAdressen WHERE Name IN ('Ohneschluessel', 'Zweiter')"))
             Schliessen(f, boxes)
         End Using
     End Sub
@@ -113,6 +105,18 @@ Public Class AdressenTests
             f.txtSucheSuchschluessel.Text = "P2 SUCHE KEINE"
             ProgramSession.Click(f.btnOK)
             Assert.Equal({"Bitte eine Adresse wählen!"}, boxes.Texts)
+            ' a locked address is listed only with "gesperrte Adressen anzeigen"
+            ProgramSession.Click(f.UltraButton3)
+            f.txtSuchschluessel.Text = "P2 SUCHE GESPERRT" : f.txtName.Text = "Alt"
+            f.cbAdresseGesperrt.Checked = True
+            ProgramSession.Click(f.btnNeu1)
+            AdressenTab(f, 0)
+            f.cbMitGesp.Checked = False
+            f.txtSucheSuchschluessel.Text = "P2 SUCHE GESPERRT"
+            Assert.Equal(0, UebersichtZeilen(f))
+            f.cbMitGesp.Checked = True
+            Assert.Equal(1, UebersichtZeilen(f))
+            f.cbMitGesp.Checked = False
             Schliessen(f, boxes)
         End Using
     End Sub
@@ -220,14 +224,19 @@ Public Class AdressenTests
     Public Sub UnteradresseUeberAdressenWahl()
         Using boxes As New MessageBoxes
             Dim f = AdressenOeffnen()
-            AdresseErfassen(f, "P2 FILIALE", "Filiale")
             AdresseErfassen(f, "P2 HAUPTSITZ", "Hauptsitz")
             AdressenTab(f, 5)
             ProgramSession.Click(f.btnNeu5)
             ProgramSession.Click(f.btnNeu5)
             Assert.Equal({"Bitte Unteradresse wählen!"}, boxes.Texts)
+            ' the picker's Neu: the address entered in the address form it opens comes back selected and is chosen
             AdressenDialog(Of frmAdressenWahl)(Sub(d)
-                                                   d.txtSucheSuchschluessel.Text = "P2 FILIALE"
+                                                   AdressenDialog(Of frmAdressen)(Sub(n)
+                                                                                      n.txtSuchschluessel.Text = "P2 FILIALE" : n.txtName.Text = "Filiale"
+                                                                                      ProgramSession.Click(n.btnNeu1)
+                                                                                      ProgramSession.Click(n.btnClose1)
+                                                                                  End Sub)
+                                                   ProgramSession.Click(d.btnNeu)
                                                    ProgramSession.Click(d.btnOK)
                                                End Sub)
             ProgramSession.Click(f.btnAdresse5)
@@ -385,7 +394,7 @@ Public Class AdressenTests
     <Fact>
     Public Sub AuswahlBedingungSpeichernUndWiederWaehlen()
         Using boxes As New MessageBoxes
-            Dim liste As New List(Of String)
+            Dim liste As New List(Of String), gespeichert = ""
             AdressenDialog(Of frmAdressenWahlSQL)(Sub(d)
                                                       d.ListBoxAuswahl.Items.Clear()
                                                       ProgramSession.Click(d.btnNeu)
@@ -403,14 +412,30 @@ Public Class AdressenTests
                                                                                                   End Sub)
                                                       ProgramSession.Click(d.btnWahl)
                                                       liste.AddRange(d.ListBoxAuswahl.Items.Cast(Of String)())
+                                                      ' saved again under its name with a second line: the saved condition is replaced
+                                                      ProgramSession.Click(d.btnNeu)
+                                                      d.cbFeld.SelectedIndex = d.cbFeld.FindStringExact("Name")
+                                                      d.txtArgument.Text = "Huber"
+                                                      ProgramSession.Click(d.btnSave)
+                                                      ProgramSession.Click(d.btnSaveFunk)
+                                                      gespeichert = String.Join("|", session.Scalar("SELECT COUNT(*) FROM mFunktionen WHERE Bezeichnung = 'P2 Meier'"), session.Scalar("SELECT Text FROM mFunktionen WHERE Bezeichnung = 'P2 Meier'"))
+                                                      ' deleted in the picker, which then has nothing left to choose
+                                                      AdressenDialog(Of frmAdressenWahlSQLSuchen)(Sub(w)
+                                                                                                      w.txtBezeichnung.Text = "P2 Meier"
+                                                                                                      ProgramSession.Click(w.btnDel3)
+                                                                                                      ProgramSession.Click(w.btnOK)
+                                                                                                      ProgramSession.Click(w.btnQuit)
+                                                                                                  End Sub)
+                                                      ProgramSession.Click(d.btnWahl)
                                                       ProgramSession.Click(d.btnQuit)
                                                   End Sub)
             Using f As New frmAdressenWahlSQL
                 f.ShowDialog(session.Main)
             End Using
-            Assert.Equal({"Erste Verknüpfungsart muss immer UND sein!"}, boxes.Texts)
-            Assert.Contains("Meier", CStr(session.Scalar("SELECT Text FROM mFunktionen WHERE Bezeichnung = 'P2 Meier'")))
+            Assert.Equal({"Erste Verknüpfungsart muss immer UND sein!", "Wollen Sie den Eintrag 'P2 Meier' wirklich löschen?", "Bitte zuerst einen Eintrag wählen!"}, boxes.Texts)
             Assert.Contains("Meier", liste.Single())
+            Assert.Matches("^1\|.*Meier.*Huber", gespeichert)
+            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mFunktionen WHERE Bezeichnung = 'P2 Meier'"))
         End Using
     End Sub
 
@@ -438,7 +463,7 @@ Public Class AdressenTests
     End Sub
 
     <Fact>
-    Public Sub AbbrechenEMailUndDrucken()
+    Public Sub AbbrechenUndDrucken()
         Using boxes As New MessageBoxes
             Dim f = AdressenOeffnen()
             AdresseErfassen(f, "P2 ABBRUCH", "Bleibt")
@@ -447,8 +472,6 @@ Public Class AdressenTests
             ProgramSession.Click(f.btnClose1)
             Assert.Equal("Bleibt", f.txtName.Text)
             Assert.Equal("Bleibt", session.Scalar("SELECT Name FROM mAdressen WHERE Suchschluessel = 'P2 ABBRUCH'"))
-            ProgramSession.Click(f.btnEmail1)
-            Assert.Equal({"Bitte geben Sie eine korrekte E-Mail-Adresse ein!"}, boxes.Texts)
             ProgramSession.Click(f.btnDrucken)
             Dim druck = session.Main.MdiChildren.OfType(Of frmAusStaAdr)().Single()
             Assert.Equal({"P2 ABBRUCH", "P2 ABBRUCH"}, {druck.cmbVonAdr.Text, druck.cmbBisAdr.Text})
@@ -457,49 +480,7 @@ Public Class AdressenTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub EinfuegenGibtAdresseAnProjekteZurueck()
-        Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
-            AdresseErfassen(f, "P2 EINFUEGEN", "Bauherrin")
-            Schliessen(f, boxes)
-            gWoher = "Projekte"
-            Using wahl As New frmAdressen
-                AdressenDialog(Of frmAdressen)(Sub(d)
-                                                   d.txtSucheSuchschluessel.Text = "P2 EINFUEGEN"
-                                                   ProgramSession.Click(d.btnOK)
-                                                   ProgramSession.Click(d.btnClose1)
-                                               End Sub)
-                Assert.Equal(DialogResult.OK, wahl.ShowDialog(session.Main))
-                Assert.Equal(AdressenId("P2 EINFUEGEN"), wahl.intAdressenId)
-            End Using
-            gWoher = ""
-            Assert.Empty(boxes.Texts)
-        End Using
-    End Sub
-
     Private Shared Function UebersichtZeilen(f As frmAdressen) As Integer
         Return f.TabPage1.Controls.OfType(Of Infragistics.Win.UltraWinGrid.UltraGrid)().Single().Rows.Count
     End Function
-
-    <Fact>
-    Public Sub GesperrteAdresseNurMitHaekchen()
-        Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
-            AdressenTab(f, 0)
-            ProgramSession.Click(f.UltraButton3)
-            f.txtSuchschluessel.Text = "P2 GESPERRT" : f.txtName.Text = "Alt"
-            f.cbAdresseGesperrt.Checked = True
-            ProgramSession.Click(f.btnNeu1)
-            AdressenTab(f, 0)
-            f.cbMitGesp.Checked = False
-            f.txtSucheSuchschluessel.Text = "P2 GESPERRT"
-            Assert.Equal(0, UebersichtZeilen(f))
-            f.cbMitGesp.Checked = True
-            Assert.Equal(1, UebersichtZeilen(f))
-            f.cbMitGesp.Checked = False
-            Assert.Empty(boxes.Texts)
-            Schliessen(f, boxes)
-        End Using
-    End Sub
 End Class

@@ -320,6 +320,24 @@ Public Class StammdatenTests
             Assert.Equal("2026", jahr)
             Assert.Equal(25.0, CDbl(ferienVJ))
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mMitarbeiterSollIst WHERE MitarbeiterId=@p0 AND GJahr='2026'", id))
+            ' Ändern: 2025 gets 30 days of holiday; a blank year and the year of the other row are refused first. Löschen: 2026
+            Dim si = CType(GetType(frmMitarbeiter).GetField("DataGridSollIst", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), DataGridView)
+            Dim siZeile = Sub(j As String) si.CurrentCell = si.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = j).Cells(1)
+            Dim status = ""
+            siZeile("2025")
+            Using P3OnDialog(Of frmMitarbeiterSollIst)(Sub(d)
+                                                           status = d.ToolStripStatusLabel1.Text : d.uneFerien.Value = 30
+                                                           For Each j In {"", "2026", "2025"}
+                                                               d.txtGJahr.Text = j : ProgramSession.Click(d.btnSpeichern)
+                                                           Next
+                                                       End Sub)
+                ProgramSession.Click(f.btnChangeSI)
+            End Using
+            Assert.Equal("Ändern", status)
+            Assert.Equal(30.0, CDbl(session.Scalar("SELECT Ferien FROM mMitarbeiterSollIst WHERE MitarbeiterId=@p0 AND GJahr='2025'", id)))
+            siZeile("2026") : ProgramSession.Click(f.btnDeleteSI)
+            Assert.Equal({"2025"}, si.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)))
+            Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mMitarbeiterSollIst WHERE MitarbeiterId=@p0 AND GJahr='2026'", id))
             ' the codes: a copy under its own code, changed, then deleted; the code in use is kept
             P3Tab(f.TabControl1, 2)
             Dim grid = CType(GetType(frmMitarbeiter).GetField("DataGridSollZeit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), DataGridView)
@@ -341,7 +359,7 @@ Public Class StammdatenTests
                 zeile(c) : ProgramSession.Click(f.btnDelete2)
             Next
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mSollZeit WHERE SollZeitCode IN (@p0, '2025K')", code))
-            Assert.Equal({"Code für Sollzeit bereits vorhanden!", "Geschäftsjahr für gewählten Mitarbeiter bereits vorhanden!", "Sollzeit wird noch verwendet und kann nicht gelöscht werden!"}, boxes.Texts.Where(Function(t) Not t.StartsWith("Wollen")))
+            Assert.Equal({"Code für Sollzeit bereits vorhanden!", "Geschäftsjahr für gewählten Mitarbeiter bereits vorhanden!", "Bitte Geschäftsjahr erfassen!", "Geschäftsjahr für den gewählten Mitarbeiter bereits vorhanden!", "Sollzeit wird noch verwendet und kann nicht gelöscht werden!"}, boxes.Texts.Where(Function(t) Not t.StartsWith("Wollen")))
             f.Close()
         End Using
     End Sub

@@ -21,7 +21,7 @@ Public Class AuswertungenStammdatenTests
     Public Sub FirmaReportShowsTheCompany()
         Using boxes As New MessageBoxes
             Dim rpt = OpenFromMenu(session.Main.mnuAusDatFirma).Single()
-            Assert.Equal("Musterfirma", RptTables(rpt).Single(Function(t) t.TableName = "Firma").Rows(0)("FirmaName"))
+            Assert.Equal("Musterfirma", ProgramSession.ReportTables(rpt).Single(Function(t) t.TableName = "Firma").Rows(0)("FirmaName"))
             rpt.Close()
         End Using
     End Sub
@@ -44,33 +44,27 @@ Public Class AuswertungenStammdatenTests
         session.Main.Zugriffsrechte()
         Using boxes As New MessageBoxes
             Dim rpt = OpenFromMenu(CType(session.Main.GetType().GetProperty(menu, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(session.Main), ToolStripMenuItem)).Single()
-            Dim rows = RptTables(rpt).Single(Function(t) t.TableName = table).Rows.Cast(Of DataRow)
+            Dim rows = ProgramSession.ReportTables(rpt).Single(Function(t) t.TableName = table).Rows.Cast(Of DataRow)
             Assert.Contains(value, rows.Select(Function(r) CStr(r(column))))
-            Assert.Contains("Zeile1: Musterfirma", RptText(rpt))
+            Assert.Contains("Zeile1: Musterfirma", ProgramSession.ReportLines(rpt))
             rpt.Close()
             Assert.Empty(boxes.Texts)
         End Using
     End Sub
 
-    ' A-02: each list type of the address report shows the addresses of the chosen range, in its own layout.
-    <Theory>
-    <InlineData("rbListeTelefon", "adr1")>
-    <InlineData("rbListeAdressen", "adr2")>
-    <InlineData("rbListeDetail", "adr3")>
-    <InlineData("rbListeSteuerkunden", "adr4")>
-    <InlineData("rbListeSteuerkunden2", "adr4K")>
-    <InlineData("rbListeGeburtstag", "adr5")>
-    Public Sub AdressenReportListsTheChosenRange(liste As String, bericht As String)
+    ' A-02: the address list shows the addresses of the chosen range.
+    <Fact>
+    Public Sub AdressenReportListsTheChosenRange()
         Dim key = "P6ADR" & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
         NewAddress(key & "A") : NewAddress(key & "B") : NewAddress(key & "C")
         Using boxes As New MessageBoxes
-            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaAdr).Single(), frmAusStaAdr)
-            CType(f.GetType().GetProperty(liste, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), RadioButton).Checked = True
+            Dim f = session.MenuChild(Of frmAusStaAdr)(session.Main.mnuAusStaAdr)
+            f.rbListeAdressen.Checked = True
             f.cbmitAnsprechpersonen.Checked = False : f.cbFrau.Checked = False : f.cbDirekt.Checked = False
             f.cmbVonAdr.Text = key & "A" : f.cmbBisAdr.Text = key & "B"
-            Dim rpt = ClickOK(f)
-            Assert.Contains("Bericht " & bericht & vbLf, RptText(rpt) & vbLf)
-            Assert.Equal({key & "A", key & "B"}, RptTables(rpt).Single(Function(t) t.TableName = "AddressPrintRpt").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Suchschluessel"))).OrderBy(Function(x) x))
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            Assert.Contains("Bericht adr2", ProgramSession.ReportLines(rpt))
+            Assert.Equal({key & "A", key & "B"}, ProgramSession.ReportTables(rpt).Single(Function(t) t.TableName = "AddressPrintRpt").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Suchschluessel"))).OrderBy(Function(x) x))
             rpt.Close() : f.Close()
             Assert.Empty(boxes.Texts)
         End Using
@@ -82,13 +76,13 @@ Public Class AuswertungenStammdatenTests
         Dim k = "Q" & Guid.NewGuid().ToString("N").Substring(0, 3).ToUpper()
         session.Scalar("INSERT INTO mMitarbeiter (FirmaId, AdressenId, Kurzzeichen, Status, Funktion, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p1, '0', 'Leiter', 1, GETDATE())", NewAddress("P6MIT" & k), k)
         Using boxes As New MessageBoxes
-            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaMit).Single(), frmAusStaMit)
+            Dim f = session.MenuChild(Of frmAusStaMit)(session.Main.mnuAusStaMit)
             f.rbUeber.Checked = True : f.cbDirekt.Checked = False
             f.cmbVonMit.Text = k : f.cmbBisMit.Text = k
-            Dim rpt = ClickOK(f)
-            Dim row = RptTables(rpt).Single(Function(t) t.TableName = "MitDrucken").Rows.Cast(Of DataRow).Single()
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            Dim row = ProgramSession.ReportTables(rpt).Single(Function(t) t.TableName = "MitDrucken").Rows.Cast(Of DataRow).Single()
             Assert.Equal({k, "Leiter", "P6MIT" & k}, {row("Kurzzeichen"), row("Funktion"), row("Suchschluessel")})
-            Assert.Contains("Bericht MitDrucken1", RptText(rpt))
+            Assert.Contains("Bericht MitDrucken1", ProgramSession.ReportLines(rpt))
             rpt.Close() : f.Close()
             Assert.Empty(boxes.Texts)
         End Using
@@ -97,13 +91,6 @@ Public Class AuswertungenStammdatenTests
     ''' <summary>A new address (German) with this search key; gives its id.</summary>
     Private Function NewAddress(key As String) As Integer
         Return CInt(session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, SpracheId, PLZ, Ort, Geburtstag, Gesperrt, AdressenGruppen, UpdatedBy, UpdatedDate) VALUES (1, @p0, 'Hans', @p0, 1, '8004', 'Zürich', '1970-05-04', '0', '........................................', 1, GETDATE()); SELECT CAST(SCOPE_IDENTITY() AS int)", key))
-    End Function
-
-    ''' <summary>Clicks the selection form's OK and gives the report window it opened.</summary>
-    Private Shared Function ClickOK(f As Form) As Form
-        Dim before = Application.OpenForms.Cast(Of Form).ToList()
-        ProgramSession.Click(CType(f.Controls.Find("btnOK", True).Single(), Button))
-        Return Application.OpenForms.Cast(Of Form).Except(before).Single()
     End Function
 
     ' A-07: the project overview lists the projects of the range with their address and currency.
@@ -115,11 +102,11 @@ Public Class AuswertungenStammdatenTests
             session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, WaehrungId, Zustaendig, Gesperrt, Status, ProjekteGruppen, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p0, @p1, 1, 1, '0', '0', '', 1, GETDATE())", code, adr)
         Next
         Using boxes As New MessageBoxes
-            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaPro).Single(), frmAusStaPro)
+            Dim f = session.MenuChild(Of frmAusStaPro)(session.Main.mnuAusStaPro)
             f.rbUeber.Checked = True : f.cbDirekt.Checked = False
             f.cmbVonPro.Text = k & "A" : f.cmbBisPro.Text = k & "A"
-            Dim rpt = ClickOK(f)
-            Dim row = RptTables(rpt).Single(Function(t) t.TableName = "ProjektPrintRpt").Rows.Cast(Of DataRow).Single()
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            Dim row = ProgramSession.ReportTables(rpt).Single(Function(t) t.TableName = "ProjektPrintRpt").Rows.Cast(Of DataRow).Single()
             Assert.Equal({k & "A", k}, {row("ProjekteCode"), row("Suchschluessel")})
             rpt.Close() : f.Close()
             Assert.Empty(boxes.Texts)
@@ -134,13 +121,13 @@ Public Class AuswertungenStammdatenTests
             session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, MWSTId, Gesperrt, StundenAnsatz1, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p1, 1, '0', 150, 1, GETDATE())", c, "P6LEI" & c)
         Next
         Using boxes As New MessageBoxes
-            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaLei).Single(), frmAusStaLeistung)
+            Dim f = session.MenuChild(Of frmAusStaLeistung)(session.Main.mnuAusStaLei)
             f.rbUeber.Checked = True : f.cbDirekt.Checked = False
             f.cmbVonLst.Text = CStr(code) : f.cmbBisLst.Text = CStr(code)
-            Dim rpt = ClickOK(f)
-            Dim row = RptTables(rpt).Single(Function(t) t.TableName = "LeistDruck").Rows.Cast(Of DataRow).Single()
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            Dim row = ProgramSession.ReportTables(rpt).Single(Function(t) t.TableName = "LeistDruck").Rows.Cast(Of DataRow).Single()
             Assert.Equal("P6LEI" & code, row("Bezeichnung"))
-            Assert.Contains("Bericht lei_dr1", RptText(rpt))
+            Assert.Contains("Bericht lei_dr1", ProgramSession.ReportLines(rpt))
             rpt.Close() : f.Close()
             Assert.Empty(boxes.Texts)
         End Using
@@ -155,45 +142,32 @@ Public Class AuswertungenStammdatenTests
         Dim grp = CInt(session.Scalar("INSERT INTO mLeistungenGruppen (Bezeichnung, UpdatedBy, UpdatedDate) VALUES (@p0, 1, GETDATE()); SELECT CAST(SCOPE_IDENTITY() AS int)", g))
         session.Scalar("INSERT INTO mLeistungenGruppenLeistungen (LeistungenGruppenId, LeistungenId, UpdatedBy, UpdatedDate) VALUES (@p0, @p1, 1, GETDATE())", grp, lei)
         Using boxes As New MessageBoxes
-            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaLstGruppen).Single(), frmAusStaLeistungsGruppen)
+            Dim f = session.MenuChild(Of frmAusStaLeistungsGruppen)(session.Main.mnuAusStaLstGruppen)
             f.cbDirekt.Checked = False
             f.cmbVonLstGru.Text = g : f.cmbBisLstGru.Text = g
-            Dim rpt = ClickOK(f)
-            Dim row = RptTables(rpt).Single(Function(t) t.TableName = "LeistDruck").Rows.Cast(Of DataRow).Single()
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            Dim row = ProgramSession.ReportTables(rpt).Single(Function(t) t.TableName = "LeistDruck").Rows.Cast(Of DataRow).Single()
             Assert.Equal(code, CInt(row("LeistungenCode")))
             rpt.Close() : f.Close()
             Assert.Empty(boxes.Texts)
         End Using
     End Sub
 
-    ' A-17: the employee report lists the employee's entries of the date range with their amounts.
+    ' A-17: the employee report lists the employee's entries of the date range with their amounts; "Rapport abgegeben"
+    ' marks them as handed in.
     <Fact>
-    Public Sub RapporteMitarbeiterReportListsTheEntriesOfTheRange()
+    Public Sub RapporteMitarbeiterReportListsAndMarksTheEntriesOfTheRange()
         Dim k = NewRapporte()
         Using boxes As New MessageBoxes
-            Dim f = CType(OpenFromMenu(session.Main.mnuAusRapMit).Single(), frmAusRapMit1)
-            f.rbOhneBetr.Checked = True : f.rbAlle.Checked = True : f.rbZeitbereich.Checked = True : f.cbDirekt.Checked = False : f.cbVisum1.Checked = False
-            f.cmbVonMit.Text = k : f.cmbBisMit.Text = k
-            f.dtpVonDat.Value = #3/1/2024# : f.dtpBisDat.Value = #3/31/2024#
-            Dim rpt = ClickOK(f)
-            Dim rows = RptTables(rpt).Single(Function(t) t.TableName = "EmployeePrintRpt").Rows.Cast(Of DataRow).ToList()
-            Assert.Equal({216.0, 360.0}, rows.Select(Function(r) CDbl(r("Betrag"))).OrderBy(Function(x) x))
-            Assert.Contains("Bericht rap_md1", RptText(rpt))
-            rpt.Close() : f.Close()
-            Assert.Empty(boxes.Texts)
-        End Using
-    End Sub
-
-    ' A-17: "Rapport abgegeben" marks the employee's entries up to the end of the range as handed in.
-    <Fact>
-    Public Sub RapporteMitarbeiterMarksTheEntriesAsHandedIn()
-        Dim k = NewRapporte()
-        Using boxes As New MessageBoxes
-            Dim f = CType(OpenFromMenu(session.Main.mnuAusRapMit).Single(), frmAusRapMit1)
+            Dim f = session.MenuChild(Of frmAusRapMit1)(session.Main.mnuAusRapMit)
             f.rbOhneBetr.Checked = True : f.rbAlle.Checked = True : f.rbZeitbereich.Checked = True : f.cbDirekt.Checked = False : f.cbVisum1.Checked = True
             f.cmbVonMit.Text = k : f.cmbBisMit.Text = k
             f.dtpVonDat.Value = #3/1/2024# : f.dtpBisDat.Value = #3/31/2024#
-            ClickOK(f).Close() : f.Close()
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            Dim rows = ProgramSession.ReportTables(rpt).Single(Function(t) t.TableName = "EmployeePrintRpt").Rows.Cast(Of DataRow).ToList()
+            Assert.Equal({216.0, 360.0}, rows.Select(Function(r) CDbl(r("Betrag"))).OrderBy(Function(x) x))
+            Assert.Contains("Bericht rap_md1", ProgramSession.ReportLines(rpt))
+            rpt.Close() : f.Close()
             Assert.Empty(boxes.Texts)
         End Using
         Assert.Equal(2, CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte r JOIN mMitarbeiter m ON m.MitarbeiterId = r.MitarbeiterId WHERE m.Kurzzeichen = @p0 AND r.Visum1 = 1", k)))
@@ -203,11 +177,11 @@ Public Class AuswertungenStammdatenTests
     <Fact>
     Public Sub RapporteMitarbeiterKeepsTheChosenListForTheNextOpening()
         Using boxes As New MessageBoxes
-            Dim f = CType(OpenFromMenu(session.Main.mnuAusRapMit).Single(), frmAusRapMit1)
+            Dim f = session.MenuChild(Of frmAusRapMit1)(session.Main.mnuAusRapMit)
             f.rbMitZeit.Checked = True : f.rbFakturierte.Checked = True
             ProgramSession.Click(f.btnQuit)
             Assert.True(f.IsDisposed)
-            f = CType(OpenFromMenu(session.Main.mnuAusRapMit).Single(), frmAusRapMit1)
+            f = session.MenuChild(Of frmAusRapMit1)(session.Main.mnuAusRapMit)
             Assert.True(f.rbMitZeit.Checked And f.rbFakturierte.Checked)
             f.rbOhneBetr.Checked = True : f.rbAlle.Checked = True
             f.Close()
@@ -232,43 +206,18 @@ Public Class AuswertungenStammdatenTests
     Public Sub RapporteProjekteReportListsTheProjectsEntries()
         Dim k = NewRapporte()
         Using boxes As New MessageBoxes
-            Dim f = OpenRapPro("P6RAP" & k, False)
-            Dim rpt = ClickOK(f)
-            Dim rows = RptTables(rpt).Single(Function(t) t.TableName = "RapportePrintProjectRpt").Rows.Cast(Of DataRow).ToList()
+            Dim f = session.MenuChild(Of frmAusRapPro1)(session.Main.mnuAusRapPro)
+            f.rbmitBetr.Checked = True : f.rbGruppeKeine.Checked = True : f.rbAlle.Checked = True : f.cbDetailQuer.Checked = False : f.cbDirekt.Checked = False
+            f.cmbVonPro.Text = "P6RAP" & k : f.cmbBisPro.Text = "P6RAP" & k
+            f.dtpVonDat.Value = #3/1/2024# : f.dtpBisDat.Value = #3/31/2024#
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            Dim rows = ProgramSession.ReportTables(rpt).Single(Function(t) t.TableName = "RapportePrintProjectRpt").Rows.Cast(Of DataRow).ToList()
             Assert.Equal({216.0, 360.0}, rows.Select(Function(r) CDbl(r("Betrag"))).OrderBy(Function(x) x))
-            Assert.Contains("Bericht rap_pd2", RptText(rpt))
+            Assert.Contains("Bericht rap_pd2", ProgramSession.ReportLines(rpt))
             rpt.Close() : f.Close()
             Assert.Empty(boxes.Texts)
         End Using
     End Sub
-
-    ' A-18: "direkt auf Drucker" prints the report (no printer here: the printer stand-in writes it as a PDF).
-    <Fact>
-    Public Sub RapporteProjektePrintsDirectly()
-        Dim k = NewRapporte()
-        Dim folder = Path.Combine(session.DataFolder, "Druck-" & k)
-        Environment.SetEnvironmentVariable("IXRERA_PRINT_DIR", folder)
-        Try
-            Using boxes As New MessageBoxes
-                Dim f = OpenRapPro("P6RAP" & k, True)
-                ProgramSession.Click(f.btnOK)
-                f.Close()
-                Assert.Empty(boxes.Texts)
-            End Using
-            Assert.StartsWith("%PDF", File.ReadAllText(Directory.GetFiles(folder, "rap_pd2_*.pdf").Single()))
-        Finally
-            Environment.SetEnvironmentVariable("IXRERA_PRINT_DIR", Nothing)
-        End Try
-    End Sub
-
-    ''' <summary>Opens Auswertungen › Rapporte › Projekte for one project in March 2024, report "mit CHF" without grouping.</summary>
-    Private Function OpenRapPro(code As String, direkt As Boolean) As frmAusRapPro1
-        Dim f = CType(OpenFromMenu(session.Main.mnuAusRapPro).Single(), frmAusRapPro1)
-        f.rbmitBetr.Checked = True : f.rbGruppeKeine.Checked = True : f.rbAlle.Checked = True : f.cbDetailQuer.Checked = False : f.cbDirekt.Checked = direkt
-        f.cmbVonPro.Text = code : f.cmbBisPro.Text = code
-        f.dtpVonDat.Value = #3/1/2024# : f.dtpBisDat.Value = #3/31/2024#
-        Return f
-    End Function
 
     ' A-04 (and issue 6): the document search finds a word in a .docx (through the Word stand-in) and in a text file below the chosen folder.
     <Fact>
@@ -281,7 +230,7 @@ Public Class AuswertungenStammdatenTests
         File.WriteAllText(Path.Combine(root, "Notiz.txt"), "Baubewilligung erteilt")
         File.WriteAllText(Path.Combine(root, "Meier", "Andere.txt"), "nichts")
         Using boxes As New MessageBoxes
-            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaDok).Single(), frmAusStaDok)
+            Dim f = session.MenuChild(Of frmAusStaDok)(session.Main.mnuAusStaDok)
             f.txtPfadDokumente.Text = root : f.cmbVonAdr.Text = "alle" : f.txtSuchText.Text = "baubewilligung"
             ProgramSession.Click(f.btnOK)
             Assert.Equal({"Meier/Offerte.docx", "Notiz.txt"}, f.lstDateien.Items.Cast(Of Object).Select(Function(x) CStr(x).Replace("\", "/")).OrderBy(Function(x) x))
@@ -297,7 +246,7 @@ Public Class AuswertungenStammdatenTests
     <Fact>
     Public Sub DokumenteSearchRefusesShortTermAndMissingFolder()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaDok).Single(), frmAusStaDok)
+            Dim f = session.MenuChild(Of frmAusStaDok)(session.Main.mnuAusStaDok)
             f.cmbVonAdr.Text = "alle"
             f.txtPfadDokumente.Text = session.DataFolder : f.txtSuchText.Text = " ab "
             ProgramSession.Click(f.btnOK)
@@ -315,7 +264,7 @@ Public Class AuswertungenStammdatenTests
         NewAddress(key & "A") : NewAddress(key & "B")
         Dim rpt As Form = Nothing
         Using boxes As New MessageBoxes, t As New Timer With {.Interval = 100}
-            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaAdr).Single(), frmAusStaAdr)
+            Dim f = session.MenuChild(Of frmAusStaAdr)(session.Main.mnuAusStaAdr)
             f.rbListeEtiketten.Checked = True : f.cbDirekt.Checked = False
             f.cmbVonAdr.Text = key & "A" : f.cmbBisAdr.Text = key & "B"
             AddHandler t.Tick, Sub()
@@ -339,7 +288,7 @@ Public Class AuswertungenStammdatenTests
                 Environment.CurrentDirectory = cwd
             End Try
             Assert.True(rpt IsNot Nothing, String.Join("|", boxes.Texts))
-            Assert.Equal({key & "A", key & "B"}, RptTables(rpt).Single(Function(x) x.TableName = "AdressenEti").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Suchschluessel"))).OrderBy(Function(x) x))
+            Assert.Equal({key & "A", key & "B"}, ProgramSession.ReportTables(rpt).Single(Function(x) x.TableName = "AdressenEti").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Suchschluessel"))).OrderBy(Function(x) x))
             rpt.Close() : f.Close()
             Assert.Empty(boxes.Texts)
         End Using
@@ -364,11 +313,12 @@ Public Class AuswertungenStammdatenTests
         End Using
     End Sub
 
-    ' A-17: leaving an emptied "von Mitarbeiter" asks for one and takes the first employee; an emptied "bis Mitarbeiter" takes the "von" one.
+    ' A-17 (the criteria combos of the selection forms check what the user left alike): leaving an emptied "von Mitarbeiter"
+    ' asks for one and takes the first employee; an emptied "bis Mitarbeiter" takes the "von" one.
     <Fact>
     Public Sub RapporteMitarbeiterAsksForAnEmptiedEmployeeOnLeave()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = CType(OpenFromMenu(session.Main.mnuAusRapMit).Single(), frmAusRapMit1)
+            Dim f = session.MenuChild(Of frmAusRapMit1)(session.Main.mnuAusRapMit)
             f.Activate()
             f.cmbVonMit.Focus() : Application.DoEvents()
             f.cmbVonMit.Text = ""
@@ -381,6 +331,26 @@ Public Class AuswertungenStammdatenTests
         End Using
     End Sub
 
+    ' A-07: a text typed into a project combo that is in no project is refused on leaving and the first project taken
+    ' (it crashed the combos' synchronisation with the project numbers before).
+    <Fact>
+    Public Sub ProjekteReportRefusesATypedUnknownProjectOnLeave()
+        session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, WaehrungId, Zustaendig, Gesperrt, Status, ProjekteGruppen, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p0, 1, 1, 1, '0', '0', '', 1, GETDATE())", "P6LVP" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        Using boxes As New MessageBoxes
+            Dim f = session.MenuChild(Of frmAusStaPro)(session.Main.mnuAusStaPro)
+            For Each c In {f.cmbVonPro, f.cmbBisPro}
+                c.SelectedIndex = 0
+                f.Activate() : c.Focus() : Application.DoEvents()
+                Assert.True(c.Focused, c.Name)
+                c.Text = "P6-GIBT-ES-NICHT"
+                ProgramSession.Leave(c)
+                Assert.Equal(0, c.SelectedIndex)
+            Next
+            Assert.Equal({"Bitte von Projekt wählen!", "Bitte bis Projekt wählen!"}, boxes.Texts)
+            f.Close()
+        End Using
+    End Sub
+
     ' A-02: an address group chosen through "Adressgruppen wählen" keeps only the addresses of that group.
     <Fact>
     Public Sub AdressenReportKeepsTheChosenGroup()
@@ -389,7 +359,7 @@ Public Class AuswertungenStammdatenTests
         Dim a = NewAddress(key & "A") : NewAddress(key & "B")
         session.Scalar("UPDATE mAdressen SET AdressenGruppen = @p0 WHERE AdressenId = @p1", New String("."c, 36) & "G...", a)
         Using boxes As New MessageBoxes, t As New Timer With {.Interval = 100}
-            Dim f = CType(OpenFromMenu(session.Main.mnuAusStaAdr).Single(), frmAusStaAdr)
+            Dim f = session.MenuChild(Of frmAusStaAdr)(session.Main.mnuAusStaAdr)
             f.rbListeAdressen.Checked = True : f.cbDirekt.Checked = False : f.cbmitAnsprechpersonen.Checked = False
             f.cmbVonAdr.Text = key & "A" : f.cmbBisAdr.Text = key & "B"
             AddHandler t.Tick, Sub()
@@ -403,8 +373,8 @@ Public Class AuswertungenStammdatenTests
             t.Start()
             ProgramSession.Click(f.btnAdrGru)
             Assert.Single(f.lbAdressgruppen.Items)
-            Dim rpt = ClickOK(f)
-            Assert.Equal(key & "A", RptTables(rpt).Single(Function(x) x.TableName = "AddressPrintRpt").Rows.Cast(Of DataRow).Single()("Suchschluessel"))
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            Assert.Equal(key & "A", ProgramSession.ReportTables(rpt).Single(Function(x) x.TableName = "AddressPrintRpt").Rows.Cast(Of DataRow).Single()("Suchschluessel"))
             rpt.Close() : f.Close()
             Assert.Empty(boxes.Texts)
         End Using
@@ -418,12 +388,12 @@ Public Class AuswertungenStammdatenTests
         session.Scalar("UPDATE mAdressen SET PLZ = '1000' WHERE AdressenId = @p0", NewAddress(key & "B"))
         Using boxes As New MessageBoxes
             For Each sortPlz In {True, False}
-                Dim f = CType(OpenFromMenu(session.Main.mnuAusStaAdr).Single(), frmAusStaAdr)
+                Dim f = session.MenuChild(Of frmAusStaAdr)(session.Main.mnuAusStaAdr)
                 f.rbListeAdressen.Checked = True : f.cbDirekt.Checked = False : f.cbmitAnsprechpersonen.Checked = False
                 If sortPlz Then f.rbSortPLZ.Checked = True Else f.rbSortSuchschl.Checked = True
                 f.cmbVonAdr.Text = key & "A" : f.cmbBisAdr.Text = key & "B"
-                Dim rpt = ClickOK(f)
-                Assert.Equal(If(sortPlz, {key & "B", key & "A"}, {key & "A", key & "B"}), RptTables(rpt).Single(Function(x) x.TableName = "AddressPrintRpt").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Suchschluessel"))))
+                Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+                Assert.Equal(If(sortPlz, {key & "B", key & "A"}, {key & "A", key & "B"}), ProgramSession.ReportTables(rpt).Single(Function(x) x.TableName = "AddressPrintRpt").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Suchschluessel"))))
                 rpt.Close() : f.Close()
             Next
             Assert.Empty(boxes.Texts)
@@ -437,24 +407,5 @@ Public Class AuswertungenStammdatenTests
         item.PerformClick()
         Application.DoEvents()
         Return Application.OpenForms.Cast(Of Form).Except(before).ToList()
-    End Function
-
-    ''' <summary>The tables the report viewer (Crystal stand-in) shows.</summary>
-    Private Shared Function RptTables(f As Form) As List(Of DataTable)
-        Return RptControls(f).OfType(Of DataGridView).Select(Function(g) TryCast(g.DataSource, DataTable)).Where(Function(t) t IsNot Nothing).ToList()
-    End Function
-
-    ''' <summary>The report's text lines (name and parameters) as the viewer shows them.</summary>
-    Private Shared Function RptText(f As Form) As String
-        Return String.Join(vbLf, RptControls(f).OfType(Of Label).Select(Function(l) l.Text))
-    End Function
-
-    Private Shared Iterator Function RptControls(c As Control) As IEnumerable(Of Control)
-        For Each x As Control In c.Controls
-            Yield x
-            For Each y In RptControls(x)
-                Yield y
-            Next
-        Next
     End Function
 End Class

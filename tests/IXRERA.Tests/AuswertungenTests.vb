@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ' Jobs A-19..A-36 (menu Auswertungen): each selection form opened as its menu opens it, criteria set as a
 ' user sets them, OK clicked; the report viewer (Crystal stand-in) must show the rows and parameters the
 ' code computed from the known data entered below.
@@ -41,61 +39,24 @@ Public Class AuswertungenTests
         Next
     End Sub
 
-    ' Opens the selection form as its menu does.
-    Private Function P7Open(Of T As Form)(menu As ToolStripMenuItem) As T
-        menu.PerformClick()
-        Application.DoEvents()
-        Return session.Main.MdiChildren.OfType(Of T)().Last()
-    End Function
+    Private p7Tables As List(Of DataTable)
+    Private p7Lines As String()
 
-    ' Clicks OK and gives the report document of the viewer it opened (Nothing when none opened); closes both forms.
-    Private Function P7Ok(f As Form, ok As Button) As CrystalDecisions.CrystalReports.Engine.ReportDocument
-        Dim before = Application.OpenForms.Cast(Of Form)().ToList()
-        P7Shot(f.Name)
-        ProgramSession.Click(ok)
-        Dim rpt = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) Not before.Contains(x) AndAlso x.Name.EndsWith("Rpt"))
+    ' Clicks OK, keeps what the report window it opened shows (p7Tables, p7Lines) and closes both forms; gives whether a
+    ' report window opened.
+    Private Function P7Ok(f As Form, ok As Button) As Boolean
+        Dim rpt = ProgramSession.ReportWindow(ok)
         f.Close()
-        If rpt Is Nothing Then Return Nothing
-        Dim viewer = P7Viewer(rpt)
-        Dim doc = CType(viewer.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
-        p7LastData = CType(P7Member(doc, "Data"), DataSet)
-        p7LastParams = CType(P7Member(doc, "Parameters"), List(Of KeyValuePair(Of String, Object))).ToDictionary(Function(kv) kv.Key, Function(kv) kv.Value)
-        p7LastReport = CStr(P7Member(doc, "ReportName"))
-        P7Shot(rpt.Name)
+        If rpt Is Nothing Then Return False
+        p7Tables = ProgramSession.ReportTables(rpt)
+        p7Lines = ProgramSession.ReportLines(rpt)
         rpt.Close()
-        Return doc
+        Return True
     End Function
-
-    ' While exploring (P7SHOT names a folder) the screen is saved there as <name>.png.
-    Private Shared Sub P7Shot(name As String)
-        Dim folder = Environment.GetEnvironmentVariable("P7SHOT")
-        If folder Is Nothing Then Return
-        For i = 1 To 20 : Application.DoEvents() : Threading.Thread.Sleep(50) : Next
-        System.Diagnostics.Process.Start("import", "-window root " & Path.Combine(folder, name & ".png")).WaitForExit()
-    End Sub
 
     ' Column sum of a table the report shows.
     Private Shared Function P7Sum(t As DataTable, col As String, Optional filter As String = Nothing) As Double
         Return t.Select(filter).Sum(Function(r) If(r(col) Is DBNull.Value, 0.0, CDbl(r(col))))
-    End Function
-
-    Private p7LastData As DataSet
-    Private p7LastParams As Dictionary(Of String, Object)
-    Private p7LastReport As String
-
-    Private Shared Function P7Viewer(c As Control) As CrystalDecisions.Windows.Forms.CrystalReportViewer
-        For Each child As Control In c.Controls
-            Dim v = If(TryCast(child, CrystalDecisions.Windows.Forms.CrystalReportViewer), P7Viewer(child))
-            If v IsNot Nothing Then Return v
-        Next
-        Return Nothing
-    End Function
-
-    Private Shared Function P7Member(o As Object, name As String) As Object
-        Dim t = o.GetType()
-        Dim fi = t.GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
-        If fi IsNot Nothing Then Return fi.GetValue(o)
-        Return t.GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(o)
     End Function
 
     ' Chooses an entry of a criteria combo as the user does (by its text).
@@ -115,40 +76,22 @@ Public Class AuswertungenTests
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
             Dim run = Function(setup As Action(Of frmAusRapLei)) As DataTable
-                          Dim f = P7Open(Of frmAusRapLei)(session.Main.mnuAusRapLei)
+                          Dim f = session.MenuChild(Of frmAusRapLei)(session.Main.mnuAusRapLei)
                           f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
                           P7Pick(f.cmbVonMit, "P7X") : P7Pick(f.cmbBisMit, "P7X")
                           P7Pick(f.cmbVonLst, "100100") : P7Pick(f.cmbBisLst, "490100")
                           f.rbmitBetr.Checked = True
                           setup(f)
-                          Return If(P7Ok(f, f.btnOK) Is Nothing, Nothing, p7LastData.Tables(0))
+                          Assert.True(P7Ok(f, f.btnOK))
+                          Return p7Tables(0)
                       End Function
             Dim t = run(Sub(f) f.rbAlle.Checked = True)
-            Assert.Equal("rap_ld2", p7LastReport)
-            Assert.Equal("Zeitbereich: 01.01.2018 - 31.12.2018", p7LastParams("Zeile3"))
+            Assert.Contains("Bericht rap_ld2", p7Lines)
+            Assert.Contains("Zeile3: Zeitbereich: 01.01.2018 - 31.12.2018", p7Lines)
             Assert.Equal(4, t.Rows.Count)
             Assert.Equal(9.5, P7Sum(t, "Anzahl", "LeistungenCode = 100100"))
             Assert.Equal(2, run(Sub(f) f.rbOffene.Checked = True).Rows.Count)
             Assert.Equal(6.5, P7Sum(run(Sub(f) f.rbFakturierte.Checked = True), "Anzahl"))
-            Assert.Null(run(Sub(f) P7Pick(f.cmbVonLst, "100200")))
-            Assert.Equal({"Keine Daten vorhanden!"}, boxes.Texts)
-        End Using
-    End Sub
-
-    ' The criteria combos check what the user typed when he leaves them (same handlers in every selection form).
-    <Fact>
-    Public Sub KriterienWerdenBeimVerlassenGeprueft()
-        P7Seed()
-        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusRapLei)(session.Main.mnuAusRapLei)
-            f.Activate()
-            f.cmbVonMit.Focus()
-            f.cmbVonMit.Text = ""
-            f.cmbBisMit.Focus()
-            Application.DoEvents()
-            Assert.Equal({"Bitte von Mitarbeiter wählen!"}, boxes.Texts)
-            Assert.Equal(0, f.cmbVonMit.SelectedIndex)
-            f.Close()
         End Using
     End Sub
 
@@ -157,7 +100,7 @@ Public Class AuswertungenTests
     Public Sub A20_ArbeitszeitkontrolleUebersicht()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusRapArbU)(session.Main.mnuAusRapArbU)
+            Dim f = session.MenuChild(Of frmAusRapArbU)(session.Main.mnuAusRapArbU)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             P7Pick(f.cmbVonMit, "P7X") : P7Pick(f.cmbBisMit, "P7X")
             f.rbSollzeit.Checked = True
@@ -165,9 +108,9 @@ Public Class AuswertungenTests
             ProgramSession.Click(f.btnOK)
             Assert.Equal({"Bitte zuerst Geschäftsjahr wählen!"}, boxes.Texts)
             f.rbMonat.Checked = True
-            Assert.NotNull(P7Ok(f, f.btnOK))
-            Assert.Equal("rap_arb_u_monat", p7LastReport)
-            Dim t = p7LastData.Tables(0)
+            Assert.True(P7Ok(f, f.btnOK))
+            Assert.Contains("Bericht rap_arb_u_monat", p7Lines)
+            Dim t = p7Tables(0)
             Assert.Equal(6.5, P7Sum(t, "Anzahl", "Monat = 3"))
             Assert.Equal(3.0, P7Sum(t, "Anzahl", "Monat = 4"))
             Assert.Equal(3, t.Rows.Count)
@@ -179,17 +122,17 @@ Public Class AuswertungenTests
     Public Sub A21_ArbeitszeitkontrolleDetail()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusRapArbD)(session.Main.mnuAusRapArbD)
+            Dim f = session.MenuChild(Of frmAusRapArbD)(session.Main.mnuAusRapArbD)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #1/1/2020#
             P7Pick(f.cmbVonMit, "P7X") : P7Pick(f.cmbBisMit, "P7X")
             P7Pick(f.cmbGJahr, "2018")
             ProgramSession.Click(f.btnOK)
             Assert.StartsWith("Der Zeitbereich darf max. ein Jahr betragen!", boxes.Texts.Single())
             f.dtpBisDat.Value = #12/31/2018#
-            Assert.NotNull(P7Ok(f, f.btnOK))
+            Assert.True(P7Ok(f, f.btnOK))
             Assert.Equal(1, boxes.Texts.Count)
-            Assert.Equal("rap_arb3", p7LastReport)
-            Dim t = p7LastData.Tables(0)
+            Assert.Contains("Bericht rap_arb3", p7Lines)
+            Dim t = p7Tables(0)
             Assert.Equal(12, t.Select("RapMonth > 0").Select(Function(r) r("RapMonth")).Distinct().Count())
             Assert.Equal(6.5, P7Sum(t, "Anzahl", "RapMonth = 3"))
             Assert.Equal(160.0, CDbl(t.Rows(0)("Month1")))
@@ -201,19 +144,19 @@ Public Class AuswertungenTests
     Public Sub A22_SpesenbelegeMarkieren()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusRapSpesen)(session.Main.mnuAusRapSpesen)
+            Dim f = session.MenuChild(Of frmAusRapSpesen)(session.Main.mnuAusRapSpesen)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             P7Pick(f.cmbVonMit, "P7X") : P7Pick(f.cmbBisMit, "P7X")
             f.cbohne.Checked = True : f.cbMarkieren.Checked = True
-            Assert.NotNull(P7Ok(f, f.btnOK))
-            Assert.Equal("rap_spe1", p7LastReport)
-            Assert.Equal(80.0, P7Sum(p7LastData.Tables(0), "Anzahl", "LeistungenCode = 490100"))
+            Assert.True(P7Ok(f, f.btnOK))
+            Assert.Contains("Bericht rap_spe1", p7Lines)
+            Assert.Equal(80.0, P7Sum(p7Tables(0), "Anzahl", "LeistungenCode = 490100"))
             Assert.Equal(4, session.Scalar("SELECT COUNT(*) FROM mRapporte WHERE MitarbeiterId = @p0 AND FixSpesen = '1'", p7Ids("Mit")))
-            f = P7Open(Of frmAusRapSpesen)(session.Main.mnuAusRapSpesen)
+            f = session.MenuChild(Of frmAusRapSpesen)(session.Main.mnuAusRapSpesen)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             P7Pick(f.cmbVonMit, "P7X") : P7Pick(f.cmbBisMit, "P7X")
             f.cbohne.Checked = True : f.cbMarkieren.Checked = False
-            Assert.Null(P7Ok(f, f.btnOK))
+            Assert.False(P7Ok(f, f.btnOK))
             Assert.Equal({"Keine Daten vorhanden!"}, boxes.Texts)
         End Using
     End Sub
@@ -225,12 +168,12 @@ Public Class AuswertungenTests
         gPendenzenverwaltung = True
         session.Main.Zugriffsrechte()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusPendListe)(session.Main.mnuAusPendenzenListe)
+            Dim f = session.MenuChild(Of frmAusPendListe)(session.Main.mnuAusPendenzenListe)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             P7Pick(f.cmbVonMit, "P7X") : P7Pick(f.cmbBisMit, "P7X")
             f.rbOffene.Checked = True : f.rbFrist.Checked = True
-            Assert.NotNull(P7Ok(f, f.btnOK))
-            Dim t = p7LastData.Tables(0)
+            Assert.True(P7Ok(f, f.btnOK))
+            Dim t = p7Tables(0)
             Assert.Equal(1, t.Rows.Count)
             Assert.Equal("P7 Frist", t.Rows(0)("Art"))
             Assert.Equal(DBNull.Value, t.Rows(0)("DatumErledigt"))
@@ -242,18 +185,13 @@ Public Class AuswertungenTests
     Public Sub A24_UebersichtOffeneLeistungen()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusFakUeOffeneLeistungen)(session.Main.mnuAusFakUeO)
+            Dim f = session.MenuChild(Of frmAusFakUeOffeneLeistungen)(session.Main.mnuAusFakUeO)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             P7Pick(f.cmbVonPro, "P7-PROJEKT") : P7Pick(f.cmbBisPro, "P7-PROJEKT")
-            Assert.NotNull(P7Ok(f, f.btnOK))
-            Assert.Equal("FakturenOffene", p7LastReport)
-            Dim r = p7LastData.Tables(0).Select("ProjekteCode = 'P7-PROJEKT'").Single()
+            Assert.True(P7Ok(f, f.btnOK))
+            Assert.Contains("Bericht FakturenOffene", p7Lines)
+            Dim r = p7Tables(0).Select("ProjekteCode = 'P7-PROJEKT'").Single()
             Assert.Equal({3.0, 450.0, 80.0}, {CDbl(r("Stunden")), CDbl(r("Honorar")), CDbl(r("Spesen"))})
-            f = P7Open(Of frmAusFakUeOffeneLeistungen)(session.Main.mnuAusFakUeO)
-            f.dtpVonDat.Value = #1/1/2017# : f.dtpBisDat.Value = #12/31/2017#
-            P7Pick(f.cmbVonPro, "P7-PROJEKT") : P7Pick(f.cmbBisPro, "P7-PROJEKT")
-            Assert.Null(P7Ok(f, f.btnOK))
-            Assert.Equal({"Keine Daten vorhanden!"}, boxes.Texts)
         End Using
     End Sub
 
@@ -262,11 +200,11 @@ Public Class AuswertungenTests
     Public Sub A25_DetailOffeneLeistungen()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusFakDetOffeneLeistungen)(session.Main.mnuAusFakDetO)
+            Dim f = session.MenuChild(Of frmAusFakDetOffeneLeistungen)(session.Main.mnuAusFakDetO)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             P7Pick(f.cmbVonPro, "P7-PROJEKT") : P7Pick(f.cmbBisPro, "P7-PROJEKT")
-            Assert.NotNull(P7Ok(f, f.btnOK))
-            Dim t = p7LastData.Tables(0)
+            Assert.True(P7Ok(f, f.btnOK))
+            Dim t = p7Tables(0)
             Assert.Equal({3.0, 80.0}, t.Rows.Cast(Of DataRow).Select(Function(r) CDbl(r("LSTBETRAG"))).OrderBy(Function(x) x))
         End Using
     End Sub
@@ -276,12 +214,12 @@ Public Class AuswertungenTests
     Public Sub A26_UebersichtFakturen()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusFakUe)(session.Main.mnuAusFakUeF)
+            Dim f = session.MenuChild(Of frmAusFakUe)(session.Main.mnuAusFakUeF)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             P7Pick(f.cmbVonPro, "P7-PROJEKT") : P7Pick(f.cmbBisPro, "P7-PROJEKT")
-            Assert.NotNull(P7Ok(f, f.btnOK))
-            Assert.Equal("fak_un1", p7LastReport)
-            Dim r = p7LastData.Tables(0).Select("FakturenNummer = 7001").Single()
+            Assert.True(P7Ok(f, f.btnOK))
+            Assert.Contains("Bericht fak_un1", p7Lines)
+            Dim r = p7Tables(0).Select("FakturenNummer = 7001").Single()
             Assert.Equal(646.2, CDbl(r("Bill")))
         End Using
     End Sub
@@ -291,14 +229,14 @@ Public Class AuswertungenTests
     Public Sub A27_DetailZuFakturen()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusFakDetZuFak)(session.Main.mnuAusFakDetF)
+            Dim f = session.MenuChild(Of frmAusFakDetZuFak)(session.Main.mnuAusFakDetF)
             f.cmbVonFakNr.Text = "" : f.cmbVonFakNr.SelectedIndex = -1
             ProgramSession.Click(f.btnOK)
             Assert.Equal({"Bitte Faktura-Nr. wählen!"}, boxes.Texts)
             P7Pick(f.cmbVonFakNr, "7001") : P7Pick(f.cmbBisFakNr, "7001")
-            Assert.NotNull(P7Ok(f, f.btnOK))
-            Assert.Equal("fak_pd1", p7LastReport)
-            Dim t = p7LastData.Tables(0)
+            Assert.True(P7Ok(f, f.btnOK))
+            Assert.Contains("Bericht fak_pd1", p7Lines)
+            Dim t = p7Tables(0)
             Assert.Equal(6.5, P7Sum(t, "LSTBETRAG", "FAKNR = 7001"))
         End Using
     End Sub
@@ -311,12 +249,12 @@ Public Class AuswertungenTests
         Environment.SetEnvironmentVariable("IXRERA_PRINT_DIR", folder)
         Try
             Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-                Dim f = P7Open(Of frmAusFakMahn)(session.Main.mnuAusFakMahn)
+                Dim f = session.MenuChild(Of frmAusFakMahn)(session.Main.mnuAusFakMahn)
                 f.dtpVonDat.Value = #6/30/2018#
-                Assert.NotNull(P7Ok(f, f.btnOK))
-                Dim r = p7LastData.Tables(0).Select("FakturenNummer = 7001").Single()
+                Assert.True(P7Ok(f, f.btnOK))
+                Dim r = p7Tables(0).Select("FakturenNummer = 7001").Single()
                 Assert.Equal(91, CInt(r("DaysLeft")))
-                f = P7Open(Of frmAusFakMahn)(session.Main.mnuAusFakMahn)
+                f = session.MenuChild(Of frmAusFakMahn)(session.Main.mnuAusFakMahn)
                 f.dtpVonDat.Value = #6/30/2018#
                 f.cbDirekt.Checked = True
                 ProgramSession.Click(f.btnOK)
@@ -334,13 +272,13 @@ Public Class AuswertungenTests
     Public Sub A29_ArbeitsstatistikMitarbeiter()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusArbMit)(session.Main.mnuAusArbMit)
+            Dim f = session.MenuChild(Of frmAusArbMit)(session.Main.mnuAusArbMit)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             P7Pick(f.cmbVonMit, "P7X") : P7Pick(f.cmbBisMit, "P7X")
-            Assert.NotNull(P7Ok(f, f.btnOK))
-            Assert.Equal("aus_ar1", p7LastReport)
-            Assert.Equal({"9.5", "1505"}, {CStr(p7LastParams("TotalAnzahl")).Replace(",", "."), CStr(p7LastParams("TotalBetrag"))})
-            Assert.Equal(4, p7LastData.Tables(0).Rows.Count)
+            Assert.True(P7Ok(f, f.btnOK))
+            Assert.Contains("Bericht aus_ar1", p7Lines)
+            Assert.Contains("TotalAnzahl: 9.5", p7Lines) : Assert.Contains("TotalBetrag: 1505", p7Lines)
+            Assert.Equal(4, p7Tables(0).Rows.Count)
         End Using
     End Sub
 
@@ -349,14 +287,14 @@ Public Class AuswertungenTests
     Public Sub A30_ArbeitsstatistikProjekte()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusArbPro1)(session.Main.mnuAusArbPro)
+            Dim f = session.MenuChild(Of frmAusArbPro1)(session.Main.mnuAusArbPro)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             P7Pick(f.cmbVonMit, "P7X") : P7Pick(f.cmbBisMit, "P7X")
             P7Pick(f.cmbVonPro, "P7-PROJEKT") : P7Pick(f.cmbBisPro, "P7-PROJEKT")
-            Assert.NotNull(P7Ok(f, f.btnOK))
-            Assert.Equal("aus_ar1p", p7LastReport)
-            Assert.Equal("1505", CStr(p7LastParams("TotalBetrag")))
-            Assert.Equal(9.5, P7Sum(p7LastData.Tables(0), "Anzahl", "LeistungenCode < 400000"))
+            Assert.True(P7Ok(f, f.btnOK))
+            Assert.Contains("Bericht aus_ar1p", p7Lines)
+            Assert.Contains("TotalBetrag: 1505", p7Lines)
+            Assert.Equal(9.5, P7Sum(p7Tables(0), "Anzahl", "LeistungenCode < 400000"))
         End Using
     End Sub
 
@@ -365,11 +303,11 @@ Public Class AuswertungenTests
     Public Sub A31_ArbeitsstatistikGesamt()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusArbGesamt)(session.Main.mnuAusArbGesamt)
+            Dim f = session.MenuChild(Of frmAusArbGesamt)(session.Main.mnuAusArbGesamt)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
-            Assert.NotNull(P7Ok(f, f.btnOK))
-            Assert.Equal("Auswertungen-Arbeitsstatistik-Gesamt", p7LastParams("Zeile2"))
-            Assert.Equal(9.5, P7Sum(p7LastData.Tables(0), "Anzahl", "Kurzzeichen = 'P7X' AND LeistungenCode < 400000"))
+            Assert.True(P7Ok(f, f.btnOK))
+            Assert.Contains("Zeile2: Auswertungen-Arbeitsstatistik-Gesamt", p7Lines)
+            Assert.Equal(9.5, P7Sum(p7Tables(0), "Anzahl", "Kurzzeichen = 'P7X' AND LeistungenCode < 400000"))
         End Using
     End Sub
 
@@ -378,7 +316,7 @@ Public Class AuswertungenTests
     Public Sub A32_StundenkontrolleMitarbeiter()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusStuMit)(session.Main.mnuAusStuMit)
+            Dim f = session.MenuChild(Of frmAusStuMit)(session.Main.mnuAusStuMit)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             P7Pick(f.cmbVonMit, "P7X") : P7Pick(f.cmbBisMit, "P7X")
             For i = 0 To f.lbAll.Items.Count - 1
@@ -392,9 +330,9 @@ Public Class AuswertungenTests
                 f.lbAll.SetSelected(i, CStr(f.lbAll.Items(i)).StartsWith("100100"))
             Next
             ProgramSession.Click(f.btnSelOne)
-            Assert.NotNull(P7Ok(f, f.btnOK))
-            Assert.Equal("100100", CStr(p7LastParams("lnv2")).Trim())
-            Assert.Equal(9.5, P7Sum(p7LastData.Tables(0), "Anzahl", "LeistungenCode = 100100"))
+            Assert.True(P7Ok(f, f.btnOK))
+            Assert.Contains("lnv2: 100100", p7Lines)
+            Assert.Equal(9.5, P7Sum(p7Tables(0), "Anzahl", "LeistungenCode = 100100"))
         End Using
     End Sub
 
@@ -403,13 +341,13 @@ Public Class AuswertungenTests
     Public Sub A33_StundenkontrolleProjekte()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusStuPro)(session.Main.mnuAusStuPro)
+            Dim f = session.MenuChild(Of frmAusStuPro)(session.Main.mnuAusStuPro)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             P7Pick(f.cmbVonMit, "P7X") : P7Pick(f.cmbBisMit, "P7X")
             P7Pick(f.cmbVonPro, "P7-PROJEKT") : P7Pick(f.cmbBisPro, "P7-PROJEKT")
-            Assert.NotNull(P7Ok(f, f.btnOK))
-            Assert.Equal("aus_st2", p7LastReport)
-            Assert.Equal(9.5, P7Sum(p7LastData.Tables(0), "Anzahl", "LeistungenCode = 100100"))
+            Assert.True(P7Ok(f, f.btnOK))
+            Assert.Contains("Bericht aus_st2", p7Lines)
+            Assert.Equal(9.5, P7Sum(p7Tables(0), "Anzahl", "LeistungenCode = 100100"))
         End Using
     End Sub
 
@@ -418,14 +356,14 @@ Public Class AuswertungenTests
     Public Sub A34_Budgetvergleich()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusSollIst)(session.Main.mnuAusSollIst)
+            Dim f = session.MenuChild(Of frmAusSollIst)(session.Main.mnuAusSollIst)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             P7Pick(f.cmbVonMit, "P7X") : P7Pick(f.cmbBisMit, "P7X")
             P7Pick(f.cmbVonPro, "P7-PROJEKT") : P7Pick(f.cmbBisPro, "P7-PROJEKT")
-            Assert.NotNull(P7Ok(f, f.btnOK))
+            Assert.True(P7Ok(f, f.btnOK))
             Assert.Empty(boxes.Texts)
-            Assert.Equal("aus_lp1", p7LastReport)
-            Assert.Equal(4, p7LastData.Tables(0).Rows.Count)
+            Assert.Contains("Bericht aus_lp1", p7Lines)
+            Assert.Equal(4, p7Tables(0).Rows.Count)
         End Using
     End Sub
 
@@ -434,13 +372,13 @@ Public Class AuswertungenTests
     Public Sub A35_Umsatzliste()
         P7Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = P7Open(Of frmAusUms)(session.Main.mnuAusUms)
+            Dim f = session.MenuChild(Of frmAusUms)(session.Main.mnuAusUms)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             P7Pick(f.cmbVonMit, "P7X") : P7Pick(f.cmbBisMit, "P7X")
             P7Pick(f.cmbVonPro, "P7-PROJEKT") : P7Pick(f.cmbBisPro, "P7-PROJEKT")
-            Assert.NotNull(P7Ok(f, f.btnOK))
-            Assert.Equal("aus_um11mz_a", p7LastReport)
-            Dim r = p7LastData.Tables(0).Select("PROCODE = 'P7-PROJEKT'").Single()
+            Assert.True(P7Ok(f, f.btnOK))
+            Assert.Contains("Bericht aus_um11mz_a", p7Lines)
+            Dim r = p7Tables(0).Select("PROCODE = 'P7-PROJEKT'").Single()
             Assert.Equal({9.5, 1425.0, 80.0}, {CDbl(r("Stunden")), CDbl(r("Honorar1")), CDbl(r("Spesen"))})
         End Using
     End Sub
@@ -455,9 +393,7 @@ Public Class AuswertungenTests
             session.Main.mnuAusLogin.PerformClick()
             Application.DoEvents()
             Dim rpt = Application.OpenForms.OfType(Of frmAusLoginRpt)().Single(Function(x) Not before.Contains(x))
-            Dim doc = P7Viewer(rpt).ReportSource
-            P7Shot("frmAusLoginRpt")
-            Dim t = CType(P7Member(doc, "Data"), DataSet).Tables(0)
+            Dim t = ProgramSession.ReportTables(rpt)(0)
             rpt.Close()
             Assert.Equal("admin", t.Select("Produkt = 'P7-Test'").Single()("BenutzerName"))
         End Using

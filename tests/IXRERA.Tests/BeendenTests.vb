@@ -15,15 +15,6 @@ Friend Module ProgramEnd
             Return clock.ElapsedMilliseconds < 20000
         End Using
     End Function
-
-    ''' <summary>The firm as frmFirmaOeffnen leaves it: server keys in the registry and a line in Firmen.txt.</summary>
-    Sub RegisterFirm()
-        With Registry.CurrentUser.CreateSubKey("Software\IXRERA\Server")
-            .SetValue("Name", myServer) : .SetValue("Datenbank", myDB) : .SetValue("SQL", "MSSQL") : .SetValue("PwSave", 0)
-        End With
-        Dim firmen = GetUserDataPath() & "Firmen.txt"
-        IO.File.WriteAllLines(firmen, If(IO.File.Exists(firmen), IO.File.ReadAllLines(firmen), {}).Where(Function(l) Not l.StartsWith(myDB & ";")).Concat({myDB & ";" & myServer & ";MSSQL"}))
-    End Sub
 End Module
 
 ''' <summary>M-01, M-02, D-04: the main window opens where it was left; Datei › Beenden saves it, leaves the login list and ends the program.</summary>
@@ -36,7 +27,7 @@ Public Class BeendenTests
 
     <Fact>
     Public Sub M01_M02_D04_MainWindowRestoresItsPlaceAndBeendenSavesItLeavesTheLoginListAndEndsTheProgram()
-        RegisterFirm()
+        ProgramSession.RegisterFirm()
         With Registry.CurrentUser.CreateSubKey("Software\IXRERA\Hauptmenu")
             .SetValue("Left", 30) : .SetValue("Top", 40) : .SetValue("Width", 900) : .SetValue("Height", 650) : .SetValue("WindowState", 2) : .SetValue("KW", 0)
         End With
@@ -70,7 +61,7 @@ Public Class FirmaOeffnenTests
 
     <Fact>
     Public Sub D02_FirmaOeffnenRefusesTheReloginAndItsBeendenEndsTheProgram()
-        RegisterFirm()
+        ProgramSession.RegisterFirm()
         Assert.True(BenutzerLoginListeEin("IXRERA"))
         Dim m = session.Main, listed As Object = Nothing
         Using input As New Timer With {.Interval = 200}, boxes As New MessageBoxes
@@ -104,7 +95,7 @@ Public Class LoginBeendenTests
 
     <Fact>
     Public Sub S03_BeendenOnTheLoginEndsTheProgram()
-        RegisterFirm()
+        ProgramSession.RegisterFirm()
         gWoher = ""
         Dim f As New frmLogin
         f.Show() : Application.DoEvents()

@@ -42,9 +42,7 @@ Public Class ExtrasMoreTests
         Dim before = session.Scalar("SELECT PfadDokumente FROM mFirma2012 WHERE FirmaId=1")
         session.Scalar("UPDATE mFirma2012 SET PfadDokumente=@p0 WHERE FirmaId=1", Q4Folder)
         Try
-            session.Main.mnuExtOutSync.PerformClick()
-            Application.DoEvents()
-            Return session.Main.MdiChildren.OfType(Of frmOutlookSync)().Single()
+            Return session.MenuChild(Of frmOutlookSync)(session.Main.mnuExtOutSync)
         Finally
             session.Scalar("UPDATE mFirma2012 SET PfadDokumente=@p0 WHERE FirmaId=1", before)
         End Try

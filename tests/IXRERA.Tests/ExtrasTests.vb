@@ -18,10 +18,7 @@ Public Class ExtrasTests
     ''' <summary>Opens an Extras form through its menu item, as the user does.</summary>
     Private Function ExtrasMenu(Of T As Form)() As T
         Dim m = session.Main
-        Dim item = If(GetType(T) Is GetType(frmAdressenImport), m.mnuExtAdrImp, If(GetType(T) Is GetType(frmAdressenExport), m.mnuExtAdrExp, If(GetType(T) Is GetType(frmOutlookSync), m.mnuExtOutSync, m.mnuExtAdmin)))
-        item.PerformClick()
-        Application.DoEvents()
-        Return m.MdiChildren.OfType(Of T)().Single()
+        Return session.MenuChild(Of T)(If(GetType(T) Is GetType(frmAdressenImport), m.mnuExtAdrImp, If(GetType(T) Is GetType(frmAdressenExport), m.mnuExtAdrExp, If(GetType(T) Is GetType(frmOutlookSync), m.mnuExtOutSync, m.mnuExtAdmin))))
     End Function
 
     ''' <summary>Enters addresses as the user does through Extras > Adressen importieren (Adressliste).</summary>
@@ -111,13 +108,10 @@ Public Class ExtrasTests
             Dim f = ExtrasMenu(Of frmAdmin)()
             f.TabControl1.SelectedTab = f.tpUpdate
             ProgramSession.Click(f.btnUpdate)
-            IO.File.WriteAllText(Path.Combine(ExtrasFolder, "update0.txt"), f.txtInfo.Text & String.Join(vbLf, boxes.Texts))
             Assert.Contains("Update SIEMI erfolgreich abgeschlossen.", f.txtInfo.Text)
-            Dim first = f.txtInfo.Text
             ProgramSession.Click(f.btnUpdate)
             Assert.Contains("Update SIEMI erfolgreich abgeschlossen.", f.txtInfo.Text)
             Assert.Empty(boxes.Texts.Where(Function(t) t.StartsWith("Fehler")))
-            IO.File.WriteAllText(Path.Combine(ExtrasFolder, "update1.txt"), first & vbLf & "-----" & vbLf & f.txtInfo.Text)
             f.Close()
         End Using
     End Sub

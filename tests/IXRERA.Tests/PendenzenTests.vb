@@ -1,4 +1,3 @@
-Imports Infragistics.Win.UltraWinEditors
 Imports Infragistics.Win.UltraWinGrid
 
 ' Issue 10: the Pendenzenliste's tab "Projekt" (R-07), its Heute buttons, the print of the tabs (A-23) and the
@@ -13,30 +12,16 @@ Public Class PendenzenTests
         If Not r5Seeded Then R5Seed() : r5Seeded = True
     End Sub
 
-    ' One employee (R5A), two projects (R5-Alpha, R5-Beta), a task type without and one with a repetition in years.
+    ' One employee (R5A), two projects (R5-Alpha, R5-Beta), an hour service (195501), a task type without and one with a
+    ' repetition in years.
     Private Sub R5Seed()
-        For Each m In {"mnuRapporte", "mnuRapporteBearbeiten", "mnuRapportePendenzenliste"}
-            If CInt(session.Scalar("SELECT COUNT(*) FROM mMenu2 WHERE MenuName = @p0", m)) = 0 Then session.Scalar("INSERT INTO mMenu2 (MenuName, Anzeige, Beschreibung, MenuLevel) VALUES (@p0, @p0, @p0, '300000')", m)
-            If CInt(session.Scalar("SELECT COUNT(*) FROM mStatusFunktion2 INNER JOIN mMenu2 ON mStatusFunktion2.MenuId = mMenu2.MenuId WHERE StatusId = 1 AND MenuName = @p0", m)) = 0 Then
-                session.Scalar("INSERT INTO mStatusFunktion2 (StatusId, FirmaId, MenuId, StatusFlag) SELECT 1, 1, MenuId, '1' FROM mMenu2 WHERE MenuName = @p0", m)
-            End If
-        Next
         gPendenzenverwaltung = True
-        session.Main.Zugriffsrechte()
-        session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, 'Mitarbeiter R5A', 'Test', 'R5A', '0', 1, @p0)", #1/1/2018#)
-        session.Scalar("INSERT INTO mMitarbeiter (FirmaId, AdressenId, Kurzzeichen, Status, Eintritt, StundenAnsatz1, StundenAnsatz2, UpdatedBy, UpdatedDate) VALUES (1, (SELECT MAX(AdressenId) FROM mAdressen), 'R5A', '0', @p0, 100, 120, 1, @p0)", #1/1/2018#)
-        For Each p In {"R5-Alpha", "R5-Beta"}
-            session.Scalar("INSERT INTO mProjekte (FirmaId, AdressenId, ProjekteCode, ProjekteNummer, Gesperrt, Status, AnsatzNummer, RabattLeistungen, MWSTBerechnen, UpdatedBy, UpdatedDate) VALUES (1, 1, @p0, @p1, '0', '0', 1, 0, '1', 1, @p2)", p, If(p = "R5-Alpha", "95501", "95502"), #1/1/2018#)
-        Next
+        session.GrantMenus("mnuRapporte", "mnuRapporteBearbeiten", "mnuRapportePendenzenliste")
+        session.NewEmployee("R5A")
+        session.NewProject("R5-Alpha", "95501") : session.NewProject("R5-Beta", "95502")
+        session.NewService(195501, "R5 Arbeit")
         session.Scalar("INSERT INTO mPendenzArten (Art, Status, Wiederholung, Jahr, UpdatedBy, UpdatedDate) VALUES ('R5 Frist', '0', 0, 0, 1, @p0)", #1/1/2018#)
         session.Scalar("INSERT INTO mPendenzArten (Art, Status, Wiederholung, Jahr, WiederholungAddJahre, UpdatedBy, UpdatedDate) VALUES ('R5 Jährlich', '0', 1, 1, 1, 1, @p0)", #1/1/2018#)
-    End Sub
-
-    ' A task as the Pendenzenliste stores it, for the employee R5A on a project.
-    Private Sub R5Task(projekt As String, kommentar As String, frist As Date, Optional art As String = "R5 Frist")
-        session.Scalar("INSERT INTO mPendenzenListe (MitarbeiterId, VerantwortlicherId, PendenzArtenId, ProjekteId, Kommentar, DatumErfassung, DatumFrist, Jahr, Status, WiederholungAnzMte, AnzeigeTageVorher, AusblendenNachTage, UpdatedBy, UpdatedDate) " &
-            "SELECT (SELECT MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen = 'R5A'), (SELECT MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen = 'R5A'), (SELECT PendenzArtenId FROM mPendenzArten WHERE Art = @p3), (SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = @p0), @p1, @p2, @p2, 2022, '0', 0, 0, 0, 1, @p2",
-            projekt, kommentar, frist, art)
     End Sub
 
     Private Function R5Count(where As String, ParamArray args As Object()) As Integer
@@ -45,90 +30,51 @@ Public Class PendenzenTests
 
     ' Opens the Pendenzenliste from its menu and clicks its tab "Projekt" as the user does.
     Private Function R5OpenProjektTab() As frmRapportePendenzenListe
-        session.Main.mnuRapportePendenzenliste.PerformClick()
-        Application.DoEvents()
-        Dim f = session.Main.MdiChildren.OfType(Of frmRapportePendenzenListe)().Single()
-        f.TabControl1.SelectedIndex = 1
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.TabControl1, {EventArgs.Empty})
-        Application.DoEvents()
+        Dim f = session.MenuChild(Of frmRapportePendenzenListe)(session.Main.mnuRapportePendenzenliste)
+        ProgramSession.ClickTab(f.TabControl1, 1)
         Return f
-    End Function
-
-    ' Types into a control as the user does: focus, value, then leave it for the next control.
-    Private Shared Sub R5Type(c As Control, value As Object, Optional leaveTo As Control = Nothing)
-        c.Focus() : Application.DoEvents()
-        If TypeOf c Is UltraComboEditor Then
-            Dim cb = CType(c, UltraComboEditor)
-            cb.SelectedIndex = cb.FindStringExact(CStr(value))
-            If cb.SelectedIndex < 0 Then cb.Text = CStr(value)
-        ElseIf TypeOf c Is UltraNumericEditor Then
-            CType(c, UltraNumericEditor).Value = value
-        ElseIf TypeOf c Is UltraDateTimeEditor Then
-            CType(c, UltraDateTimeEditor).Value = value
-        Else
-            c.Text = CStr(value)
-        End If
-        Application.DoEvents()
-        If leaveTo IsNot Nothing Then leaveTo.Focus() : Application.DoEvents()
-    End Sub
-
-    Private Shared Function R5Comments(grid As UltraGrid) As List(Of String)
-        Return Enumerable.Range(0, grid.Rows.Count).Select(Function(i) Convert.ToString(grid.DisplayLayout.Rows(i).Cells(7).Value)).ToList()
     End Function
 
     ' The tab's grid, which the form keeps in a private field.
     Private Shared Function R5ProGrid(f As frmRapportePendenzenListe) As UltraGrid
-        Return CType(GetType(frmRapportePendenzenListe).GetField("DataGridPendenzenPro", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), UltraGrid)
+        Return ProgramSession.FormField(Of UltraGrid)(f, "DataGridPendenzenPro")
     End Function
 
-    Private Shared Sub R5SelectRow(grid As UltraGrid, kommentar As String)
-        Dim row = grid.DisplayLayout.Rows(R5Comments(grid).IndexOf(kommentar))
-        grid.Selected.Rows.Clear()
-        row.Selected = True
-        grid.ActiveRow = row
-        Application.DoEvents()
-    End Sub
-
-    ' Screenshot of the screen for a look at the result (only when RAP_SHOTS names a folder).
-    Private Shared Sub R5Shot(name As String)
-        Dim dir = Environment.GetEnvironmentVariable("RAP_SHOTS")
-        If dir Is Nothing Then Exit Sub
-        For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(30) : Next
-        System.Diagnostics.Process.Start("import", "-window root " & Path.Combine(dir, name & ".png")).WaitForExit()
-    End Sub
+    Private Shared Function R5Comments(grid As UltraGrid) As List(Of String)
+        Return Enumerable.Range(0, grid.Rows.Count).Select(Function(i) Convert.ToString(grid.DisplayLayout.Rows(i).Cells(7).Value)).ToList()
+    End Function
 
     ' R-07 tab Projekt: choosing a project code (or its number) shows only that project's tasks and sets the other
     ' combo; a text without an entry goes back to "ALLE" on leaving; Kopieren copies the chosen task and Löschen
     ' keeps it with Status 1; Schliessen closes the window.
     <Fact>
     Public Sub R07_ProjektTabFilterCopyDelete()
-        R5Task("R5-Alpha", "R5 Alpha Vertrag", #5/31/2022#)
-        R5Task("R5-Beta", "R5 Beta Offerte", #6/30/2022#)
+        session.NewTask("R5A", "R5-Alpha", "R5 Frist", "R5 Alpha Vertrag", #5/31/2022#)
+        session.NewTask("R5A", "R5-Beta", "R5 Frist", "R5 Beta Offerte", #6/30/2022#)
         Using boxes As New MessageBoxes
             gProjektNrAktiv = True ' shows the project number combo
             Dim f = R5OpenProjektTab()
             Try
                 Dim grid = R5ProGrid(f)
                 Assert.Contains("R5 Beta Offerte", R5Comments(grid))
-                R5Type(f.cmbProjektCodeSuche, "R5-Alpha")
+                ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Alpha")
                 Assert.Equal("95501", f.cmbProjektNummerSuche.Text)
                 Assert.Equal({"R5 Alpha Vertrag"}, R5Comments(grid))
-                R5Type(f.cmbProjektNummerSuche, "95502")
+                ProgramSession.TypeInto(f.cmbProjektNummerSuche, "95502")
                 Assert.Equal("R5-Beta", f.cmbProjektCodeSuche.Text)
                 Assert.Equal({"R5 Beta Offerte"}, R5Comments(grid))
-                R5Type(f.cmbProjektCodeSuche, "R5-GIBTS-NICHT", f.cmbWelchePendenzen2)
+                ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-GIBTS-NICHT", f.cmbWelchePendenzen2)
                 Assert.Equal("ALLE", f.cmbProjektCodeSuche.Text)
                 Assert.Contains("R5 Alpha Vertrag", R5Comments(grid))
-                R5Type(f.cmbProjektCodeSuche, "R5-Beta")
-                R5SelectRow(grid, "R5 Beta Offerte")
+                ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Beta")
+                ProgramSession.SelectRow(grid, "R5 Beta Offerte")
                 ProgramSession.Click(f.btnCopy2)
                 Assert.Equal(2, R5Count("Kommentar = 'R5 Beta Offerte' AND Status = '0'"))
                 Assert.Equal(2, grid.Rows.Count)
-                R5SelectRow(grid, "R5 Beta Offerte")
+                ProgramSession.SelectRow(grid, "R5 Beta Offerte")
                 ProgramSession.Click(f.btnDelete2)
                 Assert.StartsWith("Wollen Sie die Pendenz mit der ID/PendenzArt", boxes.Texts.Last())
                 Assert.Equal(1, R5Count("Kommentar = 'R5 Beta Offerte' AND Status = '1'"))
-                R5Shot("r5-r07-projekt")
                 ProgramSession.Click(f.btnQuit2)
                 Assert.True(f.IsDisposed)
             Finally
@@ -143,26 +89,25 @@ Public Class PendenzenTests
     ' with its deadline and year one year later.
     <Fact>
     Public Sub R07_ProjektTabTodayAndDoneRepeatsYearly()
-        R5Task("R5-Alpha", "R5 Jahresabschluss", #3/31/2022#, "R5 Jährlich")
+        session.NewTask("R5A", "R5-Alpha", "R5 Jährlich", "R5 Jahresabschluss", #3/31/2022#)
         Using boxes As New MessageBoxes
             Dim f = R5OpenProjektTab()
             Try
                 Dim grid = R5ProGrid(f)
-                R5Type(f.cmbProjektCodeSuche, "R5-Alpha")
-                R5SelectRow(grid, "R5 Jahresabschluss")
+                ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Alpha")
+                ProgramSession.SelectRow(grid, "R5 Jahresabschluss")
                 ProgramSession.Click(f.btnEingang)
                 ProgramSession.Click(f.btnErfassung)
                 Assert.Equal("&Speichern", f.btnNeuSave.Text)
                 ProgramSession.Click(f.btnNeuSave)
                 Assert.Equal(Date.Today, CDate(session.Scalar("SELECT DatumEingang FROM mPendenzenListe WHERE Kommentar = 'R5 Jahresabschluss'")))
                 Assert.Equal(Date.Today, CDate(session.Scalar("SELECT DatumErfassung FROM mPendenzenListe WHERE Kommentar = 'R5 Jahresabschluss'")))
-                R5SelectRow(grid, "R5 Jahresabschluss")
+                ProgramSession.SelectRow(grid, "R5 Jahresabschluss")
                 ProgramSession.Click(f.btnErledigt)
                 Assert.Empty(boxes.Texts)
                 Assert.Equal(Date.Today, CDate(session.Scalar("SELECT DatumErledigt FROM mPendenzenListe WHERE Kommentar = 'R5 Jahresabschluss' AND DatumFrist = @p0", #3/31/2022#)))
                 Assert.Equal(2023, CInt(session.Scalar("SELECT Jahr FROM mPendenzenListe WHERE Kommentar = 'R5 Jahresabschluss' AND DatumErledigt IS NULL AND DatumEingang IS NULL AND DatumFrist = @p0", #3/31/2023#)))
                 Assert.Equal(2, R5Comments(grid).Where(Function(k) k = "R5 Jahresabschluss").Count())
-                R5Shot("r5-r07-erledigt")
             Finally
                 f.Close()
             End Try
@@ -175,10 +120,10 @@ Public Class PendenzenTests
         Using boxes As New MessageBoxes
             Dim f = R5OpenProjektTab()
             Try
-                R5Type(f.cmbProjektCodeSuche, "R5-Beta")
+                ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Beta")
                 session.Scalar("UPDATE mPendenzenListe SET Status = '1' WHERE ProjekteId = (SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = 'R5-Beta')")
-                R5Type(f.cmbProjektCodeSuche, "R5-Alpha")
-                R5Type(f.cmbProjektCodeSuche, "R5-Beta")
+                ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Alpha")
+                ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Beta")
                 Assert.Equal(0, R5ProGrid(f).Rows.Count)
                 Dim before = CInt(session.Scalar("SELECT COUNT(*) FROM mPendenzenListe"))
                 ProgramSession.Click(f.btnCopy2)
@@ -195,25 +140,24 @@ Public Class PendenzenTests
     ' range, whose OK shows that project's tasks only; the tab Mitarbeiter's passes the chosen employee.
     <Fact>
     Public Sub R07_PrintPassesProjectAndEmployee()
-        R5Task("R5-Alpha", "R5 Druck Alpha", #8/31/2022#)
-        R5Task("R5-Beta", "R5 Druck Beta", #8/31/2022#)
+        session.NewTask("R5A", "R5-Alpha", "R5 Frist", "R5 Druck Alpha", #8/31/2022#)
+        session.NewTask("R5A", "R5-Beta", "R5 Frist", "R5 Druck Beta", #8/31/2022#)
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
             Dim f = R5OpenProjektTab()
             Try
-                R5Type(f.cmbProjektCodeSuche, "R5-Alpha")
+                ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Alpha")
                 ProgramSession.Click(f.btnPrint2)
                 Dim a = session.Main.MdiChildren.OfType(Of frmAusPendListe)().Single()
                 Assert.Equal({"R5-Alpha", "R5-Alpha"}, {a.cmbVonPro.Text, a.cmbBisPro.Text})
-                R5Type(a.dtpVonDat, #1/1/2022#) : R5Type(a.dtpBisDat, #12/31/2022#)
+                ProgramSession.TypeInto(a.dtpVonDat, #1/1/2022#) : ProgramSession.TypeInto(a.dtpBisDat, #12/31/2022#)
                 ProgramSession.Click(a.btnOK)
                 Assert.Empty(boxes.Texts)
                 Dim rpt = Application.OpenForms.OfType(Of frmAusPendListeRpt)().Single()
                 Dim codes = rpt.DsAuswertung.Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("ProjekteCode"))).Distinct()
                 Assert.Equal({"R5-Alpha"}, codes)
-                R5Shot("r5-a23-projekt")
                 rpt.Close() : a.Close()
                 f.TabControl1.SelectedIndex = 0
-                R5Type(f.cmbKurzzeichen, "R5A")
+                ProgramSession.TypeInto(f.cmbKurzzeichen, "R5A")
                 ProgramSession.Click(f.btnPrint1)
                 a = session.Main.MdiChildren.OfType(Of frmAusPendListe)().Single()
                 Assert.Equal({"R5A", "R5A"}, {a.cmbVonMit.Text, a.cmbBisMit.Text})
@@ -226,42 +170,27 @@ Public Class PendenzenTests
         End Using
     End Sub
 
-    ' An hour entry of R5A as the Rapporte window stores it (service 195501, counted as working time).
-    Private Sub R5Entry(rapNr As Integer, datum As Date, anzahl As Double)
-        If CInt(session.Scalar("SELECT COUNT(*) FROM mLeistungen WHERE LeistungenCode = 195501")) = 0 Then
-            session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Deutsch, Einheit, Faktor, Gesperrt, Status, StundenAnsatzNr, StundenAnsatz1, StundenAnsatz2, MWSTId, UpdatedBy, UpdatedDate) VALUES (1, 195501, 'R5 Arbeit', 'R5 Arbeit', 'Std', 1, '0', '0', 1, 150, 180, 2, 1, @p0)", #1/1/2018#)
-        End If
-        session.Scalar("INSERT INTO mRapporte (MitarbeiterId, RapporteNummer, RapporteDatum, ProjekteId, LeistungenId, Anzahl, AnsatzNummer, AnsatzBetrag, LeistungenFaktor, LeistungenFlag, FakturenArt, ProAnzahl, Rabatt, AnzahlFW, WaehrungId, Kommentar, ZeitIn, ZeitOut, Visum1, Visum2, SternFak, UpdatedBy, UpdatedDate) " &
-            "SELECT (SELECT MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen = 'R5A'), @p0, @p1, (SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = 'R5-Alpha'), (SELECT LeistungenId FROM mLeistungen WHERE LeistungenCode = 195501), @p2, 1, 150, 1, '1', '0', 1, 0, 0, 1, 'R5 Eintrag', '', '', 0, 0, 0, 1, @p1",
-            CStr(rapNr), datum, anzahl)
-    End Sub
-
     ' R-01 tab "Übersicht Mitarbeiter": clicking it shows the employee's working time of the chosen report number;
     ' "Zeitbereich" shows the time of the date range instead.
     <Fact>
     Public Sub R01_OverviewTotalsReportAndRange()
-        R5Entry(8851, #2/3/2021#, 2)
-        R5Entry(8851, #2/4/2021#, 1.5)
-        R5Entry(8852, #3/1/2021#, 4)
+        session.NewEntry("R5A", 8851, #2/3/2021#, "R5-Alpha", 195501, 2, "R5 Eintrag")
+        session.NewEntry("R5A", 8851, #2/4/2021#, "R5-Alpha", 195501, 1.5, "R5 Eintrag")
+        session.NewEntry("R5A", 8852, #3/1/2021#, "R5-Alpha", 195501, 4, "R5 Eintrag")
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            session.Main.mnuRapporteBearbeiten.PerformClick()
-            Application.DoEvents()
-            Dim f = session.Main.MdiChildren.OfType(Of frmRapporteUebersicht)().Single()
+            Dim f = session.MenuChild(Of frmRapporteUebersicht)(session.Main.mnuRapporteBearbeiten)
             Try
-                R5Type(f.cmbKurzzeichen, "R5A", f.uneRapNr)
-                R5Type(f.uneRapNr, 8851, f.dtpRapDat)
-                f.TabControl1.SelectedIndex = 1
-                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.TabControl1, {EventArgs.Empty})
-                Application.DoEvents()
+                ProgramSession.TypeInto(f.cmbKurzzeichen, "R5A", f.uneRapNr)
+                ProgramSession.TypeInto(f.uneRapNr, 8851, f.dtpRapDat)
+                ProgramSession.ClickTab(f.TabControl1, 1)
                 Assert.Equal("Total Arbeitszeit für Rapport-Nr. 8851", f.lblText0.Text)
                 Assert.Equal(3.5, CDbl(f.lblText01.Text))
-                R5Type(f.dtpVonDat, #2/1/2021#) : R5Type(f.dtpBisDat, #3/31/2021#)
+                ProgramSession.TypeInto(f.dtpVonDat, #2/1/2021#) : ProgramSession.TypeInto(f.dtpBisDat, #3/31/2021#)
                 f.RBZeitbereich.Checked = True
                 f.RBZeitbereich.PerformClick() : Application.DoEvents()
                 Assert.StartsWith("Total Arbeitszeit im Zeitbereich", f.lblText0.Text)
                 Assert.Equal(7.5, CDbl(f.lblText01.Text))
                 Assert.Empty(boxes.Texts)
-                R5Shot("r5-r01-uebersicht")
             Finally
                 f.Close()
             End Try
@@ -274,26 +203,23 @@ Public Class PendenzenTests
     Public Sub R01_TodayAndTimeButtons()
         Dim jjjjkw = gJJJJKW, vorschlag = gRapNrVorschlag
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            session.Main.mnuRapporteBearbeiten.PerformClick()
-            Application.DoEvents()
-            Dim f = session.Main.MdiChildren.OfType(Of frmRapporteUebersicht)().Single()
+            Dim f = session.MenuChild(Of frmRapporteUebersicht)(session.Main.mnuRapporteBearbeiten)
             Try
                 gJJJJKW = True : gRapNrVorschlag = 1
                 Dim user = f.cmbKurzzeichen.Text
-                R5Type(f.cmbKurzzeichen, "R5A", f.uneRapNr)
-                R5Type(f.uneRapNr, 8853, f.dtpRapDat)
+                ProgramSession.TypeInto(f.cmbKurzzeichen, "R5A", f.uneRapNr)
+                ProgramSession.TypeInto(f.uneRapNr, 8853, f.dtpRapDat)
                 ProgramSession.Click(f.btnHeute)
                 Assert.Equal(user, f.cmbKurzzeichen.Text)
                 Assert.Equal(CInt(Date.Today.ToString("yyyyMMdd")), CInt(f.uneRapNr.Value))
                 If Not f.mnuZeitAusEin.Checked Then f.mnuZeitAusEin.PerformClick() : Application.DoEvents() ' shows the time fields
-                R5Type(f.dtpRapDat, #4/6/2021#)
-                R5Type(f.txtZeitVon, Date.Now.AddMinutes(-90).ToString("HH:mm"))
+                ProgramSession.TypeInto(f.dtpRapDat, #4/6/2021#)
+                ProgramSession.TypeInto(f.txtZeitVon, Date.Now.AddMinutes(-90).ToString("HH:mm"))
                 Dim vorher = Date.Now.ToString("HH:mm")
                 ProgramSession.Click(f.btnBisZeit)
                 Assert.Contains(f.txtZeitBis.Text, {vorher, Date.Now.ToString("HH:mm")})
                 Assert.InRange(CDbl(f.uneAnzahl.Value), 1.5, 1.55)
                 Assert.Empty(boxes.Texts)
-                R5Shot("r5-r01-zeit")
             Finally
                 gJJJJKW = jjjjkw : gRapNrVorschlag = vorschlag
                 If f.mnuZeitAusEin.Checked Then f.mnuZeitAusEin.PerformClick() : Application.DoEvents()
@@ -307,15 +233,12 @@ Public Class PendenzenTests
     ' hides it again.
     <Fact>
     Public Sub R07_GridColoursAndColumnMenu()
-        R5Task("R5-Alpha", "R5 Überfällig", #1/31/2022#)
-        R5Task("R5-Alpha", "R5 Erledigt alt", #1/31/2022#)
-        session.Scalar("UPDATE mPendenzenListe SET DatumErledigt = @p0 WHERE Kommentar = 'R5 Erledigt alt'", #1/20/2022#)
+        session.NewTask("R5A", "R5-Alpha", "R5 Frist", "R5 Überfällig", #1/31/2022#)
+        session.NewTask("R5A", "R5-Alpha", "R5 Frist", "R5 Erledigt alt", #1/31/2022#, #1/20/2022#)
         Using boxes As New MessageBoxes
-            session.Main.mnuRapportePendenzenliste.PerformClick()
-            Application.DoEvents()
-            Dim f = session.Main.MdiChildren.OfType(Of frmRapportePendenzenListe)().Single()
+            Dim f = session.MenuChild(Of frmRapportePendenzenListe)(session.Main.mnuRapportePendenzenliste)
             Try
-                R5Type(f.cmbKurzzeichen, "R5A")
+                ProgramSession.TypeInto(f.cmbKurzzeichen, "R5A")
                 Dim grid = f.DataGridPendenzenMit
                 Dim cols = grid.DisplayLayout.Bands(0).Columns
                 Assert.Equal({"Pendenz-Art", "Beschreibung", "Frist"}, {cols(3).Header.Caption, cols(7).Header.Caption, cols(10).Header.Caption})
@@ -326,10 +249,7 @@ Public Class PendenzenTests
                 Assert.True(cols(4).Hidden)
                 f.cmJahr.PerformClick() : Application.DoEvents()
                 Assert.False(grid.DisplayLayout.Bands(0).Columns(4).Hidden)
-                R5Shot("r5-r07-mitarbeiter")
-                f.TabControl1.SelectedIndex = 1
-                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.TabControl1, {EventArgs.Empty})
-                Application.DoEvents()
+                ProgramSession.ClickTab(f.TabControl1, 1)
                 Assert.False(R5ProGrid(f).DisplayLayout.Bands(0).Columns(4).Hidden)
                 f.cmJahr.PerformClick() : Application.DoEvents()
                 Assert.True(R5ProGrid(f).DisplayLayout.Bands(0).Columns(4).Hidden)

@@ -107,6 +107,143 @@ Public Class ProgramSession
         Application.DoEvents()
     End Sub
 
+    ''' <summary>Clicks a menu item as the user does and gives the window of type T it opened in the main window.</summary>
+    Public Function MenuChild(Of T As Form)(item As ToolStripMenuItem) As T
+        item.PerformClick()
+        Application.DoEvents()
+        Return Main.MdiChildren.OfType(Of T)().Single()
+    End Function
+
+    ''' <summary>Clicks a tab as the user does: selects it and raises the tab control's Click (the forms react on it).</summary>
+    Public Shared Sub ClickTab(tabs As TabControl, index As Integer)
+        tabs.SelectedIndex = index
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(tabs, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Types into a control as the user does: focus, value, then leave it for the next control.</summary>
+    Public Shared Sub TypeInto(c As Control, value As Object, Optional leaveTo As Control = Nothing)
+        c.Focus() : Application.DoEvents()
+        If TypeOf c Is Infragistics.Win.UltraWinEditors.UltraComboEditor Then
+            Dim cb = CType(c, Infragistics.Win.UltraWinEditors.UltraComboEditor)
+            cb.SelectedIndex = cb.FindStringExact(CStr(value))
+            If cb.SelectedIndex < 0 Then cb.Text = CStr(value)
+        ElseIf TypeOf c Is Infragistics.Win.UltraWinEditors.UltraNumericEditor Then
+            CType(c, Infragistics.Win.UltraWinEditors.UltraNumericEditor).Value = value
+        ElseIf TypeOf c Is Infragistics.Win.UltraWinEditors.UltraDateTimeEditor Then
+            CType(c, Infragistics.Win.UltraWinEditors.UltraDateTimeEditor).Value = value
+        Else
+            c.Text = CStr(value)
+        End If
+        Application.DoEvents()
+        If leaveTo IsNot Nothing Then leaveTo.Focus() : Application.DoEvents()
+    End Sub
+
+    ''' <summary>Leaves a control as the user does when he moves on (its Leave handler runs).</summary>
+    Public Shared Sub Leave(c As Control)
+        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>Selects the grid row that has a cell with this text, as the user clicks it.</summary>
+    Public Shared Sub SelectRow(grid As Infragistics.Win.UltraWinGrid.UltraGrid, text As String)
+        Dim rows = grid.DisplayLayout.Rows
+        Dim row = Enumerable.Range(0, rows.Count).Select(Function(i) rows(i)).First(Function(r) Enumerable.Range(0, grid.DisplayLayout.Bands(0).Columns.Count).Any(Function(c) Equals(r.Cells(c).Value, text)))
+        grid.Selected.Rows.Clear()
+        row.Selected = True
+        grid.ActiveRow = row
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>A control that a form keeps in a private field (the forms build some grids in code; the user sees them).</summary>
+    Public Shared Function FormField(Of T)(f As Form, name As String) As T
+        Return CType(f.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), T)
+    End Function
+
+    ''' <summary>Clicks a selection form's OK as the user does and gives the report window it opened (Nothing when it opened none).</summary>
+    Public Shared Function ReportWindow(ok As Button) As Form
+        Dim before = Application.OpenForms.Cast(Of Form)().ToList()
+        Click(ok)
+        Return Application.OpenForms.Cast(Of Form)().Except(before).FirstOrDefault(Function(x) x.Name.EndsWith("Rpt"))
+    End Function
+
+    ''' <summary>The tables the report window (Crystal stand-in) shows.</summary>
+    Public Shared Function ReportTables(f As Form) As List(Of DataTable)
+        Return AllControls(f).OfType(Of DataGridView)().Select(Function(g) TryCast(g.DataSource, DataTable)).Where(Function(t) t IsNot Nothing).ToList()
+    End Function
+
+    ''' <summary>The lines the report window shows above its tables: "Bericht name", the parameters as "name: value", the tables' headings.</summary>
+    Public Shared Function ReportLines(f As Form) As String()
+        Return AllControls(f).OfType(Of Label)().SelectMany(Function(l) l.Text.Split({vbCrLf, vbLf}, StringSplitOptions.None)).ToArray()
+    End Function
+
+    Private Shared Iterator Function AllControls(c As Control) As IEnumerable(Of Control)
+        For Each x As Control In c.Controls
+            Yield x
+            For Each y In AllControls(x)
+                Yield y
+            Next
+        Next
+    End Function
+
+    ''' <summary>Puts back what a login sets (globals, server and database of the test, no caller) after a test changed it.</summary>
+    Public Sub ResetLogin()
+        SetLoginGlobals()
+        myServer = "127.0.0.1," & Server.Port : myDB = "IXRERA_Test" : myDatabase = "MSSQL"
+        gWoher = "" : gSIEMIStation = False
+        StartDBSQL()
+    End Sub
+
+    ''' <summary>The firm as frmFirmaOeffnen leaves it: server keys in the registry and a line in Firmen.txt.</summary>
+    Public Shared Sub RegisterFirm()
+        With Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\IXRERA\Server")
+            .SetValue("Name", myServer) : .SetValue("Datenbank", myDB) : .SetValue("SQL", "MSSQL") : .SetValue("PwSave", 0)
+        End With
+        Dim firmen = GetUserDataPath() & "Firmen.txt"
+        File.WriteAllLines(firmen, If(File.Exists(firmen), File.ReadAllLines(firmen), {}).Where(Function(l) Not l.StartsWith(myDB & ";")).Concat({myDB & ";" & myServer & ";MSSQL"}))
+    End Sub
+
+    ''' <summary>Gives the administrator's status these menus, as frmBenutzer grants them, and lets the main window read the rights again.</summary>
+    Public Sub GrantMenus(ParamArray menus As String())
+        For Each m In menus
+            If CInt(Scalar("SELECT COUNT(*) FROM mMenu2 WHERE MenuName = @p0", m)) = 0 Then Scalar("INSERT INTO mMenu2 (MenuName, Anzeige, Beschreibung, MenuLevel) VALUES (@p0, @p0, @p0, '300000')", m)
+            If CInt(Scalar("SELECT COUNT(*) FROM mStatusFunktion2 INNER JOIN mMenu2 ON mStatusFunktion2.MenuId = mMenu2.MenuId WHERE StatusId = 1 AND MenuName = @p0", m)) = 0 Then
+                Scalar("INSERT INTO mStatusFunktion2 (StatusId, FirmaId, MenuId, StatusFlag) SELECT 1, 1, MenuId, '1' FROM mMenu2 WHERE MenuName = @p0", m)
+            End If
+        Next
+        Main.Zugriffsrechte()
+    End Sub
+
+    ''' <summary>An employee as the Stammdaten screens store it: its address "Mitarbeiter kurz" and rates 100/120.</summary>
+    Public Sub NewEmployee(kurz As String)
+        Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, @p0, 'Test', @p0, '0', 1, @p1)", "Mitarbeiter " & kurz, #1/1/2018#)
+        Scalar("INSERT INTO mMitarbeiter (FirmaId, AdressenId, Kurzzeichen, Status, Eintritt, StundenAnsatz1, StundenAnsatz2, UpdatedBy, UpdatedDate) VALUES (1, (SELECT MAX(AdressenId) FROM mAdressen), @p0, '0', @p1, 100, 120, 1, @p1)", kurz, #1/1/2018#)
+    End Sub
+
+    ''' <summary>A project of address 1 with rate 1 and VAT, as the Stammdaten screens store it.</summary>
+    Public Sub NewProject(code As String, nummer As String)
+        Scalar("INSERT INTO mProjekte (FirmaId, AdressenId, ProjekteCode, ProjekteNummer, Gesperrt, Status, AnsatzNummer, RabattLeistungen, MWSTBerechnen, UpdatedBy, UpdatedDate) VALUES (1, 1, @p0, @p1, '0', '0', 1, 0, '1', 1, @p2)", code, nummer, #1/1/2018#)
+    End Sub
+
+    ''' <summary>An hour service with the rates 150/180.</summary>
+    Public Sub NewService(code As Integer, bezeichnung As String)
+        Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Deutsch, Einheit, Faktor, Gesperrt, Status, StundenAnsatzNr, StundenAnsatz1, StundenAnsatz2, MWSTId, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p1, @p1, 'Std', 1, '0', '0', 1, 150, 180, 2, 1, @p2)", code, bezeichnung, #1/1/2018#)
+    End Sub
+
+    ''' <summary>An entry as the Rapporte window stores it (FakturenArt "0" open, "1" invoiced with invoice 9901).</summary>
+    Public Sub NewEntry(kurz As String, rapNr As Integer, datum As Date, projekt As String, lst As Integer, anzahl As Double, kommentar As String, Optional art As String = "0", Optional ansatz As Double = 150)
+        Scalar("INSERT INTO mRapporte (MitarbeiterId, RapporteNummer, RapporteDatum, ProjekteId, LeistungenId, Anzahl, AnsatzNummer, AnsatzBetrag, LeistungenFaktor, LeistungenFlag, FakturenArt, ProAnzahl, Rabatt, AnzahlFW, WaehrungId, Kommentar, ZeitIn, ZeitOut, Visum1, Visum2, SternFak, FakturenNummer, UpdatedBy, UpdatedDate) " &
+            "SELECT (SELECT MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen = @p0), @p1, @p2, (SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = @p3), (SELECT LeistungenId FROM mLeistungen WHERE LeistungenCode = @p4), @p5, 1, @p9, 1, '1', @p6, 1, 0, 0, 1, @p7, '08:00', '', 0, 0, 0, @p8, 1, @p2",
+            kurz, CStr(rapNr), datum, projekt, lst, anzahl, art, kommentar, If(art = "1", CObj(9901), DBNull.Value), ansatz)
+    End Sub
+
+    ''' <summary>A task of an employee (also its responsible) on a project, as the Pendenzenliste stores it.</summary>
+    Public Sub NewTask(kurz As String, projekt As String, art As String, kommentar As String, frist As Date, Optional erledigt As Object = Nothing)
+        Scalar("INSERT INTO mPendenzenListe (MitarbeiterId, VerantwortlicherId, PendenzArtenId, ProjekteId, Kommentar, DatumErfassung, DatumFrist, DatumErledigt, Jahr, Status, WiederholungAnzMte, AnzeigeTageVorher, AusblendenNachTage, UpdatedBy, UpdatedDate) " &
+            "SELECT (SELECT MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen = @p0), (SELECT MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen = @p0), (SELECT PendenzArtenId FROM mPendenzArten WHERE Art = @p2), (SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = @p1), @p3, @p4, @p4, @p5, 2022, '0', 0, 0, 0, 1, @p4",
+            kurz, projekt, art, kommentar, frist, If(erledigt, DBNull.Value))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         ' Pooled connections end first, so that the stand-in's sessions close their databases.
         orphanCloser.Dispose()

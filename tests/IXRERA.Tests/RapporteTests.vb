@@ -12,89 +12,36 @@ Public Class RapporteTests
         If Not rapSeeded Then RapSeed() : rapSeeded = True
     End Sub
 
-    ' Two employees (P4A, P4B), two projects (P4-Alpha, P4-Beta) and two hour services (194001, 194002).
+    ' Two employees (P4A, P4B), two projects (P4-Alpha, P4-Beta) and two hour services (194001, 194002); the administrator's
+    ' status gets the Rapporte menus, and a login with the task-list option sets gPendenzenverwaltung.
     Private Sub RapSeed()
-        ' Rights of the administrator's status on the Rapporte menus, as frmBenutzer grants them; a login with the
-        ' task-list option sets gPendenzenverwaltung.
-        For Each m In {"mnuRapporte", "mnuRapporteBearbeiten", "mnuRapporteKopieren", "mnuRapporteStdAnp", "mnuRapporteLstAnp", "mnuRapporteLstCodeAnp", "mnuRapporteProAnp", "mnuRapportePendenzenliste"}
-            If CInt(session.Scalar("SELECT COUNT(*) FROM mMenu2 WHERE MenuName = @p0", m)) = 0 Then session.Scalar("INSERT INTO mMenu2 (MenuName, Anzeige, Beschreibung, MenuLevel) VALUES (@p0, @p0, @p0, '300000')", m)
-            session.Scalar("INSERT INTO mStatusFunktion2 (StatusId, FirmaId, MenuId, StatusFlag) SELECT 1, 1, MenuId, '1' FROM mMenu2 WHERE MenuName = @p0", m)
-        Next
         gPendenzenverwaltung = True
-        session.Main.Zugriffsrechte()
-        For Each k In {"P4A", "P4B"}
-            session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, @p0, 'Test', @p0, '0', 1, @p1)", "Mitarbeiter " & k, #1/1/2018#)
-            Dim adr = session.Scalar("SELECT MAX(AdressenId) FROM mAdressen")
-            session.Scalar("INSERT INTO mMitarbeiter (FirmaId, AdressenId, Kurzzeichen, Status, Eintritt, StundenAnsatz1, StundenAnsatz2, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p1, '0', @p2, 100, 120, 1, @p2)", adr, k, #1/1/2018#)
-        Next
-        For Each p In {"P4-Alpha", "P4-Beta"}
-            session.Scalar("INSERT INTO mProjekte (FirmaId, AdressenId, ProjekteCode, ProjekteNummer, Gesperrt, Status, AnsatzNummer, RabattLeistungen, MWSTBerechnen, UpdatedBy, UpdatedDate) VALUES (1, 1, @p0, @p1, '0', '0', 1, 0, '1', 1, @p2)", p, If(p = "P4-Alpha", "94001", "94002"), #1/1/2018#)
-        Next
-        For Each l In {194001, 194002}
-            session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Deutsch, Einheit, Faktor, Gesperrt, Status, StundenAnsatzNr, StundenAnsatz1, StundenAnsatz2, MWSTId, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p1, @p1, 'Std', 1, '0', '0', 1, 150, 180, 2, 1, @p2)", l, If(l = 194001, "P4 Beratung", "P4 Planung"), #1/1/2018#)
-        Next
-    End Sub
-
-    ' An open (not invoiced) entry as the Rapporte window stores it, for the jobs that work on existing entries.
-    Private Sub RapEntry(kurz As String, rapNr As Integer, datum As Date, projekt As String, lst As Integer, anzahl As Double, ansatz As Double, Optional art As String = "0")
-        session.Scalar("INSERT INTO mRapporte (MitarbeiterId, RapporteNummer, RapporteDatum, ProjekteId, LeistungenId, Anzahl, AnsatzNummer, AnsatzBetrag, LeistungenFaktor, LeistungenFlag, FakturenArt, ProAnzahl, Rabatt, AnzahlFW, WaehrungId, Kommentar, ZeitIn, ZeitOut, Visum1, Visum2, SternFak, UpdatedBy, UpdatedDate) " &
-            "SELECT (SELECT MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen = @p0), @p1, @p2, (SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = @p3), (SELECT LeistungenId FROM mLeistungen WHERE LeistungenCode = @p4), @p5, 1, @p6, 1, '1', @p7, 1, 0, 0, 1, 'P4 Eintrag', '08:00', '', 0, 0, 0, 1, @p2",
-            kurz, CStr(rapNr), datum, projekt, lst, anzahl, ansatz, art)
+        session.GrantMenus("mnuRapporte", "mnuRapporteBearbeiten", "mnuRapporteKopieren", "mnuRapporteStdAnp", "mnuRapporteLstAnp", "mnuRapporteLstCodeAnp", "mnuRapporteProAnp", "mnuRapportePendenzenliste")
+        session.NewEmployee("P4A") : session.NewEmployee("P4B")
+        session.NewProject("P4-Alpha", "94001") : session.NewProject("P4-Beta", "94002")
+        session.NewService(194001, "P4 Beratung") : session.NewService(194002, "P4 Planung")
     End Sub
 
     Private Function RapCount(where As String, ParamArray args As Object()) As Integer
         Return CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte INNER JOIN mMitarbeiter ON mRapporte.MitarbeiterId = mMitarbeiter.MitarbeiterId WHERE " & where, args))
     End Function
 
-    Private Function RapMenuOpen(Of T As Form)(item As ToolStripMenuItem) As T
-        item.PerformClick()
-        Application.DoEvents()
-        Return session.Main.MdiChildren.OfType(Of T)().Single()
-    End Function
-
-    ' Types into a control as the user does: focus, value, then leave it for the next control.
-    Private Shared Sub RapType(c As Control, value As Object, Optional leaveTo As Control = Nothing)
-        c.Focus() : Application.DoEvents()
-        If TypeOf c Is UltraComboEditor Then
-            Dim cb = CType(c, UltraComboEditor)
-            cb.SelectedIndex = cb.FindStringExact(CStr(value))
-            If cb.SelectedIndex < 0 Then cb.Text = CStr(value)
-        ElseIf TypeOf c Is UltraNumericEditor Then
-            CType(c, UltraNumericEditor).Value = value
-        ElseIf TypeOf c Is UltraDateTimeEditor Then
-            CType(c, UltraDateTimeEditor).Value = value
-        Else
-            c.Text = CStr(value)
-        End If
-        Application.DoEvents()
-        If leaveTo IsNot Nothing Then leaveTo.Focus() : Application.DoEvents()
-    End Sub
-
-    ' Screenshot of the screen for a look at the result (only when RAP_SHOTS names a folder).
-    Private Shared Sub RapShot(name As String)
-        Dim dir = Environment.GetEnvironmentVariable("RAP_SHOTS")
-        If dir Is Nothing Then Exit Sub
-        For Each f In Application.OpenForms.OfType(Of mdiSIEMI)() : f.Bounds = New Rectangle(0, 0, 1600, 1200) : Next
-        For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(30) : Next
-        System.Diagnostics.Process.Start("import", "-window root " & Path.Combine(dir, name & ".png")).WaitForExit()
-    End Sub
-
-    ' R-01: a new entry typed in for an employee and day is saved with the service's rate; date and project stay for the next one.
+    ' R-01 (opened through the main window's RapportErfassungAnzeigen, M-06): a new entry typed in for an employee and day
+    ' is saved with the service's rate; date and project stay for the next one.
     <Fact>
-    Public Sub R01_NewEntryIsSavedAndShown()
+    Public Sub R01_M06_NewEntryIsSavedAndShown()
         Using boxes As New MessageBoxes
             boxes.Answer = DialogResult.OK
-            Dim f = RapMenuOpen(Of frmRapporteUebersicht)(session.Main.mnuRapporteBearbeiten)
+            Dim f = session.MenuChild(Of frmRapporteUebersicht)(session.Main.mnuRapporteBearbeiten)
             Try
-                RapType(f.cmbKurzzeichen, "P4A", f.uneRapNr)
-                RapType(f.uneRapNr, 3, f.dtpRapDat)
-                RapType(f.dtpRapDat, #3/2/2020#, f.cmbProjekteCode)
-                RapType(f.cmbProjekteCode, "P4-Alpha", f.cmbLeistungscode)
-                RapType(f.cmbLeistungscode, "194001 - P4 Beratung", f.uneAnzahl)
-                RapType(f.uneAnzahl, 2.5, f.txtKommentar)
-                RapType(f.txtKommentar, "Besprechung P4")
+                ProgramSession.TypeInto(f.cmbKurzzeichen, "P4A", f.uneRapNr)
+                ProgramSession.TypeInto(f.uneRapNr, 3, f.dtpRapDat)
+                ProgramSession.TypeInto(f.dtpRapDat, #3/2/2020#, f.cmbProjekteCode)
+                ProgramSession.TypeInto(f.cmbProjekteCode, "P4-Alpha", f.cmbLeistungscode)
+                ProgramSession.TypeInto(f.cmbLeistungscode, "194001 - P4 Beratung", f.uneAnzahl)
+                ProgramSession.TypeInto(f.uneAnzahl, 2.5, f.txtKommentar)
+                ProgramSession.TypeInto(f.txtKommentar, "Besprechung P4")
                 ProgramSession.Click(f.btnNeuSave)
-                RapShot("r01-saved")
                 Assert.Empty(boxes.Texts)
                 Assert.Equal(150.0, CDbl(session.Scalar("SELECT AnsatzBetrag FROM mRapporte WHERE Kommentar = 'Besprechung P4' AND Anzahl = 2.5 AND RapporteDatum = @p0", #3/2/2020#)))
                 Assert.Equal("1 Eintrag gefunden", f.ToolStripStatusLabel2.Text)
@@ -109,18 +56,18 @@ Public Class RapporteTests
     ' R-02: all services of one employee's report are copied to the other employee's report, shifted by days.
     <Fact>
     Public Sub R02_CopyShiftsEntriesToOtherEmployee()
-        RapEntry("P4B", 7, #4/6/2020#, "P4-Alpha", 194001, 3, 150)
-        RapEntry("P4B", 7, #4/7/2020#, "P4-Alpha", 194002, 1.5, 180)
+        session.NewEntry("P4B", 7, #4/6/2020#, "P4-Alpha", 194001, 3, "P4 Eintrag")
+        session.NewEntry("P4B", 7, #4/7/2020#, "P4-Alpha", 194002, 1.5, "P4 Eintrag", ansatz:=180)
         Using boxes As New MessageBoxes
             boxes.Answer = DialogResult.OK
-            Dim f = RapMenuOpen(Of frmRapporteKopieren)(session.Main.mnuRapporteKopieren)
+            Dim f = session.MenuChild(Of frmRapporteKopieren)(session.Main.mnuRapporteKopieren)
             Try
-                RapType(f.cmbVonMit, "P4B", f.uneVonRapNr)
-                RapType(f.uneVonRapNr, 7, f.cmbNachMit)
-                RapType(f.cmbNachMit, "P4A", f.uneNachRapNr)
-                RapType(f.uneNachRapNr, 7, f.uneJahr)
-                RapType(f.uneJahr, 2020, f.uneTage)
-                RapType(f.uneTage, 7, f.btnOK)
+                ProgramSession.TypeInto(f.cmbVonMit, "P4B", f.uneVonRapNr)
+                ProgramSession.TypeInto(f.uneVonRapNr, 7, f.cmbNachMit)
+                ProgramSession.TypeInto(f.cmbNachMit, "P4A", f.uneNachRapNr)
+                ProgramSession.TypeInto(f.uneNachRapNr, 7, f.uneJahr)
+                ProgramSession.TypeInto(f.uneJahr, 2020, f.uneTage)
+                ProgramSession.TypeInto(f.uneTage, 7, f.btnOK)
                 ProgramSession.Click(f.btnOK)
                 Assert.Contains("Die Rapporte wurden erfolgreich kopiert!", boxes.Texts)
                 Assert.Equal(1, RapCount("Kurzzeichen = 'P4A' AND RapporteNummer = '7' AND RapporteDatum = @p0 AND Anzahl = 3", #4/13/2020#))
@@ -131,6 +78,7 @@ Public Class RapporteTests
             End Try
         End Using
     End Sub
+
     ' The firm's lock date (Firma bearbeiten, "Sperren bis") for the time of a test.
     Private Class RapLockDate
         Implements IDisposable
@@ -146,27 +94,27 @@ Public Class RapporteTests
     ' Sets the ranges the four change forms share: projects, employees, services and period.
     Private Shared Sub RapRanges(f As Form, vonPro As String, bisPro As String, mit As String, von As Date, bis As Date)
         Dim c = Function(n As String) f.Controls.Find(n, True).FirstOrDefault()
-        If c("cmbBisPro") IsNot Nothing Then RapType(c("cmbVonPro"), vonPro) : RapType(c("cmbBisPro"), bisPro) Else RapType(c("cmbVonPro"), vonPro)
-        RapType(c("cmbVonMit"), mit) : RapType(c("cmbBisMit"), mit)
+        If c("cmbBisPro") IsNot Nothing Then ProgramSession.TypeInto(c("cmbVonPro"), vonPro) : ProgramSession.TypeInto(c("cmbBisPro"), bisPro) Else ProgramSession.TypeInto(c("cmbVonPro"), vonPro)
+        ProgramSession.TypeInto(c("cmbVonMit"), mit) : ProgramSession.TypeInto(c("cmbBisMit"), mit)
         If c("cmbVonLst") IsNot Nothing Then
             Dim v = CType(c("cmbVonLst"), UltraComboEditor), b = CType(c("cmbBisLst"), UltraComboEditor)
-            RapType(v, v.Items(0).DisplayText) : RapType(b, b.Items(b.Items.Count - 1).DisplayText)
+            ProgramSession.TypeInto(v, v.Items(0).DisplayText) : ProgramSession.TypeInto(b, b.Items(b.Items.Count - 1).DisplayText)
         End If
-        RapType(c("dtpVonDat"), von) : RapType(c("dtpBisDat"), bis, c("btnOK"))
+        ProgramSession.TypeInto(c("dtpVonDat"), von) : ProgramSession.TypeInto(c("dtpBisDat"), bis, c("btnOK"))
     End Sub
 
     ' R-03: the old hourly rate of open services in the ranges is replaced by the new one; other rates stay.
     <Fact>
     Public Sub R03_RatesReplacedInRanges()
-        RapEntry("P4B", 31, #5/3/2021#, "P4-Beta", 194002, 2, 180)
-        RapEntry("P4B", 31, #5/4/2021#, "P4-Beta", 194001, 2, 150)
-        RapEntry("P4B", 31, #6/4/2021#, "P4-Beta", 194002, 2, 180)
+        session.NewEntry("P4B", 31, #5/3/2021#, "P4-Beta", 194002, 2, "P4 Eintrag", ansatz:=180)
+        session.NewEntry("P4B", 31, #5/4/2021#, "P4-Beta", 194001, 2, "P4 Eintrag")
+        session.NewEntry("P4B", 31, #6/4/2021#, "P4-Beta", 194002, 2, "P4 Eintrag", ansatz:=180)
         Using boxes As New MessageBoxes
-            Dim f = RapMenuOpen(Of frmRapStdAnp)(session.Main.mnuRapporteStdAnp)
+            Dim f = session.MenuChild(Of frmRapStdAnp)(session.Main.mnuRapporteStdAnp)
             Try
                 RapRanges(f, "P4-Beta", "P4-Beta", "P4B", #5/1/2021#, #5/31/2021#)
-                RapType(f.rbOffene, "") : f.rbOffene.Checked = True
-                RapType(f.txtAnsatzAlt, 180) : RapType(f.txtAnsatzNeu, 200, f.btnOK)
+                ProgramSession.TypeInto(f.rbOffene, "") : f.rbOffene.Checked = True
+                ProgramSession.TypeInto(f.txtAnsatzAlt, 180) : ProgramSession.TypeInto(f.txtAnsatzNeu, 200, f.btnOK)
                 ProgramSession.Click(f.btnOK)
                 Assert.Contains("Stundenansätze angepasst!", boxes.Texts)
                 Assert.Equal(1, RapCount("Kurzzeichen = 'P4B' AND RapporteNummer = '31' AND AnsatzBetrag = 200 AND RapporteDatum = @p0", #5/3/2021#))
@@ -181,16 +129,16 @@ Public Class RapporteTests
     ' outside the period stay.
     <Fact>
     Public Sub R04_FactorChangedInRanges()
-        RapEntry("P4A", 41, #6/7/2021#, "P4-Beta", 194001, 4, 150)
-        RapEntry("P4A", 41, #7/7/2021#, "P4-Beta", 194001, 4, 150)
-        RapEntry("P4A", 41, #6/2/2021#, "P4-Beta", 194001, 4, 150)
+        session.NewEntry("P4A", 41, #6/7/2021#, "P4-Beta", 194001, 4, "P4 Eintrag")
+        session.NewEntry("P4A", 41, #7/7/2021#, "P4-Beta", 194001, 4, "P4 Eintrag")
+        session.NewEntry("P4A", 41, #6/2/2021#, "P4-Beta", 194001, 4, "P4 Eintrag")
         Using boxes As New MessageBoxes, lock As New RapLockDate(#6/5/2021#)
-            Dim f = RapMenuOpen(Of frmRapLstAnp)(session.Main.mnuRapporteLstAnp)
+            Dim f = session.MenuChild(Of frmRapLstAnp)(session.Main.mnuRapporteLstAnp)
             Try
                 RapRanges(f, "P4-Beta", "P4-Beta", "P4A", #6/1/2021#, #6/30/2021#)
-                RapType(f.txtFaktorAlt, 1) : RapType(f.txtFaktorNeu, 1.5, f.btnOK)
+                ProgramSession.TypeInto(f.txtFaktorAlt, 1) : ProgramSession.TypeInto(f.txtFaktorNeu, 1.5, f.btnOK)
                 ProgramSession.Click(f.btnOK)
-                ' The administrator's change passes the lock date (RapporteMoreTests checks the rule).
+                ' The administrator's change passes the lock date (status > 2 is bound: R04_LockDateBindsStatusAboveTwo).
                 Assert.Contains("Leistungsfaktor bei 2 Leistungen angepasst!", boxes.Texts)
                 Assert.Equal(1.5, CDbl(session.Scalar("SELECT LeistungenFaktor FROM mRapporte WHERE RapporteNummer = '41' AND RapporteDatum = @p0", #6/7/2021#)))
                 Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte WHERE RapporteNummer = '41' AND LeistungenFaktor = 1")))
@@ -200,18 +148,40 @@ Public Class RapporteTests
         End Using
     End Sub
 
+    ' Lock date (the change forms follow the program's rule): a user with status > 2 leaves the services before the
+    ' firm's "Sperren bis" alone; the administrator's change passes it (R04_FactorChangedInRanges).
+    <Fact>
+    Public Sub R04_LockDateBindsStatusAboveTwo()
+        session.NewEntry("P4B", 42, #6/2/2021#, "P4-Alpha", 194001, 4, "P4 Eintrag")
+        Dim status = gStatus
+        Using boxes As New MessageBoxes, lock As New RapLockDate(#6/5/2021#)
+            gStatus = 3
+            Dim f = session.MenuChild(Of frmRapLstAnp)(session.Main.mnuRapporteLstAnp)
+            Try
+                RapRanges(f, "P4-Alpha", "P4-Alpha", "P4B", #6/1/2021#, #6/30/2021#)
+                ProgramSession.TypeInto(f.txtFaktorAlt, 1) : ProgramSession.TypeInto(f.txtFaktorNeu, 2, f.btnOK)
+                ProgramSession.Click(f.btnOK)
+                Assert.Contains("Es wurden keine Leistungsfaktoren angepasst!", boxes.Texts)
+                Assert.Equal(1.0, CDbl(session.Scalar("SELECT LeistungenFaktor FROM mRapporte WHERE RapporteNummer = '42'")))
+            Finally
+                gStatus = status
+                f.Close()
+            End Try
+        End Using
+    End Sub
+
     ' R-05: open services of the old service code are booked on the new code; the same code twice is refused.
     <Fact>
     Public Sub R05_ServiceCodeChanged()
-        RapEntry("P4A", 51, #8/2/2021#, "P4-Beta", 194001, 1, 150)
+        session.NewEntry("P4A", 51, #8/2/2021#, "P4-Beta", 194001, 1, "P4 Eintrag")
         Using boxes As New MessageBoxes, lock As New RapLockDate(#1/1/2021#)
-            Dim f = RapMenuOpen(Of frmRapLstCodeAnp)(session.Main.mnuRapporteLstCodeAnp)
+            Dim f = session.MenuChild(Of frmRapLstCodeAnp)(session.Main.mnuRapporteLstCodeAnp)
             Try
                 RapRanges(f, "P4-Beta", "P4-Beta", "P4A", #8/1/2021#, #8/31/2021#)
-                RapType(f.cmbLstAlt, "194001 - P4 Beratung") : RapType(f.cmbLstNeu, "194001 - P4 Beratung", f.btnOK)
+                ProgramSession.TypeInto(f.cmbLstAlt, "194001 - P4 Beratung") : ProgramSession.TypeInto(f.cmbLstNeu, "194001 - P4 Beratung", f.btnOK)
                 ProgramSession.Click(f.btnOK)
                 Assert.Contains("Alter und neuer Leistungscode sind gleich!", boxes.Texts)
-                RapType(f.cmbLstNeu, "194002 - P4 Planung", f.btnOK)
+                ProgramSession.TypeInto(f.cmbLstNeu, "194002 - P4 Planung", f.btnOK)
                 ProgramSession.Click(f.btnOK)
                 Assert.Contains("Leistungscode bei 1 Leistungen angepasst!", boxes.Texts)
                 Assert.Equal(194002, CInt(session.Scalar("SELECT LeistungenCode FROM mRapporte INNER JOIN mLeistungen ON mRapporte.LeistungenId = mLeistungen.LeistungenId WHERE RapporteNummer = '51'")))
@@ -224,16 +194,16 @@ Public Class RapporteTests
     ' R-06: open services of one project are moved to another; invoiced ones stay.
     <Fact>
     Public Sub R06_OpenServicesMovedToOtherProject()
-        RapEntry("P4B", 61, #9/6/2021#, "P4-Beta", 194001, 1, 150)
-        RapEntry("P4B", 61, #9/7/2021#, "P4-Beta", 194001, 1, 150, "1")
+        session.NewEntry("P4B", 61, #9/6/2021#, "P4-Beta", 194001, 1, "P4 Eintrag")
+        session.NewEntry("P4B", 61, #9/7/2021#, "P4-Beta", 194001, 1, "P4 Eintrag", "1")
         Using boxes As New MessageBoxes, lock As New RapLockDate(#1/1/2021#)
-            Dim f = RapMenuOpen(Of frmRapProAnp)(session.Main.mnuRapporteProAnp)
+            Dim f = session.MenuChild(Of frmRapProAnp)(session.Main.mnuRapporteProAnp)
             Try
                 RapRanges(f, "P4-Beta", "", "P4B", #9/1/2021#, #9/30/2021#)
-                RapType(f.cmbNachPro, "P4-Beta", f.btnOK)
+                ProgramSession.TypeInto(f.cmbNachPro, "P4-Beta", f.btnOK)
                 ProgramSession.Click(f.btnOK)
                 Assert.Contains("Von Projekt und nach Projekt sind gleich!", boxes.Texts)
-                RapType(f.cmbNachPro, "P4-Alpha", f.btnOK)
+                ProgramSession.TypeInto(f.cmbNachPro, "P4-Alpha", f.btnOK)
                 ProgramSession.Click(f.btnOK)
                 Assert.Contains("1 Leistungen verschoben!", boxes.Texts)
                 Assert.Equal("P4-Alpha", session.Scalar("SELECT ProjekteCode FROM mRapporte INNER JOIN mProjekte ON mRapporte.ProjekteId = mProjekte.ProjekteId WHERE RapporteNummer = '61' AND FakturenArt = '0'"))
@@ -243,8 +213,10 @@ Public Class RapporteTests
             End Try
         End Using
     End Sub
-    ' R-07: a task entered in the Pendenzenliste is saved (the missing type refused first); marking it done
-    ' saves the done date and, with a repetition of 3 months, adds the next task with its deadline 3 months later.
+
+    ' R-07 (opened through the main window's PendenzenListeAnzeigen, M-07): a task entered in the Pendenzenliste is saved
+    ' (the missing type refused first); marking it done saves the done date and, with a repetition of 3 months, adds the
+    ' next task with its deadline 3 months later.
     <Fact>
     Public Sub R07_TaskSavedAndRepeatedWhenDone()
         If CInt(session.Scalar("SELECT COUNT(*) FROM mPendenzArten WHERE Art = 'P4 Steuern'")) = 0 Then
@@ -252,26 +224,25 @@ Public Class RapporteTests
         End If
         Using boxes As New MessageBoxes
             boxes.Answer = DialogResult.OK
-            Dim f = RapMenuOpen(Of frmRapportePendenzenListe)(session.Main.mnuRapportePendenzenliste)
+            Dim f = session.MenuChild(Of frmRapportePendenzenListe)(session.Main.mnuRapportePendenzenliste)
             Try
-                RapType(f.cmbKurzzeichen, "P4B")
+                ProgramSession.TypeInto(f.cmbKurzzeichen, "P4B")
                 ProgramSession.Click(f.btnNeuSave)
-                RapType(f.cmbSachbearbeiter, "P4B")
-                RapType(f.cmbProjekteCode, "P4-Alpha")
-                RapType(f.dtpDatFrist, #3/31/2022#)
-                RapType(f.txtBemerkungen, "P4 Steuererklärung")
-                RapType(f.uneWiederholung, 3)
+                ProgramSession.TypeInto(f.cmbSachbearbeiter, "P4B")
+                ProgramSession.TypeInto(f.cmbProjekteCode, "P4-Alpha")
+                ProgramSession.TypeInto(f.dtpDatFrist, #3/31/2022#)
+                ProgramSession.TypeInto(f.txtBemerkungen, "P4 Steuererklärung")
+                ProgramSession.TypeInto(f.uneWiederholung, 3)
                 ProgramSession.Click(f.btnNeuSave)
                 Assert.Equal({"Bitte Pendenzart erfassen!"}, boxes.Texts)
-                RapType(f.cmbArt, "P4 Steuern")
-                RapType(f.uneWiederholung, 3)
+                ProgramSession.TypeInto(f.cmbArt, "P4 Steuern")
+                ProgramSession.TypeInto(f.uneWiederholung, 3)
                 ProgramSession.Click(f.btnNeuSave)
                 Assert.Single(boxes.Texts)
                 Assert.Equal(1, f.DataGridPendenzenMit.Rows.Count)
                 f.DataGridPendenzenMit.DisplayLayout.Rows(0).Selected = True
                 Application.DoEvents()
                 ProgramSession.Click(f.btnErledigt)
-                RapShot("r07-done")
                 Assert.Equal(#3/31/2022#, CDate(session.Scalar("SELECT DatumFrist FROM mPendenzenListe WHERE Bemerkung = 'P4 Steuererklärung' AND DatumErledigt IS NOT NULL")))
                 Assert.Equal(#6/30/2022#, CDate(session.Scalar("SELECT DatumFrist FROM mPendenzenListe WHERE Bemerkung = 'P4 Steuererklärung' AND DatumErledigt IS NULL")))
                 Assert.Equal(2, f.DataGridPendenzenMit.Rows.Count)

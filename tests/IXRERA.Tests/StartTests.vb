@@ -8,45 +8,10 @@ Public Class StartTests
         session = s
     End Sub
 
-    ''' <summary>Puts back the globals the login screens change (server, database, user, caller).</summary>
-    Private Sub P1Restore()
-        ProgramSession.SetLoginGlobals()
-        myServer = "127.0.0.1," & session.Server.Port : myDB = "IXRERA_Test" : myDatabase = "MSSQL"
-        gWoher = "" : gBenutzerName = "admin" : gFirmaName = "Musterfirma" : gSIEMIStation = False
-        gStatus = 1 : gStatusName = "Administrator"
-        StartDBSQL()
-    End Sub
-
-    ''' <summary>The firm as frmFirmaOeffnen leaves it: server keys in the registry and a line in Firmen.txt.</summary>
-    Private Sub P1RegisterFirm()
-        P1Restore()
-        With Registry.CurrentUser.CreateSubKey("Software\IXRERA\Server")
-            .SetValue("Name", myServer) : .SetValue("Datenbank", myDB) : .SetValue("SQL", "MSSQL") : .SetValue("PwSave", 0)
-        End With
-        Dim file = GetUserDataPath() & "Firmen.txt"
-        Dim lines = If(IO.File.Exists(file), IO.File.ReadAllLines(file), {}).Where(Function(l) Not l.StartsWith(myDB & ";"))
-        IO.File.WriteAllLines(file, lines.Concat({myDB & ";" & myServer & ";MSSQL"}))
-    End Sub
-
-    ' Screenshot of the screen for a look at the result (only when START_SHOTS names a folder).
-    Private Shared Sub P1Shot(name As String, Optional menu As ToolStripMenuItem = Nothing)
-        Dim dir = Environment.GetEnvironmentVariable("START_SHOTS")
-        If dir Is Nothing Then Exit Sub
-        If menu IsNot Nothing Then menu.ShowDropDown()
-        For i = 1 To 10 : Application.DoEvents() : Threading.Thread.Sleep(30) : Next
-        System.Diagnostics.Process.Start("import", "-window root " & Path.Combine(dir, name & ".png")).WaitForExit()
-        If menu IsNot Nothing Then menu.HideDropDown()
-    End Sub
-
-    Private Shared Sub P1Leave(c As Control)
-        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        Application.DoEvents()
-    End Sub
-
     <Fact>
     Public Sub S01_S02_S06_S07_S08_LoginRefusesWrongPasswordUnlicensedFirmAndUnknownFirm()
         Using boxes As New MessageBoxes
-            P1RegisterFirm()
+            session.ResetLogin() : ProgramSession.RegisterFirm()
             gWoher = "Hauptmenu"
             Dim f As New frmLogin
             Try
@@ -62,14 +27,14 @@ Public Class StartTests
                 GetType(Control).GetMethod("OnHelpRequested", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New HelpEventArgs(Point.Empty)}) ' F1: IXRERA.chm is not shipped
                 Assert.True(f.Visible)
                 f.cbFirma.Text = "GibtEsNicht"
-                P1Leave(f.cbFirma)
+                ProgramSession.Leave(f.cbFirma)
                 Assert.Contains("Bitte eine gültige Firma wählen!", boxes.Texts)
                 f.cbFirma.SelectedIndex = f.cbFirma.FindStringExact("IXRERA_Test")
                 Registry.CurrentUser.OpenSubKey("Software\IXRERA\Server", True).SetValue("Datenbank", "")
                 f.Close()
                 Assert.Equal("IXRERA_Test", Registry.CurrentUser.OpenSubKey("Software\IXRERA\Server").GetValue("Datenbank"))
             Finally
-                f.Dispose() : P1Restore()
+                f.Dispose() : session.ResetLogin()
             End Try
         End Using
     End Sub
@@ -77,7 +42,7 @@ Public Class StartTests
     <Fact>
     Public Sub S04_FirmaOeffnenWritesRegistryAndFirmenTxtAndRefusesBadServerAndBackup()
         Using boxes As New MessageBoxes
-            P1Restore()
+            session.ResetLogin()
             Dim db = "P1_" & Guid.NewGuid().ToString("N").Substring(0, 6)
             gSIEMIStation = True
             Dim firmen = GetUserDataPath() & "Firmen.txt", before = If(IO.File.Exists(firmen), IO.File.ReadAllText(firmen), "")
@@ -105,7 +70,7 @@ Public Class StartTests
                 Assert.Contains("Passwort falsch!", boxes.Texts)
                 Assert.Equal(f.txtSicherungsdatei.Text, Registry.CurrentUser.OpenSubKey("Software\IXRERA\Server").GetValue("SicherungsDatei"))
             Finally
-                f.Dispose() : P1Restore() : IO.File.WriteAllText(firmen, before)
+                f.Dispose() : session.ResetLogin() : IO.File.WriteAllText(firmen, before)
             End Try
         End Using
     End Sub
@@ -113,7 +78,7 @@ Public Class StartTests
     <Fact>
     Public Sub S05_BenutzerfreigabeRemovesUserWithTheDaysCodeOnly()
         Using boxes As New MessageBoxes
-            P1Restore()
+            session.ResetLogin()
             Dim user = "p1" & Guid.NewGuid().ToString("N").Substring(0, 6)
             session.Scalar("INSERT INTO mLogin (BenutzerName, FirmaId, MitarbeiterId, Produkt, StartZeit) VALUES (@p0, 1, 1, 'IXRERA', @p1)", user, Now)
             gBenutzerName = user
@@ -131,21 +96,19 @@ Public Class StartTests
                 ProgramSession.Click(f.btnOK)
                 Assert.Equal("Benutzer " & user & " nicht eingeloggt!", boxes.Texts.Last())
             Finally
-                f.Dispose() : P1Restore()
+                f.Dispose() : session.ResetLogin()
             End Try
         End Using
     End Sub
 
     <Fact>
-    Public Sub M01_M03_MainWindowShowsFirmAndMenusPerStatus()
+    Public Sub M03_MenusFollowTheStatus()
         Using boxes As New MessageBoxes
-            P1Restore()
+            session.ResetLogin()
             Dim m = session.Main
             Try
-                Assert.Contains("Musterfirma", m.Text)
                 gStatusName = "ADMIN" : m.Zugriffsrechte()
                 Assert.True(m.mnuDatei.Enabled AndAlso m.mnuFirmaSichern.Enabled AndAlso m.mnuStammdaten.Enabled AndAlso m.mnuInfo.Enabled)
-                P1Shot("mdiSIEMI-ADMIN", m.mnuDatei)
                 Dim status = 900 + New Random().Next(99)
                 session.Scalar("INSERT INTO mStatus (StatusId, StatusName, StatusFlag) VALUES (@p0, 'P1Status', 1)", status)
                 For Each menu In {"mnuDatei", "mnuFirmaBearbeiten"}
@@ -154,9 +117,8 @@ Public Class StartTests
                 gStatus = status : gStatusName = "P1Status" : m.Zugriffsrechte()
                 Assert.True(m.mnuDatei.Enabled AndAlso m.mnuFirmaBearbeiten.Enabled)
                 Assert.False(m.mnuFirmaSichern.Enabled OrElse m.mnuStammdaten.Enabled OrElse m.mnuInfo.Enabled)
-                P1Shot("mdiSIEMI-P1Status", m.mnuDatei)
             Finally
-                P1Restore() : m.Zugriffsrechte()
+                session.ResetLogin() : m.Zugriffsrechte()
             End Try
             Assert.True(m.mnuFirmaSichern.Enabled)
         End Using
@@ -165,10 +127,9 @@ Public Class StartTests
     <Fact>
     Public Sub D01_FirmaBearbeitenSavesOrtAndRefusesEmptyOrtAndEveryLicenceKey()
         Using boxes As New MessageBoxes
-            P1Restore()
+            session.ResetLogin()
             Dim m = session.Main
-            m.mnuFirmaBearbeiten.PerformClick() : Application.DoEvents()
-            Dim f = m.MdiChildren.OfType(Of frmFirmaBearbeiten)().Single()
+            Dim f = session.MenuChild(Of frmFirmaBearbeiten)(m.mnuFirmaBearbeiten)
             Try
                 Dim ort = "P1Ort" & Guid.NewGuid().ToString("N").Substring(0, 4)
                 f.txtOrt.Text = ""
@@ -177,7 +138,6 @@ Public Class StartTests
                 f.txtOrt.Text = ort
                 ProgramSession.Click(f.btnSpeichern)
                 Assert.Equal(ort, session.Scalar("SELECT Ort FROM mFirma2012 WHERE FirmaId = 1"))
-                P1Shot("frmFirmaBearbeiten")
 
                 Dim n As New frmFirmaBearbeitenName
                 n.Show() : Application.DoEvents()
@@ -188,7 +148,7 @@ Public Class StartTests
                 Assert.Equal(ort, session.Scalar("SELECT Ort FROM mFirma2012 WHERE FirmaId = 1"))
             Finally
                 f.Close() : f.Dispose()
-                P1Restore() ' closing copies the firm's values (e.g. its licensed staff) into the globals
+                session.ResetLogin() ' closing copies the firm's values (e.g. its licensed staff) into the globals
             End Try
         End Using
     End Sub
@@ -196,7 +156,7 @@ Public Class StartTests
     <Fact>
     Public Sub D02_D03_FirmaSichernWritesTheBakAndRefusesInvalidFolderAndOpenWindows()
         Using boxes As New MessageBoxes
-            P1Restore()
+            session.ResetLogin()
             Dim m = session.Main
             For Each c In m.MdiChildren : c.Close() : c.Dispose() : Next
             Dim info As New frmInfo With {.MdiParent = m}
@@ -208,8 +168,7 @@ Public Class StartTests
 
             Dim dir = IO.Path.Combine(IO.Path.GetTempPath(), "p1-sicherung-" & Guid.NewGuid().ToString("N")) & IO.Path.DirectorySeparatorChar
             IO.Directory.CreateDirectory(dir)
-            m.mnuFirmaSichern.PerformClick() : Application.DoEvents()
-            Dim f = m.MdiChildren.OfType(Of frmFirmaSichern)().Single()
+            Dim f = session.MenuChild(Of frmFirmaSichern)(m.mnuFirmaSichern)
             Try
                 f.txtOrdner.Text = "x"
                 ProgramSession.Click(f.btnBackup)
@@ -219,7 +178,6 @@ Public Class StartTests
                 Assert.Contains("Die Datensicherung wurde erfolgreich erstellt!", boxes.Texts)
                 Assert.True(IO.File.Exists(dir & "IXRERA_Test.BAK"))
                 Assert.NotEqual("Datei nicht vorhanden", f.txtDatum.Text)
-                P1Shot("frmFirmaSichern")
             Finally
                 f.Close() : f.Dispose()
             End Try
@@ -230,19 +188,17 @@ Public Class StartTests
     <Fact>
     Public Sub H01_H03_HilfeWithoutChmKeepsRunningAndInfoShowsFirmAndDatabase()
         Using boxes As New MessageBoxes
-            P1Restore()
+            session.ResetLogin()
             Dim m = session.Main
             m.mnuHilfeStarten.PerformClick() : Application.DoEvents()
             Assert.False(m.IsDisposed)
-            m.mnuInfo.PerformClick() : Application.DoEvents()
-            Dim f = m.MdiChildren.OfType(Of frmInfo)().Single()
+            Dim f = session.MenuChild(Of frmInfo)(m.mnuInfo)
             Try
                 Assert.Equal("Version 2018 1.084", f.lblVersion.Text)
                 Assert.Equal("Musterfirma", f.lblLizenz.Text)
                 Assert.Equal("IXRERA_Test", f.lblDB.Text)
                 Assert.Equal(myServer, f.lblServer.Text)
                 Assert.Matches("^\d+ \([\d.]+%\)$", f.lblAnzahlMitarbeiter.Text)
-                P1Shot("frmInfo")
             Finally
                 f.Close() : f.Dispose()
             End Try

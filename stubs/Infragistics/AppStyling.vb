@@ -8,8 +8,6 @@ Namespace Infragistics.Win.AppStyling.Runtime
     Public Class AppStylistRuntime
         Inherits Component
         Implements ISupportInitialize
-        Public Sub New()
-        End Sub
         Public Sub New(container As IContainer)
             container?.Add(Me)
         End Sub

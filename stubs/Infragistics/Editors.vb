@@ -13,7 +13,6 @@ Namespace Infragistics.Win.UltraWinEditors
     Public Enum NumericType
         [Integer] = 0
         [Double]
-        [Decimal]
         [Single]
     End Enum
 
@@ -42,11 +41,6 @@ Namespace Infragistics.Win.UltraWinEditors
         Public ReadOnly Property TextLength As Integer
             Get
                 Return mBox.TextLength
-            End Get
-        End Property
-        Public ReadOnly Property SelectedText As String
-            Get
-                Return mBox.SelectedText
             End Get
         End Property
     End Class
@@ -85,7 +79,6 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Public Event SelectionChanged As EventHandler
         Public Event ValueChanged As EventHandler
-        Public Event AfterCloseUp As EventHandler
         Public Event AfterEnterEditMode As EventHandler
 
         Public Sub New()
@@ -109,11 +102,6 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Property CharacterCasing As CharacterCasing
         Public Shadows Property BorderStyle As UIElementBorderStyle
 
-        Public ReadOnly Property ValueList As ValueList
-            Get
-                Return mValueList
-            End Get
-        End Property
         Public Shadows ReadOnly Property Items As ValueListItemsCollection
             Get
                 Return mValueList.ValueListItems
@@ -376,10 +364,6 @@ Namespace Infragistics.Win.UltraWinEditors
             MyBase.OnTextChanged(e)
             CheckValueChanged()
         End Sub
-        Protected Overrides Sub OnDropDownClosed(e As EventArgs)
-            MyBase.OnDropDownClosed(e)
-            RaiseEvent AfterCloseUp(Me, EventArgs.Empty)
-        End Sub
         Protected Overrides Sub OnEnter(e As EventArgs)
             MyBase.OnEnter(e)
             RaiseEvent AfterEnterEditMode(Me, EventArgs.Empty)
@@ -430,7 +414,6 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Property Nullable As Boolean = True
         Public Property AlphaBlendMode As AlphaBlendMode
         Public Property TextRenderingMode As TextRenderingMode
-        Public Property UseFlatMode As DefaultableBoolean
 
         Public Shadows Property BorderStyle As UIElementBorderStyle
             Get
@@ -615,7 +598,6 @@ Namespace Infragistics.Win.UltraWinEditors
             Select Case mNumericType
                 Case NumericType.Double : Return CDbl(d)
                 Case NumericType.Single : Return CSng(d)
-                Case NumericType.Decimal : Return d
                 Case Else : Return CInt(Math.Round(d))
             End Select
         End Function
@@ -884,7 +866,6 @@ Namespace Infragistics.Win.UltraWinEditors
         Private mSpacingH, mSpacingV As Integer
         Private mSyncing As Boolean
         Private mBorder As UIElementBorderStyle
-        Public Event ValueChanged As EventHandler
 
         Public Sub New()
             AddHandler mValueList.ItemsChanged, Sub() Relayout()
@@ -916,20 +897,6 @@ Namespace Infragistics.Win.UltraWinEditors
             End Get
             Set(value As Integer)
                 mValueList.SelectedIndex = value
-            End Set
-        End Property
-        Public ReadOnly Property CheckedItem As ValueListItem
-            Get
-                Return mValueList.SelectedItem
-            End Get
-        End Property
-        Public Property Value As Object
-            Get
-                Dim it = CheckedItem
-                Return If(it Is Nothing, Nothing, it.DataValue)
-            End Get
-            Set(value As Object)
-                CheckedIndex = Items.IndexOfDataValue(value)
             End Set
         End Property
         Public Property ItemOrigin As Point
@@ -991,7 +958,6 @@ Namespace Infragistics.Win.UltraWinEditors
                 mButtons(i).Checked = (i = CheckedIndex)
             Next
             mSyncing = False
-            RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
     End Class
 
@@ -1007,12 +973,12 @@ Namespace Infragistics.Win.UltraWinEditors
             End Get
             Set(value As ScaleImage)
                 mScale = value
-                SizeMode = If(value = ScaleImage.Always OrElse value = ScaleImage.OnlyWhenNeeded, PictureBoxSizeMode.Zoom, PictureBoxSizeMode.Normal)
+                SizeMode = If(value = ScaleImage.Always, PictureBoxSizeMode.Zoom, PictureBoxSizeMode.Normal)
             End Set
         End Property
     End Class
 
-    ''' <summary>Track bar; MinValue/MaxValue bound Value; ValueObject sets Value.</summary>
+    ''' <summary>Track bar; MinValue bounds Value; ValueObject sets Value.</summary>
     Partial Public Class UltraTrackBar
         Inherits TrackBar
 
@@ -1026,14 +992,6 @@ Namespace Infragistics.Win.UltraWinEditors
             End Get
             Set(value As Integer)
                 Minimum = value
-            End Set
-        End Property
-        Public Property MaxValue As Integer
-            Get
-                Return Maximum
-            End Get
-            Set(value As Integer)
-                Maximum = value
             End Set
         End Property
         Public Property ValueObject As Object

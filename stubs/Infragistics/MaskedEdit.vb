@@ -4,7 +4,6 @@
 ' separators; every other character is a literal. Text is the literals and the characters typed,
 ' with empty places left out (":" for an empty "hh:mm").
 Imports System.ComponentModel
-Imports System.Globalization
 Imports System.Text
 
 Namespace Infragistics.Win.UltraWinMaskedEdit
@@ -25,9 +24,6 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
 
     Public Enum MaskMode
         Raw = 0
-        IncludeLiterals
-        IncludePromptChars
-        IncludeBoth
         IncludeLiteralsWithPadding
     End Enum
 
@@ -124,29 +120,6 @@ Namespace Infragistics.Win.UltraWinMaskedEdit
             End Get
             Set(value As String)
                 MyBase.Text = If(value, "")
-            End Set
-        End Property
-
-        ''' <summary>The text (for EditAs Time/TimeOfDay the time typed, Nothing while incomplete).</summary>
-        Public Property Value As Object
-            Get
-                If EditAs = EditAsType.Time OrElse EditAs = EditAsType.TimeOfDay Then
-                    Dim d As Date
-                    If Date.TryParse(Text, CultureInfo.CurrentCulture, DateTimeStyles.NoCurrentDateDefault, d) Then Return If(EditAs = EditAsType.TimeOfDay, CObj(d.TimeOfDay), d)
-                    Return Nothing
-                End If
-                Return Text
-            End Get
-            Set(value As Object)
-                If value Is Nothing OrElse IsDBNull(value) Then
-                    Text = ""
-                ElseIf TypeOf value Is TimeSpan Then
-                    Text = (Date.MinValue + DirectCast(value, TimeSpan)).ToString("HH:mm")
-                ElseIf TypeOf value Is Date Then
-                    Text = CDate(value).ToString("HH:mm")
-                Else
-                    Text = value.ToString()
-                End If
             End Set
         End Property
 

@@ -1,7 +1,7 @@
 ' Stand-in for Infragistics.Win.UltraWinSpellChecker (Infragistics NetAdvantage for Windows Forms).
 ' A plain stand-in: it keeps its settings (dictionaries, mode, language) but checks nothing, so it
-' finds no spelling errors and ShowSpellCheckDialog returns at once. Its dialog captions set through
-' Resources.Customizer are kept.
+' finds no spelling errors and ShowSpellCheckDialog returns at once. It shows no dialog, so the
+' per-control settings and the dialog captions set through Resources.Customizer are not kept.
 Imports System.ComponentModel
 
 Namespace Infragistics.Win.UltraWinSpellChecker
@@ -27,9 +27,7 @@ Namespace Infragistics.Win.UltraWinSpellChecker
     ''' <summary>Per-control settings: whether the control is checked.</summary>
     Public Class SpellCheckerSettings
         Public Sub New(spellCheckingEnabled As Boolean)
-            Me.SpellCheckingEnabled = spellCheckingEnabled
         End Sub
-        Public Property SpellCheckingEnabled As Boolean
     End Class
 
     ''' <summary>The captions of the spell check dialog.</summary>
@@ -47,9 +45,6 @@ Namespace Infragistics.Win.UltraWinSpellChecker
         Inherits Component
         Implements ISupportInitialize
 
-        Private ReadOnly mSettings As New Dictionary(Of Control, SpellCheckerSettings)
-        Public Sub New()
-        End Sub
         Public Sub New(container As IContainer)
             container?.Add(Me)
         End Sub
@@ -64,12 +59,7 @@ Namespace Infragistics.Win.UltraWinSpellChecker
         Public ReadOnly Property SpellOptions As New SpellOptions()
 
         Public Sub SetSpellCheckerSettings(control As Control, settings As SpellCheckerSettings)
-            mSettings(control) = settings
         End Sub
-        Public Function GetSpellCheckerSettings(control As Control) As SpellCheckerSettings
-            Dim s As SpellCheckerSettings = Nothing
-            Return If(mSettings.TryGetValue(control, s), s, New SpellCheckerSettings(True))
-        End Function
         ''' <summary>Finds no errors, so no dialog is shown.</summary>
         Public Sub ShowSpellCheckDialog(control As Control)
         End Sub

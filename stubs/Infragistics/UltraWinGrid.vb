@@ -9,7 +9,6 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Enum Activation
         AllowEdit = 0
-        ActivateOnly = 1
         NoEdit = 2
         Disabled = 3
     End Enum
@@ -39,14 +38,12 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Enum SelectType
         [Default] = 0
-        None = 1
         [Single] = 2
         Extended = 3
     End Enum
 
     Public Enum AllowAddNew
         [Default] = 0
-        No = 1
         Yes = 2
     End Enum
 
@@ -294,7 +291,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Friend Shared Function Alignment(h As HAlign, v As VAlign) As DataGridViewContentAlignment
             If h = HAlign.Default AndAlso v = VAlign.Default Then Return DataGridViewContentAlignment.NotSet
-            Dim row = If(v = VAlign.Top, 0, If(v = VAlign.Bottom, 2, 1))
+            Dim row = If(v = VAlign.Top, 0, 1)
             Dim col = If(h = HAlign.Center, 1, If(h = HAlign.Right, 2, 0))
             Return CType(1 << (row * 4 + col), DataGridViewContentAlignment)
         End Function
@@ -342,7 +339,7 @@ Namespace Infragistics.Win.UltraWinGrid
             v.SelectionMode = If(ov.CellClickAction = CellClickAction.RowSelect, DataGridViewSelectionMode.FullRowSelect, DataGridViewSelectionMode.RowHeaderSelect)
             Dim sel = If(band.SelectTypeRow <> SelectType.Default, band.SelectTypeRow, ov.SelectTypeRow)
             Dim max = If(band.MaxSelectedRows > 0, band.MaxSelectedRows, ov.MaxSelectedRows)
-            v.MultiSelect = sel <> SelectType.Single AndAlso sel <> SelectType.None AndAlso max <> 1
+            v.MultiSelect = sel <> SelectType.Single AndAlso max <> 1
             If Not ov.RowAlternateAppearance.BackColor.IsEmpty Then v.AlternatingRowsDefaultCellStyle.BackColor = ov.RowAlternateAppearance.BackColor
             If Not ov.SelectedRowAppearance.BackColor.IsEmpty Then v.DefaultCellStyle.SelectionBackColor = ov.SelectedRowAppearance.BackColor
             If Not ov.SelectedRowAppearance.ForeColor.IsEmpty Then v.DefaultCellStyle.SelectionForeColor = ov.SelectedRowAppearance.ForeColor

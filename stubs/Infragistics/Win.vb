@@ -57,7 +57,6 @@ Namespace Infragistics.Win
 
     Public Enum AutoSuggestFilterMode
         [Default] = 0
-        StartsWith
         Contains
     End Enum
 
@@ -72,7 +71,6 @@ Namespace Infragistics.Win
         [Default] = 0
         Top
         Middle
-        Bottom
     End Enum
 
     Public Enum AlphaBlendMode
@@ -84,7 +82,6 @@ Namespace Infragistics.Win
     Public Enum ValueListSortStyle
         None = 0
         Ascending
-        Descending
     End Enum
 
     Public Enum ButtonDisplayStyle
@@ -96,19 +93,16 @@ Namespace Infragistics.Win
     Public Enum TextRenderingMode
         [Default] = 0
         GDI
-        GDIPlus
     End Enum
 
     Public Enum ScaleImage
         [Default] = 0
-        Never
-        OnlyWhenNeeded
         Always
     End Enum
 
     ''' <summary>Font settings of an Appearance.</summary>
     Public Class FontData
-        Private mItalic, mBold As DefaultableBoolean
+        Private mItalic As DefaultableBoolean
         Friend Event Changed As EventHandler
         Public Property Italic As DefaultableBoolean
             Get
@@ -118,22 +112,12 @@ Namespace Infragistics.Win
                 mItalic = value : RaiseEvent Changed(Me, EventArgs.Empty)
             End Set
         End Property
-        Public Property Bold As DefaultableBoolean
-            Get
-                Return mBold
-            End Get
-            Set(value As DefaultableBoolean)
-                mBold = value : RaiseEvent Changed(Me, EventArgs.Empty)
-            End Set
-        End Property
         ''' <summary>The font derived from <paramref name="baseFont"/> with these settings.</summary>
         Public Function ApplyTo(baseFont As Font) As Font
             If baseFont Is Nothing Then Return Nothing
             Dim st = baseFont.Style
             If mItalic = DefaultableBoolean.True Then st = st Or FontStyle.Italic
             If mItalic = DefaultableBoolean.False Then st = st And Not FontStyle.Italic
-            If mBold = DefaultableBoolean.True Then st = st Or FontStyle.Bold
-            If mBold = DefaultableBoolean.False Then st = st And Not FontStyle.Bold
             Return If(st = baseFont.Style, baseFont, New Font(baseFont, st))
         End Function
     End Class
@@ -149,11 +133,9 @@ Namespace Infragistics.Win
 
         Public Sub New()
         End Sub
-        ''' <summary>A named appearance (the designer's key and a number it adds).</summary>
+        ''' <summary>A named appearance (the designer's key and a number it adds; neither is read).</summary>
         Public Sub New(key As String, hashCode As Integer)
-            Me.Key = key
         End Sub
-        Public Property Key As String
 
         Protected Sub OnChanged()
             RaiseEvent Changed(Me, EventArgs.Empty)
@@ -247,7 +229,6 @@ Namespace Infragistics.Win
         Private mDataValue As Object
         Private mDisplayText As String
         Public Property CheckState As CheckState
-        Public Property Tag As Object
 
         Public Sub New()
         End Sub
@@ -363,7 +344,6 @@ Namespace Infragistics.Win
         Friend Sub SortBy(style As ValueListSortStyle)
             If style = ValueListSortStyle.None OrElse Count < 2 Then Exit Sub
             Dim sorted = Items.OrderBy(Function(i) i.DisplayText, StringComparer.CurrentCultureIgnoreCase).ToList()
-            If style = ValueListSortStyle.Descending Then sorted.Reverse()
             If sorted.SequenceEqual(Items) Then Exit Sub
             For i = 0 To sorted.Count - 1
                 Items(i) = sorted(i)
@@ -419,19 +399,6 @@ Namespace Infragistics.Win
                 RaiseEvent SelectedIndexChanged(Me, EventArgs.Empty)
             End Set
         End Property
-        Public Property SelectedItem As ValueListItem
-            Get
-                Return If(mSelectedIndex >= 0, mItems(mSelectedIndex), Nothing)
-            End Get
-            Set(value As ValueListItem)
-                SelectedIndex = If(value Is Nothing, -1, mItems.IndexOf(value))
-            End Set
-        End Property
-        ''' <summary>The first item whose DataValue equals <paramref name="dataValue"/>, else Nothing.</summary>
-        Public Function FindByDataValue(dataValue As Object) As ValueListItem
-            Dim i = mItems.IndexOfDataValue(dataValue)
-            Return If(i >= 0, mItems(i), Nothing)
-        End Function
     End Class
 
 End Namespace

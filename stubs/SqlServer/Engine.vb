@@ -155,8 +155,6 @@ Namespace SqlServerStandIn
             Return results
         End Function
 
-        Private Shared ReadOnly NoResult As New StmtResult
-
         Private Function Run(st As TSqlStatement, tokens As IList(Of TSqlParserToken), prms As Dictionary(Of String, ParamValue)) As StmtResult
             Select Case True
                 Case TypeOf st Is SetIdentityInsertStatement, TypeOf st Is PredicateSetStatement, TypeOf st Is SetCommandStatement,

@@ -209,11 +209,9 @@ Namespace SqlServerStandIn
                 Case TypeOf f Is ColumnReferenceExpression
                     Return "[" & CType(f, ColumnReferenceExpression).MultiPartIdentifier.Identifiers.Last().Value & "]"
                 Case TypeOf f Is GlobalVariableExpression
-                    Select Case CType(f, GlobalVariableExpression).Name.ToUpperInvariant()
-                        Case "@@IDENTITY" : Return "last_insert_rowid()"
-                        Case "@@ROWCOUNT" : Return "changes()"
-                        Case Else : Return "NULL"
-                    End Select
+                    Dim name = CType(f, GlobalVariableExpression).Name
+                    If name.Equals("@@IDENTITY", StringComparison.OrdinalIgnoreCase) Then Return "last_insert_rowid()"
+                    Throw New NotSupportedException("Die Variable " & name & " wird vom SQL-Server-Ersatz nicht unterstützt.")
                 Case TypeOf f Is SchemaObjectName
                     Dim s = CType(f, SchemaObjectName)
                     Dim sc = If(s.SchemaIdentifier Is Nothing, "", s.SchemaIdentifier.Value)
@@ -325,7 +323,7 @@ Namespace SqlServerStandIn
                     If spec Is Nothing OrElse spec.SelectElements.Count = 0 OrElse TypeOf spec.SelectElements(0) IsNot SelectScalarExpression Then Return Nothing
                     Return ExprType(CType(spec.SelectElements(0), SelectScalarExpression).Expression)
                 Case TypeOf e Is GlobalVariableExpression
-                    Return If(CType(e, GlobalVariableExpression).Name.ToUpperInvariant() = "@@IDENTITY", New SqlType(Kind.Decimal, 0, 38, 0), New SqlType(Kind.Int))
+                    Return New SqlType(Kind.Decimal, 0, 38, 0) ' @@IDENTITY, the only one the rewrite takes
                 Case TypeOf e Is CoalesceExpression
                     Dim t As SqlType = Nothing
                     For Each x In CType(e, CoalesceExpression).Expressions : t = Higher(t, ExprType(x)) : Next

@@ -696,11 +696,7 @@ Partial Public Class frmFakturenBearbeiten
                             System.IO.File.Copy(strVarPfad, strSavePathPdf)
 
                             Call CopyDocxToDocx(strSavePath, strSavePathPdf)
-                            Try
-                                Process.Start(strSavePathPdf)
-                            Catch ex As Exception
-                                MsgBox("Fehler beim Öffnen des Dokumentes " & strSavePathPdf & " : " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
-                            End Try
+                            Process.Start(strSavePathPdf)
 
                         Else
 

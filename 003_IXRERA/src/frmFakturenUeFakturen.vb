@@ -192,7 +192,7 @@ Defaults:
             DataTB = New DataTable
             DataTB.Locale = CultureInfo.InvariantCulture
 
-            ' The grid is bound before Fill, so the rows appear as the table fills.
+            ' The grid is bound after Fill: Mono's grid takes no columns that Fill adds to a bound table.
             ' Fill opens and closes the connection itself when it is closed.
             RecAnz = SqlComm_Dev.Fill(DataTB)
             DataGridFakturen.DataSource = DataTB

@@ -804,7 +804,7 @@ Public Class frmFakturenZahlungenBearbeiten
         Dim strHelpFile As String
         'Help
         strHelpFile = Me.Name & ".htm"
-        Help.ShowHelp(My.Forms.mdiSIEMI, HilfeDatei, HelpNavigator.Topic, strHelpFile)
+        Help.ShowHelp(My.Forms.mdiNORRATIA, HilfeDatei, HelpNavigator.Topic, strHelpFile)
     End Sub
 
 End Class

@@ -159,8 +159,7 @@ L1:
         Dim int64Groesse As Int64
         Dim fiSicherung As FileInfo
 
-        ' The lower-case ".bak" still finds the ".BAK" file written by the backup, because Windows
-        ' file names ignore case.
+        ' The same ".BAK" name the backup writes: file names under Mono tell case apart.
         strDatei = txtOrdner.Text.Trim & myDB & ".BAK"
         txtDatenbank.Text = strDatei
         If File.Exists(strDatei) Then

@@ -187,9 +187,9 @@ L1:
             Dim DataTable1 As New DataTable
             DataTable1.Locale = System.Globalization.CultureInfo.InvariantCulture
 
-            ' The table is bound before Fill, so the grid columns exist by the time
-            ' FormatDataGridLaender runs below. Fill opens the closed connection for the fill and
-            ' closes it again.
+            ' The table is bound after Fill (Mono's grid takes no columns that Fill adds to a bound
+            ' table), so the grid columns exist by the time FormatDataGridLaender runs below. Fill opens
+            ' the closed connection for the fill and closes it again.
 
             Dim intAnzahl As Integer
 

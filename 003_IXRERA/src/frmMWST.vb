@@ -281,7 +281,7 @@ Public Class frmMWST
         strHilfeStichwort = Me.Name & ".htm"
         ' The topic is the form name plus ".htm", here "frmMWST.htm". Renaming the form needs a
         ' matching topic in the help file.
-        Help.ShowHelp(mdiSIEMI, HilfeDatei, HelpNavigator.Topic, strHilfeStichwort)
+        Help.ShowHelp(mdiNORRATIA, HilfeDatei, HelpNavigator.Topic, strHilfeStichwort)
 
     End Sub
 

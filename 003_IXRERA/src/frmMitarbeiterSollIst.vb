@@ -522,7 +522,7 @@ Public Class frmMitarbeiterSollIst
         ' opens.
         strKeyWord = Me.Name & ".htm"
 
-        System.Windows.Forms.Help.ShowHelp(mdiSIEMI, HilfeDatei, HelpNavigator.Topic, _
+        System.Windows.Forms.Help.ShowHelp(mdiNORRATIA, HilfeDatei, HelpNavigator.Topic, _
         strKeyWord)
 
     End Sub

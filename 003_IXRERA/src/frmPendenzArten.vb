@@ -240,8 +240,8 @@ abcd:
             ' An invariant locale keeps sorting and comparisons in the table independent of the
             ' user's regional settings.
             objTable.Locale = System.Globalization.CultureInfo.InvariantCulture
-            ' The grid is bound before Fill, so its band columns come from the table schema that
-            ' Fill creates.
+            ' The grid is bound after Fill (Mono's grid takes no columns that Fill adds to a bound
+            ' table); its band columns come from the table schema that Fill creates.
             Dim intDatensatz As Integer = objDataAdapter.Fill(objTable)
             DataGridPendenzArten.DataSource = objTable
             ' The status text distinguishes zero, exactly one, and more than one row.

@@ -469,7 +469,7 @@ Standardwerte:
         Dim hlpThemaDatei As String
         ' The help topic file name follows the form name, e.g. frmProjekteSuchen.htm.
         hlpThemaDatei = Me.Name & ".htm"
-        Help.ShowHelp(mdiSIEMI, HilfeDatei, HelpNavigator.Topic, hlpThemaDatei)
+        Help.ShowHelp(mdiNORRATIA, HilfeDatei, HelpNavigator.Topic, hlpThemaDatei)
 
     End Sub
 End Class

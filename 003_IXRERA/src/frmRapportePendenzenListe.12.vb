@@ -250,7 +250,7 @@ Partial Public Class frmRapportePendenzenListe
             helpfile = "frmRapportePendenzenListeMitarbeiter.htm"
         End If
 
-        Help.ShowHelp(mdiSIEMI, HilfeDatei, HelpNavigator.Topic, helpfile)
+        Help.ShowHelp(mdiNORRATIA, HilfeDatei, HelpNavigator.Topic, helpfile)
 
     End Sub
 

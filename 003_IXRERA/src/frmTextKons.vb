@@ -264,7 +264,7 @@ Public Class frmTextKons
     Private Sub Hilfe(ByVal sender As System.Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles MyBase.HelpRequested
         ' The help topic is named after the form, so this opens "frmTextKons.htm" in HilfeDatei.
         Dim strTopic As String = Me.Name + ".htm"
-        Help.ShowHelp(mdiSIEMI, HilfeDatei, HelpNavigator.Topic, strTopic)
+        Help.ShowHelp(mdiNORRATIA, HilfeDatei, HelpNavigator.Topic, strTopic)
     End Sub
 
     ''' <summary>

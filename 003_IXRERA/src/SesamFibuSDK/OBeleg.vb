@@ -6,8 +6,6 @@ Option Explicit On
 
 Namespace Global.SesamFibuSDK
     Public Class OBeleg
-        Implements Beleg
-
         Private ReadOnly _mandant As OMandant
         Private ReadOnly _lstZeilen As New List(Of Dictionary(Of String, String))
         Private _intBelegNr As Integer = 0
@@ -16,26 +14,22 @@ Namespace Global.SesamFibuSDK
             _mandant = mandant
         End Sub
 
-        Public Sub SetBelegNr(ByVal BelegNr As Integer) Implements Beleg.SetBelegNr
+        Public Sub SetBelegNr(ByVal BelegNr As Integer)
             _intBelegNr = BelegNr
         End Sub
 
-        Public Function Buchen(ByVal Datum As Date, ByVal IstHaben As Boolean, ByVal KtoID As String, ByVal Text As String, ByVal Betrag As Decimal) As Short Implements Beleg.Buchen
+        Public Function Buchen(ByVal Datum As Date, ByVal IstHaben As Boolean, ByVal KtoID As String, ByVal Text As String, ByVal Betrag As Decimal) As Short
             Return Zeile(Datum, IstHaben, KtoID, "", Text, Betrag, 0, 0, Nothing)
         End Function
 
-        Public Function Buchen2(ByVal Datum As Date, ByVal IstHaben As Boolean, ByVal KtoID As String, ByVal KstID As String, ByVal Text As String, ByVal Betrag As Decimal, ByVal BetragFW As Decimal) As Short Implements Beleg.Buchen2
+        Public Function Buchen2(ByVal Datum As Date, ByVal IstHaben As Boolean, ByVal KtoID As String, ByVal KstID As String, ByVal Text As String, ByVal Betrag As Decimal, ByVal BetragFW As Decimal) As Short
             Return Zeile(Datum, IstHaben, KtoID, KstID, Text, Betrag, BetragFW, 0, Nothing)
         End Function
 
-        Public Function BuchenSt(ByVal Datum As Date, ByVal IstHaben As Boolean, ByVal KtoID As String, ByVal KstID As String, ByVal Text As String, ByVal Betrag As Decimal, ByVal BetragFW As Decimal, ByVal Steuerbetrag As Decimal, ByVal Steuer As Object) As Short Implements Beleg.BuchenSt
+        Public Function BuchenSt(ByVal Datum As Date, ByVal IstHaben As Boolean, ByVal KtoID As String, ByVal KstID As String, ByVal Text As String, ByVal Betrag As Decimal, ByVal BetragFW As Decimal, ByVal Steuerbetrag As Decimal, ByVal Steuer As Object) As Short
             Dim steuerCode As OSteuer = TryCast(Steuer, OSteuer)
             If steuerCode Is Nothing OrElse steuerCode.SteuerID.Length = 0 Then Return 2
             Return Zeile(Datum, IstHaben, KtoID, KstID, Text, Betrag, BetragFW, Steuerbetrag, steuerCode.SteuerID)
-        End Function
-
-        Public Function BuchungAufOP(ByVal Mandant As Object, ByVal OpNr As String, ByVal ErsteBOP As Boolean) As Short Implements Beleg.BuchungAufOP
-            Throw New NotSupportedException("Offene Posten sind in der Sage 50 Nachbildung nicht vorhanden.")
         End Function
 
         ''' <summary>

@@ -9,12 +9,10 @@ Imports System.Runtime.InteropServices
 Namespace Global.SesamFibuSDK
     <ProgId("FibuNT.Mandant")>
     Public Class OMandant
-        Implements Mandant
-
         Private _strOrdner As String
 
         ''' <summary>The folder of the opened client ("" before a successful Login).</summary>
-        Public ReadOnly Property Pfad As String Implements Mandant.Pfad
+        Public ReadOnly Property Pfad As String
             Get
                 Return If(_strOrdner, "")
             End Get
@@ -31,7 +29,7 @@ Namespace Global.SesamFibuSDK
         ''' Opens the client that Pfad names (an empty path opens the first client). Returns 0 on
         ''' success, 1 when there is no such client folder. The password is not checked.
         ''' </summary>
-        Public Function Login(ByVal Typ As Short, ByVal Pfad As Object, ByVal Passwort As Object) As Short Implements Mandant.Login
+        Public Function Login(ByVal Typ As Short, ByVal Pfad As Object, ByVal Passwort As Object) As Short
             Dim strOrdner As String = SageAblage.MandantOrdner(If(Pfad Is Nothing, "", CStr(Pfad)))
             If strOrdner Is Nothing Then Return 1
             _strOrdner = strOrdner
@@ -42,28 +40,28 @@ Namespace Global.SesamFibuSDK
             Return Login(Typ, Pfad, "")
         End Function
 
-        Public Function NeuBeleg() As Object Implements Mandant.NeuBeleg
+        Public Function NeuBeleg() As Object
             Return New OBeleg(Me)
         End Function
 
-        Public Function NeuKonto() As Object Implements Mandant.NeuKonto
+        Public Function NeuKonto() As Object
             Return New OKonto(Me)
         End Function
 
-        Public Function NeuSteuer() As Object Implements Mandant.NeuSteuer
+        Public Function NeuSteuer() As Object
             Return New OSteuer(Me)
         End Function
 
-        Public Function NeuPK() As Object Implements Mandant.NeuPK
+        Public Function NeuPK() As Object
             Return New OPkSet(Me)
         End Function
 
-        Public Function NeuAdresse() As Object Implements Mandant.NeuAdresse
+        Public Function NeuAdresse() As Object
             Return New OAdres(Me)
         End Function
 
         ''' <summary>The voucher number itself when no posted voucher uses it yet, else the next free one.</summary>
-        Public Function FreieBelegNr(ByVal BelegNr As Integer) As Integer Implements Mandant.FreieBelegNr
+        Public Function FreieBelegNr(ByVal BelegNr As Integer) As Integer
             Dim lstBelegNr As New List(Of Integer)
             For Each dicSatz In SageAblage.Lesen(Ordner, "Buchungen.txt")
                 If dicSatz.ContainsKey("BelegNr") AndAlso IsNumeric(dicSatz("BelegNr")) Then lstBelegNr.Add(CInt(dicSatz("BelegNr")))
@@ -72,31 +70,9 @@ Namespace Global.SesamFibuSDK
             Return If(lstBelegNr.Count = 0, 1, lstBelegNr.Max + 1)
         End Function
 
-        ''' <summary>Highest posted voucher number (one number range only), 0 when none.</summary>
-        Public Function LetzteBlgNrLesen(ByVal Nummernkreis As String) As Integer Implements Mandant.LetzteBlgNrLesen
-            Dim intMax As Integer = 0
-            For Each dicSatz In SageAblage.Lesen(Ordner, "Buchungen.txt")
-                If dicSatz.ContainsKey("BelegNr") AndAlso IsNumeric(dicSatz("BelegNr")) Then intMax = Math.Max(intMax, CInt(dicSatz("BelegNr")))
-            Next
-            Return intMax
-        End Function
-
         ''' <summary>Number of personal accounts (PK) of the client.</summary>
-        Public Function AnzPK() As Integer Implements Mandant.AnzPK
+        Public Function AnzPK() As Integer
             Return SageAblage.Lesen(Ordner, "PK.txt").Count
-        End Function
-
-        ' Open items and payment terms are not kept by this stand-in (nothing in the program uses them).
-        Public Function FreieOpNr(ByVal OpNr As String) As String Implements Mandant.FreieOpNr
-            Throw New NotSupportedException("Offene Posten sind in der Sage 50 Nachbildung nicht vorhanden.")
-        End Function
-
-        Public Function NeuOP() As Object Implements Mandant.NeuOP
-            Throw New NotSupportedException("Offene Posten sind in der Sage 50 Nachbildung nicht vorhanden.")
-        End Function
-
-        Public Function NeuZahlbed() As Object Implements Mandant.NeuZahlbed
-            Throw New NotSupportedException("Zahlungsbedingungen sind in der Sage 50 Nachbildung nicht vorhanden.")
         End Function
 
     End Class

@@ -14,44 +14,6 @@ Public Class AdressenMoreTests
         dokumente = Path.Combine(session.DataFolder, "q3Dokumente") & Path.DirectorySeparatorChar
     End Sub
 
-    ''' <summary>Opens the address form as mdiSIEMI's menu Stammdaten › Adressen does.</summary>
-    Private Function Oeffnen() As frmAdressen
-        gWoher = ""
-        Dim f = session.ShowChild(Of frmAdressen)()
-        f.GitterFormatieren()
-        Return f
-    End Function
-
-    ''' <summary>Clicks a tab as the user does (the form reacts on TabControl1.Click).</summary>
-    Private Shared Sub Tab(f As frmAdressen, index As Integer)
-        f.TabControl1.SelectedIndex = index
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.TabControl1, {EventArgs.Empty})
-        Application.DoEvents()
-    End Sub
-
-    Private Shared Sub Schliessen(f As frmAdressen, boxes As MessageBoxes)
-        boxes.Answer = DialogResult.No
-        Tab(f, 0)
-        ProgramSession.Click(f.btnClose)
-        Assert.True(f.IsDisposed)
-    End Sub
-
-    ''' <summary>Runs an action on the modal dialog T as soon as it is shown.</summary>
-    Private Shared Sub Dialog(Of T As Form)(action As Action(Of T))
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso x.Modal)
-                                If d Is Nothing Then Exit Sub
-                                tm.Stop() : tm.Dispose()
-                                Try
-                                    action(d)
-                                Finally
-                                    If d.Visible Then d.Close()
-                                End Try
-                            End Sub
-        tm.Start()
-    End Sub
-
     <Fact>
     Public Sub VCardFuelltNeueAdresse()
         Dim vcf = Path.Combine(session.DataFolder, "q3-muster.vcf")
@@ -61,7 +23,7 @@ Public Class AdressenMoreTests
         Dim leer = Path.Combine(session.DataFolder, "q3-leer.vcf")
         File.WriteAllText(leer, "")
         Using boxes As New MessageBoxes
-            Dim f = Oeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             ProgramSession.Click(f.UltraButton3)
             ' an empty card is refused, a cancelled dialog fills nothing
             FileDialogs.Answer(leer)
@@ -82,7 +44,7 @@ Public Class AdressenMoreTests
                                  Enumerable.Range(0, r.FieldCount).Select(Function(i) CStr(r(i))))
                 End Using
             End Using
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
@@ -105,12 +67,12 @@ Public Class AdressenMoreTests
         Docx(Path.Combine(dokumente, "Vorlagen", "SIEMI.DOCX"), "SIEMI", "Vorlage")
         Docx(Path.Combine(dokumente, "Vorlagen", "Offerte.DOCX"), "Q3 Offerte", "Offerte Seite 1", "Seite 2", "Seite 3")
         session.Scalar("UPDATE mFirma2012 SET PfadDokumente = @p0 WHERE FirmaId = 1", dokumente)
-        Dim f = Oeffnen()
+        Dim f = session.ShowStammdaten(Of frmAdressen)()
         ProgramSession.Click(f.UltraButton3)
         f.txtSuchschluessel.Text = key
         f.txtName.Text = "Dokumente"
         ProgramSession.Click(f.btnNeu1)
-        Tab(f, 4)
+        ProgramSession.ClickTab(f.TabControl1, 4)
         ProgramSession.Click(f.btnNeu4)
         Return f
     End Function
@@ -120,15 +82,16 @@ Public Class AdressenMoreTests
         Using boxes As New MessageBoxes
             Dim f = DokumenteVorbereiten("Q3 WORD")
             Dim auswahl As New List(Of String)
-            Dialog(Of frmWordvorlagen)(Sub(d)
-                                           auswahl.AddRange(d.lbVorlagen.Items.Cast(Of Object)().Select(Function(i) CStr(i)))
-                                           ProgramSession.Click(d.btnOK)
-                                           d.lbVorlagen.SelectedIndex = d.lbVorlagen.FindStringExact("Offerte.DOCX")
-                                           ProgramSession.Click(d.btnOK)
-                                           d.txtDateiName.Text = "Offerte Muster"
-                                           ProgramSession.Click(d.btnOK)
-                                       End Sub)
-            ProgramSession.Click(f.btnWord)
+            Using New ModalDialog(Of frmWordvorlagen)(Sub(d)
+                                                          auswahl.AddRange(d.lbVorlagen.Items.Cast(Of Object)().Select(Function(i) CStr(i)))
+                                                          ProgramSession.Click(d.btnOK)
+                                                          d.lbVorlagen.SelectedIndex = d.lbVorlagen.FindStringExact("Offerte.DOCX")
+                                                          ProgramSession.Click(d.btnOK)
+                                                          d.txtDateiName.Text = "Offerte Muster"
+                                                          ProgramSession.Click(d.btnOK)
+                                                      End Sub)
+                ProgramSession.Click(f.btnWord)
+            End Using
             Assert.Equal({"Offerte.DOCX", "SIEMI.DOCX"}, auswahl.OrderBy(Function(x) x))
             Assert.Equal({"Bitte zuerst eine Vorlage wählen!", "Bitte zuerst einen Dateinamen eingeben!"}, boxes.Texts.Take(2))
             Dim neu = Path.Combine(dokumente, "Q3 WORD", "Offerte Muster.DOCX")
@@ -136,7 +99,7 @@ Public Class AdressenMoreTests
             ProgramSession.Click(f.Button1)
             Dim item = f.lv1.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "Offerte Muster.DOCX")
             Assert.Equal("Q3 Offerte", item.SubItems(4).Text)
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
@@ -163,7 +126,7 @@ Public Class AdressenMoreTests
             Waehlen(f, "RE4712.docx")
             Assert.Equal(8, f.ucSeite.Items.Count)
             Assert.Equal({"Bitte zuerst eine Rechnung wählen!", "Es können max. 8 Seiten angezeigt werden!"}, boxes.Texts)
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
@@ -176,7 +139,7 @@ Public Class AdressenMoreTests
     <Fact>
     Public Sub EMailUndHomepageGehenAnDenOeffner()
         Using boxes As New MessageBoxes
-            Dim f = Oeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             ProgramSession.Click(f.UltraButton3)
             ' empty ones cannot be opened
             ProgramSession.Click(f.btnEmail1)
@@ -189,7 +152,7 @@ Public Class AdressenMoreTests
                                         End Sub, 2)
             Assert.Equal({"http://www.q3.ch", "mailto:info@q3.ch"}, geoeffnet.OrderBy(Function(x) x))
             Assert.Equal(2, boxes.Texts.Count)
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
@@ -203,12 +166,13 @@ Public Class AdressenMoreTests
         File.WriteAllText(Path.Combine(vorlagen, "Text.txt"), "Q3 Textvorlage")
         Using boxes As New MessageBoxes
             Dim f = DokumenteVorbereiten("Q3 EXCEL")
-            Dialog(Of frmWordvorlagen)(Sub(d)
-                                           d.lbVorlagen.SelectedIndex = d.lbVorlagen.FindStringExact("Liste.XLSX")
-                                           d.txtDateiName.Text = "Budget"
-                                           ProgramSession.Click(d.btnOK)
-                                       End Sub)
-            Assert.Equal({Path.Combine(ordner, "Budget.XLSX")}, ShellOpened(Sub() ProgramSession.Click(f.btnExcel)))
+            Using New ModalDialog(Of frmWordvorlagen)(Sub(d)
+                                                          d.lbVorlagen.SelectedIndex = d.lbVorlagen.FindStringExact("Liste.XLSX")
+                                                          d.txtDateiName.Text = "Budget"
+                                                          ProgramSession.Click(d.btnOK)
+                                                      End Sub)
+                Assert.Equal({Path.Combine(ordner, "Budget.XLSX")}, ShellOpened(Sub() ProgramSession.Click(f.btnExcel)))
+            End Using
             ' a double click on the file in the list opens it
             Waehlen(f, "Budget.XLSX")
             Assert.Equal({Path.Combine(ordner, "Budget.XLSX")}, ShellOpened(Sub() GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.lv1, {EventArgs.Empty})))
@@ -219,7 +183,7 @@ Public Class AdressenMoreTests
             End Using
             Assert.Equal("Q3 Textvorlage", File.ReadAllText(Path.Combine(ordner, "Notiz.txt")))
             Assert.Equal({"Datei mit diesem Namen existiert bereits!"}, boxes.Texts)
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 End Class

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Stammdaten › Adressen (ST-01) and the address pickers, run through the forms' own code behind the login.
 ''' </summary>
@@ -10,40 +8,9 @@ Public Class AdressenTests
         session = s
     End Sub
 
-    ''' <summary>Opens the address form as mdiSIEMI's menu Stammdaten › Adressen does.</summary>
-    Private Function AdressenOeffnen() As frmAdressen
-        gWoher = ""
-        Dim f = session.ShowChild(Of frmAdressen)()
-        f.GitterFormatieren()
-        Return f
-    End Function
-
-    ''' <summary>Clicks a tab as the user does (the form reacts on TabControl1.Click).</summary>
-    Private Shared Sub AdressenTab(f As frmAdressen, index As Integer)
-        f.TabControl1.SelectedIndex = index
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.TabControl1, {EventArgs.Empty})
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>Runs an action on the modal dialog T as soon as it is shown.</summary>
-    Private Shared Sub AdressenDialog(Of T As Form)(action As Action(Of T))
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso x.Modal)
-                                If d Is Nothing Then Exit Sub
-                                tm.Stop() : tm.Dispose()
-                                Try
-                                    action(d)
-                                Finally
-                                    If d.Visible Then d.Close()
-                                End Try
-                            End Sub
-        tm.Start()
-    End Sub
-
     ''' <summary>Enters a new address on the Detail tab (Übersicht › Neu) and saves it.</summary>
     Private Shared Sub AdresseErfassen(f As frmAdressen, key As String, name As String)
-        AdressenTab(f, 0)
+        ProgramSession.ClickTab(f.TabControl1, 0)
         ProgramSession.Click(f.UltraButton3)
         f.txtSuchschluessel.Text = key
         f.txtName.Text = name
@@ -54,18 +21,10 @@ Public Class AdressenTests
         ProgramSession.Click(f.btnNeu1)
     End Sub
 
-    ''' <summary>Übersicht › Schliessen; pending changes are not saved.</summary>
-    Private Shared Sub Schliessen(f As frmAdressen, boxes As MessageBoxes)
-        boxes.Answer = DialogResult.No
-        AdressenTab(f, 0)
-        ProgramSession.Click(f.btnClose)
-        Assert.True(f.IsDisposed)
-    End Sub
-
     <Fact>
     Public Sub NeueAdresseWirdGespeichertUndGeaendertOhneOderMitDoppeltemSchluesselAbgelehnt()
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             AdresseErfassen(f, "p2 neu eins", "Neumann")
             Assert.Equal("Neumann", session.Scalar("SELECT Name FROM mAdressen WHERE Suchschluessel = @p0", "P2 NEU EINS"))
             Assert.Equal("&Neu", f.btnNeu1.Text)
@@ -82,7 +41,7 @@ Public Class AdressenTests
             Assert.Equal({"Bitte Suchschlüssel erfassen!", "Adresse mit diesem Suchschlüssel bereits vorhanden!"}, boxes.Texts.Where(Function(t) Not t.StartsWith("Änderungen")))
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mAdressen WHERE Suchschluessel = @p0", "P2 NEU EINS"))
             Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mAdressen WHERE Name IN ('Ohneschluessel', 'Zweiter')"))
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
@@ -93,15 +52,15 @@ Public Class AdressenTests
     <Fact>
     Public Sub UebersichtSuchtUndWaehltAdresse()
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             AdresseErfassen(f, "P2 SUCHE A", "Alpha")
             AdresseErfassen(f, "P2 SUCHE B", "Beta")
-            AdressenTab(f, 0)
+            ProgramSession.ClickTab(f.TabControl1, 0)
             f.txtSucheSuchschluessel.Text = "P2 SUCHE B"
             Assert.Equal(1, UebersichtZeilen(f))
             ProgramSession.Click(f.btnOK)
             Assert.Equal("Beta", f.txtName.Text)
-            AdressenTab(f, 0)
+            ProgramSession.ClickTab(f.TabControl1, 0)
             f.txtSucheSuchschluessel.Text = "P2 SUCHE KEINE"
             ProgramSession.Click(f.btnOK)
             Assert.Equal({"Bitte eine Adresse wählen!"}, boxes.Texts)
@@ -110,21 +69,21 @@ Public Class AdressenTests
             f.txtSuchschluessel.Text = "P2 SUCHE GESPERRT" : f.txtName.Text = "Alt"
             f.cbAdresseGesperrt.Checked = True
             ProgramSession.Click(f.btnNeu1)
-            AdressenTab(f, 0)
+            ProgramSession.ClickTab(f.TabControl1, 0)
             f.cbMitGesp.Checked = False
             f.txtSucheSuchschluessel.Text = "P2 SUCHE GESPERRT"
             Assert.Equal(0, UebersichtZeilen(f))
             f.cbMitGesp.Checked = True
             Assert.Equal(1, UebersichtZeilen(f))
             f.cbMitGesp.Checked = False
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
     <Fact>
     Public Sub BlaetternZeigtNaechsteUndVorherigeAdresse()
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             AdresseErfassen(f, "P2 NAV A", "Erste")
             AdresseErfassen(f, "P2 NAV B", "Zweite")
             ProgramSession.Click(f.btnPrev1)
@@ -134,31 +93,31 @@ Public Class AdressenTests
             ProgramSession.Click(f.btnLast1)
             Assert.Equal(session.Scalar("SELECT MAX(Suchschluessel) FROM mAdressen WHERE Gesperrt <> '1'"), f.txtSuchschluessel.Text)
             Assert.Empty(boxes.Texts)
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
     <Fact>
     Public Sub LoeschenUeberUebersichtUndDetail()
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             AdresseErfassen(f, "P2 WEG A", "Weg")
             AdresseErfassen(f, "P2 WEG B", "Weg")
             ProgramSession.Click(f.btnDelete1)
             Assert.Equal(0, Anzahl("P2 WEG B"))
-            AdressenTab(f, 0)
+            ProgramSession.ClickTab(f.TabControl1, 0)
             f.txtSucheSuchschluessel.Text = "P2 WEG A"
             ProgramSession.Click(f.btnDel)
             Assert.Equal(0, Anzahl("P2 WEG A"))
             Assert.Equal({"Soll die Adresse 'P2 WEG B' definitiv gelöscht werden?", "Soll die Adresse 'P2 WEG A' definitiv gelöscht werden?"}, boxes.Texts)
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
     <Fact>
     Public Sub KopieAlsNeueZAdresse()
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             AdresseErfassen(f, "P2 KOPIE", "Kopiert")
             ProgramSession.Click(f.btnCopy2)
             Assert.Equal("Kopiert", session.Scalar("SELECT Name FROM mAdressen WHERE Suchschluessel = @p0", "P2 KOPIE".PadRight(29) & "Z"))
@@ -166,14 +125,14 @@ Public Class AdressenTests
             ProgramSession.Click(f.btnCopy)
             Assert.Contains("Bahnhofstrasse 1", Clipboard.GetText())
             Assert.Empty(boxes.Texts)
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
     <Fact>
     Public Sub ProjektErstellenUndLoeschsperre()
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             AdresseErfassen(f, "P2 PROJEKT", "Bauherr")
             ProgramSession.Click(f.btnProBearbeiten)
             Assert.Equal("Keine Projekte zu dieser Adresse definiert!", boxes.Texts.Single())
@@ -187,7 +146,7 @@ Public Class AdressenTests
             ProgramSession.Click(f.btnNeu1)
             ProgramSession.Click(f.btnProErstellen)
             Assert.Equal("Bitte zuerst Adresse speichern!", boxes.Texts.Last())
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
             For Each p In session.Main.MdiChildren.OfType(Of frmProjekte)().ToList()
                 p.Close()
             Next
@@ -197,22 +156,22 @@ Public Class AdressenTests
     <Fact>
     Public Sub BemerkungSpeichernUndLoeschsperre()
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             AdresseErfassen(f, "P2 BEMERKT", "Notiz")
-            AdressenTab(f, 3)
+            ProgramSession.ClickTab(f.TabControl1, 3)
             f.txtBemerkung.Text = "Nur vormittags anrufen"
             ProgramSession.Click(f.btnSpeichern3)
             Assert.Equal("Nur vormittags anrufen", session.Scalar("SELECT b.Bemerkung FROM mAdressenBemerkung b JOIN mAdressen a ON a.AdressenId = b.AdressenId WHERE a.Suchschluessel = @p0", "P2 BEMERKT"))
-            AdressenTab(f, 1)
+            ProgramSession.ClickTab(f.TabControl1, 1)
             ProgramSession.Click(f.btnDelete1)
             Assert.Equal(1, Anzahl("P2 BEMERKT"))
             Assert.Contains("Adresse hat noch Bemerkungen und kann nicht gelöscht werden!", boxes.Texts)
-            AdressenTab(f, 3)
+            ProgramSession.ClickTab(f.TabControl1, 3)
             ProgramSession.Click(f.btnDelete3)
-            AdressenTab(f, 1)
+            ProgramSession.ClickTab(f.TabControl1, 1)
             ProgramSession.Click(f.btnDelete1)
             Assert.Equal(0, Anzahl("P2 BEMERKT"))
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
@@ -223,121 +182,127 @@ Public Class AdressenTests
     <Fact>
     Public Sub UnteradresseUeberAdressenWahl()
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             AdresseErfassen(f, "P2 HAUPTSITZ", "Hauptsitz")
-            AdressenTab(f, 5)
+            ProgramSession.ClickTab(f.TabControl1, 5)
             ProgramSession.Click(f.btnNeu5)
             ProgramSession.Click(f.btnNeu5)
             Assert.Equal({"Bitte Unteradresse wählen!"}, boxes.Texts)
             ' the picker's Neu: the address entered in the address form it opens comes back selected and is chosen
-            AdressenDialog(Of frmAdressenWahl)(Sub(d)
-                                                   AdressenDialog(Of frmAdressen)(Sub(n)
-                                                                                      n.txtSuchschluessel.Text = "P2 FILIALE" : n.txtName.Text = "Filiale"
-                                                                                      ProgramSession.Click(n.btnNeu1)
-                                                                                      ProgramSession.Click(n.btnClose1)
-                                                                                  End Sub)
-                                                   ProgramSession.Click(d.btnNeu)
-                                                   ProgramSession.Click(d.btnOK)
-                                               End Sub)
-            ProgramSession.Click(f.btnAdresse5)
+            Using New ModalDialog(Of frmAdressenWahl)(Sub(d)
+                                                          Using New ModalDialog(Of frmAdressen)(Sub(n)
+                                                                                                    n.txtSuchschluessel.Text = "P2 FILIALE" : n.txtName.Text = "Filiale"
+                                                                                                    ProgramSession.Click(n.btnNeu1)
+                                                                                                    ProgramSession.Click(n.btnClose1)
+                                                                                                End Sub)
+                                                              ProgramSession.Click(d.btnNeu)
+                                                          End Using
+                                                          ProgramSession.Click(d.btnOK)
+                                                      End Sub)
+                ProgramSession.Click(f.btnAdresse5)
+            End Using
             f.txtCode5.Text = "fil"
             ProgramSession.Click(f.btnNeu5)
             Assert.Equal("FIL", session.Scalar("SELECT UnterAdressenCode FROM mAdressenUnterAdressen WHERE HauptID = @p0 AND UnterID = @p1", AdressenId("P2 HAUPTSITZ"), AdressenId("P2 FILIALE")))
-            AdressenTab(f, 1)
+            ProgramSession.ClickTab(f.TabControl1, 1)
             ProgramSession.Click(f.btnDelete1)
             Assert.Equal("Adresse hat noch Unteradressen und kann nicht gelöscht werden!", boxes.Texts.Last())
-            AdressenTab(f, 0)
+            ProgramSession.ClickTab(f.TabControl1, 0)
             f.txtSucheSuchschluessel.Text = "P2 FILIALE"
             Assert.Equal(1, UebersichtZeilen(f))
             f.cboUAdressen.Checked = True
             Assert.Equal(0, UebersichtZeilen(f))
             f.cboUAdressen.Checked = False
             f.txtSucheSuchschluessel.Text = "P2 HAUPTSITZ"
-            AdressenTab(f, 5)
+            ProgramSession.ClickTab(f.TabControl1, 5)
             ProgramSession.Click(f.btnDelete5)
             Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mAdressenUnterAdressen WHERE HauptID = @p0", AdressenId("P2 HAUPTSITZ")))
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
     <Fact>
     Public Sub AdressgruppeErfassenUndZuweisen()
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
-            AdressenTab(f, 6)
-            AdressenDialog(Of frmAdressenGruppen)(Sub(d)
-                                                      d.txtStelle.Text = "41" : d.txtCode.Text = "q" : d.txtBeschreibung.Text = "P2 Gruppe"
-                                                      ProgramSession.Click(d.btnSpeichern)
-                                                      d.txtStelle.Text = "37"
-                                                      ProgramSession.Click(d.btnSpeichern)
-                                                  End Sub)
-            ProgramSession.Click(f.btnNeu6)
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
+            ProgramSession.ClickTab(f.TabControl1, 6)
+            Using New ModalDialog(Of frmAdressenGruppen)(Sub(d)
+                                                             d.txtStelle.Text = "41" : d.txtCode.Text = "q" : d.txtBeschreibung.Text = "P2 Gruppe"
+                                                             ProgramSession.Click(d.btnSpeichern)
+                                                             d.txtStelle.Text = "37"
+                                                             ProgramSession.Click(d.btnSpeichern)
+                                                         End Sub)
+                ProgramSession.Click(f.btnNeu6)
+            End Using
             Assert.Equal({"Stelle muss zwischen 1 und 40 liegen!"}, boxes.Texts)
             Assert.Equal("P2 Gruppe", session.Scalar("SELECT Beschreibung FROM mAdressenGruppen WHERE Code = '37Q'"))
             AdresseErfassen(f, "P2 GRUPPIERT", "Gruppe")
-            AdressenDialog(Of frmAdressgruppen)(Sub(d)
-                                                    d.lbAll.SelectedIndex = d.lbAll.FindString("37Q")
-                                                    ProgramSession.Click(d.btnSelOne)
-                                                    ProgramSession.Click(d.btnOK)
-                                                End Sub)
-            ProgramSession.Click(f.btnAdresse)
+            Using New ModalDialog(Of frmAdressgruppen)(Sub(d)
+                                                           d.lbAll.SelectedIndex = d.lbAll.FindString("37Q")
+                                                           ProgramSession.Click(d.btnSelOne)
+                                                           ProgramSession.Click(d.btnOK)
+                                                       End Sub)
+                ProgramSession.Click(f.btnAdresse)
+            End Using
             ProgramSession.Click(f.btnNeu1)
             Assert.Equal(New String("."c, 36) & "Q...", session.Scalar("SELECT AdressenGruppen FROM mAdressen WHERE Suchschluessel = 'P2 GRUPPIERT'"))
-            AdressenTab(f, 6)
+            ProgramSession.ClickTab(f.TabControl1, 6)
             f.txtSucheCode.Text = "37Q"
             ProgramSession.Click(f.btnDelete6)
             Assert.Equal("Code wird noch verwendet und kann nicht gelöscht werden!", boxes.Texts.Last())
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mAdressenGruppen WHERE Code = '37Q'"))
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
     <Fact>
     Public Sub ZusatzfeldDefinierenUndErfassen()
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             AdresseErfassen(f, "P2 ZUSATZ", "Zusatz")
-            AdressenTab(f, 2)
-            AdressenDialog(Of frmAdressenZusatzdefinition)(Sub(d)
-                                                               Dim frei = Enumerable.Range(1, 20).Select(Function(i) CType(d.Controls.Find("txtZusDef" & i, True)(0), Control)).First(Function(c) c.Text = "")
-                                                               frei.Text = "P2 Hobby"
-                                                               ProgramSession.Click(d.btnSpeichern)
-                                                           End Sub)
-            ProgramSession.Click(f.btnZusatzfelderDefinieren)
+            ProgramSession.ClickTab(f.TabControl1, 2)
+            Using New ModalDialog(Of frmAdressenZusatzdefinition)(Sub(d)
+                                                                      Dim frei = Enumerable.Range(1, 20).Select(Function(i) CType(d.Controls.Find("txtZusDef" & i, True)(0), Control)).First(Function(c) c.Text = "")
+                                                                      frei.Text = "P2 Hobby"
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                  End Sub)
+                ProgramSession.Click(f.btnZusatzfelderDefinieren)
+            End Using
             Dim nr = Enumerable.Range(1, 20).First(Function(i) f.Controls.Find("lblZusatz" & i, True)(0).Text = "P2 Hobby")
             f.Controls.Find("txtZus" & nr, True)(0).Text = "Segeln"
             ProgramSession.Click(f.btnSpeichern2)
             Assert.Equal("Segeln", session.Scalar("SELECT d.DetailText FROM mAdressenDetail d JOIN mAdressenZusatz z ON z.AdressenZusatzId = d.AdressenZusatzId WHERE d.AdressenId = @p0 AND z.Bezeichnung = 'P2 Hobby'", AdressenId("P2 ZUSATZ")))
-            AdressenTab(f, 1)
+            ProgramSession.ClickTab(f.TabControl1, 1)
             Assert.Equal("&Schliessen", f.btnClose1.Text)
             ProgramSession.Click(f.btnDelete1)
             Assert.Equal("Adresse hat noch Details und kann nicht gelöscht werden!", boxes.Texts.Last())
-            AdressenTab(f, 2)
+            ProgramSession.ClickTab(f.TabControl1, 2)
             ProgramSession.Click(f.btnDelete2)
             Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mAdressenDetail WHERE AdressenId = @p0", AdressenId("P2 ZUSATZ")))
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
     <Fact>
     Public Sub AnsprechpersonErfassen()
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             AdresseErfassen(f, "P2 KONTAKT", "Kontakt AG")
-            AdressenDialog(Of frmAdressenAnsprechpersonen)(Sub(d)
-                                                               ProgramSession.Click(d.btnSpeichern)
-                                                               d.txtCode.Text = "mm"
-                                                               ProgramSession.Click(d.btnSpeichern)
-                                                               d.txtName.Text = "Maria Muster"
-                                                               ProgramSession.Click(d.btnSpeichern)
-                                                               d.Close()
-                                                           End Sub)
-            ProgramSession.Click(f.btnAnsprechpersonen)
+            Using New ModalDialog(Of frmAdressenAnsprechpersonen)(Sub(d)
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                      d.txtCode.Text = "mm"
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                      d.txtName.Text = "Maria Muster"
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                      d.Close()
+                                                                  End Sub)
+                ProgramSession.Click(f.btnAnsprechpersonen)
+            End Using
             Assert.Equal("Maria Muster", session.Scalar("SELECT Name FROM mAdressenAnsprechpersonen WHERE AdressenId = @p0", AdressenId("P2 KONTAKT")))
             Assert.Equal("Bitte Name der Ansprechperson erfassen!", boxes.Texts.Single())
             ProgramSession.Click(f.btnDelete1)
             Assert.Equal("Adresse hat noch Ansprechperson(en) und kann nicht gelöscht werden!", boxes.Texts.Last())
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
@@ -347,9 +312,9 @@ Public Class AdressenTests
         Directory.CreateDirectory(pfad)
         session.Scalar("UPDATE mFirma2012 SET PfadDokumente = @p0 WHERE FirmaId = 1", pfad)
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             AdresseErfassen(f, "P2 DOKU", "Dokumente")
-            AdressenTab(f, 4)
+            ProgramSession.ClickTab(f.TabControl1, 4)
             ProgramSession.Click(f.btnNeu4)
             f.txtOrdner.Text = "Briefe"
             ProgramSession.Click(f.btnNeu4)
@@ -373,21 +338,21 @@ Public Class AdressenTests
             f.lv1.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Briefe").Selected = True
             ProgramSession.Click(f.btnDelete4)
             Assert.False(Directory.Exists(Path.Combine(pfad, "P2 DOKU", "Briefe")))
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
     <Fact>
     Public Sub TwixTelAdresseAusZwischenablage()
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             ProgramSession.Click(f.UltraButton3)
             Clipboard.SetText("Herr" & vbCrLf & "Tester Fritz" & vbCrLf & "Seeweg 5" & vbCrLf & "3000 Bern" & vbCrLf & "Tel. 031 123 45 67")
             ProgramSession.Click(f.btnTwixTel)
             ProgramSession.Click(f.btnNeu1)
             Assert.Equal("Bern", session.Scalar("SELECT Ort FROM mAdressen WHERE Suchschluessel = 'TESTER FRITZ' AND Strasse = 'Seeweg 5' AND Tel1 = '031 123 45 67'"))
             Assert.Empty(boxes.Texts)
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
@@ -395,42 +360,45 @@ Public Class AdressenTests
     Public Sub AuswahlBedingungSpeichernUndWiederWaehlen()
         Using boxes As New MessageBoxes
             Dim liste As New List(Of String), gespeichert = ""
-            AdressenDialog(Of frmAdressenWahlSQL)(Sub(d)
-                                                      d.ListBoxAuswahl.Items.Clear()
-                                                      ProgramSession.Click(d.btnNeu)
-                                                      d.cbUNDODER.SelectedIndex = 1
-                                                      d.cbFeld.SelectedIndex = d.cbFeld.FindStringExact("Name")
-                                                      d.txtArgument.Text = "Meier"
-                                                      ProgramSession.Click(d.btnSave)
-                                                      ProgramSession.Click(d.btnOK)
-                                                      d.txtBezFunk.Text = "P2 Meier"
-                                                      ProgramSession.Click(d.btnSaveFunk)
-                                                      d.ListBoxAuswahl.Items.Clear()
-                                                      AdressenDialog(Of frmAdressenWahlSQLSuchen)(Sub(w)
-                                                                                                      w.txtBezeichnung.Text = "P2 Meier"
-                                                                                                      ProgramSession.Click(w.btnOK)
-                                                                                                  End Sub)
-                                                      ProgramSession.Click(d.btnWahl)
-                                                      liste.AddRange(d.ListBoxAuswahl.Items.Cast(Of String)())
-                                                      ' saved again under its name with a second line: the saved condition is replaced
-                                                      ProgramSession.Click(d.btnNeu)
-                                                      d.cbFeld.SelectedIndex = d.cbFeld.FindStringExact("Name")
-                                                      d.txtArgument.Text = "Huber"
-                                                      ProgramSession.Click(d.btnSave)
-                                                      ProgramSession.Click(d.btnSaveFunk)
-                                                      gespeichert = String.Join("|", session.Scalar("SELECT COUNT(*) FROM mFunktionen WHERE Bezeichnung = 'P2 Meier'"), session.Scalar("SELECT Text FROM mFunktionen WHERE Bezeichnung = 'P2 Meier'"))
-                                                      ' deleted in the picker, which then has nothing left to choose
-                                                      AdressenDialog(Of frmAdressenWahlSQLSuchen)(Sub(w)
-                                                                                                      w.txtBezeichnung.Text = "P2 Meier"
-                                                                                                      ProgramSession.Click(w.btnDel3)
-                                                                                                      ProgramSession.Click(w.btnOK)
-                                                                                                      ProgramSession.Click(w.btnQuit)
-                                                                                                  End Sub)
-                                                      ProgramSession.Click(d.btnWahl)
-                                                      ProgramSession.Click(d.btnQuit)
-                                                  End Sub)
-            Using f As New frmAdressenWahlSQL
-                f.ShowDialog(session.Main)
+            Using New ModalDialog(Of frmAdressenWahlSQL)(Sub(d)
+                                                             d.ListBoxAuswahl.Items.Clear()
+                                                             ProgramSession.Click(d.btnNeu)
+                                                             d.cbUNDODER.SelectedIndex = 1
+                                                             d.cbFeld.SelectedIndex = d.cbFeld.FindStringExact("Name")
+                                                             d.txtArgument.Text = "Meier"
+                                                             ProgramSession.Click(d.btnSave)
+                                                             ProgramSession.Click(d.btnOK)
+                                                             d.txtBezFunk.Text = "P2 Meier"
+                                                             ProgramSession.Click(d.btnSaveFunk)
+                                                             d.ListBoxAuswahl.Items.Clear()
+                                                             Using New ModalDialog(Of frmAdressenWahlSQLSuchen)(Sub(w)
+                                                                                                                    w.txtBezeichnung.Text = "P2 Meier"
+                                                                                                                    ProgramSession.Click(w.btnOK)
+                                                                                                                End Sub)
+                                                                 ProgramSession.Click(d.btnWahl)
+                                                             End Using
+                                                             liste.AddRange(d.ListBoxAuswahl.Items.Cast(Of String)())
+                                                             ' saved again under its name with a second line: the saved condition is replaced
+                                                             ProgramSession.Click(d.btnNeu)
+                                                             d.cbFeld.SelectedIndex = d.cbFeld.FindStringExact("Name")
+                                                             d.txtArgument.Text = "Huber"
+                                                             ProgramSession.Click(d.btnSave)
+                                                             ProgramSession.Click(d.btnSaveFunk)
+                                                             gespeichert = String.Join("|", session.Scalar("SELECT COUNT(*) FROM mFunktionen WHERE Bezeichnung = 'P2 Meier'"), session.Scalar("SELECT Text FROM mFunktionen WHERE Bezeichnung = 'P2 Meier'"))
+                                                             ' deleted in the picker, which then has nothing left to choose
+                                                             Using New ModalDialog(Of frmAdressenWahlSQLSuchen)(Sub(w)
+                                                                                                                    w.txtBezeichnung.Text = "P2 Meier"
+                                                                                                                    ProgramSession.Click(w.btnDel3)
+                                                                                                                    ProgramSession.Click(w.btnOK)
+                                                                                                                    ProgramSession.Click(w.btnQuit)
+                                                                                                                End Sub)
+                                                                 ProgramSession.Click(d.btnWahl)
+                                                             End Using
+                                                             ProgramSession.Click(d.btnQuit)
+                                                         End Sub)
+                Using f As New frmAdressenWahlSQL
+                    f.ShowDialog(session.Main)
+                End Using
             End Using
             Assert.Equal({"Erste Verknüpfungsart muss immer UND sein!", "Wollen Sie den Eintrag 'P2 Meier' wirklich löschen?", "Bitte zuerst einen Eintrag wählen!"}, boxes.Texts)
             Assert.Contains("Meier", liste.Single())
@@ -439,33 +407,29 @@ Public Class AdressenTests
         End Using
     End Sub
 
-    Private Shared Sub Verlassen(c As Control)
-        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-        Application.DoEvents()
-    End Sub
-
     <Fact>
     Public Sub PlzMitMehrerenOrtenWaehltOrtschaft()
         session.Scalar("INSERT INTO dPost (PLZ, Ort, Land) VALUES ('3999', 'P2 Oberdorf', 'CH'), ('3999', 'P2 Unterdorf', 'CH')")
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             ProgramSession.Click(f.UltraButton3)
             f.txtPLZ.Text = "3999"
-            AdressenDialog(Of frmPLZOrtWahl)(Sub(d)
-                                                 d.DataGridPLZOrt.CurrentCell = d.DataGridPLZOrt.Rows(1).Cells(2)
-                                                 ProgramSession.Click(d.btnOK)
-                                             End Sub)
-            Verlassen(f.txtPLZ)
+            Using New ModalDialog(Of frmPLZOrtWahl)(Sub(d)
+                                                        d.DataGridPLZOrt.CurrentCell = d.DataGridPLZOrt.Rows(1).Cells(2)
+                                                        ProgramSession.Click(d.btnOK)
+                                                    End Sub)
+                ProgramSession.Leave(f.txtPLZ)
+            End Using
             Assert.Equal("P2 Unterdorf", f.txtOrt.Text)
             Assert.Empty(boxes.Texts)
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 
     <Fact>
     Public Sub AbbrechenUndDrucken()
         Using boxes As New MessageBoxes
-            Dim f = AdressenOeffnen()
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
             AdresseErfassen(f, "P2 ABBRUCH", "Bleibt")
             f.txtName.Text = "Verworfen"
             Assert.Equal("&Abbrechen", f.btnClose1.Text)
@@ -476,7 +440,7 @@ Public Class AdressenTests
             Dim druck = session.Main.MdiChildren.OfType(Of frmAusStaAdr)().Single()
             Assert.Equal({"P2 ABBRUCH", "P2 ABBRUCH"}, {druck.cmbVonAdr.Text, druck.cmbBisAdr.Text})
             druck.Close()
-            Schliessen(f, boxes)
+            ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
 

@@ -263,22 +263,16 @@ Public Class AuswertungenStammdatenTests
         Dim key = "P6ETI" & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
         NewAddress(key & "A") : NewAddress(key & "B")
         Dim rpt As Form = Nothing
-        Using boxes As New MessageBoxes, t As New Timer With {.Interval = 100}
+        Using boxes As New MessageBoxes, eti As New ModalDialog(Of frmAusStaAdrEti)(Sub(d)
+                                                                                        Dim before = Application.OpenForms.Cast(Of Form).ToList()
+                                                                                        d.uneAnzahl.Value = 1
+                                                                                        ProgramSession.Click(d.btnAlle)
+                                                                                        ProgramSession.Click(d.btnOK)
+                                                                                        rpt = Application.OpenForms.Cast(Of Form).Except(before).FirstOrDefault()
+                                                                                    End Sub)
             Dim f = session.MenuChild(Of frmAusStaAdr)(session.Main.mnuAusStaAdr)
             f.rbListeEtiketten.Checked = True : f.cbDirekt.Checked = False
             f.cmbVonAdr.Text = key & "A" : f.cmbBisAdr.Text = key & "B"
-            AddHandler t.Tick, Sub()
-                                   Dim eti = Application.OpenForms.OfType(Of frmAusStaAdrEti).FirstOrDefault()
-                                   If eti Is Nothing Then Return
-                                   t.Stop()
-                                   Dim before = Application.OpenForms.Cast(Of Form).ToList()
-                                   eti.uneAnzahl.Value = 1
-                                   ProgramSession.Click(eti.btnAlle)
-                                   ProgramSession.Click(eti.btnOK)
-                                   rpt = Application.OpenForms.Cast(Of Form).Except(before).FirstOrDefault()
-                                   eti.Close()
-                               End Sub
-            t.Start()
             ' The program runs in its bin folder (start.sh) and finds the label templates at ..\CrystalReportET.
             Dim cwd = Environment.CurrentDirectory
             Environment.CurrentDirectory = Path.Combine(ProgramSession.SourceFolder, "CrystalReportsSQL")
@@ -358,20 +352,17 @@ Public Class AuswertungenStammdatenTests
         session.Scalar("INSERT INTO mAdressenGruppen (Code, Beschreibung, FirmaID, UpdatedBy, UpdatedDate) VALUES ('37G', 'Gönner', 1, 1, GETDATE())")
         Dim a = NewAddress(key & "A") : NewAddress(key & "B")
         session.Scalar("UPDATE mAdressen SET AdressenGruppen = @p0 WHERE AdressenId = @p1", New String("."c, 36) & "G...", a)
-        Using boxes As New MessageBoxes, t As New Timer With {.Interval = 100}
+        Using boxes As New MessageBoxes
             Dim f = session.MenuChild(Of frmAusStaAdr)(session.Main.mnuAusStaAdr)
             f.rbListeAdressen.Checked = True : f.cbDirekt.Checked = False : f.cbmitAnsprechpersonen.Checked = False
             f.cmbVonAdr.Text = key & "A" : f.cmbBisAdr.Text = key & "B"
-            AddHandler t.Tick, Sub()
-                                   Dim dlg = Application.OpenForms.OfType(Of frmAdressgruppen).FirstOrDefault()
-                                   If dlg Is Nothing Then Return
-                                   t.Stop()
-                                   dlg.lbAll.SelectedItem = dlg.lbAll.Items.Cast(Of Object).First(Function(x) CStr(x).StartsWith("37G"))
-                                   ProgramSession.Click(dlg.btnSelOne)
-                                   ProgramSession.Click(dlg.btnOK)
-                               End Sub
-            t.Start()
-            ProgramSession.Click(f.btnAdrGru)
+            Using New ModalDialog(Of frmAdressgruppen)(Sub(dlg)
+                                                           dlg.lbAll.SelectedItem = dlg.lbAll.Items.Cast(Of Object).First(Function(x) CStr(x).StartsWith("37G"))
+                                                           ProgramSession.Click(dlg.btnSelOne)
+                                                           ProgramSession.Click(dlg.btnOK)
+                                                       End Sub)
+                ProgramSession.Click(f.btnAdrGru)
+            End Using
             Assert.Single(f.lbAdressgruppen.Items)
             Dim rpt = ProgramSession.ReportWindow(f.btnOK)
             Assert.Equal(key & "A", ProgramSession.ReportTables(rpt).Single(Function(x) x.TableName = "AddressPrintRpt").Rows.Cast(Of DataRow).Single()("Suchschluessel"))

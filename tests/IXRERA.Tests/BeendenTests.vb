@@ -64,19 +64,14 @@ Public Class FirmaOeffnenTests
         ProgramSession.RegisterFirm()
         Assert.True(BenutzerLoginListeEin("IXRERA"))
         Dim m = session.Main, listed As Object = Nothing
-        Using input As New Timer With {.Interval = 200}, boxes As New MessageBoxes
-            AddHandler input.Tick, Sub()
-                                       Dim login = Application.OpenForms.OfType(Of frmLogin)().FirstOrDefault()
-                                       If login Is Nothing OrElse Not login.Visible Then Return
-                                       input.Stop() ' the dialog is modal: the user's input comes from its message loop
-                                       listed = session.Scalar("SELECT COUNT(*) FROM mLogin WHERE BenutzerName = 'admin'")
-                                       login.txtBenutzerName.Text = "admin"
-                                       For Each pw In {"falsch", "admin"}
-                                           login.txtPasswort.Text = pw : ProgramSession.Click(login.btnOK)
-                                       Next
-                                       ProgramSession.Click(login.btnQuit)
-                                   End Sub
-            input.Start()
+        Using boxes As New MessageBoxes, input As New ModalDialog(Of frmLogin)(Sub(login)
+                                                                                   listed = session.Scalar("SELECT COUNT(*) FROM mLogin WHERE BenutzerName = 'admin'")
+                                                                                   login.txtBenutzerName.Text = "admin"
+                                                                                   For Each pw In {"falsch", "admin"}
+                                                                                       login.txtPasswort.Text = pw : ProgramSession.Click(login.btnOK)
+                                                                                   Next
+                                                                                   ProgramSession.Click(login.btnQuit)
+                                                                               End Sub)
             Assert.True(EndsTheProgram(m, Sub() m.mnuFirmaOeffnen.PerformClick()), "the message loop still runs")
             Assert.Equal(Enumerable.Repeat("Benutzername oder Passwort falsch! Bitte nochmals versuchen.", 2), boxes.Texts)
         End Using

@@ -20,7 +20,7 @@ Public Class FakturenDokumentTests
             ProgramSession.Click(f.btnOK)                      ' built and handed to the printer (lp)
             f.cbReplace.Checked = False : f.cbDirektDoc.Checked = False
             Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))   ' the existing document is opened
-            R1Schliessen()
+            session.CloseFakturen()
             Assert.Empty(m.Texts)
             Assert.Equal({doc}, geoeffnet)
         End Using
@@ -58,7 +58,7 @@ Public Class FakturenDokumentTests
             ProgramSession.Click(f.btnOK)
             f.uneVorlage.Text = "Rechnung.ini"                ' "Vorlage bearbeiten": not in the firm's folder, so the program's one
             Dim vorlage = ShellOpened(Sub() ProgramSession.Click(f.btnVorlageBearbeiten))
-            R1Schliessen()
+            session.CloseFakturen()
             gstrHauptPfad = alt
             Assert.Equal({"Keine Faktura vorhanden!", "Bitte Vorlage wählen!", "Vorlage '" & gPfadAnwendung & "Vorlagen\R1Keine.ini' nicht vorhanden!"}, m.Texts.Take(3))
             Assert.Equal("Word-Vorlage " & gPfadAnwendung & "Vorlagen\ nicht vorhanden!", m.Texts(3))
@@ -72,7 +72,7 @@ Public Class FakturenDokumentTests
     Public Sub F03_AnhangEinlesenErsetzenAnfuegenUndAnsehen()
         Dim nr = R1Faktura("R1-ANH", 1, 100)
         Directory.CreateDirectory(ordner)
-        Dim a = R1Pdf(ordner & "a.pdf", 2), b = R1Pdf(ordner & "b.pdf", 1)
+        Dim a = ProgramSession.Pdf(ordner & "a.pdf", 2), b = ProgramSession.Pdf(ordner & "b.pdf", 1)
         Dim div = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Branevo AG", "IXRERA", "Temp", "Div_RE_" & nr & ".pdf")
         Using m As New MessageBoxes
             Dim f = R1Bearbeiten(nr)
@@ -85,7 +85,7 @@ Public Class FakturenDokumentTests
             FileDialogs.Answer(b)                             ' appended to the stored a
             Dim angefuegt = ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu))
             Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnAnhang))   ' "Anhang ansehen"
-            R1Schliessen()
+            session.CloseFakturen()
             Assert.Equal({"Als Anhang wurde die Datei b.pdf eingelesen." & vbCr & "Soll dieser Anhang ersetzt werden?",
                           "Als Anhang wurde die Datei a.pdf eingelesen." & vbCr & "Soll dieser Anhang ersetzt werden?",
                           "Soll dieser Anhang an die Datei a.pdf angefügt werden?" & vbCr & "Bitte beachten, dass nur PDF-Dateien zusammengefügt werden können."}, m.Texts)
@@ -103,8 +103,8 @@ Public Class FakturenDokumentTests
         session.Scalar("UPDATE mAdressen SET EMail1 = 'kunde@r1.test' WHERE Suchschluessel = 'R1-MAIL'")
         Dim fak = ordner & "R1-MAIL" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar
         Directory.CreateDirectory(fak)
-        Dim rechnung = R1Pdf(fak & "RE" & nr & ".PDF", 1), beilage = R1Pdf(ordner & "Beilage.pdf", 2)
-        R1Pdf(fak & "PDF" & nr & "ES.PDF", 1)                ' the payment slip, found as the second attachment
+        Dim rechnung = ProgramSession.Pdf(fak & "RE" & nr & ".PDF", 1), beilage = ProgramSession.Pdf(ordner & "Beilage.pdf", 2)
+        ProgramSession.Pdf(fak & "PDF" & nr & "ES.PDF", 1)                ' the payment slip, found as the second attachment
         Dim server As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         server.Start()
         Dim post As New Text.StringBuilder
@@ -112,23 +112,23 @@ Public Class FakturenDokumentTests
         Dim anhang2 = ""
         Using m As New MessageBoxes
             Dim f = R1Bearbeiten(nr)
-            Using t = R1Modal(Of frmEMail)(Sub(d)
-                                               Dim an = d.txtTo.Text
-                                               d.txtTo.Text = ""
-                                               ProgramSession.Click(d.btnOK)
-                                               d.txtTo.Text = an
-                                               anhang2 = d.txtAnhang2.Text
-                                               FileDialogs.Answer(beilage)                 ' "Anhang 2 wählen" puts another file in the slip's place
-                                               ProgramSession.Click(d.btnAnhang2)
-                                               d.txtFrom.Text = "buero@r1.test" : d.txtBetreff.Text = "Rechnung " & nr : d.txtMessage.Text = "Anbei die Rechnung."
-                                               d.uceEinstellungen.Checked = True
-                                               d.txtHost.Text = "127.0.0.1" : d.txtPort.Text = CStr(CType(server.LocalEndpoint, Net.IPEndPoint).Port)
-                                               d.txtEnableSsl.Text = "false" : d.txtUseDefaultCredentials.Text = "false"
-                                               ProgramSession.Click(d.btnOK)
-                                           End Sub)
+            Using New ModalDialog(Of frmEMail)(Sub(d)
+                                                   Dim an = d.txtTo.Text
+                                                   d.txtTo.Text = ""
+                                                   ProgramSession.Click(d.btnOK)
+                                                   d.txtTo.Text = an
+                                                   anhang2 = d.txtAnhang2.Text
+                                                   FileDialogs.Answer(beilage)                 ' "Anhang 2 wählen" puts another file in the slip's place
+                                                   ProgramSession.Click(d.btnAnhang2)
+                                                   d.txtFrom.Text = "buero@r1.test" : d.txtBetreff.Text = "Rechnung " & nr : d.txtMessage.Text = "Anbei die Rechnung."
+                                                   d.uceEinstellungen.Checked = True
+                                                   d.txtHost.Text = "127.0.0.1" : d.txtPort.Text = CStr(CType(server.LocalEndpoint, Net.IPEndPoint).Port)
+                                                   d.txtEnableSsl.Text = "false" : d.txtUseDefaultCredentials.Text = "false"
+                                                   ProgramSession.Click(d.btnOK)
+                                               End Sub)
                 ProgramSession.Click(f.btnEmail)
             End Using
-            R1Schliessen()
+            session.CloseFakturen()
             Assert.Equal({"Bitte zuerst eine E-Mail Adresse für An... erfassen!", "E-Mail gesendet!"}, m.Texts)
         End Using
         Assert.True(empfang.Wait(5000))
@@ -149,18 +149,15 @@ Public Class FakturenDokumentTests
         Dim nr = R1Faktura("R1-DET", 3, 120)
         Using m As New MessageBoxes
             Dim f = R1Bearbeiten(nr)
-            f.btnDetail.PerformClick()
-            Application.DoEvents()
+            ProgramSession.Click(f.btnDetail)
             Dim d = session.Main.MdiChildren.OfType(Of frmAusFakDetZuFak)().Single()
             Assert.Equal(CStr(nr), d.cmbVonFakNr.Text)
             d.cbDirekt.Checked = False
-            ProgramSession.Click(d.btnOK)
-            Application.DoEvents()
-            Dim r = Application.OpenForms.OfType(Of frmAusFakDetZuFakRpt)().SingleOrDefault()
+            Dim r = TryCast(ProgramSession.ReportWindow(d.btnOK), frmAusFakDetZuFakRpt)
             Assert.True(r IsNot Nothing, String.Join(" | ", m.Texts))
             Dim zeile = r.DsAuswertung.Tables(0).Rows.Cast(Of DataRow)().Single()
             r.Close() : d.Close()
-            R1Schliessen()
+            session.CloseFakturen()
             Assert.Empty(m.Texts)
             Assert.Equal(360.0, CDbl(zeile("LSTBETRAG")) * CDbl(zeile("ANSATZ_FR")), 2)
             Assert.Equal("R1-DET", zeile("PROCODE"))
@@ -174,7 +171,7 @@ Public Class FakturenDokumentTests
             Dim f = R1Bearbeiten(nr)
             f.cbOhneEZ.Checked = True
             ProgramSession.Click(f.btnOK)
-            R1Schliessen()
+            session.CloseFakturen()
         End Using
         session.Scalar("INSERT INTO dBank (Bank, BankOrt, ESR, ESR1, Konto, KundenName, KundenOrt, FirmaId) VALUES ('R1 Bank', 'Zürich', '01-99999-1', '01-99999-1', '999', 'Musterfirma', 'Zürich', 1)")
         Dim vorlagen = ordner & "Vorlagen" & Path.DirectorySeparatorChar
@@ -189,7 +186,7 @@ Public Class FakturenDokumentTests
             f.cbReplace.Checked = False : f.cbERechnung.Checked = True : f.cbOhneEZ.Checked = False
             f.uneAnzahl.Value = 1
             Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))
-            R1Schliessen()
+            session.CloseFakturen()
             gstrHauptPfad = alt
             Assert.Empty(m.Texts)
             Assert.Equal({ordner & "R1-ESR/Fakturen/PDF" & nr & ".DOCX"}, geoeffnet)
@@ -210,9 +207,7 @@ Public Class FakturenDokumentTests
 
     ''' <summary>Opens Fakturen > Fakturen bearbeiten as its menu does, with the invoice, the template Rechnung.ini and a folder of this test.</summary>
     Private Function R1Bearbeiten(nr As Integer) As frmFakturenBearbeiten
-        session.Main.mnuFakBea.PerformClick()
-        Application.DoEvents()
-        Dim f = session.Main.MdiChildren.OfType(Of frmFakturenBearbeiten)().Single()
+        Dim f = session.MenuChild(Of frmFakturenBearbeiten)(session.Main.mnuFakBea)
         f.txtOrdner.Text = ordner
         f.uneVonFakNr.Text = CStr(nr)
         f.uneVorlage.Text = "Rechnung.ini"
@@ -224,14 +219,6 @@ Public Class FakturenDokumentTests
         Using d = WordprocessingDocument.Open(doc, False)
             Return d.MainDocumentPart.Document.Body.InnerText
         End Using
-    End Function
-
-    Private Shared Function R1Pdf(datei As String, seiten As Integer) As String
-        Using d As New PdfSharp.Pdf.PdfDocument()
-            For i = 1 To seiten : d.AddPage() : Next
-            d.Save(datei)
-        End Using
-        Return datei
     End Function
 
     ''' <summary>A plain SMTP receiver on 127.0.0.1: takes one message and keeps the whole dialogue.</summary>
@@ -256,62 +243,10 @@ Public Class FakturenDokumentTests
         End Using
     End Sub
 
-    ''' <summary>Acts on the modal window of type T once it is shown (until disposed).</summary>
-    Private Shared Function R1Modal(Of T As Form)(aktion As Action(Of T)) As IDisposable
-        Dim timer As New Timer With {.Interval = 50}
-        AddHandler timer.Tick, Sub()
-                                   For Each d In Application.OpenForms.OfType(Of T)().ToList()
-                                       If d.Modal AndAlso d.Tag Is Nothing Then d.Tag = "r1" : Dim ziel = d : d.BeginInvoke(New MethodInvoker(Sub() aktion(ziel)))
-                                   Next
-                               End Sub
-        timer.Start()
-        Return timer
-    End Function
-
-    Private Sub R1Schliessen()
-        For Each c In session.Main.MdiChildren.Where(Function(x) x.Name.StartsWith("frmFakturen")).ToList()
-            c.Close()
-        Next
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>A project with its own address, one open service (anzahl h at ansatz) invoiced through Fakturen > Fakturieren; returns the invoice number.</summary>
     Private Function R1Faktura(code As String, anzahl As Double, ansatz As Double) As Integer
-        If CInt(session.Scalar("SELECT COUNT(*) FROM dMWST WHERE Bezeichnung = 'R1 Normalsatz'")) = 0 Then
-            session.Scalar("INSERT INTO dMWST (MWSTId, MWSTCode, Bezeichnung, Satz, Satz2, VonDatumSatz, BisDatumSatz, VonDatumSatz2, BisDatumSatz2, InklExkl, FirmaId) VALUES (61, 2, 'R1 Normalsatz', 7.7, 8.1, @p0, @p1, @p2, @p3, 'E', 1)", #1/1/2018#, #12/31/2023#, #1/1/2024#, #12/31/2099#)
-        End If
-        Dim mwst = CInt(session.Scalar("SELECT MWSTId FROM dMWST WHERE Bezeichnung = 'R1 Normalsatz'"))
-        For Each c In {100100, 700000, 700100, 700200, 700300, 700400}
-            If CInt(session.Scalar("SELECT COUNT(*) FROM mLeistungen WHERE LeistungenCode = @p0", c)) = 0 Then
-                session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Deutsch, Einheit, Faktor, MWSTId, Gesperrt, Status, StundenAnsatz1, FibuKonto) VALUES (1, @p0, @p1, @p1, 'h', @p2, @p3, '0', '0', 150, 3200)", c, "Leistung " & c, If(c = 100100, 1, 0), mwst)
-            End If
-        Next
-        session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Strasse, PLZ, Ort, SpracheId, Gesperrt) VALUES (1, @p0, 'Test', @p0, 'Weg 1', '8000', 'Zürich', 1, '0')", code)
-        Dim adr = CInt(session.Scalar("SELECT AdressenId FROM mAdressen WHERE Suchschluessel = @p0", code))
-        session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, RechId, WaehrungId, MWSTBerechnen, Gesperrt, Status, RabattLeistungen, RabattRechnungen) VALUES (1, @p0, @p0, @p1, @p1, 1, '0', '0', '0', 0, 0)", code, adr)
-        Dim pro = CInt(session.Scalar("SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = @p0", code))
-        Dim lst = CInt(session.Scalar("SELECT LeistungenId FROM mLeistungen WHERE LeistungenCode = 100100"))
-        session.Scalar("INSERT INTO mRapporte (ProjekteId, LeistungenId, MitarbeiterId, RapporteDatum, Anzahl, AnsatzBetrag, LeistungenFaktor, ProAnzahl, Rabatt, FakturenArt, FakturenNummer, MWSTId, WaehrungId, WaehrungFaktor, Jahr, Kommentar) VALUES (@p0, @p1, 1, @p2, @p3, @p4, 1, 1, 0, '0', 0, @p5, 1, 1, '2018', 'P5 Arbeit')", pro, lst, Date.Today.AddDays(-3), anzahl, ansatz, mwst)
-        Using m As New MessageBoxes
-            session.Main.mnuFakFak.PerformClick()
-            Application.DoEvents()
-            Dim f = session.Main.MdiChildren.OfType(Of frmFakturenFakturieren)().Single()
-            f.cmbVonPro.Text = code : f.cmbBisPro.Text = code
-            f.cmbVonLst.SelectedIndex = 0 : f.cmbBisLst.SelectedIndex = f.cmbBisLst.Items.Count - 1
-            f.cmbVonMit.SelectedIndex = 0 : f.cmbBisMit.SelectedIndex = f.cmbBisMit.Items.Count - 1
-            f.dtpVonDat.Value = #1/1/2018#
-            R1Faktura = CInt(f.uneFakNr.Value)
-            Dim t As New Timer With {.Interval = 50}
-            AddHandler t.Tick, Sub()
-                                   For Each d In Application.OpenForms.Cast(Of Form)().Where(Function(x) TypeOf x Is frmFakturenFakturierenUeLst OrElse TypeOf x Is frmFakturenFakturierenProjekte).ToList()
-                                       If d.Modal AndAlso d.Tag Is Nothing Then d.Tag = "r1" : d.BeginInvoke(New MethodInvoker(Sub() ProgramSession.Click(If(TypeOf d Is frmFakturenFakturierenUeLst, DirectCast(d, frmFakturenFakturierenUeLst).btnOK, DirectCast(d, frmFakturenFakturierenProjekte).btnOK))))
-                                   Next
-                               End Sub
-            t.Start()
-            ProgramSession.Click(f.btnOK)
-            t.Dispose()
-            R1Schliessen()
-        End Using
-        Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0", R1Faktura)))
+        Dim mwst = session.NewInvoiceServices("R1 Normalsatz", 61)
+        session.NewOpenService(session.NewClientProject(code), anzahl, ansatz, mwst)
+        Return session.Faktura(code)
     End Function
 End Class

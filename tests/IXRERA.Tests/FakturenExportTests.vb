@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Fakturen › Export Buchhaltung (F-06 Fibu, F-07 Debi, F-08 Zahlungen) through the Sage 50 stand-in, behind the
 ''' login, on invoices made through the program (projects "R3-..."); the store is a temp folder (IXRERA_SAGE50).
@@ -9,12 +7,13 @@ Public Class FakturenExportTests
     Private ReadOnly session As ProgramSession
     Private Shared ReadOnly r3Wurzel As String = Path.Combine(Path.GetTempPath(), "ixrera-sage-" & Guid.NewGuid().ToString("N"))
     Private Shared ReadOnly r3Mandant As String = Path.Combine(r3Wurzel, "R3Mandant")
+    Private ReadOnly r3Mwst As Integer
 
     Public Sub New(s As ProgramSession)
         session = s
         Environment.SetEnvironmentVariable("IXRERA_SAGE50", r3Wurzel)
         Directory.CreateDirectory(r3Mandant)
-        R3Sonderleistungen()
+        r3Mwst = session.NewInvoiceServices("R3 Normalsatz", 53, "R3N")
         ' The client's chart: every revenue account the services name, debtors 1100, bank 1020; tax code R3N.
         Dim konten As New List(Of String) From {"1100", "1020", "3200"}
         Using c As New SqlConnection(myConnectionString), cmd As New SqlCommand("SELECT DISTINCT FibuKonto FROM mLeistungen WHERE FibuKonto IS NOT NULL", c)
@@ -31,18 +30,18 @@ Public Class FakturenExportTests
 
     <Fact>
     Public Sub F06_LeistungenInFibuBuchenRoundTrip()
-        Dim pro = R3Projekt("R3-F06")
-        R3Leistung(pro, 2, 150)
-        Dim nr = R3Faktura("R3-F06")
-        Using dlg As New R3Dialoge
-            Dim f = R3Oeffnen(Of frmFakturenExportFibu)(1, Sub(m) m.mnuFakExpFibu.PerformClick())
+        Dim pro = session.NewClientProject("R3-F06", 0)
+        session.NewOpenService(pro, 2, 150, r3Mwst)
+        Dim nr = session.Faktura("R3-F06")
+        Using boxes As New MessageBoxes
+            Dim f = R3Oeffnen(Of frmFakturenExportFibu)(1, session.Main.mnuFakExpFibu)
             ProgramSession.Click(f.KnopfVerz)                  ' Sage 50 Mandant wählen: the store's client
             f.cmbVonFakNr.Text = CStr(nr) : f.cmbBisFakNr.Text = CStr(nr) : f.txtFibuKontoDebi.Text = "1100"
             ProgramSession.Click(f.btnOK)
             Dim protokoll = f.RichTextBox1.Text
             f.Close()
-            Assert.True(protokoll.Contains("...OK"), protokoll & " | " & String.Join(" | ", dlg.Texte))
-            Assert.DoesNotContain(dlg.Texte, Function(t) t.Contains("Fehler") OrElse t.Contains("nicht"))
+            Assert.True(protokoll.Contains("...OK"), protokoll & " | " & String.Join(" | ", boxes.Texts))
+            Assert.DoesNotContain(boxes.Texts, Function(t) t.Contains("Fehler") OrElse t.Contains("nicht"))
         End Using
         Assert.Equal("1", session.Scalar("SELECT BuchungFibu FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", nr))
         Assert.Equal(r3Mandant, CStr(session.Scalar("SELECT MandantBuchhaltung FROM mFirma2012 WHERE FirmaId = 1 AND Version = 2018")))
@@ -54,29 +53,29 @@ Public Class FakturenExportTests
 
     <Fact>
     Public Sub F06_FakturenFuerUebergabeWaehlenBuchtNurDieGewaehlten()
-        Dim p1 = R3Projekt("R3-W1"), p2 = R3Projekt("R3-W2")
-        R3Leistung(p1, 1, 100) : R3Leistung(p2, 1, 200)
-        Dim n1 = R3Faktura("R3-W1"), n2 = R3Faktura("R3-W2")
-        Using dlg As New R3Dialoge
-            dlg.Formular(Of frmFakturenUeFakturen)(
-                Sub(d)
-                    For i = 0 To d.DataGridFakturen.Rows.Count - 1        ' tick invoice n2 only
-                        Dim zeile = d.DataGridFakturen.Rows(i)
-                        If CInt(zeile.Cells(0).Value) = n2 Then zeile.Cells(1).Value = True
-                    Next
-                    ProgramSession.Click(d.btnOK)
-                End Sub)
-            Dim f = R3Oeffnen(Of frmFakturenExportFibu)(1, Sub(m) m.mnuFakExpFibu.PerformClick())
+        Dim p1 = session.NewClientProject("R3-W1", 0), p2 = session.NewClientProject("R3-W2", 0)
+        session.NewOpenService(p1, 1, 100, r3Mwst) : session.NewOpenService(p2, 1, 200, r3Mwst)
+        Dim n1 = session.Faktura("R3-W1"), n2 = session.Faktura("R3-W2")
+        Using boxes As New MessageBoxes
+            Dim f = R3Oeffnen(Of frmFakturenExportFibu)(1, session.Main.mnuFakExpFibu)
             ProgramSession.Click(f.KnopfVerz)
             f.txtFibuKontoDebi.Text = "1100"
-            ProgramSession.Click(f.btnAuswahl)
+            Using New ModalDialog(Of frmFakturenUeFakturen)(Sub(d)
+                                                                For i = 0 To d.DataGridFakturen.Rows.Count - 1        ' tick invoice n2 only
+                                                                    Dim zeile = d.DataGridFakturen.Rows(i)
+                                                                    If CInt(zeile.Cells(0).Value) = n2 Then zeile.Cells(1).Value = True
+                                                                Next
+                                                                ProgramSession.Click(d.btnOK)
+                                                            End Sub)
+                ProgramSession.Click(f.btnAuswahl)
+            End Using
             Dim bereich = f.cmbVonFakNr.Enabled
             ProgramSession.Click(f.btnOK)
             Dim protokoll = f.RichTextBox1.Text
             f.Close()
             Assert.False(bereich)
-            Assert.Contains("Wollen Sie die Fakturen " & n2 & " an Sage 50 übergeben?", dlg.Texte)
-            Assert.True(protokoll.Contains("...OK"), protokoll & " | " & String.Join(" | ", dlg.Texte))
+            Assert.Contains("Wollen Sie die Fakturen " & n2 & " an Sage 50 übergeben?", boxes.Texts)
+            Assert.True(protokoll.Contains("...OK"), protokoll & " | " & String.Join(" | ", boxes.Texts))
         End Using
         Assert.Equal("1", session.Scalar("SELECT BuchungFibu FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", n2))
         Assert.Equal("0", session.Scalar("SELECT BuchungFibu FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", n1))
@@ -88,17 +87,17 @@ Public Class FakturenExportTests
 
     <Fact>
     Public Sub F07_LeistungenInDebiBuchenMitPersonenkonto()
-        Dim pro = R3Projekt("R3-F07")
-        R3Leistung(pro, 1, 100)
-        Dim nr = R3Faktura("R3-F07")
-        Using dlg As New R3Dialoge
-            Dim f = R3Oeffnen(Of frmFakturenExportDebi)(0, Sub(m) m.mnuFakExpDebi.PerformClick())
+        Dim pro = session.NewClientProject("R3-F07", 0)
+        session.NewOpenService(pro, 1, 100, r3Mwst)
+        Dim nr = session.Faktura("R3-F07")
+        Using boxes As New MessageBoxes
+            Dim f = R3Oeffnen(Of frmFakturenExportDebi)(0, session.Main.mnuFakExpDebi)
             ProgramSession.Click(f.KnopfVerz)
             f.cmbVonFakNr.Text = CStr(nr) : f.cmbBisFakNr.Text = CStr(nr) : f.txtFibuKontoDebi.Text = "1100"
             ProgramSession.Click(f.btnOK)
             Dim protokoll = f.RichTextBox1.Text
             f.Close()
-            Assert.True(protokoll.Contains("...OK"), protokoll & " | " & String.Join(" | ", dlg.Texte))
+            Assert.True(protokoll.Contains("...OK"), protokoll & " | " & String.Join(" | ", boxes.Texts))
         End Using
         Assert.Equal("1", session.Scalar("SELECT BuchungFibu FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", nr))
         Dim pk = session.Scalar("SELECT PersonenKonto FROM mProjekte WHERE ProjekteId = @p0", pro)
@@ -110,12 +109,12 @@ Public Class FakturenExportTests
 
     <Fact>
     Public Sub F08_ZahlungenInFibuBuchen()
-        Dim pro = R3Projekt("R3-F08")
-        R3Leistung(pro, 1, 100)
-        Dim nr = R3Faktura("R3-F08")
+        Dim pro = session.NewClientProject("R3-F08", 0)
+        session.NewOpenService(pro, 1, 100, r3Mwst)
+        Dim nr = session.Faktura("R3-F08")
         R3Zahlung(nr, 60)
-        Using dlg As New R3Dialoge
-            Dim f = R3Oeffnen(Of frmFakturenExportFibuZahlungen)(1, Sub(m) m.mnuFakExpFibuZah.PerformClick())
+        Using boxes As New MessageBoxes
+            Dim f = R3Oeffnen(Of frmFakturenExportFibuZahlungen)(1, session.Main.mnuFakExpFibuZah)
             ProgramSession.Click(f.KnopfVerz)
             f.cmbVonFakNr.Text = CStr(nr) : f.cmbBisFakNr.Text = CStr(nr)
             f.txtFibuKontoDebi.Text = "1100" : f.txtFibuKontoBank.Text = "1020" : f.txtFibuKontoGutschrift.Text = "3200"
@@ -132,11 +131,11 @@ Public Class FakturenExportTests
 
     <Fact>
     Public Sub Export_VerweigertUnbekanntenMandantUndFehlendesDebitorenkonto()
-        Dim pro = R3Projekt("R3-ERR")
-        R3Leistung(pro, 1, 100)
-        Dim nr = R3Faktura("R3-ERR")
-        Using dlg As New R3Dialoge
-            Dim f = R3Oeffnen(Of frmFakturenExportFibu)(1, Sub(m) m.mnuFakExpFibu.PerformClick())
+        Dim pro = session.NewClientProject("R3-ERR", 0)
+        session.NewOpenService(pro, 1, 100, r3Mwst)
+        Dim nr = session.Faktura("R3-ERR")
+        Using boxes As New MessageBoxes
+            Dim f = R3Oeffnen(Of frmFakturenExportFibu)(1, session.Main.mnuFakExpFibu)
             f.cmbVonFakNr.Text = CStr(nr) : f.cmbBisFakNr.Text = CStr(nr) : f.txtFibuKontoDebi.Text = "1100"
             gMandantBuchhaltung = "C:\Sage\Unbekannt"
             ProgramSession.Click(f.btnOK)
@@ -144,8 +143,8 @@ Public Class FakturenExportTests
             f.txtFibuKontoDebi.Text = "1199"
             ProgramSession.Click(f.btnOK)
             f.Close()
-            Assert.Contains("Sage Mandant konnte nicht geöffnet werden!", dlg.Texte)
-            Assert.Contains("Fibukonto Debitoren kann nicht gelesen werden! (1)", dlg.Texte)
+            Assert.Contains("Sage Mandant konnte nicht geöffnet werden!", boxes.Texts)
+            Assert.Contains("Fibukonto Debitoren kann nicht gelesen werden! (1)", boxes.Texts)
         End Using
         Assert.Equal("0", session.Scalar("SELECT BuchungFibu FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", nr))
         Assert.DoesNotContain(R3Buchungen(), Function(z) z("Text").Contains("R3-ERR"))
@@ -153,13 +152,13 @@ Public Class FakturenExportTests
 
     <Fact>
     Public Sub Export_BrichtAbOhneErtragskontoSteuerschluesselOderBankkonto()
-        Dim pro = R3Projekt("R3-KTO")
-        R3Leistung(pro, 1, 100)
-        Dim nr = R3Faktura("R3-KTO")
+        Dim pro = session.NewClientProject("R3-KTO", 0)
+        session.NewOpenService(pro, 1, 100, r3Mwst)
+        Dim nr = session.Faktura("R3-KTO")
         R3Zahlung(nr, 50)
         Dim konten = Path.Combine(r3Mandant, "Konten.txt"), steuern = Path.Combine(r3Mandant, "Steuern.txt")
-        Using dlg As New R3Dialoge
-            Dim f = R3Oeffnen(Of frmFakturenExportFibu)(1, Sub(m) m.mnuFakExpFibu.PerformClick())
+        Using boxes As New MessageBoxes
+            Dim f = R3Oeffnen(Of frmFakturenExportFibu)(1, session.Main.mnuFakExpFibu)
             ProgramSession.Click(f.KnopfVerz)
             f.cmbVonFakNr.Text = CStr(nr) : f.cmbBisFakNr.Text = CStr(nr) : f.txtFibuKontoDebi.Text = "1100"
             File.WriteAllLines(konten, File.ReadAllLines(konten).Where(Function(k) Not k.StartsWith("KontoNr=3200" & vbTab)))
@@ -170,12 +169,12 @@ Public Class FakturenExportTests
             ProgramSession.Click(f.btnOK)
             Assert.Contains("...Fehler beim Buchen der Erträge!", f.RichTextBox1.Text)
             f.Close()
-            Dim z = R3Oeffnen(Of frmFakturenExportFibuZahlungen)(1, Sub(m) m.mnuFakExpFibuZah.PerformClick())
+            Dim z = R3Oeffnen(Of frmFakturenExportFibuZahlungen)(1, session.Main.mnuFakExpFibuZah)
             z.cmbVonFakNr.Text = CStr(nr) : z.cmbBisFakNr.Text = CStr(nr) : z.txtFibuKontoBank.Text = "1029"
             ProgramSession.Click(z.btnOK)
             z.Close()
-            Assert.Contains(dlg.Texte, Function(t) t.StartsWith("Steuerschlüssel in Sage 50 nicht vorhanden!"))
-            Assert.Contains("Fibukonto 1029 kann nicht gelesen werden!", dlg.Texte)
+            Assert.Contains(boxes.Texts, Function(t) t.StartsWith("Steuerschlüssel in Sage 50 nicht vorhanden!"))
+            Assert.Contains("Fibukonto 1029 kann nicht gelesen werden!", boxes.Texts)
         End Using
         Assert.Equal("0", session.Scalar("SELECT BuchungFibu FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", nr))
         Assert.DoesNotContain(R3Buchungen(), Function(z) z("Text").Contains("R3-KTO"))
@@ -184,14 +183,12 @@ Public Class FakturenExportTests
     ' ---- helpers ----------------------------------------------------------------------------
 
     ''' <summary>Opens an export form through its menu with the firm's setting FibuOderDebi (0 Debi, 1 Fibu) as the login sets it.</summary>
-    Private Function R3Oeffnen(Of T As Form)(debiOderFibu As Integer, menu As Action(Of mdiSIEMI)) As T
+    Private Function R3Oeffnen(Of T As Form)(debiOderFibu As Integer, menu As ToolStripMenuItem) As T
         gDebiOderFibu = debiOderFibu
         session.Main.Zugriffsrechte()
-        menu(session.Main)
-        Application.DoEvents()
+        R3Oeffnen = session.MenuChild(Of T)(menu)
         gDebiOderFibu = 0
         session.Main.Zugriffsrechte()
-        Return session.Main.MdiChildren.OfType(Of T)().Single()
     End Function
 
     ''' <summary>The booking lines of the stand-in's store (Buchungen.txt of the client).</summary>
@@ -205,124 +202,16 @@ Public Class FakturenExportTests
         Return liste
     End Function
 
-    ''' <summary>Invoices the open services of one project through Fakturen › Fakturieren; returns the invoice number.</summary>
-    Private Function R3Faktura(code As String) As Integer
-        Using dlg As New R3Dialoge
-            dlg.Formular(Of frmFakturenFakturierenUeLst)(Sub(d) ProgramSession.Click(d.btnOK))
-            dlg.Formular(Of frmFakturenFakturierenProjekte)(Sub(d) ProgramSession.Click(d.btnOK))
-            session.Main.mnuFakFak.PerformClick()
-            Application.DoEvents()
-            Dim f = session.Main.MdiChildren.OfType(Of frmFakturenFakturieren)().Single()
-            f.cmbVonPro.Text = code : f.cmbBisPro.Text = code
-            f.cmbVonLst.SelectedIndex = 0 : f.cmbBisLst.SelectedIndex = f.cmbBisLst.Items.Count - 1
-            f.cmbVonMit.SelectedIndex = 0 : f.cmbBisMit.SelectedIndex = f.cmbBisMit.Items.Count - 1
-            f.dtpVonDat.Value = #1/1/2018#
-            R3Faktura = CInt(f.uneFakNr.Value)
-            ProgramSession.Click(f.btnOK)
-            R3Schliessen()
-        End Using
-        Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0", R3Faktura)))
-    End Function
-
     ''' <summary>Records a payment on the invoice through Fakturen › Zahlungen bearbeiten.</summary>
     Private Sub R3Zahlung(nr As Integer, betrag As Double)
-        Using dlg As New R3Dialoge
-            dlg.Formular(Of frmFakturenZahlungenBearbeiten)(
-                Sub(d)
-                    d.cmbBanken.SelectedIndex = 0
-                    d.uneAnzahl.Value = betrag
-                    ProgramSession.Click(d.btnSpeichern)
-                End Sub)
-            session.Main.mnuFakZah.PerformClick()
-            Application.DoEvents()
-            Dim z = session.Main.MdiChildren.OfType(Of frmFakturenZahlungenUe)().Single()
-            z.cmbFakNr.Text = CStr(nr)
-            ProgramSession.Click(z.btnNeu)
-            For i = 1 To 40 : Application.DoEvents() : Threading.Thread.Sleep(25) : Next
-            R3Schliessen()
+        Using New MessageBoxes
+            session.ZahlungNeu(nr, Sub(d)
+                                       d.cmbBanken.SelectedIndex = 0
+                                       d.uneAnzahl.Value = betrag
+                                       ProgramSession.Click(d.btnSpeichern)
+                                   End Sub)
+            session.CloseFakturen()
         End Using
         Assert.Equal(betrag, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)), 2)
     End Sub
-
-    Private Sub R3Schliessen()
-        For Each c In session.Main.MdiChildren.Where(Function(x) x.Name.StartsWith("frmFakturen")).ToList()
-            c.Close()
-        Next
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>A project with its own address, VAT on, no personal/Fibu account yet (0, as the project form saves it); returns its id.</summary>
-    Private Function R3Projekt(code As String) As Integer
-        session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Strasse, PLZ, Ort, SpracheId, Gesperrt) VALUES (1, @p0, 'Test', @p0, 'Weg 1', '8000', 'Zürich', 1, '0')", code)
-        Dim adr = CInt(session.Scalar("SELECT AdressenId FROM mAdressen WHERE Suchschluessel = @p0", code))
-        session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, RechId, WaehrungId, MWSTBerechnen, Gesperrt, Status, RabattLeistungen, RabattRechnungen, PersonenKonto, FibuKonto) VALUES (1, @p0, @p0, @p1, @p1, 1, '0', '0', '0', 0, 0, 0, 0)", code, adr)
-        Return CInt(session.Scalar("SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = @p0", code))
-    End Function
-
-    ''' <summary>An open service 100100 of employee ADM on the project, with the tax code R3N.</summary>
-    Private Sub R3Leistung(pro As Integer, anzahl As Double, ansatz As Double)
-        Dim lst = CInt(session.Scalar("SELECT LeistungenId FROM mLeistungen WHERE LeistungenCode = 100100"))
-        session.Scalar("INSERT INTO mRapporte (ProjekteId, LeistungenId, MitarbeiterId, RapporteDatum, Anzahl, AnsatzBetrag, LeistungenFaktor, ProAnzahl, Rabatt, FakturenArt, FakturenNummer, MWSTId, WaehrungId, WaehrungFaktor, Jahr, Kommentar) VALUES (@p0, @p1, 1, @p2, @p3, @p4, 1, 1, 0, '0', 0, @p5, 1, 1, '2018', 'R3 Arbeit')", pro, lst, Date.Today.AddDays(-3), anzahl, ansatz, R3Mwst())
-    End Sub
-
-    Private Function R3Mwst() As Integer
-        Return CInt(session.Scalar("SELECT MWSTId FROM dMWST WHERE Bezeichnung = 'R3 Normalsatz'"))
-    End Function
-
-    ''' <summary>
-    ''' The services the invoicing needs (hour rate 100100 on revenue account 3200, the special codes 700000-700400
-    ''' at 0 %), all with a VAT code 2 whose export code is the client's tax code R3N.
-    ''' </summary>
-    Private Sub R3Sonderleistungen()
-        If CInt(session.Scalar("SELECT COUNT(*) FROM dMWST WHERE Bezeichnung = 'R3 Normalsatz'")) = 0 Then
-            session.Scalar("INSERT INTO dMWST (MWSTId, MWSTCode, Bezeichnung, Satz, Satz2, VonDatumSatz, BisDatumSatz, VonDatumSatz2, BisDatumSatz2, InklExkl, ExportCode, ExportCode2, FirmaId) VALUES (53, 2, 'R3 Normalsatz', 7.7, 8.1, @p0, @p1, @p2, @p3, 'E', 'R3N', 'R3N', 1)", #1/1/2018#, #12/31/2023#, #1/1/2024#, #12/31/2099#)
-        End If
-        For Each code In {100100, 700000, 700100, 700200, 700300, 700400}
-            If CInt(session.Scalar("SELECT COUNT(*) FROM mLeistungen WHERE LeistungenCode = @p0", code)) = 0 Then
-                session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Deutsch, Einheit, Faktor, MWSTId, Gesperrt, Status, StundenAnsatz1, FibuKonto) VALUES (1, @p0, @p1, @p1, 'h', 1, @p2, '0', '0', 150, 3200)", code, "Leistung " & code, R3Mwst())
-            End If
-            session.Scalar("UPDATE mLeistungen SET Faktor = @p1, MWSTId = @p2, FibuKonto = 3200 WHERE LeistungenCode = @p0", code, If(code = 100100, 1, 0), R3Mwst())
-        Next
-    End Sub
-
-    ''' <summary>Answers the modal message boxes (keeping their texts) and acts on modal forms while a test runs.</summary>
-    Private Class R3Dialoge
-        Implements IDisposable
-        Public ReadOnly Texte As New List(Of String)
-        Private ReadOnly aktionen As New List(Of KeyValuePair(Of Type, Action(Of Form)))
-        Private ReadOnly erledigt As New HashSet(Of Form)
-        Private ReadOnly timer As New Timer With {.Interval = 50}
-        Private Shared ReadOnly textFeld As FieldInfo = GetType(Form).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm").GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-
-        Public Sub New()
-            AddHandler timer.Tick, AddressOf Tick
-            timer.Start()
-        End Sub
-
-        Public Sub Formular(Of T As Form)(aktion As Action(Of T))
-            aktionen.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) aktion(DirectCast(f, T))))
-        End Sub
-
-        Private Sub Tick(sender As Object, e As EventArgs)
-            For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-                If f.GetType() Is textFeld.DeclaringType Then
-                    Texte.Add(CStr(textFeld.GetValue(f)))
-                    f.DialogResult = DialogResult.Yes
-                ElseIf f.Modal AndAlso Not erledigt.Contains(f) Then
-                    erledigt.Add(f)
-                    Dim a = aktionen.FirstOrDefault(Function(x) x.Key Is f.GetType())
-                    If a.Value Is Nothing Then
-                        Texte.Add(f.Name) : f.DialogResult = DialogResult.Cancel
-                    Else
-                        Dim ziel = f, tu = a.Value
-                        f.BeginInvoke(New MethodInvoker(Sub() tu(ziel)))
-                    End If
-                End If
-            Next
-        End Sub
-
-        Public Sub Dispose() Implements IDisposable.Dispose
-            timer.Dispose()
-        End Sub
-    End Class
 End Class

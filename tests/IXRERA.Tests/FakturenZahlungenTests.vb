@@ -2,22 +2,28 @@
 <Collection("Program")>
 Public Class FakturenZahlungenTests
     Private ReadOnly session As ProgramSession
+    ''' <summary>The Akonto service codes 800000 (seed VAT id 2, "Normalsatz") and 800100 (seed VAT id 3, "Reduzierter Satz").</summary>
     Public Sub New(s As ProgramSession)
         session = s
+        For Each l In {New With {.Code = 800000, .Mwst = 2}, New With {.Code = 800100, .Mwst = 3}}
+            If CInt(session.Scalar("SELECT COUNT(*) FROM mLeistungen WHERE LeistungenCode = @p0", l.Code)) = 0 Then
+                session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Deutsch, Einheit, Faktor, MWSTId, Gesperrt, Status, FibuKonto) VALUES (1, @p0, @p1, @p1, 'Fr.', 1, @p2, '0', '0', 3200)", l.Code, "Akonto " & l.Code, l.Mwst)
+            End If
+        Next
     End Sub
 
     ' ---- F-02 -------------------------------------------------------------------------------
 
     <Fact>
     Public Sub F02_AkontofakturaMitNormalsatz()
-        Dim pro = R2Projekt("R2-F02")
+        Dim pro = session.NewClientProject("R2-F02")
         Dim nr As Integer
         Using mb As New MessageBoxes
             Dim f = R2Akonto("R2-F02", "800000")
             nr = CInt(f.uneFakNr.Value)
             f.uneAnzahl.Value = 1000
             ProgramSession.Click(f.btnOK)
-            R2Schliessen()
+            session.CloseFakturen()
             Assert.Equal({"Wollen Sie die Akontofaktura definitiv erstellen?", "Faktur-Nr. " & nr & " wurde erfolgreich erstellt!"}, mb.Texts)
         End Using
         ' 1000 net plus 8.1 % (seed "Normalsatz", VAT code 2, rate of today) into MWSTB1
@@ -28,7 +34,7 @@ Public Class FakturenZahlungenTests
 
     <Fact>
     Public Sub F02_AkontofakturaReduzierterSatzUndPruefungen()
-        Dim pro = R2Projekt("R2-F02B")
+        Dim pro = session.NewClientProject("R2-F02B")
         Dim vorhanden = R2AkontoFaktura("R2-F02B", 100)
         Dim nr As Integer
         Using mb As New MessageBoxes
@@ -42,7 +48,7 @@ Public Class FakturenZahlungenTests
             mb.Answer = DialogResult.Yes
             ProgramSession.Click(f.btnOK)
             nr = CInt(session.Scalar("SELECT MAX(FakturenNummer) FROM mRechnung"))
-            R2Schliessen()
+            session.CloseFakturen()
             Assert.Equal({"Bitte einen Betrag für die Akontofaktura erfassen!", "Wollen Sie die Akontofaktura definitiv erstellen?", "Wollen Sie die Akontofaktura definitiv erstellen?",
                           "Faktura-Nr. bereits vorhanden => neue Faktura-Nr. generiert!", "Faktur-Nr. " & nr & " wurde erfolgreich erstellt!"}, mb.Texts)
         End Using
@@ -57,13 +63,13 @@ Public Class FakturenZahlungenTests
 
     <Fact>
     Public Sub F05_V11DateiBuchtZahlungNachReferenz()
-        Dim pro = R2Projekt("R2-F05V")
+        Dim pro = session.NewClientProject("R2-F05V")
         Dim nr = R2AkontoFaktura("R2-F05V", 1000)
         Dim datei = R2V11({R2V11Zahlung(nr, pro, 500), R2V11Zahlung(99999998, pro, 20)})
         Using mb As New MessageBoxes
             Dim f = R2Esr(datei, 0)
             Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))
-            R2Schliessen()
+            session.CloseFakturen()
             Assert.Empty(mb.Texts)
             Assert.Equal({Path.Combine(R2Ordner, "Temp", "logBesr.txt")}, geoeffnet)
         End Using
@@ -79,13 +85,13 @@ Public Class FakturenZahlungenTests
 
     <Fact>
     Public Sub F05_Camt054DateiBuchtZahlungNachReferenz()
-        Dim pro = R2Projekt("R2-F05C")
+        Dim pro = session.NewClientProject("R2-F05C")
         Dim nr = R2AkontoFaktura("R2-F05C", 1000)
         Dim datei = R2Camt(nr, pro, 400, "xml")
         Using mb As New MessageBoxes
             Dim f = R2Esr(datei, 1)
             Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))
-            R2Schliessen()
+            session.CloseFakturen()
             Assert.Empty(mb.Texts)
             Assert.Equal({Path.Combine(R2Ordner, "Temp", "logESR.txt")}, geoeffnet)
         End Using
@@ -101,7 +107,7 @@ Public Class FakturenZahlungenTests
 
     <Fact>
     Public Sub F05_EsrVerweigertUndFragtBeiUeberzahlung()
-        Dim pro = R2Projekt("R2-F05R")
+        Dim pro = session.NewClientProject("R2-F05R")
         Dim nr = R2AkontoFaktura("R2-F05R", 100)     ' 108.10 open
         Dim v11 = R2V11({R2V11Zahlung(nr, pro, 50)})
         Dim hoch = R2V11({R2V11Zahlung(nr, pro, 500)})
@@ -123,7 +129,7 @@ Public Class FakturenZahlungenTests
             ProgramSession.Click(f.btnOK)
             f.txtFileName.Text = kaputt : f.rbFormat.Items.ValueList.SelectedIndex = 1
             Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))     ' an unreadable camt.054 file: its own log is shown
-            R2Schliessen()
+            session.CloseFakturen()
             Assert.Equal({"Datei für die gewählte Bank nicht gefunden : " & bank, "Zahlungsdatei nicht vorhanden! Bitte eine gültige Zahlungsdatei wählen.",
                           "Die camt.054 Datei muss die Endung XML haben!", "Die Zahlung ist höher als der offene Betrag der Faktura-Nr. " & nr & "!" & vbCr & "Soll die Zahlung trotzdem eingelesen werden?"}, mb.Texts.Take(4))
             Assert.StartsWith("Fehler beim Einlesen der Zahlungen", mb.Texts(4))
@@ -135,14 +141,6 @@ Public Class FakturenZahlungenTests
     End Sub
 
     ' ---- helpers ----------------------------------------------------------------------------
-
-    ''' <summary>Closes the Fakturen windows a test opened (an Akontofaktura opens Fakturen bearbeiten after it).</summary>
-    Private Sub R2Schliessen()
-        For Each c In session.Main.MdiChildren.Where(Function(x) x.Name.StartsWith("frmFakturen")).ToList()
-            c.Close()
-        Next
-        Application.DoEvents()
-    End Sub
 
     Private ReadOnly Property R2Ordner As String
         Get
@@ -166,9 +164,7 @@ Public Class FakturenZahlungenTests
 
     ''' <summary>Opens Fakturen > Akontofakturen as its menu does and chooses the project and the service code.</summary>
     Private Function R2Akonto(code As String, leistung As String) As frmFakturenAkonto
-        session.Main.mnuFakAko.PerformClick()
-        Application.DoEvents()
-        Dim f = session.Main.MdiChildren.OfType(Of frmFakturenAkonto)().Single()
+        Dim f = session.MenuChild(Of frmFakturenAkonto)(session.Main.mnuFakAko)
         f.cmbProjekteCode.Text = code
         f.cmbMitarbeiter.SelectedIndex = 0
         f.cmbLeistungsCode.Text = f.cmbLeistungsCode.Items.Cast(Of Object)().Select(Function(x) x.ToString()).First(Function(x) x.StartsWith(leistung))
@@ -183,7 +179,7 @@ Public Class FakturenZahlungenTests
             R2AkontoFaktura = CInt(f.uneFakNr.Value)
             f.uneAnzahl.Value = betrag
             ProgramSession.Click(f.btnOK)
-            R2Schliessen()
+            session.CloseFakturen()
         End Using
         Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '2'", R2AkontoFaktura)))
     End Function
@@ -192,9 +188,7 @@ Public Class FakturenZahlungenTests
     Private Function R2Esr(datei As String, format As Integer) As frmFakturenZahlungenESR
         session.Scalar("UPDATE mFirma2012 SET PfadDokumente = @p0 WHERE FirmaId = 1", R2Ordner & "\")
         Dim bank = R2BankId
-        session.Main.mnuFakZahESR.PerformClick()
-        Application.DoEvents()
-        Dim f = session.Main.MdiChildren.OfType(Of frmFakturenZahlungenESR)().Single()
+        Dim f = session.MenuChild(Of frmFakturenZahlungenESR)(session.Main.mnuFakZahESR)
         f.cmbBanken.Text = f.cmbBanken.Items.Cast(Of Object)().Select(Function(x) x.ToString()).First(Function(x) x.StartsWith("77 "))
         f.txtFileName.Text = datei
         f.rbFormat.Items.ValueList.SelectedIndex = format
@@ -235,21 +229,5 @@ Public Class FakturenZahlungenTests
         Dim datei = Path.Combine(R2Ordner, "camt-" & Guid.NewGuid().ToString("N") & "." & endung)
         File.WriteAllText(datei, xml)
         Return datei
-    End Function
-
-    ''' <summary>
-    ''' A project with its own address (VAT on) and the Akonto service codes 800000 (seed VAT id 2,
-    ''' "Normalsatz") and 800100 (seed VAT id 3, "Reduzierter Satz"); returns the project id.
-    ''' </summary>
-    Private Function R2Projekt(code As String) As Integer
-        For Each l In {New With {.Code = 800000, .Mwst = 2}, New With {.Code = 800100, .Mwst = 3}}
-            If CInt(session.Scalar("SELECT COUNT(*) FROM mLeistungen WHERE LeistungenCode = @p0", l.Code)) = 0 Then
-                session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Deutsch, Einheit, Faktor, MWSTId, Gesperrt, Status, FibuKonto) VALUES (1, @p0, @p1, @p1, 'Fr.', 1, @p2, '0', '0', 3200)", l.Code, "Akonto " & l.Code, l.Mwst)
-            End If
-        Next
-        session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Strasse, PLZ, Ort, SpracheId, Gesperrt) VALUES (1, @p0, 'Test', @p0, 'Weg 1', '8000', 'Zürich', 1, '0')", code)
-        Dim adr = CInt(session.Scalar("SELECT AdressenId FROM mAdressen WHERE Suchschluessel = @p0", code))
-        session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, RechId, WaehrungId, MWSTBerechnen, Gesperrt, Status, RabattLeistungen, RabattRechnungen) VALUES (1, @p0, @p0, @p1, @p1, 1, '0', '0', '0', 0, 0)", code, adr)
-        Return CInt(session.Scalar("SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = @p0", code))
     End Function
 End Class

@@ -186,6 +186,48 @@ Public Class ProgramSession
         Next
     End Function
 
+    ''' <summary>Opens a master data form as its Stammdaten menu does: a new child of the main window, its grid laid out (gWoher cleared, as for the address form).</summary>
+    Public Function ShowStammdaten(Of T As {Form, New})() As T
+        gWoher = ""
+        Dim f = ShowChild(Of T)()
+        Dim m = GetType(T).GetMethod("GitterFormatieren")
+        If m IsNot Nothing Then m.Invoke(f, Nothing) : Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>Übersicht › Schliessen of the address form; pending changes are not saved.</summary>
+    Public Shared Sub CloseAdressen(f As frmAdressen, boxes As MessageBoxes)
+        boxes.Answer = DialogResult.No
+        ClickTab(f.TabControl1, 0)
+        Click(f.btnClose)
+        Assert.True(f.IsDisposed)
+    End Sub
+
+    ''' <summary>A name of this prefix that no other test uses.</summary>
+    Public Shared Function Unique(prefix As String) As String
+        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+    End Function
+
+    ''' <summary>Picks the address with the search key through frmAdressen as the button "Adresse wählen" opens it.</summary>
+    Public Shared Sub PickAddress(button As Button, key As String)
+        Using New ModalDialog(Of frmAdressen)(Sub(d)
+                                                  d.txtSucheSuchschluessel.Text = key
+                                                  Click(d.btnOK)
+                                                  Click(d.btnClose1)
+                                              End Sub)
+            Click(button)
+        End Using
+    End Sub
+
+    ''' <summary>Writes a PDF of empty pages to the file; gives its path.</summary>
+    Public Shared Function Pdf(datei As String, seiten As Integer) As String
+        Using d As New PdfSharp.Pdf.PdfDocument()
+            For i = 1 To seiten : d.AddPage() : Next
+            d.Save(datei)
+        End Using
+        Return datei
+    End Function
+
     ''' <summary>Puts back what a login sets (globals, server and database of the test, no caller) after a test changed it.</summary>
     Public Sub ResetLogin()
         SetLoginGlobals()
@@ -235,6 +277,85 @@ Public Class ProgramSession
         Scalar("INSERT INTO mRapporte (MitarbeiterId, RapporteNummer, RapporteDatum, ProjekteId, LeistungenId, Anzahl, AnsatzNummer, AnsatzBetrag, LeistungenFaktor, LeistungenFlag, FakturenArt, ProAnzahl, Rabatt, AnzahlFW, WaehrungId, Kommentar, ZeitIn, ZeitOut, Visum1, Visum2, SternFak, FakturenNummer, UpdatedBy, UpdatedDate) " &
             "SELECT (SELECT MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen = @p0), @p1, @p2, (SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = @p3), (SELECT LeistungenId FROM mLeistungen WHERE LeistungenCode = @p4), @p5, 1, @p9, 1, '1', @p6, 1, 0, 0, 1, @p7, '08:00', '', 0, 0, 0, @p8, 1, @p2",
             kurz, CStr(rapNr), datum, projekt, lst, anzahl, art, kommentar, If(art = "1", CObj(9901), DBNull.Value), ansatz)
+    End Sub
+
+    ''' <summary>An address with this search key (German, in Zürich); gives its id.</summary>
+    Public Function NewAddress(key As String) As Integer
+        Scalar("INSERT INTO mAdressen (FirmaId, SpracheId, Name, Vorname, Suchschluessel, Strasse, PLZ, Ort, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, 1, @p0, 'Test', @p0, 'Weg 1', '8000', 'Zürich', '0', 1, @p1)", key, Date.Now)
+        Return CInt(Scalar("SELECT AdressenId FROM mAdressen WHERE Suchschluessel = @p0", key))
+    End Function
+
+    ''' <summary>A project with its own address (also its billing address), VAT on, personal/Fibu account as given; gives its id.</summary>
+    Public Function NewClientProject(code As String, Optional konto As Object = Nothing) As Integer
+        Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, RechId, WaehrungId, MWSTBerechnen, Gesperrt, Status, RabattLeistungen, RabattRechnungen, PersonenKonto, FibuKonto) VALUES (1, @p0, @p0, @p1, @p1, 1, '0', '0', '0', 0, 0, @p2, @p2)", code, NewAddress(code), If(konto, DBNull.Value))
+        Return CInt(Scalar("SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = @p0", code))
+    End Function
+
+    ''' <summary>An open entry of service 100100 by employee ADM on the project, as the invoicing reads it.</summary>
+    Public Sub NewOpenService(pro As Integer, anzahl As Double, ansatz As Double, mwst As Integer)
+        Scalar("INSERT INTO mRapporte (ProjekteId, LeistungenId, MitarbeiterId, RapporteDatum, Anzahl, AnsatzBetrag, LeistungenFaktor, ProAnzahl, Rabatt, FakturenArt, FakturenNummer, MWSTId, WaehrungId, WaehrungFaktor, Jahr, Kommentar) " &
+            "SELECT @p0, LeistungenId, 1, @p1, @p2, @p3, 1, 1, 0, '0', 0, @p4, 1, 1, '2018', 'Arbeit' FROM mLeistungen WHERE LeistungenCode = 100100", pro, Date.Today.AddDays(-3), anzahl, ansatz, mwst)
+    End Sub
+
+    ''' <summary>
+    ''' The services the invoicing needs: an hour rate 100100 and the special codes 700000-700400 (revenue account 3200), whose
+    ''' factor is the percentage of Spesenpauschale/Zuschlag/Abschlag/Rabatt/Skonto (given here, 0 = none), all with a VAT code 2
+    ''' of this name (normal rate exclusive: 7.7 %, from 2024 8.1 %) and export code; gives the VAT id.
+    ''' </summary>
+    Public Function NewInvoiceServices(mwstName As String, mwstId As Integer, Optional exportCode As String = Nothing, Optional spesen As Double = 0, Optional rabatt As Double = 0, Optional skonto As Double = 0) As Integer
+        If CInt(Scalar("SELECT COUNT(*) FROM dMWST WHERE Bezeichnung = @p0", mwstName)) = 0 Then
+            Scalar("INSERT INTO dMWST (MWSTId, MWSTCode, Bezeichnung, Satz, Satz2, VonDatumSatz, BisDatumSatz, VonDatumSatz2, BisDatumSatz2, InklExkl, ExportCode, ExportCode2, FirmaId) VALUES (@p0, 2, @p1, 7.7, 8.1, @p2, @p3, @p4, @p5, 'E', @p6, @p6, 1)", mwstId, mwstName, #1/1/2018#, #12/31/2023#, #1/1/2024#, #12/31/2099#, If(exportCode, CObj(DBNull.Value)))
+        End If
+        Dim mwst = CInt(Scalar("SELECT MWSTId FROM dMWST WHERE Bezeichnung = @p0", mwstName))
+        For Each code In {100100, 700000, 700100, 700200, 700300, 700400}
+            If CInt(Scalar("SELECT COUNT(*) FROM mLeistungen WHERE LeistungenCode = @p0", code)) = 0 Then
+                Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Deutsch, Einheit, Faktor, MWSTId, Gesperrt, Status, StundenAnsatz1, FibuKonto) VALUES (1, @p0, @p1, @p1, 'h', 1, @p2, '0', '0', 150, 3200)", code, "Leistung " & code, mwst)
+            End If
+            Dim faktor = If(code = 700000, spesen, If(code = 700300, rabatt, If(code = 700400, skonto, If(code = 100100, 1, 0))))
+            Scalar("UPDATE mLeistungen SET Faktor = @p1, MWSTId = @p2, FibuKonto = 3200 WHERE LeistungenCode = @p0", code, faktor, mwst)
+        Next
+        Return mwst
+    End Function
+
+    ''' <summary>Opens Fakturen › Fakturieren as its menu does and chooses the project and all services.</summary>
+    Public Function Fakturieren(code As String) As frmFakturenFakturieren
+        Dim f = MenuChild(Of frmFakturenFakturieren)(Main.mnuFakFak)
+        f.cmbVonPro.Text = code : f.cmbBisPro.Text = code
+        f.cmbVonLst.SelectedIndex = 0 : f.cmbBisLst.SelectedIndex = f.cmbBisLst.Items.Count - 1
+        f.cmbVonMit.SelectedIndex = 0 : f.cmbBisMit.SelectedIndex = f.cmbBisMit.Items.Count - 1
+        f.dtpVonDat.Value = #1/1/2018#
+        Return f
+    End Function
+
+    ''' <summary>Invoices the open services of one project through Fakturen › Fakturieren, its dialogs confirmed; gives the invoice number.</summary>
+    Public Function Faktura(code As String) As Integer
+        Using boxes As New MessageBoxes, ueLst As New ModalDialog(Of frmFakturenFakturierenUeLst)(Sub(d) Click(d.btnOK)),
+              projekte As New ModalDialog(Of frmFakturenFakturierenProjekte)(Sub(d) Click(d.btnOK))
+            Dim f = Fakturieren(code)
+            Faktura = CInt(f.uneFakNr.Value)
+            Click(f.btnOK)
+            CloseFakturen()
+        End Using
+        Assert.Equal(1, CInt(Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0", Faktura)))
+    End Function
+
+    ''' <summary>Opens Fakturen › Zahlungen bearbeiten as its menu does and clicks Neu for the invoice; its dialog is worked as given.</summary>
+    Public Function ZahlungNeu(nr As Integer, work As Action(Of frmFakturenZahlungenBearbeiten)) As frmFakturenZahlungenUe
+        Dim z = MenuChild(Of frmFakturenZahlungenUe)(Main.mnuFakZah)
+        z.cmbFakNr.Text = CStr(nr)
+        Using New ModalDialog(Of frmFakturenZahlungenBearbeiten)(work)
+            Click(z.btnNeu)
+            For i = 1 To 40 : Application.DoEvents() : Threading.Thread.Sleep(25) : Next
+        End Using
+        Return z
+    End Function
+
+    ''' <summary>Closes the Fakturen windows a test opened (the invoicing opens Fakturen bearbeiten after it).</summary>
+    Public Sub CloseFakturen()
+        For Each c In Main.MdiChildren.Where(Function(x) x.Name.StartsWith("frmFakturen")).ToList()
+            c.Close()
+        Next
+        Application.DoEvents()
     End Sub
 
     ''' <summary>A task of an employee (also its responsible) on a project, as the Pendenzenliste stores it.</summary>
@@ -388,5 +509,36 @@ Public NotInheritable Class InputBoxAnswer
 
     Public Sub Dispose() Implements IDisposable.Dispose
         timer.Dispose()
+    End Sub
+End Class
+
+''' <summary>
+''' Test helper: works the next modal window of type T (the click that opens it waits until it closes) as the user does, and
+''' closes it where the work left it open. Dispose stops the waiting and throws again what failed inside the work.
+''' </summary>
+Public NotInheritable Class ModalDialog(Of T As Form)
+    Implements IDisposable
+    Private ReadOnly timer As New Timer With {.Interval = 50}
+    Private failure As Exception
+
+    Public Sub New(work As Action(Of T))
+        AddHandler timer.Tick, Sub()
+                                   Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso x.Modal)
+                                   If d Is Nothing Then Exit Sub
+                                   timer.Stop()
+                                   Try
+                                       work(d)
+                                   Catch ex As Exception
+                                       failure = ex
+                                   Finally
+                                       If d.Visible AndAlso d.DialogResult = DialogResult.None Then d.Close()
+                                   End Try
+                               End Sub
+        timer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        timer.Dispose()
+        If failure IsNot Nothing Then Throw New Exception("in " & GetType(T).Name, failure)
     End Sub
 End Class

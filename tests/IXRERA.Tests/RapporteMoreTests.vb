@@ -4,7 +4,6 @@
 Public Class RapporteMoreTests
     Private ReadOnly session As ProgramSession
     Private Shared q1Seeded As Boolean
-    Private q1DialogError As Exception
 
     Public Sub New(s As ProgramSession)
         session = s
@@ -21,29 +20,6 @@ Public Class RapporteMoreTests
         session.Scalar("INSERT INTO mPendenzArten (Art, Status, Wiederholung, Jahr, UpdatedBy, UpdatedDate) VALUES ('Q1 Frist', '0', 0, 0, 1, @p0)", #1/1/2018#)
     End Sub
 
-    ' Works the modal dialog T that the next click opens (ShowDialog blocks the click until it closes); an
-    ' assertion failing inside is thrown again by Q1Check.
-    Private Sub Q1OnDialog(Of T As Form)(work As Action(Of T))
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
-                                If f Is Nothing Then Exit Sub
-                                tm.Stop() : tm.Dispose()
-                                Try
-                                    work(f)
-                                Catch ex As Exception
-                                    q1DialogError = ex
-                                Finally
-                                    If f.Visible AndAlso f.DialogResult = DialogResult.None Then f.DialogResult = DialogResult.Cancel
-                                End Try
-                            End Sub
-        tm.Start()
-    End Sub
-
-    Private Sub Q1Check()
-        If q1DialogError IsNot Nothing Then Dim ex = q1DialogError : q1DialogError = Nothing : Throw New Exception("in dialog", ex)
-    End Sub
-
     Private Shared Function Q1Grid(panel As Control) As Infragistics.Win.UltraWinGrid.UltraGrid
         Return panel.Controls.OfType(Of Infragistics.Win.UltraWinGrid.UltraGrid)().First()
     End Function
@@ -58,7 +34,7 @@ Public Class RapporteMoreTests
             boxes.Answer = DialogResult.OK
             Dim f = session.MenuChild(Of frmRapporteUebersicht)(session.Main.mnuRapporteBearbeiten)
             Try
-                Q1OnDialog(Of frmRapporteSuchen)(
+                Using New ModalDialog(Of frmRapporteSuchen)(
                     Sub(s)
                         ProgramSession.TypeInto(s.cmbKurzzeichen, "Q1A")
                         ProgramSession.TypeInto(s.txtKommentar, "Q1 Such", s.btnSuchen)
@@ -68,7 +44,7 @@ Public Class RapporteMoreTests
                         ProgramSession.Click(s.btnChange)
                         Assert.StartsWith("Nur offene Leistungen können mutiert werden", boxes.Texts.Last())
                         ProgramSession.SelectRow(Q1Grid(s.PanelSuche), "Q1 Such offen")
-                        Q1OnDialog(Of frmRapporteBearbeiten)(
+                        Using New ModalDialog(Of frmRapporteBearbeiten)(
                             Sub(b)
                                 ProgramSession.TypeInto(b.uneAnzahl, 4.5, b.txtKommentar)
                                 ProgramSession.TypeInto(b.cmbLeistungscode, "", b.uneAnzahl)
@@ -77,12 +53,13 @@ Public Class RapporteMoreTests
                                 ProgramSession.TypeInto(b.cmbLeistungscode, "195002 - Q1 Planung", b.txtKommentar)
                                 ProgramSession.Click(b.btnSpeichern)
                             End Sub)
-                        ProgramSession.Click(s.btnChange)
+                            ProgramSession.Click(s.btnChange)
+                        End Using
                         ProgramSession.SelectRow(Q1Grid(s.PanelSuche), "Q1 Such offen")
                         ProgramSession.Click(s.btnWahl)
                     End Sub)
-                ProgramSession.Click(f.btnSuchen)
-                Q1Check()
+                    ProgramSession.Click(f.btnSuchen)
+                End Using
                 Assert.Equal(2, boxes.Texts.Count) ' the refusals only
                 Assert.Equal(4.5, CDbl(session.Scalar("SELECT Anzahl FROM mRapporte INNER JOIN mLeistungen ON mRapporte.LeistungenId = mLeistungen.LeistungenId WHERE Kommentar = 'Q1 Such offen' AND LeistungenCode = 195002")))
                 Assert.Equal("Q1A", f.cmbKurzzeichen.Text)
@@ -119,15 +96,15 @@ Public Class RapporteMoreTests
                 Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte WHERE Kommentar = 'Q1 Löschen'")))
                 Assert.Equal(1, grid.Rows.Count)
                 ProgramSession.SelectRow(grid, "Q1 Kopie")
-                Q1OnDialog(Of frmRapporteAuswahlKopieren)(
+                Using New ModalDialog(Of frmRapporteAuswahlKopieren)(
                     Sub(k)
                         ProgramSession.TypeInto(k.cmbNachMit, "Q1A", k.uneNachRapNr)
                         ProgramSession.TypeInto(k.uneNachRapNr, 22, k.uneTage)
                         ProgramSession.TypeInto(k.uneTage, 1, k.btnOK)
                         ProgramSession.Click(k.btnOK)
                     End Sub)
-                ProgramSession.Click(f.btnCopy)
-                Q1Check()
+                    ProgramSession.Click(f.btnCopy)
+                End Using
                 Assert.Equal(#3/10/2020#, CDate(session.Scalar("SELECT RapporteDatum FROM mRapporte INNER JOIN mMitarbeiter ON mRapporte.MitarbeiterId = mMitarbeiter.MitarbeiterId WHERE Kommentar = 'Q1 Kopie' AND Kurzzeichen = 'Q1A' AND RapporteNummer = '22' AND Anzahl = 2")))
                 Assert.Equal(2, CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte WHERE Kommentar = 'Q1 Kopie'")))
                 Assert.DoesNotContain("Bitte zuerst Projekt wählen!", boxes.Texts)
@@ -186,7 +163,7 @@ Public Class RapporteMoreTests
                 ProgramSession.TypeInto(f.cmbProjekteCode, "Q1-Alpha", f.cmbLeistungscode)
                 ProgramSession.TypeInto(f.cmbLeistungscode, "195001 - Q1 Beratung", f.uneAnzahl)
                 Dim listed = -1
-                Q1OnDialog(Of frmTextKonsWahl)(
+                Using New ModalDialog(Of frmTextKonsWahl)(
                     Sub(t)
                         listed = t.DataGridTextKons.Rows.Count
                         ProgramSession.TypeInto(t.txtCode, "zzz")
@@ -196,8 +173,8 @@ Public Class RapporteMoreTests
                         t.DataGridTextKons.CurrentCell = t.DataGridTextKons.Rows(0).Cells(1)
                         ProgramSession.Click(t.btnOK)
                     End Sub)
-                ProgramSession.Click(f.btnTextKons)
-                Q1Check()
+                    ProgramSession.Click(f.btnTextKons)
+                End Using
                 Assert.Equal(1, listed)
                 Assert.Equal("Q1 Sitzung " & Today.Year, f.txtKommentar.Text)
                 ProgramSession.Click(f.btnQuit)
@@ -223,13 +200,13 @@ Public Class RapporteMoreTests
                 ProgramSession.TypeInto(f.cmbKurzzeichen, "Q1B", f.uneRapNr)
                 ProgramSession.TypeInto(f.uneRapNr, 27, f.dtpRapDat)
                 f.mnuProVorschau.PerformClick() : Application.DoEvents()
-                Q1OnDialog(Of frmProjekteSuchen)(
+                Using New ModalDialog(Of frmProjekteSuchen)(
                     Sub(s)
                         ProgramSession.TypeInto(s.txtProjekteCode, "Q1-Be")
                         ProgramSession.Click(s.btnWahl)
                     End Sub)
-                ProgramSession.Click(f.btnProSuchen)
-                Q1Check()
+                    ProgramSession.Click(f.btnProSuchen)
+                End Using
                 Assert.Equal("Q1-Beta", f.cmbProjekteCode.Text)
                 f.cmbLeistungscode.Focus() : Application.DoEvents()
                 Dim preview = session.Main.MdiChildren.OfType(Of frmRapporteUebersichtProjekt)().Single()
@@ -244,15 +221,6 @@ Public Class RapporteMoreTests
         End Using
     End Sub
 
-    Private Shared Function Q1Pdf(name As String, seiten As Integer) As String
-        Dim datei = Path.Combine(Path.GetTempPath(), name)
-        Using d As New PdfSharp.Pdf.PdfDocument()
-            For i = 1 To seiten : d.AddPage() : Next
-            d.Save(datei)
-        End Using
-        Return datei
-    End Function
-
     Private Shared ReadOnly Q1UserTemp As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Branevo AG", "IXRERA", "Temp")
 
     ' R-07 Anhang: "Anhang anzeigen" without an attachment says so; "Anhang einlesen" stores the chosen PDF under its
@@ -262,7 +230,7 @@ Public Class RapporteMoreTests
     Public Sub R07_AttachmentStoredAndReadBack()
         session.NewTask("Q1A", "Q1-Alpha", "Q1 Frist", "Q1 Pendenz Anhang", #7/31/2022#)
         Dim id = CInt(session.Scalar("SELECT PendenzenListeId FROM mPendenzenListe WHERE Kommentar = 'Q1 Pendenz Anhang'"))
-        Dim pdf = Q1Pdf("q1-anhang-" & id & ".pdf", 1)
+        Dim pdf = ProgramSession.Pdf(Path.Combine(Path.GetTempPath(), "q1-anhang-" & id & ".pdf"), 1)
         Using boxes As New MessageBoxes With {.AnswerFor = Function(t) If(t.StartsWith("Soll dieser Anhang an"), DialogResult.Yes, DialogResult.No)}
             Dim f = session.MenuChild(Of frmRapportePendenzenListe)(session.Main.mnuRapportePendenzenliste)
             Try
@@ -276,7 +244,7 @@ Public Class RapporteMoreTests
                 Dim opened = ShellOpened(Sub() ProgramSession.Click(f.btnAnhang))
                 Assert.Equal({Path.Combine(Q1UserTemp, Path.GetFileName(pdf))}, opened)
                 Assert.Equal(File.ReadAllBytes(pdf), File.ReadAllBytes(opened(0)))
-                FileDialogs.Answer(Q1Pdf("q1-anhang2-" & id & ".pdf", 2))
+                FileDialogs.Answer(ProgramSession.Pdf(Path.Combine(Path.GetTempPath(), "q1-anhang2-" & id & ".pdf"), 2))
                 Assert.Equal({Path.Combine(Q1UserTemp, "Pendenz_" & id & ".pdf")}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu)))
                 Assert.Equal("Pendenz_" & id & ".pdf", AnhangDatenLesen(id, "P").Split(";"c)(0))
                 Using merged = PdfSharp.Pdf.IO.PdfReader.Open(Path.Combine(Q1UserTemp, "Pendenz_" & id & ".pdf"), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
@@ -293,7 +261,7 @@ Public Class RapporteMoreTests
     <Fact>
     Public Sub R01_AttachmentReadInAndShown()
         session.NewEntry("Q1A", 31, #4/6/2020#, "Q1-Alpha", 195001, 1, "Q1 Beleg")
-        Dim pdf = Q1Pdf("q1-beleg-" & Guid.NewGuid().ToString("N") & ".pdf", 1)
+        Dim pdf = ProgramSession.Pdf(Path.Combine(Path.GetTempPath(), "q1-beleg-" & Guid.NewGuid().ToString("N") & ".pdf"), 1)
         Using boxes As New MessageBoxes
             Dim f = session.MenuChild(Of frmRapporteUebersicht)(session.Main.mnuRapporteBearbeiten)
             Try

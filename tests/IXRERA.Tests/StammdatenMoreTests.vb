@@ -6,38 +6,6 @@ Public Class StammdatenMoreTests
         session = s
     End Sub
 
-    Private Function R4Open(Of T As {Form, New})() As T
-        Dim f = session.ShowChild(Of T)()
-        Dim m = GetType(T).GetMethod("GitterFormatieren")
-        If m IsNot Nothing Then m.Invoke(f, Nothing) : Application.DoEvents()
-        Return f
-    End Function
-
-    Private Shared Function R4Unique(prefix As String) As String
-        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
-    End Function
-
-    ''' <summary>Runs act on each modal dialog of type T that opens while the returned timer lives.</summary>
-    Private Shared Function R4OnDialog(Of T As Form)(act As Action(Of T)) As Timer
-        Dim tm As New Timer With {.Interval = 100}
-        Dim seen As New HashSet(Of Form)
-        AddHandler tm.Tick, Sub()
-                                Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso x.Modal AndAlso Not seen.Contains(x))
-                                If d Is Nothing Then Return
-                                seen.Add(d)
-                                tm.Stop()
-                                act(d)
-                                tm.Start()
-                            End Sub
-        tm.Start()
-        Return tm
-    End Function
-
-    ''' <summary>A form's private grid (the user clicks its rows).</summary>
-    Private Shared Function R4Grid(f As Form, name As String) As DataGridView
-        Return CType(f.GetType().GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), DataGridView)
-    End Function
-
     ''' <summary>A form's private control by its name (the user sees and uses it).</summary>
     Private Shared Function R4C(f As Form, name As String) As Control
         Return f.Controls.Find(name, True).First()
@@ -49,43 +17,42 @@ Public Class StammdatenMoreTests
     <Fact>
     Public Sub ST04_SubDialogsWaehrungTextKonsMwstSaveAndRefuse()
         Using boxes As New MessageBoxes
-            Dim f = R4Open(Of frmLeistungen)()
+            Dim f = session.ShowStammdaten(Of frmLeistungen)()
             f.TabControl1.SelectedIndex = 1 : Application.DoEvents()
             ' Währung: the lead currency is loaded and changed; a new code of another currency is refused as duplicate
             Dim faktor = 1.25 + New Random().Next(100) * 0.25
-            Using R4OnDialog(Of frmWaehrung)(Sub(d)
-                                                 d.txtCode.Text = ""
-                                                 ProgramSession.Click(d.btnSpeichern)
-                                                 d.txtCode.Text = "CHF" : d.uneFaktor.Value = faktor
-                                                 ProgramSession.Click(d.btnSpeichern)
-                                             End Sub)
+            Using New ModalDialog(Of frmWaehrung)(Sub(d)
+                                                      d.txtCode.Text = ""
+                                                      ProgramSession.Click(d.btnSpeichern)
+                                                      d.txtCode.Text = "CHF" : d.uneFaktor.Value = faktor
+                                                      ProgramSession.Click(d.btnSpeichern)
+                                                  End Sub)
                 ProgramSession.Click(f.btnWaehrung)
             End Using
             Assert.Equal(faktor, CDbl(session.Scalar("SELECT Faktor FROM mWaehrung WHERE Code='CHF' AND FirmaId=1")))
             ' Textkonserve of the service code: new, then checks
             Dim code = 100000 + New Random().Next(800000)
             f.txtCode.Value = code
-            Using R4OnDialog(Of frmTextKons)(Sub(d)
-                                                 d.txtKommentar.Text = ""
-                                                 ProgramSession.Click(d.btnSpeichern)
-                                                 d.txtKommentar.Text = "Text " & code
-                                                 ProgramSession.Click(d.btnSpeichern)
-                                             End Sub)
+            Using New ModalDialog(Of frmTextKons)(Sub(d)
+                                                      d.txtKommentar.Text = ""
+                                                      ProgramSession.Click(d.btnSpeichern)
+                                                      d.txtKommentar.Text = "Text " & code
+                                                      ProgramSession.Click(d.btnSpeichern)
+                                                  End Sub)
                 ProgramSession.Click(f.btnTextKons)
             End Using
             Assert.Equal("Text " & code, session.Scalar("SELECT Text FROM mTextkonserven WHERE Code=@p0", CStr(code)))
             ' MWST code of the combo: wrong Inkl./Exkl. refused, then saved
             f.cmbMWST.SelectedIndex = 0
-            Dim mwst = fncInteger(Split(f.cmbMWST.Text & " ", " ")(0)), bez = R4Unique("MWST ")
-            Using R4OnDialog(Of frmMWST)(Sub(d)
-                                             d.txtInklExkl.Text = "X"
-                                             ProgramSession.Click(d.btnSpeichern)
-                                             d.txtInklExkl.Text = "I" : d.txtBezeichnung.Text = ""
-                                             ProgramSession.Click(d.btnSpeichern)
-                                             d.txtBezeichnung.Text = bez
-                                             ProgramSession.Click(d.btnSpeichern)
-                                             If d.Visible Then d.Close()
-                                         End Sub)
+            Dim mwst = fncInteger(Split(f.cmbMWST.Text & " ", " ")(0)), bez = ProgramSession.Unique("MWST ")
+            Using New ModalDialog(Of frmMWST)(Sub(d)
+                                                  d.txtInklExkl.Text = "X"
+                                                  ProgramSession.Click(d.btnSpeichern)
+                                                  d.txtInklExkl.Text = "I" : d.txtBezeichnung.Text = ""
+                                                  ProgramSession.Click(d.btnSpeichern)
+                                                  d.txtBezeichnung.Text = bez
+                                                  ProgramSession.Click(d.btnSpeichern)
+                                              End Sub)
                 ProgramSession.Click(f.btnMWST)
             End Using
             Assert.Equal(bez, session.Scalar("SELECT Bezeichnung FROM dMWST WHERE MWSTCode=@p0", mwst))
@@ -97,9 +64,9 @@ Public Class StammdatenMoreTests
     <Fact>
     Public Sub ST09_BenutzerNewWithHashedPasswordChecksAndDelete()
         Using boxes As New MessageBoxes
-            Dim kurz = R4Unique("B").Substring(0, 5), name = R4Unique("user")
+            Dim kurz = ProgramSession.Unique("B").Substring(0, 5), name = ProgramSession.Unique("user")
             session.Scalar("INSERT INTO mMitarbeiter (FirmaId, Kurzzeichen, Status) VALUES (1, @p0, '0')", kurz)
-            Dim f = R4Open(Of frmBenutzer)()
+            Dim f = session.ShowStammdaten(Of frmBenutzer)()
             ProgramSession.Click(f.btnNeu)
             f.txtBenutzer.Text = name : f.cmbKurzz.Text = kurz : f.cmbStatus.Text = "Benutzer"
             For Each pw In {"geheim2", "abc", "geheim1"}
@@ -120,7 +87,7 @@ Public Class StammdatenMoreTests
             ' deleting from the list: the administrator is kept, the new user goes
             f.TabControl1.SelectedIndex = 0 : Application.DoEvents()
             For Each n In {"admin", name}
-                Dim g = R4Grid(f, "DataGridBenutzer")
+                Dim g = ProgramSession.FormField(Of DataGridView)(f, "DataGridBenutzer")
                 g.CurrentCell = g.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = n).Cells(1)
                 ProgramSession.Click(f.btnDel)
             Next
@@ -140,10 +107,8 @@ Public Class StammdatenMoreTests
         Dim menuId = CInt(session.Scalar("SELECT MenuId FROM mMenu2 WHERE MenuName='mnuBenutzer'"))
         Dim flag = Function(status As Integer) CStr(session.Scalar("SELECT StatusFlag FROM mStatusFunktion2 WHERE StatusId=@p0 AND MenuId=@p1", status, menuId))
         Using boxes As New MessageBoxes
-            Dim f = R4Open(Of frmBenutzer)()
-            f.TabControl1.SelectedIndex = 2
-            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.TabControl1, {EventArgs.Empty})
-            Application.DoEvents()
+            Dim f = session.ShowStammdaten(Of frmBenutzer)()
+            ProgramSession.ClickTab(f.TabControl1, 2)
             Dim row = f.DataGridStatus.Rows.Cast(Of DataGridViewRow).First(Function(r) CInt(r.Cells(0).Value) = menuId)
             ' User1 loses, User2 gets the Benutzer menu
             row.Cells(5).Value = False : row.Cells(6).Value = True
@@ -158,28 +123,17 @@ Public Class StammdatenMoreTests
             f.Close()
         End Using
     End Sub
-    ''' <summary>Picks the address with the search key through frmAdressen as "Adresse wählen" opens it.</summary>
-    Private Sub R4AdresseWaehlen(button As Button, key As String)
-        Using R4OnDialog(Of frmAdressen)(Sub(d)
-                                             d.txtSucheSuchschluessel.Text = key
-                                             ProgramSession.Click(d.btnOK)
-                                             ProgramSession.Click(d.btnClose1)
-                                         End Sub)
-            ProgramSession.Click(button)
-        End Using
-    End Sub
-
     <Fact>
     Public Sub ST03_ProjektNewChecksSpecialCharsChangePrintAndDelete()
-        Dim key = R4Unique("PA"), code = R4Unique("Pro").Insert(3, "-")
-        session.Scalar("INSERT INTO mAdressen (FirmaId, SpracheId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, 1, @p0, 'Test', @p0, '0', 1, @p1)", key, Date.Now)
+        Dim key = ProgramSession.Unique("PA"), code = ProgramSession.Unique("Pro").Insert(3, "-")
+        session.NewAddress(key)
         Using boxes As New MessageBoxes
-            Dim f = R4Open(Of frmProjekte)()
+            Dim f = session.ShowStammdaten(Of frmProjekte)()
             ProgramSession.Click(R4B(f, "btnNeu"))
             ProgramSession.Click(R4B(f, "btnNeu1"))
             R4C(f, "txtProCode").Text = code.Replace("-", "/")
             ProgramSession.Click(R4B(f, "btnNeu1"))
-            R4AdresseWaehlen(R4B(f, "btnAdresse"), key)
+            ProgramSession.PickAddress(R4B(f, "btnAdresse"), key)
             ProgramSession.Click(R4B(f, "btnNeu1"))
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mProjekte WHERE ProjekteCode=@p0", code))
             R4C(f, "txtBemerkung1").Text = "geaendert"
@@ -199,21 +153,20 @@ Public Class StammdatenMoreTests
 
     <Fact>
     Public Sub ST03_ProjektGruppeLeistungenMitarbeiterChosenAndSaved()
-        Dim key = R4Unique("PG"), code = R4Unique("Prg"), grp = "Q", lst = R4Unique("Lst")
+        Dim key = ProgramSession.Unique("PG"), code = ProgramSession.Unique("Prg"), grp = "Q", lst = ProgramSession.Unique("Lst")
         session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Gesperrt) VALUES (1, @p0, @p1, '0')", 100000 + New Random().Next(800000), lst)
-        session.Scalar("INSERT INTO mAdressen (FirmaId, SpracheId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, 1, @p0, 'Test', @p0, '0', 1, @p1)", key, Date.Now)
+        session.NewAddress(key)
         Using boxes As New MessageBoxes
-            Dim f = R4Open(Of frmProjekte)()
+            Dim f = session.ShowStammdaten(Of frmProjekte)()
             ' a project group through the group tab's Neu (position out of range refused first)
             Dim tc = CType(R4C(f, "TabControl1"), TabControl)
             tc.SelectedIndex = 2 : Application.DoEvents()
-            Using R4OnDialog(Of frmProjekteGruppen)(Sub(d)
-                                                        d.txtStelle.Text = "41" : d.txtCode.Text = grp : d.txtBeschreibung.Text = "Gruppe " & grp
-                                                        ProgramSession.Click(d.btnSpeichern)
-                                                        d.txtStelle.Text = "40"
-                                                        ProgramSession.Click(d.btnSpeichern)
-                                                        If d.Visible Then d.Close()
-                                                    End Sub)
+            Using New ModalDialog(Of frmProjekteGruppen)(Sub(d)
+                                                             d.txtStelle.Text = "41" : d.txtCode.Text = grp : d.txtBeschreibung.Text = "Gruppe " & grp
+                                                             ProgramSession.Click(d.btnSpeichern)
+                                                             d.txtStelle.Text = "40"
+                                                             ProgramSession.Click(d.btnSpeichern)
+                                                         End Sub)
                 ProgramSession.Click(R4B(f, "btnNeu2"))
             End Using
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mProjekteGruppen WHERE Code=@p0", "40" & grp))
@@ -221,20 +174,20 @@ Public Class StammdatenMoreTests
             tc.SelectedIndex = 0 : Application.DoEvents()
             ProgramSession.Click(R4B(f, "btnNeu"))
             R4C(f, "txtProCode").Text = code
-            R4AdresseWaehlen(R4B(f, "btnAdresse"), key)
+            ProgramSession.PickAddress(R4B(f, "btnAdresse"), key)
             Dim picked As New List(Of String)
             Dim pick = Sub(all As ListBox, selOne As Button, ok As Button, match As String)
                            all.SelectedIndex = all.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i).Contains(match))
                            picked.Add(CStr(all.SelectedItem))
                            ProgramSession.Click(selOne) : ProgramSession.Click(ok)
                        End Sub
-            Using R4OnDialog(Of frmProjektGruppen)(Sub(d) pick(d.lbAll, d.btnSelOne, d.btnOK, grp))
+            Using New ModalDialog(Of frmProjektGruppen)(Sub(d) pick(d.lbAll, d.btnSelOne, d.btnOK, grp))
                 ProgramSession.Click(R4B(f, "btnProGru"))
             End Using
-            Using R4OnDialog(Of frmProjektLeistungen)(Sub(d) pick(d.lbAll, d.btnSelOne, d.btnOK, lst))
+            Using New ModalDialog(Of frmProjektLeistungen)(Sub(d) pick(d.lbAll, d.btnSelOne, d.btnOK, lst))
                 ProgramSession.Click(R4B(f, "btnLeistungen"))
             End Using
-            Using R4OnDialog(Of frmProjektMitarbeiter)(Sub(d) pick(d.lbAll, d.btnSelOne, d.btnOK, "ADM"))
+            Using New ModalDialog(Of frmProjektMitarbeiter)(Sub(d) pick(d.lbAll, d.btnSelOne, d.btnOK, "ADM"))
                 ProgramSession.Click(R4B(f, "btnMitarbeiter"))
             End Using
             ProgramSession.Click(R4B(f, "btnNeu1"))
@@ -249,26 +202,25 @@ Public Class StammdatenMoreTests
 
     <Fact>
     Public Sub ST04_LeistungsgruppeWithServicesAndChecks()
-        Dim name = R4Unique("LG "), lst = R4Unique("Lst")
+        Dim name = ProgramSession.Unique("LG "), lst = ProgramSession.Unique("Lst")
         session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Gesperrt) VALUES (1, @p0, @p1, '0')", 100000 + New Random().Next(800000), lst)
         Using boxes As New MessageBoxes
-            Dim f = R4Open(Of frmLeistungen)()
+            Dim f = session.ShowStammdaten(Of frmLeistungen)()
             f.TabControl1.SelectedIndex = 1 : Application.DoEvents()
             For Each n In {name, name}
                 f.cmbLstGruppe.Text = ""
-                Using R4OnDialog(Of frmLeistungenGruppenLeistungenLesen)(Sub(d)
-                                                                              d.lbAll.SelectedIndex = d.lbAll.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i).Contains(lst))
-                                                                              ProgramSession.Click(d.btnSelOne) : ProgramSession.Click(d.btnOK)
-                                                                          End Sub)
-                Using R4OnDialog(Of frmLeistungenGruppen)(Sub(d)
-                                                              d.txtBezeichnung.Text = "  "
-                                                              ProgramSession.Click(d.btnSpeichern)
-                                                              d.txtBezeichnung.Text = n
-                                                              ProgramSession.Click(d.btnSpeichern)
-                                                              ProgramSession.Click(d.btnLeistungen)
-                                                              ProgramSession.Click(d.btnSpeichern)
-                                                              If d.Visible Then d.Close()
-                                                          End Sub)
+                Using New ModalDialog(Of frmLeistungenGruppenLeistungenLesen)(Sub(d)
+                                                                                   d.lbAll.SelectedIndex = d.lbAll.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i).Contains(lst))
+                                                                                   ProgramSession.Click(d.btnSelOne) : ProgramSession.Click(d.btnOK)
+                                                                               End Sub)
+                Using New ModalDialog(Of frmLeistungenGruppen)(Sub(d)
+                                                                   d.txtBezeichnung.Text = "  "
+                                                                   ProgramSession.Click(d.btnSpeichern)
+                                                                   d.txtBezeichnung.Text = n
+                                                                   ProgramSession.Click(d.btnSpeichern)
+                                                                   ProgramSession.Click(d.btnLeistungen)
+                                                                   ProgramSession.Click(d.btnSpeichern)
+                                                               End Sub)
                     ProgramSession.Click(f.btnLstGruppen)
                 End Using
                 End Using
@@ -288,7 +240,7 @@ Public Class StammdatenMoreTests
         Dim maxNr = session.Scalar("SELECT MAX(CAST(ProjekteNummer AS int)) FROM mProjekte WHERE FirmaId = 1")
         gProjektNrAktiv = True ' the firm works with project numbers
         Using boxes As New MessageBoxes
-            Dim f = R4Open(Of frmProjekte)()
+            Dim f = session.ShowStammdaten(Of frmProjekte)()
             gProjektNrAktiv = False
             ProgramSession.Click(R4B(f, "btnNeu"))
             ProgramSession.Click(R4B(f, "btnProNr"))
@@ -318,13 +270,13 @@ Public Class StammdatenMoreTests
 
     <Fact>
     Public Sub ST03_SperrenUndLoeschenMitLeistungenAbgelehntSonstMitAdresseGesperrtUndEntsperrt()
-        Dim key = R4Unique("PS"), code = R4Unique("Prs")
-        session.Scalar("INSERT INTO mAdressen (FirmaId, SpracheId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, 1, @p0, 'Test', @p0, '0', 1, @p1)", key, Date.Now)
+        Dim key = ProgramSession.Unique("PS"), code = ProgramSession.Unique("Prs")
+        session.NewAddress(key)
         Using boxes As New MessageBoxes
-            Dim f = R4Open(Of frmProjekte)()
+            Dim f = session.ShowStammdaten(Of frmProjekte)()
             ProgramSession.Click(R4B(f, "btnNeu"))
             R4C(f, "txtProCode").Text = code
-            R4AdresseWaehlen(R4B(f, "btnAdresse"), key)
+            ProgramSession.PickAddress(R4B(f, "btnAdresse"), key)
             ProgramSession.Click(R4B(f, "btnNeu1"))
             Dim id = CInt(session.Scalar("SELECT ProjekteId FROM mProjekte WHERE ProjekteCode=@p0", code))
             session.Scalar("INSERT INTO mRapporte (MitarbeiterId, ProjekteId, RapporteDatum, RapporteNummer, Anzahl, FakturenArt, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p1, '1', 2, '0', 1, @p1)", id, Date.Today)

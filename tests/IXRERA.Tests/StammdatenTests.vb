@@ -6,60 +6,11 @@ Public Class StammdatenTests
         session = s
     End Sub
 
-    ''' <summary>Opens a form as its Stammdaten menu handler does (child of the main window, grid laid out).</summary>
-    Private Function P3Open(Of T As {Form, New})() As T
-        Dim f = session.ShowChild(Of T)()
-        Dim m = GetType(T).GetMethod("GitterFormatieren")
-        If m IsNot Nothing Then m.Invoke(f, Nothing) : Application.DoEvents()
-        Return f
-    End Function
-
-    Private Shared Function P3Unique(prefix As String) As String
-        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
-    End Function
-
-    ''' <summary>Runs act on the next modal dialog of type T that opens (the form's own button then blocks until it closes).</summary>
-    Private Shared Function P3OnDialog(Of T As Form)(act As Action(Of T)) As Timer
-        Dim tm As New Timer With {.Interval = 100}
-        AddHandler tm.Tick, Sub()
-                                Dim d = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso x.Modal)
-                                If d Is Nothing Then Return
-                                tm.Stop()
-                                act(d)
-                            End Sub
-        tm.Start()
-        Return tm
-    End Function
-
-    ''' <summary>Clicks a tab as the user does: selects it and raises the tab control's Click.</summary>
-    Private Shared Sub P3Tab(tc As TabControl, index As Integer)
-        tc.SelectedIndex = index
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tc, {EventArgs.Empty})
-        Application.DoEvents()
-    End Sub
-
-    ''' <summary>An address of this test's own, entered through SQL (addresses are the job of ST-01).</summary>
-    Private Function P3Adresse(key As String) As Integer
-        session.Scalar("INSERT INTO mAdressen (FirmaId, SpracheId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, 1, @p0, 'Test', @p0, '0', 1, @p1)", key, Date.Now)
-        Return CInt(session.Scalar("SELECT AdressenId FROM mAdressen WHERE Suchschluessel=@p0", key))
-    End Function
-
-    ''' <summary>Picks the address with the search key through frmAdressen as "Adresse wählen" opens it.</summary>
-    Private Shared Sub P3AdresseWaehlen(button As Button, key As String)
-        Using P3OnDialog(Of frmAdressen)(Sub(d)
-                                             d.txtSucheSuchschluessel.Text = key
-                                             ProgramSession.Click(d.btnOK)
-                                             ProgramSession.Click(d.btnClose1)
-                                         End Sub)
-            ProgramSession.Click(button)
-        End Using
-    End Sub
-
     <Fact>
     Public Sub ST05_AbteilungenNewChangeDeleteAndDuplicateRefused()
         Using boxes As New MessageBoxes
-            Dim f = P3Open(Of frmAbteilungen)()
-            Dim a = P3Unique("A"), b = P3Unique("B")
+            Dim f = session.ShowStammdaten(Of frmAbteilungen)()
+            Dim a = ProgramSession.Unique("A"), b = ProgramSession.Unique("B")
             ProgramSession.Click(f.btnNeu)
             For Each n In {a, b}
                 If n = b Then ProgramSession.Click(f.btnNeu1)
@@ -84,8 +35,8 @@ Public Class StammdatenTests
     <Fact>
     Public Sub ST07_OrteNewChangeDeleteAndDuplicateRefused()
         Using boxes As New MessageBoxes
-            Dim f = P3Open(Of frmOrte)()
-            Dim a = P3Unique("Ort"), b = P3Unique("Ort")
+            Dim f = session.ShowStammdaten(Of frmOrte)()
+            Dim a = ProgramSession.Unique("Ort"), b = ProgramSession.Unique("Ort")
             ProgramSession.Click(f.btnNeu)
             For Each n In {a, b}
                 If n = b Then ProgramSession.Click(f.btnNeu1)
@@ -113,8 +64,8 @@ Public Class StammdatenTests
     <Fact>
     Public Sub ST08_LaenderNewChangeDeleteAndDuplicateRefused()
         Using boxes As New MessageBoxes
-            Dim f = P3Open(Of frmLaender)()
-            Dim a = P3Unique("").Substring(0, 3), b = P3Unique("").Substring(0, 3)
+            Dim f = session.ShowStammdaten(Of frmLaender)()
+            Dim a = ProgramSession.Unique("").Substring(0, 3), b = ProgramSession.Unique("").Substring(0, 3)
             ProgramSession.Click(f.btnNeu)
             For Each n In {a, b}
                 If n = b Then ProgramSession.Click(f.btnNeu1)
@@ -142,8 +93,8 @@ Public Class StammdatenTests
     <Fact>
     Public Sub ST10_PendenzartenNewChangeDeleteAndDuplicateRefused()
         Using boxes As New MessageBoxes
-            Dim f = P3Open(Of frmPendenzArten)()
-            Dim a = P3Unique("Art"), b = P3Unique("Art")
+            Dim f = session.ShowStammdaten(Of frmPendenzArten)()
+            Dim a = ProgramSession.Unique("Art"), b = ProgramSession.Unique("Art")
             ProgramSession.Click(f.btnNeu)
             For Each n In {a, b}
                 If n = b Then ProgramSession.Click(f.btnNeu1)
@@ -171,8 +122,8 @@ Public Class StammdatenTests
     <Fact>
     Public Sub ST06_BankenNewChangeDeleteIbanCheckAndFirstBanksKept()
         Using boxes As New MessageBoxes
-            Dim f = P3Open(Of frmBanken)()
-            Dim names = {P3Unique("Bank"), P3Unique("Bank"), P3Unique("Bank")}
+            Dim f = session.ShowStammdaten(Of frmBanken)()
+            Dim names = {ProgramSession.Unique("Bank"), ProgramSession.Unique("Bank"), ProgramSession.Unique("Bank")}
             ProgramSession.Click(f.btnNeu)
             For Each n In names
                 If n <> names(0) Then ProgramSession.Click(f.btnNeu1)
@@ -209,8 +160,8 @@ Public Class StammdatenTests
     <Fact>
     Public Sub ST04_LeistungenNewChangeDeleteAndChecks()
         Using boxes As New MessageBoxes
-            Dim f = P3Open(Of frmLeistungen)()
-            Dim a = P3Unique("L"), b = P3Unique("L")
+            Dim f = session.ShowStammdaten(Of frmLeistungen)()
+            Dim a = ProgramSession.Unique("L"), b = ProgramSession.Unique("L")
             Dim codeA = 100000 + New Random().Next(800000), codeB = codeA + 1
             ProgramSession.Click(f.btnNeu)
             For Each n In {a, b}
@@ -238,14 +189,14 @@ Public Class StammdatenTests
     <Fact>
     Public Sub ST02_MitarbeiterNewChangeDeleteAndChecks()
         Using boxes As New MessageBoxes
-            Dim key = P3Unique("MA"), a = P3Unique("M").Substring(0, 5), b = P3Unique("N").Substring(0, 5)
-            Dim adr = P3Adresse(key)
-            Dim f = P3Open(Of frmMitarbeiter)()
+            Dim key = ProgramSession.Unique("MA"), a = ProgramSession.Unique("M").Substring(0, 5), b = ProgramSession.Unique("N").Substring(0, 5)
+            Dim adr = session.NewAddress(key)
+            Dim f = session.ShowStammdaten(Of frmMitarbeiter)()
             ProgramSession.Click(f.btnNeu)
             For Each n In {a, b}
                 If n = b Then ProgramSession.Click(f.btnNeu1)
                 f.txtKurzzeichen.Text = n : f.txtFunktion.Text = "Tester"
-                P3AdresseWaehlen(f.btnAdresse, key)
+                ProgramSession.PickAddress(f.btnAdresse, key)
                 ProgramSession.Click(f.btnNeu1)
             Next
             Assert.Equal(2, session.Scalar("SELECT COUNT(*) FROM mMitarbeiter WHERE AdressenId=@p0", adr))
@@ -259,10 +210,10 @@ Public Class StammdatenTests
             ProgramSession.Click(f.btnDelete1)
             Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mMitarbeiter WHERE Kurzzeichen=@p0", b))
             ProgramSession.Click(f.btnNeu1)
-            f.txtKurzzeichen.Text = P3Unique("X").Substring(0, 5)
+            f.txtKurzzeichen.Text = ProgramSession.Unique("X").Substring(0, 5)
             ProgramSession.Click(f.btnNeu1)
             f.txtKurzzeichen.Text = a
-            P3AdresseWaehlen(f.btnAdresse, key)
+            ProgramSession.PickAddress(f.btnAdresse, key)
             ProgramSession.Click(f.btnNeu1)
             ProgramSession.Click(f.btnClose1)
             Assert.Equal({"Bitte Adresse wählen!", "Mitarbeiter konnte nicht gespeichert werden!", "Kurzzeichen bereits vorhanden!", "Mitarbeiter konnte nicht gespeichert werden!"},
@@ -274,63 +225,61 @@ Public Class StammdatenTests
     <Fact>
     Public Sub ST02a_SollzeitAndSollIstPerYearWithCarryOverCopyChangeDelete()
         Using boxes As New MessageBoxes
-            Dim key = P3Unique("MS"), kurz = P3Unique("S").Substring(0, 5), code = "2025"
-            P3Adresse(key)
-            Dim f = P3Open(Of frmMitarbeiter)()
-            P3Tab(f.TabControl1, 2)
+            Dim key = ProgramSession.Unique("MS"), kurz = ProgramSession.Unique("S").Substring(0, 5), code = "2025"
+            session.NewAddress(key)
+            Dim f = session.ShowStammdaten(Of frmMitarbeiter)()
+            ProgramSession.ClickTab(f.TabControl1, 2)
             ' Sollzeit code (named after its year, as the carry-over reads it) through frmSollzeit, then the same code once more (refused)
             For i = 1 To 2
-                Using P3OnDialog(Of frmSollzeit)(Sub(d)
-                                                     d.txtCode.Text = code : d.uneMonat1.Value = 160 : d.uneMonat2.Value = 150
-                                                     ProgramSession.Click(d.btnSpeichern)
-                                                     If d.Visible Then d.Close()
-                                                 End Sub)
+                Using New ModalDialog(Of frmSollzeit)(Sub(d)
+                                                          d.txtCode.Text = code : d.uneMonat1.Value = 160 : d.uneMonat2.Value = 150
+                                                          ProgramSession.Click(d.btnSpeichern)
+                                                      End Sub)
                     ProgramSession.Click(f.btnNeu2)
                 End Using
             Next
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mSollZeit WHERE SollZeitCode=@p0", code))
             Assert.Equal(160.0, CDbl(session.Scalar("SELECT Month1 FROM mSollZeit WHERE SollZeitCode=@p0", code)))
             ' the employee, and on its detail page its Soll/Ist per business year
-            P3Tab(f.TabControl1, 0)
+            ProgramSession.ClickTab(f.TabControl1, 0)
             ProgramSession.Click(f.btnNeu)
             f.txtKurzzeichen.Text = kurz
-            P3AdresseWaehlen(f.btnAdresse, key)
+            ProgramSession.PickAddress(f.btnAdresse, key)
             ProgramSession.Click(f.btnNeu1)
             Dim id = CInt(session.Scalar("SELECT MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen=@p0", kurz))
             ' Soll/Ist for business year 2025 with that code, and the same year again (refused)
             For i = 1 To 2
-                Using P3OnDialog(Of frmMitarbeiterSollIst)(Sub(d)
-                                                               d.txtGJahr.Text = "2025" : d.cmbSollZeit.Text = code
-                                                               d.uneAnstellung1.Value = 100 : d.uneFerien.Value = 25
-                                                               ProgramSession.Click(d.btnSpeichern)
-                                                               If d.Visible Then d.Close()
-                                                           End Sub)
+                Using New ModalDialog(Of frmMitarbeiterSollIst)(Sub(d)
+                                                                    d.txtGJahr.Text = "2025" : d.cmbSollZeit.Text = code
+                                                                    d.uneAnstellung1.Value = 100 : d.uneFerien.Value = 25
+                                                                    ProgramSession.Click(d.btnSpeichern)
+                                                                End Sub)
                     ProgramSession.Click(f.btnNeuSI)
                 End Using
             Next
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mMitarbeiterSollIst WHERE MitarbeiterId=@p0 AND GJahr='2025'", id))
             ' Neues GJ: next year from the selected one, with the balances carried over
             Dim jahr = "", ferienVJ As Object = Nothing
-            Using P3OnDialog(Of frmMitarbeiterSollIst)(Sub(d)
-                                                           jahr = d.txtGJahr.Text : ferienVJ = d.uneFerienVJ.Value
-                                                           ProgramSession.Click(d.btnSpeichern)
-                                                       End Sub)
+            Using New ModalDialog(Of frmMitarbeiterSollIst)(Sub(d)
+                                                                jahr = d.txtGJahr.Text : ferienVJ = d.uneFerienVJ.Value
+                                                                ProgramSession.Click(d.btnSpeichern)
+                                                            End Sub)
                 ProgramSession.Click(f.btnNeuSIVJ)
             End Using
             Assert.Equal("2026", jahr)
             Assert.Equal(25.0, CDbl(ferienVJ))
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mMitarbeiterSollIst WHERE MitarbeiterId=@p0 AND GJahr='2026'", id))
             ' Ändern: 2025 gets 30 days of holiday; a blank year and the year of the other row are refused first. Löschen: 2026
-            Dim si = CType(GetType(frmMitarbeiter).GetField("DataGridSollIst", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), DataGridView)
+            Dim si = ProgramSession.FormField(Of DataGridView)(f, "DataGridSollIst")
             Dim siZeile = Sub(j As String) si.CurrentCell = si.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = j).Cells(1)
             Dim status = ""
             siZeile("2025")
-            Using P3OnDialog(Of frmMitarbeiterSollIst)(Sub(d)
-                                                           status = d.ToolStripStatusLabel1.Text : d.uneFerien.Value = 30
-                                                           For Each j In {"", "2026", "2025"}
-                                                               d.txtGJahr.Text = j : ProgramSession.Click(d.btnSpeichern)
-                                                           Next
-                                                       End Sub)
+            Using New ModalDialog(Of frmMitarbeiterSollIst)(Sub(d)
+                                                                status = d.ToolStripStatusLabel1.Text : d.uneFerien.Value = 30
+                                                                For Each j In {"", "2026", "2025"}
+                                                                    d.txtGJahr.Text = j : ProgramSession.Click(d.btnSpeichern)
+                                                                Next
+                                                            End Sub)
                 ProgramSession.Click(f.btnChangeSI)
             End Using
             Assert.Equal("Ändern", status)
@@ -339,17 +288,16 @@ Public Class StammdatenTests
             Assert.Equal({"2025"}, si.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)))
             Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mMitarbeiterSollIst WHERE MitarbeiterId=@p0 AND GJahr='2026'", id))
             ' the codes: a copy under its own code, changed, then deleted; the code in use is kept
-            P3Tab(f.TabControl1, 2)
-            Dim grid = CType(GetType(frmMitarbeiter).GetField("DataGridSollZeit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), DataGridView)
+            ProgramSession.ClickTab(f.TabControl1, 2)
+            Dim grid = ProgramSession.FormField(Of DataGridView)(f, "DataGridSollZeit")
             Dim zeile = Sub(c As String) grid.CurrentCell = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = c).Cells(1)
             Dim monat1 = Function() session.Scalar("SELECT Month1 FROM mSollZeit WHERE SollZeitCode='2025K'")
             For Each knopf In {f.btnCopy2, f.btnChange2}
                 zeile(If(knopf Is f.btnCopy2, code, "2025K"))
-                Using P3OnDialog(Of frmSollzeit)(Sub(d)
-                                                     If knopf Is f.btnCopy2 Then d.txtCode.Text = "2025K" Else d.uneMonat1.Value = 170
-                                                     ProgramSession.Click(d.btnSpeichern)
-                                                     If d.Visible Then d.Close()
-                                                 End Sub)
+                Using New ModalDialog(Of frmSollzeit)(Sub(d)
+                                                          If knopf Is f.btnCopy2 Then d.txtCode.Text = "2025K" Else d.uneMonat1.Value = 170
+                                                          ProgramSession.Click(d.btnSpeichern)
+                                                      End Sub)
                     ProgramSession.Click(knopf)
                 End Using
                 If knopf Is f.btnCopy2 Then Assert.Equal(160.0, CDbl(monat1()))
@@ -367,31 +315,30 @@ Public Class StammdatenTests
     ''' <summary>The master data rule: a record still used elsewhere is not deleted (each made through its form, then used).</summary>
     <Fact>
     Public Sub LoeschenVerweigertSolangeVerwendet()
-        Dim abt = P3Unique("A"), art = P3Unique("Art"), bank = P3Unique("Bank"), lst = P3Unique("L"), kurz = P3Unique("V").Substring(0, 5), key = P3Unique("MV")
-        P3Adresse(key)
+        Dim abt = ProgramSession.Unique("A"), art = ProgramSession.Unique("Art"), bank = ProgramSession.Unique("Bank"), lst = ProgramSession.Unique("L"), kurz = ProgramSession.Unique("V").Substring(0, 5), key = ProgramSession.Unique("MV")
+        session.NewAddress(key)
         Using boxes As New MessageBoxes
-            Dim fa = P3Open(Of frmAbteilungen)()
+            Dim fa = session.ShowStammdaten(Of frmAbteilungen)()
             ProgramSession.Click(fa.btnNeu) : fa.txtAbteilungName.Text = abt : ProgramSession.Click(fa.btnNeu1)
-            session.Scalar("INSERT INTO mMitarbeiter (FirmaId, Kurzzeichen, Status, AbteilungId) SELECT 1, @p0, '0', AbteilungId FROM mAbteilung WHERE AbteilungName=@p1", P3Unique("W").Substring(0, 5), abt)
+            session.Scalar("INSERT INTO mMitarbeiter (FirmaId, Kurzzeichen, Status, AbteilungId) SELECT 1, @p0, '0', AbteilungId FROM mAbteilung WHERE AbteilungName=@p1", ProgramSession.Unique("W").Substring(0, 5), abt)
             ProgramSession.Click(fa.btnDelete1)
-            Dim fp = P3Open(Of frmPendenzArten)()
+            Dim fp = session.ShowStammdaten(Of frmPendenzArten)()
             ProgramSession.Click(fp.btnNeu) : fp.txtPendenzArt.Text = art : ProgramSession.Click(fp.btnNeu1)
             session.Scalar("INSERT INTO mPendenzenListe (PendenzArtenId) SELECT PendenzArtenId FROM mPendenzArten WHERE Art=@p0", art)
             ProgramSession.Click(fp.btnDelete1)
             session.Scalar("INSERT INTO mBank (Bank) VALUES ('P3 Platz'), ('P3 Platz')") ' the first three bank codes are kept anyway (ST06)
-            Dim fb = P3Open(Of frmBanken)()
+            Dim fb = session.ShowStammdaten(Of frmBanken)()
             ProgramSession.Click(fb.btnNeu) : fb.txtBankNummer.Text = "30-9" : fb.txtKonto.Text = "1020" : fb.txtBank.Text = bank : ProgramSession.Click(fb.btnNeu1)
             session.Scalar("INSERT INTO mRechnung (BankId) SELECT BankId FROM dBank WHERE Bank=@p0", bank)
             ProgramSession.Click(fb.btnDelete1)
-            Dim fl = P3Open(Of frmLeistungen)()
+            Dim fl = session.ShowStammdaten(Of frmLeistungen)()
             ProgramSession.Click(fl.btnNeu) : fl.txtCode.Value = 100000 + New Random().Next(800000) : fl.txtBezeichnung.Text = lst : fl.txtEinheit.Text = "h" : ProgramSession.Click(fl.btnNeu1)
-            Dim fm = P3Open(Of frmMitarbeiter)()
-            ProgramSession.Click(fm.btnNeu) : fm.txtKurzzeichen.Text = kurz : P3AdresseWaehlen(fm.btnAdresse, key) : ProgramSession.Click(fm.btnNeu1)
+            Dim fm = session.ShowStammdaten(Of frmMitarbeiter)()
+            ProgramSession.Click(fm.btnNeu) : fm.txtKurzzeichen.Text = kurz : ProgramSession.PickAddress(fm.btnAdresse, key) : ProgramSession.Click(fm.btnNeu1)
             session.Scalar("INSERT INTO mRapporte (MitarbeiterId, LeistungenId, RapporteDatum, RapporteNummer, Anzahl, FakturenArt) SELECT m.MitarbeiterId, l.LeistungenId, @p2, '1', 1, '0' FROM mMitarbeiter m, mLeistungen l WHERE m.Kurzzeichen=@p0 AND l.Bezeichnung=@p1", kurz, lst, Date.Today)
             ProgramSession.Click(fl.btnDelete1)
             ProgramSession.Click(fm.btnDelete1)
-            gWoher = ""
-            Dim fad = P3Open(Of frmAdressen)()
+            Dim fad = session.ShowStammdaten(Of frmAdressen)()
             fad.txtSucheSuchschluessel.Text = key
             ProgramSession.Click(fad.btnDel)
             Assert.Equal({"Abteilung wird noch in Mitarbeiter verwendet und kann nicht gelöscht werden!", "Pendenzart wird noch in Pendenzenliste verwendet und kann nicht gelöscht werden!",
@@ -405,8 +352,8 @@ Public Class StammdatenTests
     ''' <summary>Übersicht of each master data form: the search narrows the list, Wählen shows the record on the detail page.</summary>
     <Fact>
     Public Sub UebersichtSuchenUndWaehlen()
-        Dim n = P3Unique("W"), key = P3Unique("WA"), lst = 100000 + New Random().Next(800000)
-        Dim adr = P3Adresse(key)
+        Dim n = ProgramSession.Unique("W"), key = ProgramSession.Unique("WA"), lst = 100000 + New Random().Next(800000)
+        Dim adr = session.NewAddress(key)
         session.Scalar("INSERT INTO mAbteilung (FirmaId, AbteilungName, Kommentar) VALUES (1, @p0, '')", n)
         session.Scalar("INSERT INTO mPendenzArten (Art, PrioritaetDef) VALUES (@p0, 'A')", n)
         session.Scalar("INSERT INTO dPost (PLZ, Ort, Land) VALUES ('9876', @p0, 'CH')", n)
@@ -423,14 +370,14 @@ Public Class StammdatenTests
                       End Function
         Using boxes As New MessageBoxes
             boxes.Answer = DialogResult.No
-            Assert.Equal(n, waehlen(P3Open(Of frmAbteilungen)(), "txtSucheAbteilungName", n, "txtAbteilungName"))
-            Assert.Equal(n, waehlen(P3Open(Of frmPendenzArten)(), "txtSucheArt", n, "txtPendenzArt"))
-            Assert.Equal(n, waehlen(P3Open(Of frmOrte)(), "txtSucheOrt", n, "txtOrt"))
-            Assert.Equal("LI", waehlen(P3Open(Of frmLaender)(), "txtSucheName", "Liechtenstein", "txtCode"))
-            Assert.Equal("Postfinance", waehlen(P3Open(Of frmBanken)(), "txtSucheBankenNr", "1", "txtBank"))
-            Assert.Equal(n, waehlen(P3Open(Of frmLeistungen)(), "txtSuche", n, "txtBezeichnung"))
-            Assert.Equal(n.Substring(0, 5), waehlen(P3Open(Of frmMitarbeiter)(), "txtSucheKurzz", n.Substring(0, 5), "txtKurzzeichen"))
-            Assert.Equal(n, waehlen(P3Open(Of frmProjekte)(), "txtSucheCode", n, "txtProCode"))
+            Assert.Equal(n, waehlen(session.ShowStammdaten(Of frmAbteilungen)(), "txtSucheAbteilungName", n, "txtAbteilungName"))
+            Assert.Equal(n, waehlen(session.ShowStammdaten(Of frmPendenzArten)(), "txtSucheArt", n, "txtPendenzArt"))
+            Assert.Equal(n, waehlen(session.ShowStammdaten(Of frmOrte)(), "txtSucheOrt", n, "txtOrt"))
+            Assert.Equal("LI", waehlen(session.ShowStammdaten(Of frmLaender)(), "txtSucheName", "Liechtenstein", "txtCode"))
+            Assert.Equal("Postfinance", waehlen(session.ShowStammdaten(Of frmBanken)(), "txtSucheBankenNr", "1", "txtBank"))
+            Assert.Equal(n, waehlen(session.ShowStammdaten(Of frmLeistungen)(), "txtSuche", n, "txtBezeichnung"))
+            Assert.Equal(n.Substring(0, 5), waehlen(session.ShowStammdaten(Of frmMitarbeiter)(), "txtSucheKurzz", n.Substring(0, 5), "txtKurzzeichen"))
+            Assert.Equal(n, waehlen(session.ShowStammdaten(Of frmProjekte)(), "txtSucheCode", n, "txtProCode"))
             Assert.Empty(boxes.Texts)
         End Using
     End Sub

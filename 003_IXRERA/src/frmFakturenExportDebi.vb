@@ -166,8 +166,12 @@ Public Class frmFakturenExportDebi
         PopulateFakNr()
     End Sub
 
-    ''' <summary>Opens the Sage account browser and takes over the chosen debtor account.</summary>
     Private Sub KnopfSesamFibu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KnopfSesamFibu.Click
+        SageKontoWaehlen(txtPW, txtFibuKontoDebi, lblSesamMandant)
+    End Sub
+
+    ''' <summary>Opens the Sage account browser and takes over the chosen debtor account.</summary>
+    Friend Shared Sub SageKontoWaehlen(txtPW As Infragistics.Win.UltraWinEditors.UltraTextEditor, txtKonto As Infragistics.Win.UltraWinEditors.UltraTextEditor, lblMandant As Label)
         Dim mandant As New SesamFibuSDK.OMandant
         Try
             If mandant.Login(2, gMandantBuchhaltung, txtPW.Text.Trim) <> 0 Then
@@ -175,10 +179,10 @@ Public Class frmFakturenExportDebi
                 Exit Sub
             End If
             gMandantBuchhaltung = mandant.Pfad
-            lblSesamMandant.Text = gMandantBuchhaltung
+            lblMandant.Text = gMandantBuchhaltung
             Dim konto As SesamFibuSDK.OKonto = mandant.NeuKonto()
-            konto.Browser(fncInteger(txtFibuKontoDebi.Text))
-            If fncInteger(konto.KontoNr) > 0 Then txtFibuKontoDebi.Text = CStr(fncInteger(konto.KontoNr))
+            konto.Browser(fncInteger(txtKonto.Text))
+            If fncInteger(konto.KontoNr) > 0 Then txtKonto.Text = CStr(fncInteger(konto.KontoNr))
         Catch ex As Exception
             MsgBox("Fehler beim Öffnen des Sage 50 Mandanten!", MsgBoxStyle.Critical, "SIEMI")
         End Try

@@ -150,20 +150,7 @@ Public Class frmFakturenExportFibuZahlungen
     End Sub
 
     Private Sub KnopfSesamFibu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KnopfSesamFibu.Click
-        Dim mandant As New SesamFibuSDK.OMandant
-        Try
-            If mandant.Login(2, gMandantBuchhaltung, txtPW.Text.Trim) <> 0 Then
-                MsgBox("Sage Mandant konnte nicht geöffnet werden!", MsgBoxStyle.Critical, "SIEMI")
-                Exit Sub
-            End If
-            gMandantBuchhaltung = mandant.Pfad
-            lblSesamMandant.Text = gMandantBuchhaltung
-            Dim konto As SesamFibuSDK.OKonto = mandant.NeuKonto()
-            konto.Browser(fncInteger(txtFibuKontoDebi.Text))
-            If fncInteger(konto.KontoNr) > 0 Then txtFibuKontoDebi.Text = CStr(fncInteger(konto.KontoNr))
-        Catch ex As Exception
-            MsgBox("Fehler beim Öffnen des Sage 50 Mandanten!", MsgBoxStyle.Critical, "SIEMI")
-        End Try
+        frmFakturenExportDebi.SageKontoWaehlen(txtPW, txtFibuKontoDebi, lblSesamMandant)
     End Sub
 
     Private Sub KnopfVerz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KnopfVerz.Click

@@ -40,8 +40,8 @@ Partial Public Class frmRapportePendenzenListe
             ' Ein Text ohne passenden Eintrag wird auf "ALLE" zurückgesetzt
             If cmbProjektCodeSuche.SelectedIndex < 0 And cmbProjektCodeSuche.Items.Count > 0 Then
                 bolProjektSucheSync = True
-                cmbProjektCodeSuche.SelectedIndex = 0
-                cmbProjektNummerSuche.SelectedIndex = 0
+                cmbProjektCodeSuche.Text = "ALLE"
+                cmbProjektNummerSuche.Text = "ALLE"
                 bolProjektSucheSync = False
                 ProjektSucheAnzeigen()
             End If
@@ -52,8 +52,8 @@ Partial Public Class frmRapportePendenzenListe
         If bolChange = True Then
             If cmbProjektNummerSuche.SelectedIndex < 0 And cmbProjektNummerSuche.Items.Count > 0 Then
                 bolProjektSucheSync = True
-                cmbProjektNummerSuche.SelectedIndex = 0
-                cmbProjektCodeSuche.SelectedIndex = 0
+                cmbProjektNummerSuche.Text = "ALLE"
+                cmbProjektCodeSuche.Text = "ALLE"
                 bolProjektSucheSync = False
                 ProjektSucheAnzeigen()
             End If

@@ -207,7 +207,7 @@ Partial Public Class frmRapportePendenzenListe
                 End If
                 strMode = ""
                 strTabWoher = ""
-                Seite1Sperren()
+                If TabControl1.SelectedIndex = 0 Then Seite1Sperren() Else If TabControl1.SelectedIndex = 1 Then Seite2Sperren() Else Seite3Sperren()
                 btnNeuSave.Text = "&Neu"
                 btnNeuSave.Enabled = False
                 btnAnhang.Enabled = False

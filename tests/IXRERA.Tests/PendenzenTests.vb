@@ -12,13 +12,13 @@ Public Class PendenzenTests
         If Not r5Seeded Then R5Seed() : r5Seeded = True
     End Sub
 
-    ' One employee (R5A), two projects (R5-Alpha, R5-Beta), an hour service (195501), a task type without and one with a
-    ' repetition in years.
+    ' One employee (R5A), three projects (R5-Alpha, R5-Beta, R5-Gamma), an hour service (195501), a task type without
+    ' and one with a repetition in years.
     Private Sub R5Seed()
         gPendenzenverwaltung = True
         session.GrantMenus("mnuRapporte", "mnuRapporteBearbeiten", "mnuRapportePendenzenliste")
         session.NewEmployee("R5A")
-        session.NewProject("R5-Alpha", "95501") : session.NewProject("R5-Beta", "95502")
+        session.NewProject("R5-Alpha", "95501") : session.NewProject("R5-Beta", "95502") : session.NewProject("R5-Gamma", "95503")
         session.NewService(195501, "R5 Arbeit")
         session.Scalar("INSERT INTO mPendenzArten (Art, Status, Wiederholung, Jahr, UpdatedBy, UpdatedDate) VALUES ('R5 Frist', '0', 0, 0, 1, @p0)", #1/1/2018#)
         session.Scalar("INSERT INTO mPendenzArten (Art, Status, Wiederholung, Jahr, WiederholungAddJahre, UpdatedBy, UpdatedDate) VALUES ('R5 Jährlich', '0', 1, 1, 1, 1, @p0)", #1/1/2018#)
@@ -45,8 +45,8 @@ Public Class PendenzenTests
     End Function
 
     ' R-07 tab Projekt: choosing a project code (or its number) shows only that project's tasks and sets the other
-    ' combo; a text without an entry goes back to "ALLE" on leaving; Kopieren copies the chosen task and Löschen
-    ' keeps it with Status 1; Schliessen closes the window.
+    ' combo; a code or number without an entry sets both combos back to "ALLE" on leaving; Kopieren copies the chosen
+    ' task and Löschen keeps it with Status 1; Schliessen closes the window.
     <Fact>
     Public Sub R07_ProjektTabFilterCopyDelete()
         session.NewTask("R5A", "R5-Alpha", "R5 Frist", "R5 Alpha Vertrag", #5/31/2022#)
@@ -60,11 +60,14 @@ Public Class PendenzenTests
                 ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Alpha")
                 Assert.Equal("95501", f.cmbProjektNummerSuche.Text)
                 Assert.Equal({"R5 Alpha Vertrag"}, R5Comments(grid))
+                ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-GIBTS-NICHT", f.cmbWelchePendenzen2)
+                Assert.Equal({"ALLE", "ALLE"}, {f.cmbProjektCodeSuche.Text, f.cmbProjektNummerSuche.Text})
+                Assert.Contains("R5 Beta Offerte", R5Comments(grid))
                 ProgramSession.TypeInto(f.cmbProjektNummerSuche, "95502")
                 Assert.Equal("R5-Beta", f.cmbProjektCodeSuche.Text)
                 Assert.Equal({"R5 Beta Offerte"}, R5Comments(grid))
-                ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-GIBTS-NICHT", f.cmbWelchePendenzen2)
-                Assert.Equal("ALLE", f.cmbProjektCodeSuche.Text)
+                ProgramSession.TypeInto(f.cmbProjektNummerSuche, "99999", f.cmbWelchePendenzen2)
+                Assert.Equal({"ALLE", "ALLE"}, {f.cmbProjektCodeSuche.Text, f.cmbProjektNummerSuche.Text})
                 Assert.Contains("R5 Alpha Vertrag", R5Comments(grid))
                 ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Beta")
                 ProgramSession.SelectRow(grid, "R5 Beta Offerte")
@@ -108,6 +111,34 @@ Public Class PendenzenTests
                 Assert.Equal(Date.Today, CDate(session.Scalar("SELECT DatumErledigt FROM mPendenzenListe WHERE Kommentar = 'R5 Jahresabschluss' AND DatumFrist = @p0", #3/31/2022#)))
                 Assert.Equal(2023, CInt(session.Scalar("SELECT Jahr FROM mPendenzenListe WHERE Kommentar = 'R5 Jahresabschluss' AND DatumErledigt IS NULL AND DatumEingang IS NULL AND DatumFrist = @p0", #3/31/2023#)))
                 Assert.Equal(2, R5Comments(grid).Where(Function(k) k = "R5 Jahresabschluss").Count())
+            Finally
+                f.Close()
+            End Try
+        End Using
+    End Sub
+
+    ' R-07 Neu on the tab Projekt (a task chosen first): the new task takes the searched project; after Speichern it
+    ' is in the tab's grid, and the tab's grid, search combos and buttons can be used again.
+    <Fact>
+    Public Sub R07_ProjektTabNewTaskSavedUnlocksTab()
+        session.NewTask("R5A", "R5-Gamma", "R5 Frist", "R5 Vorlage Neu", #8/31/2022#)
+        Using boxes As New MessageBoxes
+            Dim f = R5OpenProjektTab()
+            Try
+                Dim grid = R5ProGrid(f)
+                ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Gamma")
+                ProgramSession.SelectRow(grid, "R5 Vorlage Neu")
+                ProgramSession.Click(f.btnNeuSave)
+                Assert.Equal("R5-Gamma", f.cmbProjekteCode.Text)
+                ProgramSession.TypeInto(f.cmbSachbearbeiter, "R5A")
+                ProgramSession.TypeInto(f.cmbArt, "R5 Frist")
+                ProgramSession.TypeInto(f.dtpDatFrist, #9/30/2022#)
+                ProgramSession.TypeInto(f.txtKommentar, "R5 Neu auf Projekt")
+                ProgramSession.Click(f.btnNeuSave)
+                Assert.Empty(boxes.Texts)
+                Assert.Contains("R5 Neu auf Projekt", R5Comments(grid))
+                Assert.All(New Control() {grid, f.cmbProjektCodeSuche, f.cmbProjektNummerSuche, f.cmbWelchePendenzen2, f.btnCopy2, f.btnDelete2, f.btnPrint2, f.btnQuit2},
+                           Sub(c) Assert.True(c.Enabled, c.Name))
             Finally
                 f.Close()
             End Try

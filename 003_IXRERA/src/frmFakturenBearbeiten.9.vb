@@ -121,7 +121,7 @@ Partial Public Class frmFakturenBearbeiten
             End If
 
             ' Einzahlungsschein, erst als PDF suchen, dann als RE..PDF
-            strAnhang2 = txtOrdner.Text & strAdresse & "\Fakturen\" & "PDF" & strFakNr & "ES.PDF"
+            strAnhang2 = txtOrdner.Text & strAdresse & "\Fakturen\" & "PDF" & strFakNr & "ES.pdf"
             If File.Exists(strAnhang2) = False Then
                 strAnhang2 = txtOrdner.Text & strAdresse & "\Fakturen\" & "RE" & strFakNr & "ES.PDF"
                 ' Datei nicht vorhanden

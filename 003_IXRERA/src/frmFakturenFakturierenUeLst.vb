@@ -135,6 +135,10 @@ Public Class frmFakturenFakturierenUeLst
         frmVert.dblFakturaExkl = Math.Round(dblTotal, 2)
         frmVert.dblFakturaInkl = Math.Round(dblTotal, 2)
         frmVert.dblverrLei = Math.Round(dblTotal, 2)
+        ' The employees of the listed services with their amounts, across whom a special line can be split (Verteilung).
+        Dim grpKurzz = CType(DataGridUeLst.DataSource, DataTable).Rows.Cast(Of DataRow)().GroupBy(Function(dr) CStr(dr("Kurzzeichen")))
+        frmVert.arrKurzz = grpKurzz.Select(Function(g) g.Key).ToArray()
+        frmVert.arrBetrag = grpKurzz.Select(Function(g) g.Sum(Function(dr) Zahl(dr("Betrag")))).ToArray()
         gRapporteId = 0
         frmVert.DatenLaden()
         If frmVert.ShowDialog(Me) = DialogResult.OK And intRapporteId = 0 Then

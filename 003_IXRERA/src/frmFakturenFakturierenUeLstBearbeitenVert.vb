@@ -55,6 +55,11 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
     ' Preselects the current user's Kurzzeichen.
     cmbMitarbeiter.Text = gKurzz
 
+    'Verteilung: Mitarbeiter der Leistungen mit Betrag und Prozent vom Total
+    For i As Integer = 0 To arrKurzz.Length - 1
+      DataTableKurzz.Rows.Add(arrKurzz(i), arrBetrag(i), arrBetrag(i) / arrBetrag.Sum() * 100)
+    Next
+
   End Sub
 
   Private Sub frmFakturenFakturierenUeLstBearbeiten_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
@@ -1138,6 +1143,8 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
       Next
       ' The remainder row is written last, after dblSum has collected every other rounded share.
       DataGridVerteilung.Item(shtPosMax, 3) = CType(dblTotal - dblSum, Double)
+      ' Mono's DataGrid does not repaint the cells set through Item, so the shares are shown here.
+      DataGridVerteilung.Invalidate()
     End If
 
   End Sub

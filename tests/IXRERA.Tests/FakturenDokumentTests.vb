@@ -104,7 +104,7 @@ Public Class FakturenDokumentTests
         Dim fak = ordner & "R1-MAIL" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar
         Directory.CreateDirectory(fak)
         Dim rechnung = ProgramSession.Pdf(fak & "RE" & nr & ".PDF", 1), beilage = ProgramSession.Pdf(ordner & "Beilage.pdf", 2)
-        ProgramSession.Pdf(fak & "PDF" & nr & "ES.PDF", 1)                ' the payment slip, found as the second attachment
+        ProgramSession.Pdf(fak & "PDF" & nr & "ES.pdf", 1)                ' the payment slip as the invoicing saves it, found as the second attachment
         Dim server As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         server.Start()
         Dim post As New Text.StringBuilder
@@ -133,7 +133,7 @@ Public Class FakturenDokumentTests
         End Using
         Assert.True(empfang.Wait(5000))
         server.Stop()
-        Assert.EndsWith("Fakturen\PDF" & nr & "ES.PDF", anhang2)
+        Assert.EndsWith("Fakturen\PDF" & nr & "ES.pdf", anhang2)
         Dim text = post.ToString()
         Assert.Contains("RCPT TO:<kunde@r1.test>", text)
         Assert.Contains("Rechnung " & nr, text)

@@ -72,15 +72,22 @@ Public Class FakturenTests
     End Sub
 
     <Fact>
-    Public Sub F01_ZuschlagAlsSpezialleistungBeimFakturieren()
+    Public Sub F01_ZuschlagAlsSpezialleistungAufDieMitarbeiterVerteilt()
         Dim pro = session.NewClientProject("P5-F01Z")
-        session.NewOpenService(pro, 2, 150, 2)
-        Dim nr As Integer
+        session.NewOpenService(pro, 2, 150, 2)                                                  ' ADM: 300.00
+        session.NewEmployee("P5Z")
+        session.NewEntry("P5Z", 1, Date.Today.AddDays(-3), "P5-F01Z", 100100, 1, "Arbeit")    ' P5Z: 150.00
+        Dim nr As Integer, verteilung As New List(Of String)
         Using boxes As New MessageBoxes,
               vert As New ModalDialog(Of frmFakturenFakturierenUeLstBearbeitenVert)(
                 Sub(d)
                     d.cmbLeistungscode.Text = d.cmbLeistungscode.Items.Cast(Of Object)().Select(Function(x) x.ToString()).First(Function(x) x.StartsWith("700100"))
-                    d.uneAnzahl.Value = 30
+                    ProgramSession.TypeInto(d.uneAnzahl, 30)
+                    ProgramSession.Leave(d.uneAnzahl)                ' leaving Anzahl splits the amount across the employees
+                    For i = 0 To 1
+                        verteilung.Add(String.Format("{0} {1:0.00} {2:0.00}", d.DataGridVerteilung(i, 0), d.DataGridVerteilung(i, 2), d.DataGridVerteilung(i, 3)))
+                    Next
+                    d.cbVerteilung.Checked = True
                     ProgramSession.Click(d.btnSpeichern)
                 End Sub),
               ueLst As New ModalDialog(Of frmFakturenFakturierenUeLst)(
@@ -94,10 +101,10 @@ Public Class FakturenTests
             ProgramSession.Click(f.btnOK)
             session.CloseFakturen()
         End Using
-        ' 300.00 + surcharge 30.00 = 330.00 net; VAT 8.1 % = 26.73 (to 0.05: 26.75); total 356.75
-        Assert.Equal(356.75, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", nr)), 2)
-        Assert.Equal(26.73, CDbl(session.Scalar("SELECT MWSTB1 FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", nr)), 2)
-        Assert.Equal(30.0, CDbl(session.Scalar("SELECT r.Anzahl FROM mRapporte r INNER JOIN mLeistungen l ON l.LeistungenId = r.LeistungenId WHERE r.ProjekteId = @p0 AND l.LeistungenCode = 700100 AND r.FakturenNummer = @p1", pro, nr)), 2)
+        Assert.Equal({"ADM 66.67 20.00", "P5Z 33.33 10.00"}, verteilung)
+        ' one surcharge line per employee; 450.00 + 30.00 = 480.00 net; VAT 8.1 % = 38.88; total 518.88 (to 0.05: 518.90)
+        Assert.Equal({"ADM 20", "P5Z 10"}, From k In {"ADM", "P5Z"} Select k & " " & CStr(session.Scalar("SELECT r.Anzahl FROM (mRapporte r INNER JOIN mLeistungen l ON l.LeistungenId = r.LeistungenId) INNER JOIN mMitarbeiter m ON m.MitarbeiterId = r.MitarbeiterId WHERE r.ProjekteId = @p0 AND l.LeistungenCode = 700100 AND r.FakturenNummer = @p1 AND m.Kurzzeichen = @p2", pro, nr, k)))
+        Assert.Equal(518.9, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", nr)), 2)
     End Sub
 
     <Fact>

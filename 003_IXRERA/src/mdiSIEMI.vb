@@ -304,9 +304,9 @@ failedR_load:
 
         ' The user is removed from the login list before the application exits.
         BenutzerLoginListeAus("IXRERA", gBenutzerName)
-        ' Mono's Application.Exit raises Closing again for this form: leave this handler first so it runs once.
-        RemoveHandler Me.Closing, AddressOf mdiSIEMI_Closing
-        Application.Exit()
+        ' Mono's Application.Exit raises Closing again for every open window, this one and its children included, though
+        ' their Closing has run already: exit once this window has closed with its children, so that each Closing runs once.
+        AddHandler Me.Disposed, Sub() Application.Exit()
     End Sub
 
     Private Sub mnuInfo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInfo.Click

@@ -17,7 +17,7 @@ Friend Module ProgramEnd
     End Function
 End Module
 
-''' <summary>M-01, M-02, D-04: the main window opens where it was left; Datei › Beenden saves it, leaves the login list and ends the program.</summary>
+''' <summary>M-01, M-02, D-04: the main window opens where it was left; Datei › Beenden saves it and the open windows' settings, leaves the login list and ends the program.</summary>
 <Collection("Program")>
 Public Class BeendenTests
     Private ReadOnly session As ProgramSession
@@ -38,10 +38,14 @@ Public Class BeendenTests
         Assert.StartsWith("KW " & DateToWeek(Today) & " ", m.ToolStripStatusLabel5.Text)
         m.SetBounds(50, 60, 800, 600)
         m.mnuInfo.PerformClick() : Application.DoEvents()
+        ProgramSession.FormField(Of Infragistics.Win.UltraWinGrid.UltraGrid)(session.MenuChild(Of frmAdressen)(m.mnuAdressen), "DataGridAdressen").DisplayLayout.Bands(0).Columns(1).Width = 234
+        session.MenuChild(Of frmMitarbeiter)(m.mnuMitarbeiter)
         Using boxes As New MessageBoxes
             Assert.True(EndsTheProgram(m, Sub() m.mnuBeenden.PerformClick()), "the message loop still runs")
             Assert.Empty(boxes.Texts)
         End Using
+        Assert.Empty(ProgramSession.Errors)
+        Assert.Equal(234, Registry.CurrentUser.OpenSubKey("Software\IXRERA\Adressen").GetValue("Spalte1w"))
         Dim k = Registry.CurrentUser.OpenSubKey("Software\IXRERA\Hauptmenu")
         Assert.Equal({"2", "50", "60", "800", "600"}, {"WindowState", "Left", "Top", "Width", "Height"}.Select(Function(n) CStr(k.GetValue(n))).ToArray())
         Assert.Equal("admin", Registry.CurrentUser.OpenSubKey("Software\IXRERA\Server").GetValue("user"))

@@ -116,11 +116,14 @@ Partial Public Class frmLeistungen
     Private Sub MWSTFuellen()
         Dim dt As DataTable = frmRapLstAnp.Tabelle("SELECT MWSTId, MWSTCode, Bezeichnung FROM dMWST WHERE FirmaId = @FirmaId ORDER BY MWSTCode", "@FirmaId", gFirma)
         Dim objAlt As Object = cmbMWST.Value
+        Dim bolChangeAlt As Boolean = bolChange
+        bolChange = False
         cmbMWST.Items.Clear()
         For Each dr As DataRow In dt.Rows
             cmbMWST.Items.Add(CInt(dr(0)), CStr(dr(1)) & " - " & If(IsDBNull(dr(2)), "", CStr(dr(2))))
         Next
         If objAlt IsNot Nothing Then cmbMWST.Value = objAlt
+        bolChange = bolChangeAlt
     End Sub
 
     Private Sub LstGruppenFuellen()

@@ -581,6 +581,7 @@ L0:
         Else
             DataGridProjekte.DisplayLayout.Bands(0).Columns(intSortExpression).SortIndicator = Infragistics.Win.UltraWinGrid.SortIndicator.Descending
         End If
+        bolChange = boolChangeP
 
 
     End Sub

@@ -498,6 +498,7 @@ Partial Public Class frmProjekte
         lblAdresse.Text = ""
 
         Me.lbProjektGruppen.Items.Clear()
+        strProGru = ""
         Me.lbProjektLeistungen.Items.Clear()
         Me.lbProjektMitarbeiter.Items.Clear()
 

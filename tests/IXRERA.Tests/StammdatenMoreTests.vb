@@ -19,6 +19,11 @@ Public Class StammdatenMoreTests
         Using boxes As New MessageBoxes
             Dim f = session.ShowStammdaten(Of frmLeistungen)()
             f.TabControl1.SelectedIndex = 1 : Application.DoEvents()
+            ' the seeded VAT code of the combo saved unchanged: taken without a message, and the service stays unchanged
+            Using New ModalDialog(Of frmMWST)(Sub(d) ProgramSession.Click(d.btnSpeichern))
+                ProgramSession.Click(f.btnMWST)
+            End Using
+            Assert.Equal("&Neu", f.btnNeu1.Text)
             ' Währung: the lead currency is loaded and changed; a new code of another currency is refused as duplicate
             Dim faktor = 1.25 + New Random().Next(100) * 0.25
             Using New ModalDialog(Of frmWaehrung)(Sub(d)
@@ -68,7 +73,7 @@ Public Class StammdatenMoreTests
             session.Scalar("INSERT INTO mMitarbeiter (FirmaId, Kurzzeichen, Status) VALUES (1, @p0, '0')", kurz)
             Dim f = session.ShowStammdaten(Of frmBenutzer)()
             ProgramSession.Click(f.btnNeu)
-            f.txtBenutzer.Text = name : f.cmbKurzz.Text = kurz : f.cmbStatus.Text = "Benutzer"
+            f.txtBenutzer.Text = name : f.cmbKurzz.Text = kurz : f.cmbStatus.SelectedIndex = f.cmbStatus.FindStringExact("Benutzer")
             For Each pw In {"geheim2", "abc", "geheim1"}
                 f.txtPasswort.Text = If(pw = "abc", pw, "geheim1") : f.txtPasswortW.Text = pw
                 ProgramSession.Click(f.btnNeu1)
@@ -78,7 +83,7 @@ Public Class StammdatenMoreTests
             Assert.Equal(hash, session.Scalar("SELECT Passwort FROM mBenutzer WHERE BenutzerName=@p0", name))
             ' the same name, then the same employee under another name: both refused
             ProgramSession.Click(f.btnNeu1)
-            f.txtBenutzer.Text = name : f.cmbKurzz.Text = kurz : f.cmbStatus.Text = "Benutzer"
+            f.txtBenutzer.Text = name : f.cmbKurzz.Text = kurz : f.cmbStatus.SelectedIndex = f.cmbStatus.FindStringExact("Benutzer")
             f.txtPasswort.Text = "geheim1" : f.txtPasswortW.Text = "geheim1"
             ProgramSession.Click(f.btnNeu1)
             f.txtBenutzer.Text = name & "X"
@@ -195,6 +200,14 @@ Public Class StammdatenMoreTests
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mProjekteLeistungen WHERE ProjekteId=@p0", id))
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mProjekteMitarbeiter WHERE ProjekteId=@p0", id))
             Assert.Equal(grp, Mid(CStr(session.Scalar("SELECT ProjekteGruppen FROM mProjekte WHERE ProjekteId=@p0", id)), 40, 1))
+            ' Neu after it: the group picker starts with none chosen
+            Dim vorgewaehlt = -1
+            ProgramSession.Click(R4B(f, "btnNeu1"))
+            Using New ModalDialog(Of frmProjektGruppen)(Sub(d) vorgewaehlt = d.lbSelected.Items.Count)
+                ProgramSession.Click(R4B(f, "btnProGru"))
+            End Using
+            ProgramSession.Click(R4B(f, "btnClose1"))
+            Assert.Equal(0, vorgewaehlt)
             Assert.Equal({"Stelle muss zwischen 1 und 40 liegen!"}, boxes.Texts)
             f.Close()
         End Using
@@ -292,6 +305,12 @@ Public Class StammdatenMoreTests
             gesperrt.Checked = True
             ProgramSession.Click(R4B(f, "btnNeu1"))
             Assert.Equal("11", sperre())
+            ' the overview lists the locked project while "gesperrte Projekte anzeigen" is checked, at each click of it
+            Dim grid = ProgramSession.FormField(Of Infragistics.Win.UltraWinGrid.UltraGrid)(f, "DataGridProjekte")
+            For Each anzeigen In {True, False}
+                CType(R4C(f, "cbMitGesp"), Infragistics.Win.UltraWinEditors.UltraCheckEditor).Checked = anzeigen
+                Assert.Equal(anzeigen, Enumerable.Range(0, grid.DisplayLayout.Rows.Count).Any(Function(i) String.Equals(CStr(grid.DisplayLayout.Rows(i).Cells(1).Value), code, StringComparison.OrdinalIgnoreCase)))
+            Next
             gesperrt.Checked = False
             ProgramSession.Click(R4B(f, "btnNeu1"))
             Assert.Equal("00", sperre())

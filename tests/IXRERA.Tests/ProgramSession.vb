@@ -236,13 +236,26 @@ Public Class ProgramSession
         StartDBSQL()
     End Sub
 
-    ''' <summary>The firm as frmFirmaOeffnen leaves it: server keys in the registry and a line in Firmen.txt.</summary>
+    ''' <summary>The firm as the first start (frmLogin) and frmFirmaOeffnen leave it: server keys, no saved password and no
+    ''' automatic update check in the registry, and a line in Firmen.txt.</summary>
     Public Shared Sub RegisterFirm()
         With Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\IXRERA\Server")
-            .SetValue("Name", myServer) : .SetValue("Datenbank", myDB) : .SetValue("SQL", "MSSQL") : .SetValue("PwSave", 0)
+            .SetValue("Name", myServer) : .SetValue("Datenbank", myDB) : .SetValue("SQL", "MSSQL") : .SetValue("PwSave", 0) : .SetValue("AutoUpdateAus", 1)
         End With
         Dim firmen = GetUserDataPath() & "Firmen.txt"
         File.WriteAllLines(firmen, If(File.Exists(firmen), File.ReadAllLines(firmen), {}).Where(Function(l) Not l.StartsWith(myDB & ";")).Concat({myDB & ";" & myServer & ";MSSQL"}))
+    End Sub
+
+    ''' <summary>Runs action with the update stand-in, which the build puts beside IXRERA.exe, in Application.StartupPath, where the
+    ''' program starts UpdateSIEMI.bat from (under the tests that is the runner's folder); takes it away again.</summary>
+    Public Shared Sub WithUpdateScript(action As Action)
+        Dim bat = Path.Combine(Application.StartupPath, "UpdateSIEMI.bat")
+        File.Copy(Path.Combine(Path.GetDirectoryName(GetType(frmLogin).Assembly.Location), "UpdateSIEMI.bat"), bat, True)
+        Try
+            action()
+        Finally
+            File.Delete(bat)
+        End Try
     End Sub
 
     ''' <summary>Gives the administrator's status these menus, as frmBenutzer grants them, and lets the main window read the rights again.</summary>

@@ -1,7 +1,7 @@
 Imports Microsoft.Win32
 
 ''' <summary>Jobs of issue 12 beyond StartTests: the main window's resize (M-04) and its refusal of the Pendenzenliste (M-07), Firma bearbeiten's tabs (D-01),
-''' Onlinehilfe (H-02), the login's SIEMI2016 server keys and frmFirmaOeffnen's height under Mono.</summary>
+''' Onlinehilfe (H-02), the toolbar's Update, the login's SIEMI2016 server keys and frmFirmaOeffnen's height under Mono.</summary>
 <Collection("Program")>
 Public Class StartMoreTests
     Private ReadOnly session As ProgramSession
@@ -69,6 +69,14 @@ Public Class StartMoreTests
         Dim opened = ShellOpened(Sub() session.Main.mnuOnlineHilfe.PerformClick())
         Assert.Equal({"http://get.teamviewer.com/your-id"}, opened)
         Assert.False(session.Main.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub ToolbarUpdateStartsTheUpdateScript()
+        Using boxes As New MessageBoxes
+            ProgramSession.WithUpdateScript(Sub() session.Main.tblUpdate.PerformClick())
+            Assert.Empty(boxes.Texts)
+        End Using
     End Sub
 
     <Fact>

@@ -39,6 +39,25 @@ Public Class StartTests
         End Using
     End Sub
 
+    ' S-01 with the automatic update check on (Einstellungen saves AutoUpdateAus = 0): the login starts UpdateSIEMI.bat and notes the day.
+    <Fact>
+    Public Sub S01_LoginRunsTheUpdateCheckEvery30Days()
+        session.ResetLogin() : ProgramSession.RegisterFirm()
+        With Registry.CurrentUser.OpenSubKey("Software\IXRERA\Server", True)
+            .SetValue("AutoUpdateAus", 0) : .DeleteValue("LetzteUpdatePruefung", False)
+        End With
+        gWoher = "Hauptmenu"
+        Dim f As New frmLogin
+        Try
+            ProgramSession.WithUpdateScript(AddressOf f.Show) : Application.DoEvents()
+            Assert.True(f.Visible AndAlso f.cbAutoUpdateAus.Visible)
+            Assert.Equal(Today, CDate(Registry.CurrentUser.OpenSubKey("Software\IXRERA\Server").GetValue("LetzteUpdatePruefung")))
+            Assert.Empty(ProgramSession.Errors)
+        Finally
+            f.Dispose() : session.ResetLogin() : ProgramSession.RegisterFirm()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub S04_FirmaOeffnenWritesRegistryAndFirmenTxtAndRefusesBadServerAndBackup()
         Using boxes As New MessageBoxes

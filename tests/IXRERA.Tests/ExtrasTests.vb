@@ -198,6 +198,8 @@ Public Class ExtrasTests
 
     <Fact>
     Public Sub AdminSettingsAreKeptWhenTheFormClosesAndOutOfRangeValuesFallBack()
+        ' The main window's place is stored, as its Beenden leaves it: only then the form reads the display values back.
+        Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\IXRERA\Hauptmenu").SetValue("Left", 0)
         Using boxes As New MessageBoxes
             Dim f = ExtrasMenu(Of frmAdmin)()
             f.txtKW.Value = 1 : f.txtDPI.Value = 200 : f.txtZoom.Value = 80 : f.cbDicAus.Checked = True

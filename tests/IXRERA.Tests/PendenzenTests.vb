@@ -149,7 +149,7 @@ Public Class PendenzenTests
                 ProgramSession.Click(f.btnPrint2)
                 Dim a = session.Main.MdiChildren.OfType(Of frmAusPendListe)().Single()
                 Assert.Equal({"R5-Alpha", "R5-Alpha"}, {a.cmbVonPro.Text, a.cmbBisPro.Text})
-                ProgramSession.TypeInto(a.dtpVonDat, #1/1/2022#) : ProgramSession.TypeInto(a.dtpBisDat, #12/31/2022#)
+                a.rbFrist.Checked = True : ProgramSession.TypeInto(a.dtpVonDat, #1/1/2022#) : ProgramSession.TypeInto(a.dtpBisDat, #12/31/2022#)
                 ProgramSession.Click(a.btnOK)
                 Assert.Empty(boxes.Texts)
                 Dim rpt = Application.OpenForms.OfType(Of frmAusPendListeRpt)().Single()

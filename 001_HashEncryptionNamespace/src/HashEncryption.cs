@@ -21,6 +21,10 @@ namespace HashEncryption_Namespace {
             {
                 int loopCount = outputBytes.Length - 1;
                 for (int i = 0; i <= loopCount; i++) {
+                    if (strInputCharArray[i] > 255) {
+                        outputBytes = System.Text.Encoding.UTF8.GetBytes(strInput);
+                        break;
+                    }
                     outputBytes[i] = Convert.ToByte(strInputCharArray[i]);
                 }
             }

@@ -8,33 +8,22 @@ namespace HashEncryption_Namespace {
         public byte[] Convert2ByteArray (string strInput) {
             byte[] outputBytes;
             char[] strInputCharArray;
-            byte[] bytesToHash;
-            byte[] InputToByteArray;
-            byte[] ReturnArray;
 
-            System.Security.Cryptography.MD5CryptoServiceProvider x = new System.Security.Cryptography.MD5CryptoServiceProvider();
+            System.Security.Cryptography.MD5CryptoServiceProvider md5 = new System.Security.Cryptography.MD5CryptoServiceProvider();
 
             strInputCharArray = strInput.ToCharArray();
 
-            outputBytes = new byte[strInputCharArray.Length - 1 + 1];
+            outputBytes = new byte[strInputCharArray.Length];
 
-            {
-                int loopCount = outputBytes.Length - 1;
-                for (int i = 0; i <= loopCount; i++) {
-                    if (strInputCharArray[i] > 255) {
-                        outputBytes = System.Text.Encoding.UTF8.GetBytes(strInput);
-                        break;
-                    }
-                    outputBytes[i] = Convert.ToByte(strInputCharArray[i]);
+            for (int i = 0; i < strInputCharArray.Length; i++) {
+                if (strInputCharArray[i] > 255) {
+                    outputBytes = System.Text.Encoding.UTF8.GetBytes(strInput);
+                    break;
                 }
+                outputBytes[i] = Convert.ToByte(strInputCharArray[i]);
             }
 
-            bytesToHash = outputBytes;
-            InputToByteArray = x.ComputeHash(bytesToHash);
-
-            ReturnArray = InputToByteArray;
-
-            return ReturnArray;
+            return md5.ComputeHash(outputBytes);
 
         }
 

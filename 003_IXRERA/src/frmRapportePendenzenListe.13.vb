@@ -338,7 +338,7 @@ Partial Public Class frmRapportePendenzenListe
 #Region "Drucken"
 
     ''' <summary>
-    ''' Öffnet die Auswertung Pendenzenliste (A-23) mit der Auswahl der aktuellen Seite: Mitarbeiter,
+    ''' Öffnet die Auswertung Pendenzenliste mit der Auswahl der aktuellen Seite: Mitarbeiter,
     ''' Projekt bzw. Abteilung.
     ''' </summary>
     Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrint1.Click, btnPrint2.Click, btnPrint3.Click

@@ -173,7 +173,7 @@ Public Class AuswertungenStammdatenTests
         Assert.Equal(2, CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte r JOIN mMitarbeiter m ON m.MitarbeiterId = r.MitarbeiterId WHERE m.Kurzzeichen = @p0 AND r.Visum1 = 1", k)))
     End Sub
 
-    ' A-17 (issue 10): closing the form keeps the chosen list, the next opening restores it, Abbrechen closes.
+    ' A-17: closing the form keeps the chosen list, the next opening restores it, Abbrechen closes.
     <Fact>
     Public Sub RapporteMitarbeiterKeepsTheChosenListForTheNextOpening()
         Using boxes As New MessageBoxes
@@ -219,7 +219,7 @@ Public Class AuswertungenStammdatenTests
         End Using
     End Sub
 
-    ' A-04 (and issue 6): the document search finds a word in a .docx (through the Word stand-in) and in a text file below the chosen folder.
+    ' A-04: the document search finds a word in a .docx (through the Word stand-in) and in a text file below the chosen folder.
     <Fact>
     Public Sub DokumenteSearchFindsTheWordInTheFiles()
         Dim root = Path.Combine(session.DataFolder, "Dok-" & Guid.NewGuid().ToString("N").Substring(0, 6)) & Path.DirectorySeparatorChar

@@ -224,7 +224,7 @@ Public Class AuswertungenTests
         End Using
     End Sub
 
-    ' A-27: services of an invoice (issue 9's form); an invoice number must be chosen.
+    ' A-27: services of an invoice; an invoice number must be chosen.
     <Fact>
     Public Sub A27_DetailZuFakturen()
         P7Seed()
@@ -298,7 +298,7 @@ Public Class AuswertungenTests
         End Using
     End Sub
 
-    ' A-31: work statistics of the whole firm (issue 9's form).
+    ' A-31: work statistics of the whole firm.
     <Fact>
     Public Sub A31_ArbeitsstatistikGesamt()
         P7Seed()

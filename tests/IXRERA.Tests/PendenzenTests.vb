@@ -1,6 +1,6 @@
 Imports Infragistics.Win.UltraWinGrid
 
-' Issue 10: the Pendenzenliste's tab "Projekt" (R-07), its Heute buttons, the print of the tabs (A-23) and the
+' The Pendenzenliste's tab "Projekt" (R-07), its Heute buttons, the print of the tabs (A-23) and the
 ' Rapporte window's Heute and time buttons (R-01), run through the forms as the menus and buttons open them.
 <Collection("Program")>
 Public Class PendenzenTests

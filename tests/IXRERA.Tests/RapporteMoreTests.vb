@@ -146,7 +146,7 @@ Public Class RapporteMoreTests
         End Using
     End Sub
 
-    ' R-01 Textkonserven (frmTextKonsWahl, issue 9): the window lists the templates of the chosen service, refuses OK
+    ' R-01 Textkonserven (frmTextKonsWahl): the window lists the templates of the chosen service, refuses OK
     ' without a row and puts the chosen template, with <Jahr> replaced, into the comment; Abbrechen then saves nothing.
     <Fact>
     Public Sub R01_TextSnippetIntoCommentThenCancel()

@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-''' <summary>Jobs of issue 12 beyond StartTests: the main window's resize (M-04) and its refusal of the Pendenzenliste (M-07), Firma bearbeiten's tabs (D-01),
+''' <summary>Jobs beyond StartTests: the main window's resize (M-04) and its refusal of the Pendenzenliste (M-07), Firma bearbeiten's tabs (D-01),
 ''' Onlinehilfe (H-02), the toolbar's Update, the login's SIEMI2016 server keys and frmFirmaOeffnen's height under Mono.</summary>
 <Collection("Program")>
 Public Class StartMoreTests

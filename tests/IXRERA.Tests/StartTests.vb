@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-''' <summary>Jobs of issue 12: login screen (S), main window (M), Datei (D) and Hilfe (H), run as a user runs them.</summary>
+''' <summary>Jobs of the login screen (S), main window (M), Datei (D) and Hilfe (H), run as a user runs them.</summary>
 <Collection("Program")>
 Public Class StartTests
     Private ReadOnly session As ProgramSession

@@ -208,11 +208,11 @@ Partial Module ModuleTools
         Dim i As Integer
         Dim blnKeyExist As Boolean
 
-        On Error GoTo err_Renamed
+        On Error GoTo Fehler
         blnKeyExist = False
 
 
-        ' Any registry error, including a missing key, jumps to err_Renamed and yields False.
+        ' Any registry error, including a missing key, jumps to Fehler and yields False.
         k = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software")
         key = k.GetSubKeyNames()
 
@@ -293,7 +293,7 @@ Partial Module ModuleTools
 
         Exit Function
 
-err_Renamed:
+Fehler:
 
         k = Nothing
         funcRegistry = False

@@ -10,13 +10,13 @@ Partial Public Class frmRapportePendenzenListe
     Inherits System.Windows.Forms.Form
 
     Private Sub FormatDataGridPendenzenListeAbt()
-        Dim temp_Renamed As Boolean
+        Dim bolc As Boolean
         Dim datGrenze As Date
         Dim bolErledigt As Boolean
 
         ' The caller's bolChange value is kept here and restored at the end, so bolChange reads
         ' False for the whole time the grid is being formatted.
-        temp_Renamed = bolChange
+        bolc = bolChange
 
         bolChange = False
 
@@ -288,7 +288,7 @@ Partial Public Class frmRapportePendenzenListe
 
         End With
 
-        bolChange = temp_Renamed
+        bolChange = bolc
 
     End Sub
     ''' <summary>

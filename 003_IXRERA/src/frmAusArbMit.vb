@@ -316,14 +316,14 @@ done:
 
         Catch ex As Exception
 
-            MsgBox("Fehler beim Einlesen der Mitarbeiter: " & ex.Message, 16, "NORRATIA Fehlermeldung!")
+            MsgBox("Fehler beim Einlesen der Mitarbeiter: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
             Exit Sub
 
         End Try
 
         ' An empty list would leave "in ()" in the SQL, which SQL Server rejects.
         If strMitIds.Trim.Length = 0 Then
-            MsgBox("Keine Mitarbeiter zu diesen Kriterien vorhanden!", 16, "NORRATIA Fehlermeldung!")
+            MsgBox("Keine Mitarbeiter zu diesen Kriterien vorhanden!", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
             Exit Sub
         End If
 

@@ -108,7 +108,7 @@ Partial Public Class frmOutlookSync
         Try
             olsRecipients = olsMailItem.Recipients
         Catch ex As Exception
-            MsgBox("Fehler beim Lesen der Verteiliste!", 16, "SIEMI")
+            MsgBox("Fehler beim Lesen der Verteiliste!", MsgBoxStyle.Critical, "SIEMI")
         End Try
 
         If rbVerteilerliste.Checked = True Then
@@ -193,7 +193,7 @@ Partial Public Class frmOutlookSync
 
         Catch
 
-            MsgBox("Fehler beim Einlesen der Adressen", 16, "SIEMI Fehlermeldung!")
+            MsgBox("Fehler beim Einlesen der Adressen", MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
             Exit Sub
 
         End Try
@@ -238,7 +238,7 @@ Partial Public Class frmOutlookSync
 
             ' An empty group result stops the method before any contact is written.
             If adressdaten_gefunden.Trim.Length <= 0 Then
-                MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", 16, "SIEMI Hinweis!")
+                MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "SIEMI Hinweis!")
                 Exit Sub
             End If
         Else

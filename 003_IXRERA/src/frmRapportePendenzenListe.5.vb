@@ -390,7 +390,7 @@ Partial Public Class frmRapportePendenzenListe
             SQL_Update.ExecuteNonQuery()
             SQL_Update.Dispose()
         Catch myException As Exception
-            MsgBox("Fehler beim Speichern der Pendenzenliste: " & myException.Message, 16, "SIEMI")
+            MsgBox("Fehler beim Speichern der Pendenzenliste: " & myException.Message, MsgBoxStyle.Critical, "SIEMI")
             bolErfolg = False
             ' Exit Function leaves before UpdateGelesen is assigned, so the result is the default
             ' False.

@@ -85,7 +85,7 @@ Partial Public Class frmMitarbeiter
         If Not IsDate(umeDatumVisum1.Value) Then
             umeDatumVisum1.Value = Nothing
         End If
-        intLastField = CType(sender, Object).tabindex
+        intLastField = sender.tabindex
     End Sub
 
     Private Sub umeDatumVisum1_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles umeDatumVisum1.KeyUp

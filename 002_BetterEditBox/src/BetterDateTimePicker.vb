@@ -82,15 +82,14 @@ Public Class BetterDateTimePicker
     End Property
     Property Value() As Object
         Get
-            ' Returns a string in the order chosen by DateFormat, or DBNull when empty; cases 0 to
-            ' 2 follow the enum order DMY, MDY, YMD.
+            ' Returns a string in the order chosen by DateFormat, or DBNull when empty.
             If Not IsDBNull(strValue) Then
                 Select Case innerDateFormat
-                    Case 0
+                    Case DateFormatTypes.DMY
                         Value = Format(strValue, "dd/MM/yyyy")
-                    Case 1
+                    Case DateFormatTypes.MDY
                         Value = Format(strValue, "MM/dd/yyyy")
-                    Case 2
+                    Case DateFormatTypes.YMD
                         Value = Format(strValue, "yyyy/MM/dd")
                 End Select
             Else
@@ -150,18 +149,18 @@ Public Class BetterDateTimePicker
     Private Sub BetterDateTimePicker_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Must apply the same mask and format as the DateFormat setter.
         Select Case Me.innerDateFormat
-            Case 0
+            Case DateFormatTypes.DMY
 
                 Me.txtDate.Mask = "##s##s####"
                 Me.dtpDate.CustomFormat = "dd/MM/yyyy"
 
 
-            Case 1
+            Case DateFormatTypes.MDY
 
                 Me.txtDate.Mask = "##s##s####"
                 Me.dtpDate.CustomFormat = "MM/dd/yyyy"
 
-            Case 2
+            Case DateFormatTypes.YMD
 
                 Me.txtDate.Mask = "####s##s##"
                 Me.dtpDate.CustomFormat = "yyyy/MM/dd"

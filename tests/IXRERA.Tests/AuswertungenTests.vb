@@ -62,7 +62,7 @@ Public Class AuswertungenTests
     ' Chooses an entry of a criteria combo as the user does (by its text).
     Private Shared Sub Pick(c As Infragistics.Win.UltraWinEditors.UltraComboEditor, startsWith As String)
         For i = 0 To c.Items.Count - 1
-            If Convert.ToString(c.Items(i).DisplayText).Trim().StartsWith(startsWith) Then
+            If c.Items(i).DisplayText.Trim().StartsWith(startsWith) Then
                 c.SelectedIndex = i
                 Return
             End If

@@ -3,15 +3,15 @@
 <Collection("Program")>
 Public Class RapporteMoreTests
     Private ReadOnly session As ProgramSession
-    Private Shared q1Seeded As Boolean
+    Private Shared seeded As Boolean
 
     Public Sub New(s As ProgramSession)
         session = s
-        If Not q1Seeded Then Q1Seed() : q1Seeded = True
+        If Not seeded Then Seed() : seeded = True
     End Sub
 
     ' Two employees (Q1A, Q1B), two projects (Q1-Alpha, Q1-Beta), two hour services (195001, 195002) and a task type.
-    Private Sub Q1Seed()
+    Private Sub Seed()
         gPendenzenverwaltung = True
         session.GrantMenus("mnuRapporte", "mnuRapporteBearbeiten", "mnuRapportePendenzenliste")
         session.NewEmployee("Q1A") : session.NewEmployee("Q1B")
@@ -20,7 +20,7 @@ Public Class RapporteMoreTests
         session.Scalar("INSERT INTO mPendenzArten (Art, Status, Wiederholung, Jahr, UpdatedBy, UpdatedDate) VALUES ('Q1 Frist', '0', 0, 0, 1, @p0)", #1/1/2018#)
     End Sub
 
-    Private Shared Function Q1Grid(panel As Control) As Infragistics.Win.UltraWinGrid.UltraGrid
+    Private Shared Function FirstGrid(panel As Control) As Infragistics.Win.UltraWinGrid.UltraGrid
         Return panel.Controls.OfType(Of Infragistics.Win.UltraWinGrid.UltraGrid)().First()
     End Function
 
@@ -40,10 +40,10 @@ Public Class RapporteMoreTests
                         ProgramSession.TypeInto(s.txtKommentar, "Q1 Such", s.btnSuchen)
                         ProgramSession.Click(s.btnSuchen)
                         Assert.Equal("2 Einträge gefunden", s.StatusBarPanel2.Text)
-                        ProgramSession.SelectRow(Q1Grid(s.PanelSuche), "Q1 Such fakturiert")
+                        ProgramSession.SelectRow(FirstGrid(s.PanelSuche), "Q1 Such fakturiert")
                         ProgramSession.Click(s.btnChange)
                         Assert.StartsWith("Nur offene Leistungen können mutiert werden", boxes.Texts.Last())
-                        ProgramSession.SelectRow(Q1Grid(s.PanelSuche), "Q1 Such offen")
+                        ProgramSession.SelectRow(FirstGrid(s.PanelSuche), "Q1 Such offen")
                         Using New ModalDialog(Of frmRapporteBearbeiten)(
                             Sub(b)
                                 ProgramSession.TypeInto(b.uneAnzahl, 4.5, b.txtKommentar)
@@ -55,7 +55,7 @@ Public Class RapporteMoreTests
                             End Sub)
                             ProgramSession.Click(s.btnChange)
                         End Using
-                        ProgramSession.SelectRow(Q1Grid(s.PanelSuche), "Q1 Such offen")
+                        ProgramSession.SelectRow(FirstGrid(s.PanelSuche), "Q1 Such offen")
                         ProgramSession.Click(s.btnWahl)
                     End Sub)
                     ProgramSession.Click(f.btnSuchen)
@@ -221,7 +221,7 @@ Public Class RapporteMoreTests
         End Using
     End Sub
 
-    Private Shared ReadOnly Q1UserTemp As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Branevo AG", "IXRERA", "Temp")
+    Private Shared ReadOnly UserTemp As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Branevo AG", "IXRERA", "Temp")
 
     ' R-07 Anhang: "Anhang anzeigen" without an attachment says so; "Anhang einlesen" stores the chosen PDF under its
     ' name and opens it; "Anhang anzeigen" opens it from the user's Temp folder; a PDF appended to it (not replacing
@@ -242,12 +242,12 @@ Public Class RapporteMoreTests
                 Assert.Equal({pdf}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu)))
                 Assert.Equal(Path.GetFileName(pdf), AnhangDatenLesen(id, "P").Split(";"c)(0))
                 Dim opened = ShellOpened(Sub() ProgramSession.Click(f.btnAnhang))
-                Assert.Equal({Path.Combine(Q1UserTemp, Path.GetFileName(pdf))}, opened)
+                Assert.Equal({Path.Combine(UserTemp, Path.GetFileName(pdf))}, opened)
                 Assert.Equal(File.ReadAllBytes(pdf), File.ReadAllBytes(opened(0)))
                 FileDialogs.Answer(ProgramSession.Pdf(Path.Combine(Path.GetTempPath(), "q1-anhang2-" & id & ".pdf"), 2))
-                Assert.Equal({Path.Combine(Q1UserTemp, "Pendenz_" & id & ".pdf")}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu)))
+                Assert.Equal({Path.Combine(UserTemp, "Pendenz_" & id & ".pdf")}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu)))
                 Assert.Equal("Pendenz_" & id & ".pdf", AnhangDatenLesen(id, "P").Split(";"c)(0))
-                Using merged = PdfSharp.Pdf.IO.PdfReader.Open(Path.Combine(Q1UserTemp, "Pendenz_" & id & ".pdf"), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+                Using merged = PdfSharp.Pdf.IO.PdfReader.Open(Path.Combine(UserTemp, "Pendenz_" & id & ".pdf"), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
                     Assert.Equal(3, merged.PageCount)
                 End Using
             Finally
@@ -270,7 +270,7 @@ Public Class RapporteMoreTests
                 ProgramSession.SelectRow(ProgramSession.FormField(Of Infragistics.Win.UltraWinGrid.UltraGrid)(f, "DataGridRapport"), "Q1 Beleg")
                 FileDialogs.Answer(pdf)
                 Assert.Equal({pdf}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu)))
-                Assert.Equal({Path.Combine(Q1UserTemp, Path.GetFileName(pdf))}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhang)))
+                Assert.Equal({Path.Combine(UserTemp, Path.GetFileName(pdf))}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhang)))
                 Assert.Empty(boxes.Texts)
             Finally
                 f.Close()

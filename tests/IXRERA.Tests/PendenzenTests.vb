@@ -5,16 +5,16 @@ Imports Infragistics.Win.UltraWinGrid
 <Collection("Program")>
 Public Class PendenzenTests
     Private ReadOnly session As ProgramSession
-    Private Shared r5Seeded As Boolean
+    Private Shared seeded As Boolean
 
     Public Sub New(s As ProgramSession)
         session = s
-        If Not r5Seeded Then R5Seed() : r5Seeded = True
+        If Not seeded Then Seed() : seeded = True
     End Sub
 
     ' One employee (R5A), three projects (R5-Alpha, R5-Beta, R5-Gamma), an hour service (195501), a task type without
     ' and one with a repetition in years.
-    Private Sub R5Seed()
+    Private Sub Seed()
         gPendenzenverwaltung = True
         session.GrantMenus("mnuRapporte", "mnuRapporteBearbeiten", "mnuRapportePendenzenliste")
         session.NewEmployee("R5A")
@@ -24,23 +24,23 @@ Public Class PendenzenTests
         session.Scalar("INSERT INTO mPendenzArten (Art, Status, Wiederholung, Jahr, WiederholungAddJahre, UpdatedBy, UpdatedDate) VALUES ('R5 Jährlich', '0', 1, 1, 1, 1, @p0)", #1/1/2018#)
     End Sub
 
-    Private Function R5Count(where As String, ParamArray args As Object()) As Integer
+    Private Function TaskCount(where As String, ParamArray args As Object()) As Integer
         Return CInt(session.Scalar("SELECT COUNT(*) FROM mPendenzenListe WHERE " & where, args))
     End Function
 
     ' Opens the Pendenzenliste from its menu and clicks its tab "Projekt" as the user does.
-    Private Function R5OpenProjektTab() As frmRapportePendenzenListe
+    Private Function OpenProjektTab() As frmRapportePendenzenListe
         Dim f = session.MenuChild(Of frmRapportePendenzenListe)(session.Main.mnuRapportePendenzenliste)
         ProgramSession.ClickTab(f.TabControl1, 1)
         Return f
     End Function
 
     ' The tab's grid, which the form keeps in a private field.
-    Private Shared Function R5ProGrid(f As frmRapportePendenzenListe) As UltraGrid
+    Private Shared Function ProjektGrid(f As frmRapportePendenzenListe) As UltraGrid
         Return ProgramSession.FormField(Of UltraGrid)(f, "DataGridPendenzenPro")
     End Function
 
-    Private Shared Function R5Comments(grid As UltraGrid) As List(Of String)
+    Private Shared Function Comments(grid As UltraGrid) As List(Of String)
         Return Enumerable.Range(0, grid.Rows.Count).Select(Function(i) Convert.ToString(grid.DisplayLayout.Rows(i).Cells(7).Value)).ToList()
     End Function
 
@@ -53,31 +53,31 @@ Public Class PendenzenTests
         session.NewTask("R5A", "R5-Beta", "R5 Frist", "R5 Beta Offerte", #6/30/2022#)
         Using boxes As New MessageBoxes
             gProjektNrAktiv = True ' shows the project number combo
-            Dim f = R5OpenProjektTab()
+            Dim f = OpenProjektTab()
             Try
-                Dim grid = R5ProGrid(f)
-                Assert.Contains("R5 Beta Offerte", R5Comments(grid))
+                Dim grid = ProjektGrid(f)
+                Assert.Contains("R5 Beta Offerte", Comments(grid))
                 ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Alpha")
                 Assert.Equal("95501", f.cmbProjektNummerSuche.Text)
-                Assert.Equal({"R5 Alpha Vertrag"}, R5Comments(grid))
+                Assert.Equal({"R5 Alpha Vertrag"}, Comments(grid))
                 ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-GIBTS-NICHT", f.cmbWelchePendenzen2)
                 Assert.Equal({"ALLE", "ALLE"}, {f.cmbProjektCodeSuche.Text, f.cmbProjektNummerSuche.Text})
-                Assert.Contains("R5 Beta Offerte", R5Comments(grid))
+                Assert.Contains("R5 Beta Offerte", Comments(grid))
                 ProgramSession.TypeInto(f.cmbProjektNummerSuche, "95502")
                 Assert.Equal("R5-Beta", f.cmbProjektCodeSuche.Text)
-                Assert.Equal({"R5 Beta Offerte"}, R5Comments(grid))
+                Assert.Equal({"R5 Beta Offerte"}, Comments(grid))
                 ProgramSession.TypeInto(f.cmbProjektNummerSuche, "99999", f.cmbWelchePendenzen2)
                 Assert.Equal({"ALLE", "ALLE"}, {f.cmbProjektCodeSuche.Text, f.cmbProjektNummerSuche.Text})
-                Assert.Contains("R5 Alpha Vertrag", R5Comments(grid))
+                Assert.Contains("R5 Alpha Vertrag", Comments(grid))
                 ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Beta")
                 ProgramSession.SelectRow(grid, "R5 Beta Offerte")
                 ProgramSession.Click(f.btnCopy2)
-                Assert.Equal(2, R5Count("Kommentar = 'R5 Beta Offerte' AND Status = '0'"))
+                Assert.Equal(2, TaskCount("Kommentar = 'R5 Beta Offerte' AND Status = '0'"))
                 Assert.Equal(2, grid.Rows.Count)
                 ProgramSession.SelectRow(grid, "R5 Beta Offerte")
                 ProgramSession.Click(f.btnDelete2)
                 Assert.StartsWith("Wollen Sie die Pendenz mit der ID/PendenzArt", boxes.Texts.Last())
-                Assert.Equal(1, R5Count("Kommentar = 'R5 Beta Offerte' AND Status = '1'"))
+                Assert.Equal(1, TaskCount("Kommentar = 'R5 Beta Offerte' AND Status = '1'"))
                 ProgramSession.Click(f.btnQuit2)
                 Assert.True(f.IsDisposed)
             Finally
@@ -94,9 +94,9 @@ Public Class PendenzenTests
     Public Sub R07_ProjektTabTodayAndDoneRepeatsYearly()
         session.NewTask("R5A", "R5-Alpha", "R5 Jährlich", "R5 Jahresabschluss", #3/31/2022#)
         Using boxes As New MessageBoxes
-            Dim f = R5OpenProjektTab()
+            Dim f = OpenProjektTab()
             Try
-                Dim grid = R5ProGrid(f)
+                Dim grid = ProjektGrid(f)
                 ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Alpha")
                 ProgramSession.SelectRow(grid, "R5 Jahresabschluss")
                 ProgramSession.Click(f.btnEingang)
@@ -110,7 +110,7 @@ Public Class PendenzenTests
                 Assert.Empty(boxes.Texts)
                 Assert.Equal(Date.Today, CDate(session.Scalar("SELECT DatumErledigt FROM mPendenzenListe WHERE Kommentar = 'R5 Jahresabschluss' AND DatumFrist = @p0", #3/31/2022#)))
                 Assert.Equal(2023, CInt(session.Scalar("SELECT Jahr FROM mPendenzenListe WHERE Kommentar = 'R5 Jahresabschluss' AND DatumErledigt IS NULL AND DatumEingang IS NULL AND DatumFrist = @p0", #3/31/2023#)))
-                Assert.Equal(2, R5Comments(grid).Where(Function(k) k = "R5 Jahresabschluss").Count())
+                Assert.Equal(2, Comments(grid).Where(Function(k) k = "R5 Jahresabschluss").Count())
             Finally
                 f.Close()
             End Try
@@ -123,9 +123,9 @@ Public Class PendenzenTests
     Public Sub R07_ProjektTabNewTaskSavedUnlocksTab()
         session.NewTask("R5A", "R5-Gamma", "R5 Frist", "R5 Vorlage Neu", #8/31/2022#)
         Using boxes As New MessageBoxes
-            Dim f = R5OpenProjektTab()
+            Dim f = OpenProjektTab()
             Try
-                Dim grid = R5ProGrid(f)
+                Dim grid = ProjektGrid(f)
                 ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Gamma")
                 ProgramSession.SelectRow(grid, "R5 Vorlage Neu")
                 ProgramSession.Click(f.btnNeuSave)
@@ -136,7 +136,7 @@ Public Class PendenzenTests
                 ProgramSession.TypeInto(f.txtKommentar, "R5 Neu auf Projekt")
                 ProgramSession.Click(f.btnNeuSave)
                 Assert.Empty(boxes.Texts)
-                Assert.Contains("R5 Neu auf Projekt", R5Comments(grid))
+                Assert.Contains("R5 Neu auf Projekt", Comments(grid))
                 Assert.All(New Control() {grid, f.cmbProjektCodeSuche, f.cmbProjektNummerSuche, f.cmbWelchePendenzen2, f.btnCopy2, f.btnDelete2, f.btnPrint2, f.btnQuit2},
                            Sub(c) Assert.True(c.Enabled, c.Name))
             Finally
@@ -149,13 +149,13 @@ Public Class PendenzenTests
     <Fact>
     Public Sub R07_ProjektTabRefusesWithoutTask()
         Using boxes As New MessageBoxes
-            Dim f = R5OpenProjektTab()
+            Dim f = OpenProjektTab()
             Try
                 ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Beta")
                 session.Scalar("UPDATE mPendenzenListe SET Status = '1' WHERE ProjekteId = (SELECT ProjekteId FROM mProjekte WHERE ProjekteCode = 'R5-Beta')")
                 ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Alpha")
                 ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Beta")
-                Assert.Equal(0, R5ProGrid(f).Rows.Count)
+                Assert.Equal(0, ProjektGrid(f).Rows.Count)
                 Dim before = CInt(session.Scalar("SELECT COUNT(*) FROM mPendenzenListe"))
                 ProgramSession.Click(f.btnCopy2)
                 ProgramSession.Click(f.btnDelete2)
@@ -174,7 +174,7 @@ Public Class PendenzenTests
         session.NewTask("R5A", "R5-Alpha", "R5 Frist", "R5 Druck Alpha", #8/31/2022#)
         session.NewTask("R5A", "R5-Beta", "R5 Frist", "R5 Druck Beta", #8/31/2022#)
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = R5OpenProjektTab()
+            Dim f = OpenProjektTab()
             Try
                 ProgramSession.TypeInto(f.cmbProjektCodeSuche, "R5-Alpha")
                 ProgramSession.Click(f.btnPrint2)
@@ -275,15 +275,15 @@ Public Class PendenzenTests
                 Assert.Equal({"Pendenz-Art", "Beschreibung", "Frist"}, {cols(3).Header.Caption, cols(7).Header.Caption, cols(10).Header.Caption})
                 Assert.True(cols(6).Hidden) ' the chosen employee's code
                 Dim rows = grid.DisplayLayout.Rows
-                Assert.Equal(Color.LightCoral, rows(R5Comments(grid).IndexOf("R5 Überfällig")).Appearance.BackColor)
-                Assert.NotEqual(Color.LightCoral, rows(R5Comments(grid).IndexOf("R5 Erledigt alt")).Appearance.BackColor)
+                Assert.Equal(Color.LightCoral, rows(Comments(grid).IndexOf("R5 Überfällig")).Appearance.BackColor)
+                Assert.NotEqual(Color.LightCoral, rows(Comments(grid).IndexOf("R5 Erledigt alt")).Appearance.BackColor)
                 Assert.True(cols(4).Hidden)
                 f.cmJahr.PerformClick() : Application.DoEvents()
                 Assert.False(grid.DisplayLayout.Bands(0).Columns(4).Hidden)
                 ProgramSession.ClickTab(f.TabControl1, 1)
-                Assert.False(R5ProGrid(f).DisplayLayout.Bands(0).Columns(4).Hidden)
+                Assert.False(ProjektGrid(f).DisplayLayout.Bands(0).Columns(4).Hidden)
                 f.cmJahr.PerformClick() : Application.DoEvents()
-                Assert.True(R5ProGrid(f).DisplayLayout.Bands(0).Columns(4).Hidden)
+                Assert.True(ProjektGrid(f).DisplayLayout.Bands(0).Columns(4).Hidden)
                 Assert.Empty(boxes.Texts)
             Finally
                 If f.cmJahr.Checked Then f.cmJahr.PerformClick() : Application.DoEvents()

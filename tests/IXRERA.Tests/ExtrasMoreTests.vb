@@ -3,19 +3,19 @@
 <Collection("Program")>
 Public Class ExtrasMoreTests
     Private ReadOnly session As ProgramSession
-    Private Shared ReadOnly Q4Folder As String = Path.Combine(Path.GetTempPath(), "ixrera-q4-" & Guid.NewGuid().ToString("N"))
-    Private Shared q4Seeded As Boolean
+    Private Shared ReadOnly WorkFolder As String = Path.Combine(Path.GetTempPath(), "ixrera-q4-" & Guid.NewGuid().ToString("N"))
+    Private Shared seeded As Boolean
 
     Public Sub New(s As ProgramSession)
         session = s
-        Directory.CreateDirectory(Q4Folder)
-        Environment.SetEnvironmentVariable("IXRERA_OUTLOOK_STORE", Path.Combine(Q4Folder, "outlook"))
-        If Not q4Seeded Then Q4Seed() : q4Seeded = True
+        Directory.CreateDirectory(WorkFolder)
+        Environment.SetEnvironmentVariable("IXRERA_OUTLOOK_STORE", Path.Combine(WorkFolder, "outlook"))
+        If Not seeded Then Seed() : seeded = True
     End Sub
 
     ' Two addresses (one with an e-mail), an employee Q4M, a project Q4-Projekt and an hour service 194401 with two
     ' task entries (FakturenArt 8) of the employee.
-    Private Sub Q4Seed()
+    Private Sub Seed()
         For Each a In {"Q4VL1", "Q4VL2"}
             session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, SpracheId, Gesperrt, EMail1, UpdatedBy, UpdatedDate) VALUES (1, @p0, 'Jürg', @p0, 1, '0', @p1, 1, @p2)", a, If(a = "Q4VL1", "juerg@q4.ch", Nothing), #1/1/2018#)
         Next
@@ -31,16 +31,16 @@ Public Class ExtrasMoreTests
     End Sub
 
     ''' <summary>Items of one folder of the Outlook stand-in's store, as their saved XML.</summary>
-    Private Shared Function Q4StoreItems(folder As String) As List(Of XElement)
-        Dim dir = Path.Combine(Q4Folder, "outlook", folder)
+    Private Shared Function StoreItems(folder As String) As List(Of XElement)
+        Dim dir = Path.Combine(WorkFolder, "outlook", folder)
         If Not Directory.Exists(dir) Then Return New List(Of XElement)
         Return Directory.GetFiles(dir, "*.xml").Select(Function(f) XElement.Load(f)).ToList()
     End Function
 
     ''' <summary>Opens the Outlook form as its menu does, with the firm's documents folder (the logs' place) set to ours.</summary>
-    Private Function Q4OutlookForm() As frmOutlookSync
+    Private Function OutlookForm() As frmOutlookSync
         Dim before = session.Scalar("SELECT PfadDokumente FROM mFirma2012 WHERE FirmaId=1")
-        session.Scalar("UPDATE mFirma2012 SET PfadDokumente=@p0 WHERE FirmaId=1", Q4Folder)
+        session.Scalar("UPDATE mFirma2012 SET PfadDokumente=@p0 WHERE FirmaId=1", WorkFolder)
         Try
             Return session.MenuChild(Of frmOutlookSync)(session.Main.mnuExtOutSync)
         Finally
@@ -51,14 +51,14 @@ Public Class ExtrasMoreTests
     <Fact>
     Public Sub OutlookExportWritesADistributionListOfTheAddressesWithEMail()
         Using boxes As New MessageBoxes, input As New InputBoxAnswer("Q4 Verteiler")
-            Dim f = Q4OutlookForm()
+            Dim f = OutlookForm()
             f.rbExport.Checked = True : f.rbVerteilerliste.Checked = True
             f.cmbVonAdr.Text = "Q4VL1" : f.cmbBisAdr.Text = "Q4VL2"
             boxes.Answer = DialogResult.OK
             ProgramSession.Click(f.btnOK)
             f.Close()
             Assert.Equal(1, input.Asked)
-            Dim list = Q4StoreItems("Contacts").Single(Function(x) x.Element("DLName")?.Value = "Q4 Verteiler")
+            Dim list = StoreItems("Contacts").Single(Function(x) x.Element("DLName")?.Value = "Q4 Verteiler")
             Assert.Equal("juerg@q4.ch", list.Element("Members").Value)
             Dim log = IO.File.ReadAllLines(Path.Combine(Path.GetTempPath(), "Outlook_Adressen_Export.txt"), Text.Encoding.Default)
             Assert.Contains(log, Function(l) l.StartsWith("Q4VL1") AndAlso l.EndsWith("wurde in die Verteilerliste eingefügt"))
@@ -69,25 +69,25 @@ Public Class ExtrasMoreTests
     <Fact>
     Public Sub OutlookExportWritesTheTaskEntriesAsTasksAndAppointments()
         Using boxes As New MessageBoxes
-            Dim f = Q4OutlookForm()
+            Dim f = OutlookForm()
             f.rbExport.Checked = True : f.rbAufgaben.Checked = True
             f.cmbVonMit.Text = "Q4M" : f.cmbBisMit.Text = "Q4M"
             f.cmbVonPro.Text = "Q4-Projekt" : f.cmbBisPro.Text = "Q4-Projekt"
             f.dtpVonDat.Value = #6/1/2031# : f.dtpBisDat.Value = #6/30/2031#
             f.cbErinnerung.Checked = True : f.cmbErinnerungsZeit.Text = "08:00"
             boxes.Answer = DialogResult.OK
-            Assert.Equal({Path.Combine(Q4Folder, "Outlook_Aufgaben_Export.txt")}, ShellOpened(Sub() ProgramSession.Click(f.btnOK)))
+            Assert.Equal({Path.Combine(WorkFolder, "Outlook_Aufgaben_Export.txt")}, ShellOpened(Sub() ProgramSession.Click(f.btnOK)))
             f.rbTermine.Checked = True
-            Assert.Equal({Path.Combine(Q4Folder, "Outlook_Termine_Export.txt")}, ShellOpened(Sub() ProgramSession.Click(f.btnOK)))
+            Assert.Equal({Path.Combine(WorkFolder, "Outlook_Termine_Export.txt")}, ShellOpened(Sub() ProgramSession.Click(f.btnOK)))
             f.Close()
             Assert.Empty(boxes.Texts.Where(Function(t) t.StartsWith("Fehler")))
-            Dim tasks = Q4StoreItems("Tasks").Where(Function(x) x.Element("Subject").Value = "194401 - Q4 Prüfung").OrderBy(Function(x) x.Element("StartDate").Value).ToList()
+            Dim tasks = StoreItems("Tasks").Where(Function(x) x.Element("Subject").Value = "194401 - Q4 Prüfung").OrderBy(Function(x) x.Element("StartDate").Value).ToList()
             Assert.Equal(2, tasks.Count)
             Assert.Equal(#6/10/2031#, Date.Parse(tasks(0).Element("StartDate").Value))
             Assert.Equal(#6/10/2031 8:00:00 AM#, Date.Parse(tasks(0).Element("ReminderTime").Value))
             Assert.Contains("Projekt: Q4-Projekt (94401)", tasks(0).Element("Body").Value)
             Assert.Contains("Gespräch mit Müller 10", tasks(0).Element("Body").Value)
-            Dim dates = Q4StoreItems("Calendar").Where(Function(x) x.Element("Subject").Value = "Projekt: Q4-Projekt (94401) - 194401-Q4 Prüfung").OrderBy(Function(x) x.Element("Start").Value).ToList()
+            Dim dates = StoreItems("Calendar").Where(Function(x) x.Element("Subject").Value = "Projekt: Q4-Projekt (94401) - 194401-Q4 Prüfung").OrderBy(Function(x) x.Element("Start").Value).ToList()
             Assert.Equal(2, dates.Count)
             Assert.Equal(#6/12/2031 9:30:00 AM#, Date.Parse(dates(1).Element("Start").Value))
             Assert.Equal("90", dates(1).Element("Duration").Value)
@@ -97,10 +97,10 @@ Public Class ExtrasMoreTests
 
     <Fact>
     Public Sub OutlookExportRefusesRangesWithoutEmployeesAddressesOrEntries()
-        Dim tasks = Q4StoreItems("Tasks").Count + Q4StoreItems("Calendar").Count
+        Dim tasks = StoreItems("Tasks").Count + StoreItems("Calendar").Count
         Using boxes As New MessageBoxes, input As New InputBoxAnswer("Q4 Leer")
             boxes.Answer = DialogResult.OK
-            Dim f = Q4OutlookForm()
+            Dim f = OutlookForm()
             f.rbExport.Checked = True : f.rbAufgaben.Checked = True
             f.cmbVonMit.Text = "Q4X" : f.cmbBisMit.Text = "Q4Y"
             f.cmbVonPro.Text = "Q4-Projekt" : f.cmbBisPro.Text = "Q4-Projekt"
@@ -114,8 +114,8 @@ Public Class ExtrasMoreTests
             ProgramSession.Click(f.btnOK)
             f.Close()
             Assert.Equal({"Fehler beim Einlesen der Mitarbeiter", "Keine Daten zu den gewählten Kriterien gefunden!", "Fehler beim Einlesen der Adressen"}, boxes.Texts.Where(Function(t) Not t.StartsWith("Wollen Sie")))
-            Assert.Equal(tasks, Q4StoreItems("Tasks").Count + Q4StoreItems("Calendar").Count)
-            Assert.DoesNotContain(Q4StoreItems("Contacts"), Function(x) x.Element("DLName")?.Value = "Q4 Leer")
+            Assert.Equal(tasks, StoreItems("Tasks").Count + StoreItems("Calendar").Count)
+            Assert.DoesNotContain(StoreItems("Contacts"), Function(x) x.Element("DLName")?.Value = "Q4 Leer")
         End Using
     End Sub
 End Class

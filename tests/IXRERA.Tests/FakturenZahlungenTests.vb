@@ -19,7 +19,7 @@ Public Class FakturenZahlungenTests
         Dim pro = session.NewClientProject("R2-F02")
         Dim nr As Integer
         Using mb As New MessageBoxes
-            Dim f = R2Akonto("R2-F02", "800000")
+            Dim f = Akonto("R2-F02", "800000")
             nr = CInt(f.uneFakNr.Value)
             f.uneAnzahl.Value = 1000
             ProgramSession.Click(f.btnOK)
@@ -35,10 +35,10 @@ Public Class FakturenZahlungenTests
     <Fact>
     Public Sub F02_AkontofakturaReduzierterSatzUndPruefungen()
         Dim pro = session.NewClientProject("R2-F02B")
-        Dim vorhanden = R2AkontoFaktura("R2-F02B", 100)
+        Dim vorhanden = AkontoFaktura("R2-F02B", 100)
         Dim nr As Integer
         Using mb As New MessageBoxes
-            Dim f = R2Akonto("R2-F02B", "800100")
+            Dim f = Akonto("R2-F02B", "800100")
             f.uneAnzahl.Value = Nothing
             ProgramSession.Click(f.btnOK)
             f.uneAnzahl.Value = 200
@@ -64,18 +64,18 @@ Public Class FakturenZahlungenTests
     <Fact>
     Public Sub F05_V11DateiBuchtZahlungNachReferenz()
         Dim pro = session.NewClientProject("R2-F05V")
-        Dim nr = R2AkontoFaktura("R2-F05V", 1000)
-        Dim datei = R2V11({R2V11Zahlung(nr, pro, 500), R2V11Zahlung(99999998, pro, 20)})
+        Dim nr = AkontoFaktura("R2-F05V", 1000)
+        Dim datei = V11Datei({V11Zahlung(nr, pro, 500), V11Zahlung(99999998, pro, 20)})
         Using mb As New MessageBoxes
-            Dim f = R2Esr(datei, 0)
+            Dim f = EsrEinlesen(datei, 0)
             Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))
             session.CloseFakturen()
             Assert.Empty(mb.Texts)
-            Assert.Equal({Path.Combine(R2Ordner, "Temp", "logBesr.txt")}, geoeffnet)
+            Assert.Equal({Path.Combine(Ordner, "Temp", "logBesr.txt")}, geoeffnet)
         End Using
-        Assert.Equal(500.0, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3' AND ProjekteId = @p1 AND BankId = @p2", nr, pro, R2BankId)), 2)
+        Assert.Equal(500.0, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3' AND ProjekteId = @p1 AND BankId = @p2", nr, pro, BankId)), 2)
         Assert.Equal("Zahlung Konto", CStr(session.Scalar("SELECT FakturenText FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)).Trim())
-        Dim log = File.ReadAllText(Path.Combine(R2Ordner, "Temp", "logBesr.txt"), Text.Encoding.Default)
+        Dim log = File.ReadAllText(Path.Combine(Ordner, "Temp", "logBesr.txt"), Text.Encoding.Default)
         Assert.Contains("Protokoll ESR-Datei (V11)", log)
         Assert.Contains("Faktura-Nr. 99999998 nicht vorhanden!", log)
         Assert.Contains("1 Zahlungen nicht eingelesen!", log)
@@ -86,19 +86,19 @@ Public Class FakturenZahlungenTests
     <Fact>
     Public Sub F05_Camt054DateiBuchtZahlungNachReferenz()
         Dim pro = session.NewClientProject("R2-F05C")
-        Dim nr = R2AkontoFaktura("R2-F05C", 1000)
-        Dim datei = R2Camt(nr, pro, 400, "xml")
+        Dim nr = AkontoFaktura("R2-F05C", 1000)
+        Dim datei = CamtDatei(nr, pro, 400, "xml")
         Using mb As New MessageBoxes
-            Dim f = R2Esr(datei, 1)
+            Dim f = EsrEinlesen(datei, 1)
             Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))
             session.CloseFakturen()
             Assert.Empty(mb.Texts)
-            Assert.Equal({Path.Combine(R2Ordner, "Temp", "logESR.txt")}, geoeffnet)
+            Assert.Equal({Path.Combine(Ordner, "Temp", "logESR.txt")}, geoeffnet)
         End Using
         ' the payment's VAT share follows the invoice: 400 * 81 / 1081 = 29.97 -> 29.95
         Assert.Equal(400.0, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3' AND ProjekteId = @p1", nr, pro)), 2)
         Assert.Equal(29.95, CDbl(session.Scalar("SELECT MWSTB1 FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)), 2)
-        Dim log = File.ReadAllText(Path.Combine(R2Ordner, "Temp", "logESR.txt"), Text.Encoding.Default)
+        Dim log = File.ReadAllText(Path.Combine(Ordner, "Temp", "logESR.txt"), Text.Encoding.Default)
         Assert.Contains("Protokoll ESR-Datei (camt.054)", log)
         Assert.Contains("Transfer OK!", log)
         Assert.False(File.Exists(datei))
@@ -108,13 +108,13 @@ Public Class FakturenZahlungenTests
     <Fact>
     Public Sub F05_EsrVerweigertUndFragtBeiUeberzahlung()
         Dim pro = session.NewClientProject("R2-F05R")
-        Dim nr = R2AkontoFaktura("R2-F05R", 100)     ' 108.10 open
-        Dim v11 = R2V11({R2V11Zahlung(nr, pro, 50)})
-        Dim hoch = R2V11({R2V11Zahlung(nr, pro, 500)})
-        Dim kaputt = Path.Combine(R2Ordner, "camt-" & nr & ".xml")
+        Dim nr = AkontoFaktura("R2-F05R", 100)     ' 108.10 open
+        Dim v11 = V11Datei({V11Zahlung(nr, pro, 50)})
+        Dim hoch = V11Datei({V11Zahlung(nr, pro, 500)})
+        Dim kaputt = Path.Combine(Ordner, "camt-" & nr & ".xml")
         File.WriteAllText(kaputt, "<Document><BkToCstmrDbtCdtNtfctn>")
         Using mb As New MessageBoxes
-            Dim f = R2Esr("", 0)
+            Dim f = EsrEinlesen("", 0)
             Dim bank = f.cmbBanken.Text
             ProgramSession.Click(f.btnOK)
             f.txtFileName.Text = v11 & ".fehlt"
@@ -133,16 +133,16 @@ Public Class FakturenZahlungenTests
             Assert.Equal({"Datei für die gewählte Bank nicht gefunden : " & bank, "Zahlungsdatei nicht vorhanden! Bitte eine gültige Zahlungsdatei wählen.",
                           "Die camt.054 Datei muss die Endung XML haben!", "Die Zahlung ist höher als der offene Betrag der Faktura-Nr. " & nr & "!" & vbCr & "Soll die Zahlung trotzdem eingelesen werden?"}, mb.Texts.Take(4))
             Assert.StartsWith("Fehler beim Einlesen der Zahlungen", mb.Texts(4))
-            Assert.Equal({Path.Combine(R2Ordner, "Temp", "logESR.txt")}, geoeffnet)
+            Assert.Equal({Path.Combine(Ordner, "Temp", "logESR.txt")}, geoeffnet)
         End Using
         Assert.True(File.Exists(kaputt))
         Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)))
-        Assert.Contains("* 1 Zahlungen wurden nicht eingelesen!", File.ReadAllText(Path.Combine(R2Ordner, "Temp", "logBesr.txt"), Text.Encoding.Default))
+        Assert.Contains("* 1 Zahlungen wurden nicht eingelesen!", File.ReadAllText(Path.Combine(Ordner, "Temp", "logBesr.txt"), Text.Encoding.Default))
     End Sub
 
     ' ---- helpers ----------------------------------------------------------------------------
 
-    Private ReadOnly Property R2Ordner As String
+    Private ReadOnly Property Ordner As String
         Get
             Dim p = Path.Combine(session.DataFolder, "r2esr")
             Directory.CreateDirectory(p)
@@ -150,20 +150,20 @@ Public Class FakturenZahlungenTests
         End Get
     End Property
 
-    Private Const R2Esr1 As String = "00010012345"     ' the bank's ESR participant; columns 4-12 of a V11 record hold its chars 3-11
-    Private Const R2EsrId As String = "123456"         ' the bank's ESR id: the first digits of the reference
+    Private Const BankEsr1 As String = "00010012345"     ' the bank's ESR participant; columns 4-12 of a V11 record hold its chars 3-11
+    Private Const BankEsrId As String = "123456"         ' the bank's ESR id: the first digits of the reference
 
-    Private ReadOnly Property R2BankId As Integer
+    Private ReadOnly Property BankId As Integer
         Get
             If CInt(session.Scalar("SELECT COUNT(*) FROM dBank WHERE BankCode = 77")) = 0 Then
-                session.Scalar("INSERT INTO dBank (Bank, BankCode, BankFlag, BankNummer, ESR, ESR1, FirmaId, UpdatedBy, UpdatedDate) VALUES ('R2 Bank', 77, '0', '7700', @p0, @p1, 1, 1, GETDATE())", R2EsrId, R2Esr1)
+                session.Scalar("INSERT INTO dBank (Bank, BankCode, BankFlag, BankNummer, ESR, ESR1, FirmaId, UpdatedBy, UpdatedDate) VALUES ('R2 Bank', 77, '0', '7700', @p0, @p1, 1, 1, GETDATE())", BankEsrId, BankEsr1)
             End If
             Return CInt(session.Scalar("SELECT BankId FROM dBank WHERE BankCode = 77"))
         End Get
     End Property
 
     ''' <summary>Opens Fakturen > Akontofakturen as its menu does and chooses the project and the service code.</summary>
-    Private Function R2Akonto(code As String, leistung As String) As frmFakturenAkonto
+    Private Function Akonto(code As String, leistung As String) As frmFakturenAkonto
         Dim f = session.MenuChild(Of frmFakturenAkonto)(session.Main.mnuFakAko)
         f.cmbProjekteCode.Text = code
         f.cmbMitarbeiter.SelectedIndex = 0
@@ -173,21 +173,21 @@ Public Class FakturenZahlungenTests
     End Function
 
     ''' <summary>An Akontofaktura (normal VAT) of the amount through the form; returns its number.</summary>
-    Private Function R2AkontoFaktura(code As String, betrag As Double) As Integer
+    Private Function AkontoFaktura(code As String, betrag As Double) As Integer
         Using mb As New MessageBoxes
-            Dim f = R2Akonto(code, "800000")
-            R2AkontoFaktura = CInt(f.uneFakNr.Value)
+            Dim f = Akonto(code, "800000")
+            AkontoFaktura = CInt(f.uneFakNr.Value)
             f.uneAnzahl.Value = betrag
             ProgramSession.Click(f.btnOK)
             session.CloseFakturen()
         End Using
-        Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '2'", R2AkontoFaktura)))
+        Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '2'", AkontoFaktura)))
     End Function
 
     ''' <summary>Opens Fakturen > ESR-Datei einlesen as its menu does, with the test bank, the file and the format (0 V11, 1 camt.054).</summary>
-    Private Function R2Esr(datei As String, format As Integer) As frmFakturenZahlungenESR
-        session.Scalar("UPDATE mFirma2012 SET PfadDokumente = @p0 WHERE FirmaId = 1", R2Ordner & "\")
-        Dim bank = R2BankId
+    Private Function EsrEinlesen(datei As String, format As Integer) As frmFakturenZahlungenESR
+        session.Scalar("UPDATE mFirma2012 SET PfadDokumente = @p0 WHERE FirmaId = 1", Ordner & "\")
+        Dim bank = BankId
         Dim f = session.MenuChild(Of frmFakturenZahlungenESR)(session.Main.mnuFakZahESR)
         f.cmbBanken.Text = f.cmbBanken.Items.Cast(Of Object)().Select(Function(x) x.ToString()).First(Function(x) x.StartsWith("77 "))
         f.txtFileName.Text = datei
@@ -197,36 +197,36 @@ Public Class FakturenZahlungenTests
     End Function
 
     ''' <summary>The 27-digit ESR reference: bank ESR id, zeros, invoice number (8), project id (6), check digit.</summary>
-    Private Shared Function R2Referenz(nr As Integer, pro As Integer) As String
-        Return (R2EsrId & New String("0"c, 6) & nr.ToString("00000000") & pro.ToString("000000") & "0")
+    Private Shared Function Referenz(nr As Integer, pro As Integer) As String
+        Return (BankEsrId & New String("0"c, 6) & nr.ToString("00000000") & pro.ToString("000000") & "0")
     End Function
 
     ''' <summary>A V11 credit record (type 002) of 126 characters.</summary>
-    Private Shared Function R2V11Zahlung(nr As Integer, pro As Integer, betrag As Double) As String
+    Private Shared Function V11Zahlung(nr As Integer, pro As Integer, betrag As Double) As String
         Dim heute = Date.Today.ToString("yyMMdd")
-        Return ("002" & R2Esr1.Substring(2, 9) & R2Referenz(nr, pro) & CLng(betrag * 100).ToString("0000000000") & "0000000000" & heute & heute & heute).PadRight(126)
+        Return ("002" & BankEsr1.Substring(2, 9) & Referenz(nr, pro) & CLng(betrag * 100).ToString("0000000000") & "0000000000" & heute & heute & heute).PadRight(126)
     End Function
 
     ''' <summary>Writes a V11 file of the records plus its total record (999), each 126 characters and CRLF.</summary>
-    Private Function R2V11(zeilen As String()) As String
+    Private Function V11Datei(zeilen As String()) As String
         Dim total = zeilen.Sum(Function(z) CLng(z.Substring(39, 10)))
-        Dim ende = ("999" & R2Esr1.Substring(2, 9) & New String("9"c, 27) & total.ToString("000000000000") & zeilen.Length.ToString("000000000000") & Date.Today.ToString("yyMMdd")).PadRight(126)
-        Dim datei = Path.Combine(R2Ordner, "esr-" & Guid.NewGuid().ToString("N") & ".v11")
+        Dim ende = ("999" & BankEsr1.Substring(2, 9) & New String("9"c, 27) & total.ToString("000000000000") & zeilen.Length.ToString("000000000000") & Date.Today.ToString("yyMMdd")).PadRight(126)
+        Dim datei = Path.Combine(Ordner, "esr-" & Guid.NewGuid().ToString("N") & ".v11")
         File.WriteAllText(datei, String.Join(vbCrLf, zeilen.Concat({ende})) & vbCrLf)
         Return datei
     End Function
 
     ''' <summary>Writes a camt.054 notification with one entry and one transaction for the invoice.</summary>
-    Private Function R2Camt(nr As Integer, pro As Integer, betrag As Double, endung As String) As String
+    Private Function CamtDatei(nr As Integer, pro As Integer, betrag As Double, endung As String) As String
         Dim amt = betrag.ToString("0.00", Globalization.CultureInfo.InvariantCulture)
         Dim tag = Date.Today.ToString("yyyy-MM-dd")
         Dim xml = "<?xml version=""1.0"" encoding=""UTF-8""?><Document xmlns=""urn:iso:std:iso:20022:tech:xsd:camt.054.001.04""><BkToCstmrDbtCdtNtfctn>" &
             "<GrpHdr><MsgId>R2-" & nr & "</MsgId><CreDtTm>" & tag & "T08:00:00</CreDtTm></GrpHdr><Ntfctn><Ntry><Amt Ccy=""CHF"">" & amt & "</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &
             "<ValDt><Dt>" & tag & "</Dt></ValDt><NtryDtls><TxDtls><Amt Ccy=""CHF"">" & amt & "</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &
             "<BkTxCd><Domn><Cd>PMNT</Cd><Fmly><Cd>RCDT</Cd><SubFmlyCd>VCOM</SubFmlyCd></Fmly></Domn></BkTxCd>" &
-            "<RmtInf><Strd><CdtrRefInf><Tp><CdOrPrtry><Prtry>ISR Reference</Prtry></CdOrPrtry></Tp><Ref>" & R2Referenz(nr, pro) & "</Ref></CdtrRefInf></Strd></RmtInf>" &
+            "<RmtInf><Strd><CdtrRefInf><Tp><CdOrPrtry><Prtry>ISR Reference</Prtry></CdOrPrtry></Tp><Ref>" & Referenz(nr, pro) & "</Ref></CdtrRefInf></Strd></RmtInf>" &
             "</TxDtls></NtryDtls></Ntry></Ntfctn></BkToCstmrDbtCdtNtfctn></Document>"
-        Dim datei = Path.Combine(R2Ordner, "camt-" & Guid.NewGuid().ToString("N") & "." & endung)
+        Dim datei = Path.Combine(Ordner, "camt-" & Guid.NewGuid().ToString("N") & "." & endung)
         File.WriteAllText(datei, xml)
         Return datei
     End Function

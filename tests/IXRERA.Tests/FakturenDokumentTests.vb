@@ -11,11 +11,11 @@ Public Class FakturenDokumentTests
 
     <Fact>
     Public Sub F03_RechnungsdokumentAusWordVorlageWirdGedrucktUndGeoeffnet()
-        Dim nr = R1Faktura("R1-DOK", 2, 150)
+        Dim nr = NeueFaktura("R1-DOK", 2, 150)
         Dim doc = ordner & "R1-DOK" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar & "RE" & nr & ".DOCX"
         Dim gedruckt = Path.Combine(session.DataFolder, "Druck", "RE" & nr & ".DOCX")
         Using m As New MessageBoxes
-            Dim f = R1Bearbeiten(nr)
+            Dim f = Bearbeiten(nr)
             f.cbDirektDoc.Checked = True
             ProgramSession.Click(f.btnOK)                      ' built and handed to the printer (lp)
             f.cbReplace.Checked = False : f.cbDirektDoc.Checked = False
@@ -29,7 +29,7 @@ Public Class FakturenDokumentTests
             Threading.Thread.Sleep(50)
         Next
         Assert.Equal(File.ReadAllBytes(doc), File.ReadAllBytes(gedruckt))
-        Dim text = R1Text(doc)
+        Dim text = DokumentText(doc)
         Assert.Contains("Rechnung Nr." & nr, text)
         Assert.Contains("Leistung 100100", text)
         Assert.Contains("Total HonorarCHF300.00", text)
@@ -38,14 +38,14 @@ Public Class FakturenDokumentTests
 
     <Fact>
     Public Sub F03_VorlageIniWirdNachSektionUndSchluesselGelesen()
-        Dim nr = R1Faktura("R1-INI", 1, 100)
+        Dim nr = NeueFaktura("R1-INI", 1, 100)
         Dim vorlagen = ordner & "Vorlagen" & Path.DirectorySeparatorChar
         Directory.CreateDirectory(vorlagen)
         ' the Word template named only in [Raender]: [Texte] lacks the key, so no Word template is found
         File.WriteAllText(vorlagen & "R1Fehlt.ini", "[Raender]" & vbCrLf & "tWordVorlage=SIEMI.DOCX" & vbCrLf & "[Texte]" & vbCrLf & "tRechnung=Rechnung" & vbCrLf)
         Dim alt = gstrHauptPfad
         Using m As New MessageBoxes
-            Dim f = R1Bearbeiten(nr)
+            Dim f = Bearbeiten(nr)
             gstrHauptPfad = ordner
             f.uneVonFakNr.Text = ""
             ProgramSession.Click(f.btnOK)
@@ -70,12 +70,12 @@ Public Class FakturenDokumentTests
 
     <Fact>
     Public Sub F03_AnhangEinlesenErsetzenAnfuegenUndAnsehen()
-        Dim nr = R1Faktura("R1-ANH", 1, 100)
+        Dim nr = NeueFaktura("R1-ANH", 1, 100)
         Directory.CreateDirectory(ordner)
         Dim a = ProgramSession.Pdf(ordner & "a.pdf", 2), b = ProgramSession.Pdf(ordner & "b.pdf", 1)
         Dim div = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Branevo AG", "IXRERA", "Temp", "Div_RE_" & nr & ".pdf")
         Using m As New MessageBoxes
-            Dim f = R1Bearbeiten(nr)
+            Dim f = Bearbeiten(nr)
             FileDialogs.Answer(b)                             ' "Anhang einlesen": stored for the invoice and opened
             Dim eingelesen = ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu))
             Assert.Equal("b.pdf", session.Scalar("SELECT DateiName FROM mAnhang WHERE FakturenNummer = @p0", nr))
@@ -99,7 +99,7 @@ Public Class FakturenDokumentTests
 
     <Fact>
     Public Sub F03a_EMailMitRechnungAnLokalenSmtpServer()
-        Dim nr = R1Faktura("R1-MAIL", 1, 100)
+        Dim nr = NeueFaktura("R1-MAIL", 1, 100)
         session.Scalar("UPDATE mAdressen SET EMail1 = 'kunde@r1.test' WHERE Suchschluessel = 'R1-MAIL'")
         Dim fak = ordner & "R1-MAIL" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar
         Directory.CreateDirectory(fak)
@@ -108,10 +108,10 @@ Public Class FakturenDokumentTests
         Dim server As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         server.Start()
         Dim post As New Text.StringBuilder
-        Dim empfang = Threading.Tasks.Task.Run(Sub() R1Smtp(server, post))
+        Dim empfang = Threading.Tasks.Task.Run(Sub() SmtpEmpfang(server, post))
         Dim anhang2 = ""
         Using m As New MessageBoxes
-            Dim f = R1Bearbeiten(nr)
+            Dim f = Bearbeiten(nr)
             Using New ModalDialog(Of frmEMail)(Sub(d)
                                                    Dim an = d.txtTo.Text
                                                    d.txtTo.Text = ""
@@ -146,9 +146,9 @@ Public Class FakturenDokumentTests
 
     <Fact>
     Public Sub F03_DetailZurFakturaZeigtDieLeistungenDerFaktura()
-        Dim nr = R1Faktura("R1-DET", 3, 120)
+        Dim nr = NeueFaktura("R1-DET", 3, 120)
         Using m As New MessageBoxes
-            Dim f = R1Bearbeiten(nr)
+            Dim f = Bearbeiten(nr)
             ProgramSession.Click(f.btnDetail)
             Dim d = session.Main.MdiChildren.OfType(Of frmAusFakDetZuFak)().Single()
             Assert.Equal(CStr(nr), d.cmbVonFakNr.Text)
@@ -166,9 +166,9 @@ Public Class FakturenDokumentTests
 
     <Fact>
     Public Sub F03_ERechnungMachtPdfKopieUndEinzahlungsscheinAlsPdf()
-        Dim nr = R1Faktura("R1-ESR", 1, 200)
+        Dim nr = NeueFaktura("R1-ESR", 1, 200)
         Using m As New MessageBoxes
-            Dim f = R1Bearbeiten(nr)
+            Dim f = Bearbeiten(nr)
             f.cbOhneEZ.Checked = True
             ProgramSession.Click(f.btnOK)
             session.CloseFakturen()
@@ -180,7 +180,7 @@ Public Class FakturenDokumentTests
         File.WriteAllText(vorlagen & "R1ESR.ini", File.ReadAllText(gPfadAnwendung & "Vorlagen" & Path.DirectorySeparatorChar & "Rechnung.ini", Text.Encoding.GetEncoding(1252)).Replace("BESR=" & vbCrLf & "ESR=" & vbCrLf & "Vorlage=", "BESR=1" & vbCrLf & "ESR=01-99999-1" & vbCrLf & "Vorlage=R1ESR.rpt"), Text.Encoding.GetEncoding(1252))
         Dim alt = gstrHauptPfad
         Using m As New MessageBoxes
-            Dim f = R1Bearbeiten(nr)
+            Dim f = Bearbeiten(nr)
             gstrHauptPfad = ordner
             f.uneVorlage.Text = "R1ESR.ini"
             f.cbReplace.Checked = False : f.cbERechnung.Checked = True : f.cbOhneEZ.Checked = False
@@ -206,7 +206,7 @@ Public Class FakturenDokumentTests
     ' ---- helpers ----------------------------------------------------------------------------
 
     ''' <summary>Opens Fakturen > Fakturen bearbeiten as its menu does, with the invoice, the template Rechnung.ini and a folder of this test.</summary>
-    Private Function R1Bearbeiten(nr As Integer) As frmFakturenBearbeiten
+    Private Function Bearbeiten(nr As Integer) As frmFakturenBearbeiten
         Dim f = session.MenuChild(Of frmFakturenBearbeiten)(session.Main.mnuFakBea)
         f.txtOrdner.Text = ordner
         f.uneVonFakNr.Text = CStr(nr)
@@ -215,14 +215,14 @@ Public Class FakturenDokumentTests
         Return f
     End Function
 
-    Private Shared Function R1Text(doc As String) As String
+    Private Shared Function DokumentText(doc As String) As String
         Using d = WordprocessingDocument.Open(doc, False)
             Return d.MainDocumentPart.Document.Body.InnerText
         End Using
     End Function
 
     ''' <summary>A plain SMTP receiver on 127.0.0.1: takes one message and keeps the whole dialogue.</summary>
-    Private Shared Sub R1Smtp(server As Net.Sockets.TcpListener, post As Text.StringBuilder)
+    Private Shared Sub SmtpEmpfang(server As Net.Sockets.TcpListener, post As Text.StringBuilder)
         Using c = server.AcceptTcpClient(), s = c.GetStream(), r As New StreamReader(s), w As New StreamWriter(s) With {.AutoFlush = True, .NewLine = vbCrLf}
             w.WriteLine("220 r1 test")
             Dim daten = False
@@ -244,7 +244,7 @@ Public Class FakturenDokumentTests
     End Sub
 
     ''' <summary>A project with its own address, one open service (anzahl h at ansatz) invoiced through Fakturen > Fakturieren; returns the invoice number.</summary>
-    Private Function R1Faktura(code As String, anzahl As Double, ansatz As Double) As Integer
+    Private Function NeueFaktura(code As String, anzahl As Double, ansatz As Double) As Integer
         Dim mwst = session.NewInvoiceServices("R1 Normalsatz", 61)
         session.NewOpenService(session.NewClientProject(code), anzahl, ansatz, mwst)
         Return session.Faktura(code)

@@ -7,11 +7,11 @@ Public Class StammdatenMoreTests
     End Sub
 
     ''' <summary>A form's private control by its name (the user sees and uses it).</summary>
-    Private Shared Function R4C(f As Form, name As String) As Control
+    Private Shared Function FindControl(f As Form, name As String) As Control
         Return f.Controls.Find(name, True).First()
     End Function
-    Private Shared Function R4B(f As Form, name As String) As Button
-        Return CType(R4C(f, name), Button)
+    Private Shared Function FindButton(f As Form, name As String) As Button
+        Return CType(FindControl(f, name), Button)
     End Function
 
     <Fact>
@@ -134,21 +134,21 @@ Public Class StammdatenMoreTests
         session.NewAddress(key)
         Using boxes As New MessageBoxes
             Dim f = session.ShowStammdaten(Of frmProjekte)()
-            ProgramSession.Click(R4B(f, "btnNeu"))
-            ProgramSession.Click(R4B(f, "btnNeu1"))
-            R4C(f, "txtProCode").Text = code.Replace("-", "/")
-            ProgramSession.Click(R4B(f, "btnNeu1"))
-            ProgramSession.PickAddress(R4B(f, "btnAdresse"), key)
-            ProgramSession.Click(R4B(f, "btnNeu1"))
+            ProgramSession.Click(FindButton(f, "btnNeu"))
+            ProgramSession.Click(FindButton(f, "btnNeu1"))
+            FindControl(f, "txtProCode").Text = code.Replace("-", "/")
+            ProgramSession.Click(FindButton(f, "btnNeu1"))
+            ProgramSession.PickAddress(FindButton(f, "btnAdresse"), key)
+            ProgramSession.Click(FindButton(f, "btnNeu1"))
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mProjekte WHERE ProjekteCode=@p0", code))
-            R4C(f, "txtBemerkung1").Text = "geaendert"
-            ProgramSession.Click(R4B(f, "btnNeu1"))
+            FindControl(f, "txtBemerkung1").Text = "geaendert"
+            ProgramSession.Click(FindButton(f, "btnNeu1"))
             Assert.Equal("geaendert", session.Scalar("SELECT Bemerkungen1 FROM mProjekte WHERE ProjekteCode=@p0", code))
-            ProgramSession.Click(R4B(f, "btnDrucken"))
+            ProgramSession.Click(FindButton(f, "btnDrucken"))
             Dim druck = session.Main.MdiChildren.OfType(Of frmAusRapPro1)().Single()
             Assert.Equal({code.ToUpper(), code.ToUpper()}, {druck.cmbVonPro.Text, druck.cmbBisPro.Text})
             druck.Close()
-            ProgramSession.Click(R4B(f, "btnDelete1"))
+            ProgramSession.Click(FindButton(f, "btnDelete1"))
             Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mProjekte WHERE ProjekteCode=@p0", code))
             Assert.Equal({"Bitte Bezeichnung erfassen!", "Die Sonderzeichen (''/\;:<>*) wurden aus dem Projekt-Code entfernt!", "Bitte Adresse wählen!"},
                          boxes.Texts.Where(Function(t) Not t.StartsWith("Soll ")))
@@ -164,7 +164,7 @@ Public Class StammdatenMoreTests
         Using boxes As New MessageBoxes
             Dim f = session.ShowStammdaten(Of frmProjekte)()
             ' a project group through the group tab's Neu (position out of range refused first)
-            Dim tc = CType(R4C(f, "TabControl1"), TabControl)
+            Dim tc = CType(FindControl(f, "TabControl1"), TabControl)
             tc.SelectedIndex = 2 : Application.DoEvents()
             Using New ModalDialog(Of frmProjekteGruppen)(Sub(d)
                                                              d.txtStelle.Text = "41" : d.txtCode.Text = grp : d.txtBeschreibung.Text = "Gruppe " & grp
@@ -172,14 +172,14 @@ Public Class StammdatenMoreTests
                                                              d.txtStelle.Text = "40"
                                                              ProgramSession.Click(d.btnSpeichern)
                                                          End Sub)
-                ProgramSession.Click(R4B(f, "btnNeu2"))
+                ProgramSession.Click(FindButton(f, "btnNeu2"))
             End Using
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mProjekteGruppen WHERE Code=@p0", "40" & grp))
             ' a project with that group, one specific service and one employee, each picked in its dialog
             tc.SelectedIndex = 0 : Application.DoEvents()
-            ProgramSession.Click(R4B(f, "btnNeu"))
-            R4C(f, "txtProCode").Text = code
-            ProgramSession.PickAddress(R4B(f, "btnAdresse"), key)
+            ProgramSession.Click(FindButton(f, "btnNeu"))
+            FindControl(f, "txtProCode").Text = code
+            ProgramSession.PickAddress(FindButton(f, "btnAdresse"), key)
             Dim picked As New List(Of String)
             Dim pick = Sub(all As ListBox, selOne As Button, ok As Button, match As String)
                            all.SelectedIndex = all.Items.Cast(Of Object).ToList().FindIndex(Function(i) CStr(i).Contains(match))
@@ -187,26 +187,26 @@ Public Class StammdatenMoreTests
                            ProgramSession.Click(selOne) : ProgramSession.Click(ok)
                        End Sub
             Using New ModalDialog(Of frmProjektGruppen)(Sub(d) pick(d.lbAll, d.btnSelOne, d.btnOK, grp))
-                ProgramSession.Click(R4B(f, "btnProGru"))
+                ProgramSession.Click(FindButton(f, "btnProGru"))
             End Using
             Using New ModalDialog(Of frmProjektLeistungen)(Sub(d) pick(d.lbAll, d.btnSelOne, d.btnOK, lst))
-                ProgramSession.Click(R4B(f, "btnLeistungen"))
+                ProgramSession.Click(FindButton(f, "btnLeistungen"))
             End Using
             Using New ModalDialog(Of frmProjektMitarbeiter)(Sub(d) pick(d.lbAll, d.btnSelOne, d.btnOK, "ADM"))
-                ProgramSession.Click(R4B(f, "btnMitarbeiter"))
+                ProgramSession.Click(FindButton(f, "btnMitarbeiter"))
             End Using
-            ProgramSession.Click(R4B(f, "btnNeu1"))
+            ProgramSession.Click(FindButton(f, "btnNeu1"))
             Dim id = CInt(session.Scalar("SELECT ProjekteId FROM mProjekte WHERE ProjekteCode=@p0", code))
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mProjekteLeistungen WHERE ProjekteId=@p0", id))
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mProjekteMitarbeiter WHERE ProjekteId=@p0", id))
             Assert.Equal(grp, Mid(CStr(session.Scalar("SELECT ProjekteGruppen FROM mProjekte WHERE ProjekteId=@p0", id)), 40, 1))
             ' Neu after it: the group picker starts with none chosen
             Dim vorgewaehlt = -1
-            ProgramSession.Click(R4B(f, "btnNeu1"))
+            ProgramSession.Click(FindButton(f, "btnNeu1"))
             Using New ModalDialog(Of frmProjektGruppen)(Sub(d) vorgewaehlt = d.lbSelected.Items.Count)
-                ProgramSession.Click(R4B(f, "btnProGru"))
+                ProgramSession.Click(FindButton(f, "btnProGru"))
             End Using
-            ProgramSession.Click(R4B(f, "btnClose1"))
+            ProgramSession.Click(FindButton(f, "btnClose1"))
             Assert.Equal(0, vorgewaehlt)
             Assert.Equal({"Stelle muss zwischen 1 und 40 liegen!"}, boxes.Texts)
             f.Close()
@@ -255,21 +255,21 @@ Public Class StammdatenMoreTests
         Using boxes As New MessageBoxes
             Dim f = session.ShowStammdaten(Of frmProjekte)()
             gProjektNrAktiv = False
-            ProgramSession.Click(R4B(f, "btnNeu"))
-            ProgramSession.Click(R4B(f, "btnProNr"))
+            ProgramSession.Click(FindButton(f, "btnNeu"))
+            ProgramSession.Click(FindButton(f, "btnProNr"))
             Dim nr = CStr(Math.Max(If(IsDBNull(maxNr), 0, CInt(maxNr)), 1) + 1)
-            Assert.Equal(nr, R4C(f, "txtProNr").Text)
-            R4C(f, "txtPersKonto").Text = "010042" : R4C(f, "txtFibu").Text = "01105"
-            ProgramSession.Click(R4B(f, "KnopfSesamPK"))
+            Assert.Equal(nr, FindControl(f, "txtProNr").Text)
+            FindControl(f, "txtPersKonto").Text = "010042" : FindControl(f, "txtFibu").Text = "01105"
+            ProgramSession.Click(FindButton(f, "KnopfSesamPK"))
             Directory.CreateDirectory(mandant)
             File.WriteAllLines(Path.Combine(mandant, "Konten.txt"), {"KontoNr=1100", "KontoNr=1105"})
             File.WriteAllLines(Path.Combine(mandant, "PK.txt"), {"PkNr=10042" & vbTab & "KontoNr=1105"})
             File.WriteAllLines(Path.Combine(mandant, "Adressen.txt"), {"ID=77" & vbTab & "Firma=R4 AG"})
-            ProgramSession.Click(R4B(f, "KnopfSesamPK"))
-            ProgramSession.Click(R4B(f, "KnopfSesamFibu"))
-            Assert.Equal({"10042", "1105"}, {R4C(f, "txtPersKonto").Text, R4C(f, "txtFibu").Text})
+            ProgramSession.Click(FindButton(f, "KnopfSesamPK"))
+            ProgramSession.Click(FindButton(f, "KnopfSesamFibu"))
+            Assert.Equal({"10042", "1105"}, {FindControl(f, "txtPersKonto").Text, FindControl(f, "txtFibu").Text})
             boxes.Answer = DialogResult.No
-            ProgramSession.Click(R4B(f, "btnProNr"))
+            ProgramSession.Click(FindButton(f, "btnProNr"))
             f.Close()
             Dim a = session.ShowChild(Of frmAdressen)()
             ProgramSession.Click(a.UltraButton3)
@@ -287,35 +287,35 @@ Public Class StammdatenMoreTests
         session.NewAddress(key)
         Using boxes As New MessageBoxes
             Dim f = session.ShowStammdaten(Of frmProjekte)()
-            ProgramSession.Click(R4B(f, "btnNeu"))
-            R4C(f, "txtProCode").Text = code
-            ProgramSession.PickAddress(R4B(f, "btnAdresse"), key)
-            ProgramSession.Click(R4B(f, "btnNeu1"))
+            ProgramSession.Click(FindButton(f, "btnNeu"))
+            FindControl(f, "txtProCode").Text = code
+            ProgramSession.PickAddress(FindButton(f, "btnAdresse"), key)
+            ProgramSession.Click(FindButton(f, "btnNeu1"))
             Dim id = CInt(session.Scalar("SELECT ProjekteId FROM mProjekte WHERE ProjekteCode=@p0", code))
             session.Scalar("INSERT INTO mRapporte (MitarbeiterId, ProjekteId, RapporteDatum, RapporteNummer, Anzahl, FakturenArt, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p1, '1', 2, '0', 1, @p1)", id, Date.Today)
-            Dim gesperrt = CType(R4C(f, "cbProjektGesperrt"), Infragistics.Win.UltraWinEditors.UltraCheckEditor)
+            Dim gesperrt = CType(FindControl(f, "cbProjektGesperrt"), Infragistics.Win.UltraWinEditors.UltraCheckEditor)
             Dim sperre = Function() CStr(session.Scalar("SELECT p.Gesperrt + a.Gesperrt FROM mProjekte p JOIN mAdressen a ON a.AdressenId = p.AdressenId WHERE p.ProjekteId=@p0", id))
             ' open services: the lock is refused and the box cleared
             gesperrt.Checked = True
-            ProgramSession.Click(R4B(f, "btnNeu1"))
+            ProgramSession.Click(FindButton(f, "btnNeu1"))
             Assert.False(gesperrt.Checked)
             Assert.Equal("00", sperre())
             ' all invoiced: project and, on request, its address are locked, then unlocked again
             session.Scalar("UPDATE mRapporte SET FakturenArt='1' WHERE ProjekteId=@p0", id)
             gesperrt.Checked = True
-            ProgramSession.Click(R4B(f, "btnNeu1"))
+            ProgramSession.Click(FindButton(f, "btnNeu1"))
             Assert.Equal("11", sperre())
             ' the overview lists the locked project while "gesperrte Projekte anzeigen" is checked, at each click of it
             Dim grid = ProgramSession.FormField(Of Infragistics.Win.UltraWinGrid.UltraGrid)(f, "DataGridProjekte")
             For Each anzeigen In {True, False}
-                CType(R4C(f, "cbMitGesp"), Infragistics.Win.UltraWinEditors.UltraCheckEditor).Checked = anzeigen
+                CType(FindControl(f, "cbMitGesp"), Infragistics.Win.UltraWinEditors.UltraCheckEditor).Checked = anzeigen
                 Assert.Equal(anzeigen, Enumerable.Range(0, grid.DisplayLayout.Rows.Count).Any(Function(i) String.Equals(CStr(grid.DisplayLayout.Rows(i).Cells(1).Value), code, StringComparison.OrdinalIgnoreCase)))
             Next
             gesperrt.Checked = False
-            ProgramSession.Click(R4B(f, "btnNeu1"))
+            ProgramSession.Click(FindButton(f, "btnNeu1"))
             Assert.Equal("00", sperre())
             ' with its services the project is not deleted
-            ProgramSession.Click(R4B(f, "btnDelete1"))
+            ProgramSession.Click(FindButton(f, "btnDelete1"))
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mProjekte WHERE ProjekteId=@p0", id))
             Assert.Equal({code & " hat noch offene Leistungen und kann nicht gesperrt werden!", "Soll die Adresse '" & key & "' auch gesperrt werden?", "Soll die Adresse '" & key & "' auch entsperrt werden?",
                           "Soll '" & code & "' definitiv gelöscht werden?", "Projekt wird in den Rapporten noch verwendet und kann nicht gelöscht werden!"}, boxes.Texts)

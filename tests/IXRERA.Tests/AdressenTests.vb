@@ -262,7 +262,7 @@ Public Class AdressenTests
             AdresseErfassen(f, "P2 ZUSATZ", "Zusatz")
             ProgramSession.ClickTab(f.TabControl1, 2)
             Using New ModalDialog(Of frmAdressenZusatzdefinition)(Sub(d)
-                                                                      Dim frei = Enumerable.Range(1, 20).Select(Function(i) CType(d.Controls.Find("txtZusDef" & i, True)(0), Control)).First(Function(c) c.Text = "")
+                                                                      Dim frei = Enumerable.Range(1, 20).Select(Function(i) d.Controls.Find("txtZusDef" & i, True)(0)).First(Function(c) c.Text = "")
                                                                       frei.Text = "P2 Hobby"
                                                                       ProgramSession.Click(d.btnSpeichern)
                                                                   End Sub)

@@ -433,7 +433,7 @@ Public Module ShellRecorder
     Public Function ShellOpened(action As Action, Optional count As Integer = 1) As String()
         Dim script = IO.Path.Combine(IO.Path.GetTempPath(), "shell-" & Guid.NewGuid().ToString("N"))
         IO.File.WriteAllText(script & ".sh", "echo ""$@"" >> " & script & ".out" & vbLf)
-        Dim browser0 = Environment.GetEnvironmentVariable("BROWSER"), dataDirs0 = Environment.GetEnvironmentVariable("XDG_DATA_DIRS")
+        Dim oldBrowser = Environment.GetEnvironmentVariable("BROWSER"), oldDataDirs = Environment.GetEnvironmentVariable("XDG_DATA_DIRS")
         Environment.SetEnvironmentVariable("BROWSER", "sh " & script & ".sh")
         ' No desktop program is found for a file type (text files would go to vim in a terminal), so xdg-open hands every target to $BROWSER.
         Environment.SetEnvironmentVariable("XDG_DATA_DIRS", script)
@@ -448,8 +448,8 @@ Public Module ShellRecorder
             Next
             Return lines
         Finally
-            Environment.SetEnvironmentVariable("BROWSER", browser0)
-            Environment.SetEnvironmentVariable("XDG_DATA_DIRS", dataDirs0)
+            Environment.SetEnvironmentVariable("BROWSER", oldBrowser)
+            Environment.SetEnvironmentVariable("XDG_DATA_DIRS", oldDataDirs)
         End Try
     End Function
 End Module

@@ -28,7 +28,7 @@ Public Class StartMoreTests
     ' M-07: without the firm's task option the Pendenzenliste is refused (with it, the R-07 tests open it through the same entry).
     <Fact>
     Public Sub M07_PendenzenListeIsRefusedWithoutTheOption()
-        Dim option0 = gPendenzenverwaltung
+        Dim oldOption = gPendenzenverwaltung
         Using boxes As New MessageBoxes
             session.ResetLogin()
             Dim m = session.Main
@@ -39,7 +39,7 @@ Public Class StartMoreTests
                 Assert.Empty(m.MdiChildren.OfType(Of frmRapportePendenzenListe)())
                 Assert.Equal({"Sie haben keine Berechtigung für dieses Menu"}, boxes.Texts.ToArray())
             Finally
-                gPendenzenverwaltung = option0 : session.ResetLogin() : m.Zugriffsrechte()
+                gPendenzenverwaltung = oldOption : session.ResetLogin() : m.Zugriffsrechte()
             End Try
         End Using
     End Sub

@@ -730,7 +730,7 @@ Namespace Infragistics.Win.UltraWinEditors
             mPattern = String.Join(dtf.DateSeparator, parts)
             If maskInput.Contains("hh") Then mPattern &= " HH:mm" & If(maskInput.Contains("ss"), ":ss", "")
             Dim m = New String(mPattern.Select(Function(c) If(Char.IsLetter(c), "0"c, c)).ToArray())
-            Mask = m.Replace(dtf.DateSeparator, "/").Replace(":", ":")
+            Mask = m.Replace(dtf.DateSeparator, "/")
             Value = v
         End Sub
 

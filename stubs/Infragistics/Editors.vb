@@ -489,7 +489,6 @@ Namespace Infragistics.Win.UltraWinEditors
         Private mDecimals As Integer = 0
         Private mSigned As Boolean = False
         Private mGroup As Boolean = False
-        Private mIntDigits As Integer = 9
         Private mLastValue As Object
         Private mBorder As UIElementBorderStyle
         Public Event ValueChanged As EventHandler
@@ -564,7 +563,6 @@ Namespace Infragistics.Win.UltraWinEditors
                 mGroup = m.Contains(",")
                 Dim dot = m.IndexOf("."c)
                 mDecimals = If(dot >= 0, m.Substring(dot + 1).Count(Function(c) c = "n"c), 0)
-                mIntDigits = If(dot >= 0, m.Substring(0, dot), m).Count(Function(c) c = "n"c)
                 Reformat()
             End Set
         End Property

@@ -184,8 +184,7 @@ Namespace Infragistics.Win.UltraWinEditors
             If mBoundList IsNot Nothing Then RemoveHandler mBoundList.ListChanged, AddressOf BoundListChanged
             mBoundList = Nothing
             If mDataSource Is Nothing Then Exit Sub
-            Dim list = TryCast(ListBindingHelper.GetList(mDataSource, mDataMember), IList)
-            mBoundList = TryCast(list, IBindingList)
+            mBoundList = TryCast(ListBindingHelper.GetList(mDataSource, mDataMember), IBindingList)
             If mBoundList IsNot Nothing Then AddHandler mBoundList.ListChanged, AddressOf BoundListChanged
             FillFromList()
         End Sub
@@ -749,9 +748,8 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Property Value As Object
             Get
                 If mPattern Is Nothing Then Return Nothing
-                Dim t = MyBase.Text
                 Dim d As Date
-                If DateTime.TryParseExact(t, mPattern, CultureInfo.CurrentCulture, DateTimeStyles.None, d) Then Return d
+                If DateTime.TryParseExact(MyBase.Text, mPattern, CultureInfo.CurrentCulture, DateTimeStyles.None, d) Then Return d
                 Return Nothing
             End Get
             Set(value As Object)

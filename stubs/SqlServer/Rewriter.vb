@@ -54,9 +54,9 @@ Namespace SqlServerStandIn
             "CHARINDEX", "LEFT", "RIGHT", "SCOPE_IDENTITY", "NEWID"}
 
         Public Function Translate(st As TSqlStatement) As String
-            Dim col As New Collector
-            st.Accept(col)
-            Dim tables = col.Nodes.OfType(Of NamedTableReference)().ToList()
+            Dim collector As New Collector
+            st.Accept(collector)
+            Dim tables = collector.Nodes.OfType(Of NamedTableReference)().ToList()
             Dim sch = eng.Schema()
             For Each t In tables
                 Dim name = t.SchemaObject.BaseIdentifier.Value
@@ -65,7 +65,7 @@ Namespace SqlServerStandIn
                 scope(If(t.Alias IsNot Nothing, t.Alias.Value, name)) = cols
                 If t.Alias IsNot Nothing AndAlso Not scope.ContainsKey(name) Then scope(name) = cols
             Next
-            For Each d In col.Nodes.OfType(Of QueryDerivedTable)().Reverse()
+            For Each d In collector.Nodes.OfType(Of QueryDerivedTable)().Reverse()
                 If d.Alias Is Nothing Then Continue For
                 Dim cols As New Dictionary(Of String, SqlType)(StringComparer.OrdinalIgnoreCase)
                 Dim spec = FirstSpec(d.QueryExpression)
@@ -78,7 +78,7 @@ Namespace SqlServerStandIn
                 scope(d.Alias.Value) = cols
             Next
 
-            For Each n In col.Nodes
+            For Each n In collector.Nodes
                 Select Case True
                     Case TypeOf n Is QuerySpecification
                         If CType(n, QuerySpecification).TopRowFilter IsNot Nothing Then Add(n)

@@ -247,7 +247,7 @@ Namespace SqlServerStandIn
         End Function
 
         ' ---------------- types (SQL Server rules) ----------------
-        Private Shared Function Prec(k As Kind) As Integer
+        Private Shared Function Precedence(k As Kind) As Integer
             Select Case k
                 Case Kind.DateTime : Return 10
                 Case Kind.Float : Return 9
@@ -265,7 +265,7 @@ Namespace SqlServerStandIn
             If a Is Nothing Then Return b
             If b Is Nothing Then Return a
             If a.Kind = Kind.Decimal AndAlso b.Kind = Kind.Decimal Then Return New SqlType(Kind.Decimal, 0, 38, Math.Max(a.Scale, b.Scale))
-            Return If(Prec(b.Kind) > Prec(a.Kind), b, a)
+            Return If(Precedence(b.Kind) > Precedence(a.Kind), b, a)
         End Function
 
         Private Function ColumnType(c As ColumnReferenceExpression) As SqlType

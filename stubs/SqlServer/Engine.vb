@@ -202,7 +202,7 @@ Namespace SqlServerStandIn
             Dim c = con.CreateCommand()
             c.CommandText = text
             For Each p In prms.Values
-                If Text.IndexOf(p.Name, StringComparison.OrdinalIgnoreCase) >= 0 Then c.Parameters.Add(New SqliteParameter(p.Name, p.Value))
+                If text.IndexOf(p.Name, StringComparison.OrdinalIgnoreCase) >= 0 Then c.Parameters.Add(New SqliteParameter(p.Name, p.Value))
             Next
             Return c
         End Function

@@ -58,7 +58,7 @@ Namespace Global.SesamFibuSDK
                 Dim dicSatz As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
                 For Each strFeld As String In strZeile.Split(ControlChars.Tab)
                     Dim intGleich As Integer = strFeld.IndexOf("="c)
-                    If intGleich > 0 Then dicSatz(strFeld.Substring(0, intGleich).Trim) = Entschluesseln(strFeld.Substring(intGleich + 1))
+                    If intGleich > 0 Then dicSatz(strFeld.Substring(0, intGleich).Trim) = Demaskieren(strFeld.Substring(intGleich + 1))
                 Next
                 lstSaetze.Add(dicSatz)
             Next
@@ -125,17 +125,17 @@ Namespace Global.SesamFibuSDK
         Private Shared Function Zeile(ByVal dicSatz As Dictionary(Of String, String)) As String
             Dim lstFelder As New List(Of String)
             For Each kvp In dicSatz
-                lstFelder.Add(kvp.Key & "=" & Verschluesseln(kvp.Value))
+                lstFelder.Add(kvp.Key & "=" & Maskieren(kvp.Value))
             Next
             Return String.Join(ControlChars.Tab, lstFelder)
         End Function
 
         ' Backslash, tab and line breaks inside a value are written as \\, \t, \n and \r.
-        Private Shared Function Verschluesseln(ByVal strWert As String) As String
+        Private Shared Function Maskieren(ByVal strWert As String) As String
             Return If(strWert, "").Replace("\", "\\").Replace(ControlChars.Tab, "\t").Replace(ControlChars.Lf, "\n").Replace(ControlChars.Cr, "\r")
         End Function
 
-        Private Shared Function Entschluesseln(ByVal strWert As String) As String
+        Private Shared Function Demaskieren(ByVal strWert As String) As String
             Dim sb As New System.Text.StringBuilder
             Dim i As Integer = 0
             While i < strWert.Length

@@ -147,8 +147,8 @@ Partial Module ModuleTools
                 & " where mMitarbeiter.FirmaId = @FirmaId AND mMitarbeiter.Kurzzeichen = @Kurzzeichen AND (mRapporte.FakturenArt = @Art1 or mRapporte.FakturenArt = @Art2)"
             myCommand.Parameters.AddWithValue("@FirmaId", gFirma)
             myCommand.Parameters.AddWithValue("@Kurzzeichen", strKurzz.Trim)
-            myCommand.Parameters.AddWithValue("@Art1", CStr(strArt1))
-            myCommand.Parameters.AddWithValue("@Art2", CStr(strArt2))
+            myCommand.Parameters.AddWithValue("@Art1", strArt1)
+            myCommand.Parameters.AddWithValue("@Art2", strArt2)
             Dim myReader As SqlDataReader = myCommand.ExecuteReader()
             Do While myReader.Read()
                 If Not myReader.IsDBNull(0) AndAlso IsNumeric(myReader.GetString(0)) Then

@@ -78,14 +78,14 @@ Namespace Global.SesamFibuSDK
         ''' <summary>Binds the PK to a stored address; 1 when the client has no such address.</summary>
         Public Function SetAdressID(ByVal AdressID As String) As Short
             If SageAblage.Suchen(SageAblage.Lesen(_mandant.Ordner, "Adressen.txt"), "ID", AdressID) < 0 Then Return 1
-            Me.AdressID = CStr(AdressID).Trim
+            Me.AdressID = AdressID.Trim
             Return 0
         End Function
 
         ''' <summary>Sets the collective account; 1 when the client has no such account.</summary>
         Public Function SetKontoNr(ByVal KontoNr As String) As Short
             If SageAblage.Suchen(SageAblage.Lesen(_mandant.Ordner, "Konten.txt"), "KontoNr", KontoNr) < 0 Then Return 1
-            Me.KontoNr = CStr(KontoNr).Trim
+            Me.KontoNr = KontoNr.Trim
             Return 0
         End Function
 

@@ -184,8 +184,7 @@ Namespace Infragistics.Win.UltraWinEditors
             If mBoundList IsNot Nothing Then RemoveHandler mBoundList.ListChanged, AddressOf BoundListChanged
             mBoundList = Nothing
             If mDataSource Is Nothing Then Exit Sub
-            Dim list = TryCast(ListBindingHelper.GetList(mDataSource, mDataMember), IList)
-            mBoundList = TryCast(list, IBindingList)
+            mBoundList = TryCast(ListBindingHelper.GetList(mDataSource, mDataMember), IBindingList)
             If mBoundList IsNot Nothing Then AddHandler mBoundList.ListChanged, AddressOf BoundListChanged
             FillFromList()
         End Sub
@@ -489,7 +488,6 @@ Namespace Infragistics.Win.UltraWinEditors
         Private mDecimals As Integer = 0
         Private mSigned As Boolean = False
         Private mGroup As Boolean = False
-        Private mIntDigits As Integer = 9
         Private mLastValue As Object
         Private mBorder As UIElementBorderStyle
         Public Event ValueChanged As EventHandler
@@ -564,7 +562,6 @@ Namespace Infragistics.Win.UltraWinEditors
                 mGroup = m.Contains(",")
                 Dim dot = m.IndexOf("."c)
                 mDecimals = If(dot >= 0, m.Substring(dot + 1).Count(Function(c) c = "n"c), 0)
-                mIntDigits = If(dot >= 0, m.Substring(0, dot), m).Count(Function(c) c = "n"c)
                 Reformat()
             End Set
         End Property
@@ -730,7 +727,7 @@ Namespace Infragistics.Win.UltraWinEditors
             mPattern = String.Join(dtf.DateSeparator, parts)
             If maskInput.Contains("hh") Then mPattern &= " HH:mm" & If(maskInput.Contains("ss"), ":ss", "")
             Dim m = New String(mPattern.Select(Function(c) If(Char.IsLetter(c), "0"c, c)).ToArray())
-            Mask = m.Replace(dtf.DateSeparator, "/").Replace(":", ":")
+            Mask = m.Replace(dtf.DateSeparator, "/")
             Value = v
         End Sub
 
@@ -751,9 +748,8 @@ Namespace Infragistics.Win.UltraWinEditors
         Public Property Value As Object
             Get
                 If mPattern Is Nothing Then Return Nothing
-                Dim t = MyBase.Text
                 Dim d As Date
-                If DateTime.TryParseExact(t, mPattern, CultureInfo.CurrentCulture, DateTimeStyles.None, d) Then Return d
+                If DateTime.TryParseExact(MyBase.Text, mPattern, CultureInfo.CurrentCulture, DateTimeStyles.None, d) Then Return d
                 Return Nothing
             End Get
             Set(value As Object)

@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-''' <summary>Jobs of issue 12 beyond StartTests: the main window's resize (M-04) and its refusal of the Pendenzenliste (M-07), Firma bearbeiten's tabs (D-01),
+''' <summary>Jobs beyond StartTests: the main window's resize (M-04) and its refusal of the Pendenzenliste (M-07), Firma bearbeiten's tabs (D-01),
 ''' Onlinehilfe (H-02), the toolbar's Update, the login's SIEMI2016 server keys and frmFirmaOeffnen's height under Mono.</summary>
 <Collection("Program")>
 Public Class StartMoreTests
@@ -28,7 +28,7 @@ Public Class StartMoreTests
     ' M-07: without the firm's task option the Pendenzenliste is refused (with it, the R-07 tests open it through the same entry).
     <Fact>
     Public Sub M07_PendenzenListeIsRefusedWithoutTheOption()
-        Dim option0 = gPendenzenverwaltung
+        Dim oldOption = gPendenzenverwaltung
         Using boxes As New MessageBoxes
             session.ResetLogin()
             Dim m = session.Main
@@ -39,7 +39,7 @@ Public Class StartMoreTests
                 Assert.Empty(m.MdiChildren.OfType(Of frmRapportePendenzenListe)())
                 Assert.Equal({"Sie haben keine Berechtigung für dieses Menu"}, boxes.Texts.ToArray())
             Finally
-                gPendenzenverwaltung = option0 : session.ResetLogin() : m.Zugriffsrechte()
+                gPendenzenverwaltung = oldOption : session.ResetLogin() : m.Zugriffsrechte()
             End Try
         End Using
     End Sub

@@ -14,6 +14,7 @@ Public Class BetterDateTimePicker
     Private boptional As Boolean = False
     Private bAllowNull As Boolean = True
     Private ValidInput As Boolean = True
+    Private bKeyStep As Boolean = False
     ReadOnly Property isValid() As Boolean
         Get
             Return ValidInput
@@ -27,7 +28,7 @@ Public Class BetterDateTimePicker
         Set(ByVal Value As Boolean)
             bAllowNull = Value
             Me.txtDate.Text = IIf(bAllowNull, "", Me.getDTPFormatedValue(CStr(Today.Date)))
-            If bAllowNull = True Then Me.Value = DBNull.Value
+            If bAllowNull = True Then Me.Value = DBNull.Value Else If IsDBNull(strValue) Then Me.Value = Date.Today
         End Set
     End Property
     Property Checked() As Boolean
@@ -100,7 +101,7 @@ Public Class BetterDateTimePicker
             ' Any value CDate cannot convert, DBNull included, leaves strValue as DBNull without
             ' changing the text or the picker's date.
             Try
-                strValue = Value
+                strValue = CDate(Value)
                 Me.dtpDate.Value = CDate(strValue)
                 txtDate.Text = Me.getDTPFormatedValue(strValue)
             Catch ex As Exception
@@ -124,6 +125,7 @@ Public Class BetterDateTimePicker
         Me.txtDate.Width = Me.Width - 22
         Me.dtpDate.Left = Me.txtDate.Width
         If Me.Height > 25 Then Me.Height = 25
+        MyBase.OnResize(e)
     End Sub
 
     Private Function getDTPFormatedValue(ByVal val As String) As String
@@ -188,6 +190,7 @@ Public Class BetterDateTimePicker
                 strValue = CDate(Me.dtpDate.Value)
             End If
             Me.txtDate.ForeColor = Color.Black
+            ValidInput = True
         Catch ex As Exception
             Me.txtDate.ForeColor = Color.Red
             MsgBox("Datum ungültig!", vbOKOnly + vbExclamation, "NORRATIA")
@@ -211,7 +214,7 @@ Public Class BetterDateTimePicker
         End Try
     End Sub
     Private Sub dtpDate_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtpDate.ValueChanged
-        RaiseEvent ValueChanged(sender, e)
+        If Not bKeyStep Then RaiseEvent ValueChanged(sender, e)
     End Sub
     Sub clear()
         ' An empty field is only allowed with AllowNull; otherwise clearing resets to today.
@@ -251,12 +254,16 @@ Public Class BetterDateTimePicker
                     datDatum = Date.Today
             End Select
 
+            Dim bChanged As Boolean = (dtpDate.Value <> datDatum)
+            bKeyStep = True
             dtpDate.Value = datDatum
+            bKeyStep = False
             txtDate.Text = getDTPFormatedValue(CStr(Me.dtpDate.Value))
             ' Rewriting Text moves the caret, so it is put back where the user left it.
             txtDate.SelectionStart = selPos
-            RaiseEvent ValueChanged(sender, e)
+            If bChanged Then RaiseEvent ValueChanged(sender, e)
         Catch ex As Exception
+            bKeyStep = False
             txtDate.SelectionStart = selPos
         End Try
 

@@ -801,6 +801,11 @@ Partial Module ModuleTools
             MsgBox("Fehler beim Exportieren der einzelnen Leistungen: " & ex.Message, MsgBoxStyle.Critical, "SIEMI")
             bolFehler = False
             Exit Function
+        Finally
+            If mySqlDataReader IsNot Nothing AndAlso Not mySqlDataReader.IsClosed Then
+                mySqlDataReader.Close()
+            End If
+            myConnectionDB.Close()
         End Try
         ErtraegeBuchenSage = bolFehler
     End Function

@@ -361,6 +361,8 @@ Partial Module ModuleTools
             command.Dispose()
         Catch ex As Exception
             MsgBox("Fehler beim Setzen der Defaultwerte! " & ex.Message, vbOKOnly + vbCritical, "NORRATIA Fehlermeldung!")
+            command.Dispose()
+            connection.Close()
             Exit Sub
         End Try
         connection.Close()
@@ -382,11 +384,14 @@ Partial Module ModuleTools
 
         command.Connection = connection
         command.CommandText = strsql
-        If command.ExecuteScalar > 0 Then
-            bolVorhanden = True
-        End If
-        command.Dispose()
-        connection.Close()
+        Try
+            If command.ExecuteScalar > 0 Then
+                bolVorhanden = True
+            End If
+        Finally
+            command.Dispose()
+            connection.Close()
+        End Try
         RechnungsDetailVorhanden = bolVorhanden
     End Function
 
@@ -404,7 +409,9 @@ Partial Module ModuleTools
         strsql = "Select ProjekteId,FakturenBetrag, mwstb1, mwstb2 From mRechnung where FakturenNummer = " & intFakturenNumber & "  and ( FakturenArt = '1' or FakturenArt = '2') "
         command.Connection = connection
         command.CommandText = strsql
-        Dim Reader As SqlDataReader = command.ExecuteReader
+        Dim Reader As SqlDataReader = Nothing
+        Try
+        Reader = command.ExecuteReader
         ' The first field restarts the string, so with several rows only the last one is returned.
         While Reader.Read()
             If Not Reader.IsDBNull(0) Then
@@ -428,9 +435,11 @@ Partial Module ModuleTools
                 strRueckgabe = strRueckgabe & Reader.GetDouble(3)
             End If
         End While
-        Reader.Close()
-        connection.Close()
-        command.Dispose()
+        Finally
+            If Reader IsNot Nothing Then Reader.Close()
+            connection.Close()
+            command.Dispose()
+        End Try
         ' No row found gives ";;;", keeping the four-field shape.
         If strRueckgabe.Trim.Length = 0 Then strRueckgabe = ";;;"
         RechnungsDetailLesen = strRueckgabe

@@ -160,7 +160,7 @@ Partial Module ModuleTools
         Dim dblBetrag, dblTotal As Double
 
         Dim cmd As New SqlClient.SqlCommand
-        Dim dtr As SqlClient.SqlDataReader
+        Dim dtr As SqlClient.SqlDataReader = Nothing
         Dim cn As New SqlClient.SqlConnection
         cn.ConnectionString = myConnectionString
         ' Opened outside the Try, so a failing connection reaches the caller instead of the
@@ -202,12 +202,12 @@ Partial Module ModuleTools
                 End If
             End While
 
-            cmd.Dispose()
-            dtr.Close()
-            cn.Close()
-
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der offenen Rechnungen: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung")
+        Finally
+            cmd.Dispose()
+            If dtr IsNot Nothing Then dtr.Close()
+            cn.Close()
         End Try
         Return dblTotal
     End Function
@@ -374,7 +374,7 @@ Partial Module ModuleTools
         Dim strSQL As String
         Dim intId As Integer = 0
         strSQL = "Select FAdressenId From mAdressen where "
-        strSQL &= "FirmaID = " & gFirma & " Order By FAdressenId DESC"
+        strSQL &= "FirmaID = " & gFirma & " Order By LEN(FAdressenId) DESC, FAdressenId DESC"
         cn2.ConnectionString = myConnectionString
         cn2.Open()
         Try

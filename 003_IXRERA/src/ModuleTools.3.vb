@@ -302,7 +302,7 @@ Partial Module ModuleTools
                     dtmDatum = mReader.GetDateTime(3)
                 End If
             Loop
-            If IsDate(dtmDatum) = True Then
+            If dtmDatum <> Nothing Then
                 intRetJahr = dtmDatum.Year
             End If
             mReader.Close()
@@ -361,9 +361,10 @@ Partial Module ModuleTools
                     intRetWaehrungId = mReader.GetInt32(0)
                 Loop
                 mReader.Close()
-                mCon.Close()
             Catch ex As Exception
                 MsgBox(ex.Message)
+            Finally
+                mCon.Close()
             End Try
         End If
         Return intRetWaehrungId
@@ -469,9 +470,10 @@ Partial Module ModuleTools
                     intRetId = mReader.GetValue(0)
                 Loop
                 mReader.Close()
-                mCon.Close()
             Catch ex As Exception
                 MsgBox(ex.Message)
+            Finally
+                mCon.Close()
             End Try
         End If
         Return intRetId

@@ -499,8 +499,8 @@ Partial Module ModuleTools
         Dim strRtn As String = strCode
         Dim strSQL As String
 
+        Dim myConnection As New SqlConnection()
         Try
-            Dim myConnection As New SqlConnection()
             Dim myCommand As New SqlCommand()
 
             myConnection.ConnectionString = myConnectionString
@@ -529,6 +529,7 @@ Partial Module ModuleTools
             myConnection.Close()
         Catch ex As Exception
             MsgBox(ex.Message)
+            myConnection.Close()
         End Try
 
         Return strRtn

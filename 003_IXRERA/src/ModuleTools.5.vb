@@ -645,7 +645,7 @@ Err_Exit:
                         ' FAdressenId, and only that row is read.
                         strSql = "Select AdressenId, FAdressenId from mAdressen "
                         strSql = strSql & " where FirmaId = " & gFirma
-                        strSql = strSql & " order by FAdressenId DESC "
+                        strSql = strSql & " order by LEN(FAdressenId) DESC, FAdressenId DESC "
                         mySqlCommand2.Connection = myConnection
                         mySqlCommand2.CommandText = strSql
                         myReader = mySqlCommand2.ExecuteReader()
@@ -815,7 +815,6 @@ Err_Exit:
                                 myPK.Bezeichnung = strProjektBezeich
                                 myPK.Code = Mid(strProjektBezeich, 1, 9)
                                 myPK.Budget = 0
-                                myPK.Code = ""
                                 myPK.DruckInfo = 0
                                 myPK.EgIdent = ""
                                 myPK.GKontoNr = ""

@@ -621,8 +621,8 @@ Partial Module ModuleTools
         cmd.Parameters.AddWithValue("@Ort", strOrt.Trim)
         ' Errors from the query itself are thrown to the caller. Only errors while reading are
         ' swallowed, and they give an empty string.
-        dr = cmd.ExecuteReader
         Try
+            dr = cmd.ExecuteReader
             ' A place can have several postcodes. Without ORDER BY, which non-null one comes first
             ' is not defined.
             If dr.HasRows Then
@@ -638,8 +638,11 @@ Partial Module ModuleTools
             cmd.Dispose()
             SqlCnT.Close()
             SqlCnT.Dispose()
-        Catch ex As Exception
+        Catch ex As Exception When dr IsNot Nothing
 
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            SqlCnT.Close()
         End Try
 
         Return strValue
@@ -685,6 +688,9 @@ Partial Module ModuleTools
             SqlCnT.Dispose()
         Catch ex As Exception
 
+        Finally
+            dr.Close()
+            SqlCnT.Close()
         End Try
 
         Return strValue

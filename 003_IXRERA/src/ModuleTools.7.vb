@@ -230,7 +230,7 @@ Partial Module ModuleTools
         cn.Open()
 
         strSQL = "DELETE FROM m_SteuerFormulare Where AdressenId = " & intAdrlauf
-        strSQL = strSQL & " AND Jahr = 2008"
+        strSQL = strSQL & " AND Jahr = " & gSteuerperiode
         Try
             cm.Connection = cn
             cm.CommandText = strSQL

@@ -58,6 +58,7 @@ Partial Module ModuleTools
                         merge.SaveMergedPDFToFile(strFileName2)
                     Catch eMsg As IOException
                         MsgBox(strFileName2 & " ist offen oder schreibgeschützt und kann nicht überschrieben werden!", MsgBoxStyle.Critical, "Muster Informatik")
+                        Exit Function
                     End Try
                 Else
                     merge.SaveMergedPDFToFile(strFileName2)
@@ -65,6 +66,7 @@ Partial Module ModuleTools
                 strDateiName = strFileName2
             Catch ex As Exception
                 MsgBox("Fehler beim Zusammenfügen der Dateien! " & ex.Message, MsgBoxStyle.Critical, "Muster Informatik")
+                Exit Function
             End Try
         Else
             strDateiName = strFileName
@@ -173,7 +175,8 @@ Partial Module ModuleTools
     ''' <summary> Dateien aus der Datenbank holen, Anhang bleibt immer in der DB </summary>
     ''' <param name="dataId"> Id der Anhangdaten </param>
     ''' <param name="fileName"> Dateiname </param>
-    Public Sub SqlBlobRead(ByVal dataId As Integer, ByVal fileName As String, ByVal bolAnzeigen As Boolean)
+    ''' <returns> True, wenn der Anhang gelesen und als Datei geschrieben wurde </returns>
+    Public Function SqlBlobRead(ByVal dataId As Integer, ByVal fileName As String, ByVal bolAnzeigen As Boolean) As Boolean
         Dim connection As New SqlConnection()
         Dim command As New SqlCommand()
         Dim reader As SqlDataReader
@@ -191,7 +194,7 @@ Partial Module ModuleTools
         End If
         If File.Exists(strPath) Then ' Sicherstellen, dass File nicht gerade erstellt wurde vom Client und noch offen ist oder schreibgeschützt
             MsgBox("Datei " & strPath & " bereits vorhanden und kann nicht überschrieben werden!", MsgBoxStyle.Exclamation, "SIEMI")
-            Exit Sub
+            Exit Function
         End If
 
         sqlStr = "SELECT Datei from mAnhangDaten where AnhangDatenId = " & dataId
@@ -217,6 +220,7 @@ Partial Module ModuleTools
                         End If
                     Loop While lngBytesRead > 0
                 End Using
+                SqlBlobRead = True
             End While
             reader.Close()
         Catch ex As Exception
@@ -236,7 +240,7 @@ Partial Module ModuleTools
             End If
         End If
 
-    End Sub
+    End Function
 
 
     ''' <summary> Beim kopieiren einer Leistung(Rapport) den Anhang mitkopieren </summary>
@@ -267,7 +271,9 @@ Partial Module ModuleTools
                 strPath = strPath & "Temp" & "\" & strFileName
                 ' The copy goes through a Temp file. The blob is read out and then written again,
                 ' so the target gets its own new mAnhangDaten row.
-                SqlBlobRead(intAnhangDatenId, strPath, False)
+                If Not SqlBlobRead(intAnhangDatenId, strPath, False) Then
+                    Return False
+                End If
             Else
                 ' No attachment to copy counts as success.
                 Return True

@@ -140,9 +140,9 @@ Partial Public Class frmAdmin
 
                             strAdresse = strAdresse.ToUpper
 
-                            ' A rerun skips an account only when its description matches an
-                            ' existing project code. Such an account is skipped completely,
-                            ' including its address.
+                            ' A rerun skips an account completely, including its address, when
+                            ' its description matches an existing project code. A project whose
+                            ' code (the company name) exists is not inserted again below.
                             If ProjekteIdLesen(strAdresse) > 0 Then
                                 txtInfo2.Text = txtInfo2.Text & "- Projekt " & strAdresse & " PK-Nr. " & intPKNr & " bereits vorhanden!" & ControlChars.CrLf
                                 isrOK = False
@@ -262,7 +262,9 @@ Partial Public Class frmAdmin
                                         If isrOK And cbnurAdressen.Checked = False Then
                                             intAdressenId = AdressenIdLesen(strFirma)
 
-                                            If intAdressenId > 0 Then
+                                            If ProjekteIdLesen(strFirma) > 0 Then
+                                                txtInfo2.Text = txtInfo2.Text & "- Projekt " & strFirma & " PK-Nr. " & intPKNr & " bereits vorhanden!" & ControlChars.CrLf
+                                            ElseIf intAdressenId > 0 Then
 
                                                 ' Every imported project gets the lead currency,
                                                 ' whatever currency the account has in Sage 50.
@@ -371,7 +373,7 @@ Partial Public Class frmAdmin
         Dim cmd1 As SqlCommand
 
         Dim strUpdate As String
-        Dim strUpdateDate As String
+        Dim strUpdateDate As Date
 
 
         ' The TAF and Sage200 interfaces have no Sage 50 client, so nothing is opened or saved for
@@ -414,7 +416,7 @@ Partial Public Class frmAdmin
 
                             Try
                                 ' AddWithValue infers each parameter type from its value.
-                                ' UpdatedDate is passed as a string and converted by the server.
+                                ' UpdatedDate is passed as a date value.
                                 cmd1.Parameters.AddWithValue("@MandantBuchhaltung", gMandantBuchhaltung)
                                 cmd1.Parameters.AddWithValue("@UpdatedBy", gUserId)
                                 cmd1.Parameters.AddWithValue("@UpdatedDate", strUpdateDate)

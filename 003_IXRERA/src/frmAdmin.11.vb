@@ -36,6 +36,7 @@ Partial Public Class frmAdmin
 
 
         myCon1.ConnectionString = myConnectionString2
+        Try
         myCon1.Open()
         myCon2.ConnectionString = myConnectionString
         myCon2.Open()
@@ -158,9 +159,11 @@ Partial Public Class frmAdmin
             End Try
         Loop
 
+        Finally
         myCon2.Close()
-        MyRead.Close()
+        If MyRead IsNot Nothing Then MyRead.Close()
         myCon1.Close()
+        End Try
 
     End Sub
 End Class

@@ -24,6 +24,7 @@ Partial Public Class frmAdmin
             txtVerzExport.Text = keySIEMI.GetValue("PfadExport")
             txtDateiExport.Text = keySIEMI.GetValue("DateiExport")
             txtVerzDateiImport.Text = keySIEMI.GetValue("PfadDateiImport")
+            keySIEMI.Close()
             keySIEMI = Nothing
         Else
 ' Reached both when the key is absent and through On Error from the block above.
@@ -51,6 +52,7 @@ Fehler:
                 gWoerterbuchAus = 0
                 gZoomCrystalReports = 2
             End If
+            keySIEMI.Close()
             keySIEMI = Nothing
         Else
 Fehler2:
@@ -66,6 +68,7 @@ Fehler2:
             keySIEMI = Registry.CurrentUser.OpenSubKey("Software\IXRERA\Server", False)
             iAutoUpdateAus = keySIEMI.GetValue("AutoUpdateAus")
             iPwSave = keySIEMI.GetValue("PwSave")
+            keySIEMI.Close()
             keySIEMI = Nothing
         Else
 Fehler4:
@@ -163,6 +166,7 @@ Fehler4:
         keySIEMI.SetValue("PfadExport", txtVerzExport.Text)
         keySIEMI.SetValue("DateiExport", txtDateiExport.Text)
         keySIEMI.SetValue("PfadDateiImport", txtVerzDateiImport.Text)
+        keySIEMI.Close()
         keySIEMI = Nothing
 
         keySIEMI = Registry.CurrentUser.OpenSubKey("Software\IXRERA\Hauptmenu", True)
@@ -204,6 +208,7 @@ Fehler4:
             keySIEMI.SetValue("WoerterbuchAus", 0)
             gWoerterbuchAus = 0
         End If
+        keySIEMI.Close()
         keySIEMI = Nothing
 
         keySIEMI = Registry.CurrentUser.OpenSubKey("Software\IXRERA\Server", True)
@@ -220,6 +225,7 @@ Fehler4:
             keySIEMI.SetValue("PwSave", 0)
             keySIEMI.SetValue("pw", "")
         End If
+        keySIEMI.Close()
         keySIEMI = Nothing
 
         ' Recomputes the current week with the new correction; for example week 10 with a
@@ -364,6 +370,9 @@ Fehler4:
                         mySQLConnection2.Close()
                     Catch ex As Exception
                         MsgBox("Fehler beim Anpassen der Adresse: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+                        myReader.Close()
+                        mySQLConnection.Close()
+                        mySQLConnection2.Close()
                         Exit Sub
                     End Try
                 End If
@@ -374,6 +383,7 @@ Fehler4:
 
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            mySQLConnection.Close()
             Exit Sub
         End Try
 
@@ -445,6 +455,9 @@ Fehler4:
                         mySQLConnection2.Close()
                     Catch ex As Exception
                         MsgBox("Fehler beim Anpassen der Adresse: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+                        myReader.Close()
+                        mySQLConnection.Close()
+                        mySQLConnection2.Close()
                         Exit Sub
                     End Try
                 End If
@@ -455,6 +468,7 @@ Fehler4:
 
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            mySQLConnection.Close()
             Exit Sub
         End Try
 

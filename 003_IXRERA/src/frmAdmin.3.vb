@@ -80,7 +80,7 @@ Partial Public Class frmAdmin
         ' nehme die Werte aus dem Bildschirm, siehe Bug
         Try
             ' If an editor holds no valid date, the variable keeps the Date default of 1/1/0001.
-            AnfangsDatum = CDate(dtpVonRapDat.Value)
+            AnfangsDatum = CDate(dtpVonRapDat.Value).Date
             EndDatum = CDate(dtpBisRapDat.Value)
 
         Catch ex As Exception
@@ -261,6 +261,7 @@ Partial Public Class frmAdmin
                 MsgBox("Keine Daten im gewählten Zeitbereich vorhanden! Es wurden keine Daten exportiert!", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "SIEMI Information")
                 reader.Close()
                 cmd.Dispose()
+                conx.Close()
                 '20141215/sb
                 textWriter.Close()
                 Exit Sub
@@ -273,6 +274,8 @@ Partial Public Class frmAdmin
             MsgBox("Fehler beim Exportieren der Rapporte! Es wurden keine Daten exportiert!", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "SIEMI Information")
             '20141215/sb
             textWriter.Close()
+            cmd.Dispose()
+            conx.Close()
             Exit Sub
         End Try
 

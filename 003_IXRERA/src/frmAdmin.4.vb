@@ -68,6 +68,7 @@ Partial Public Class frmAdmin
         ' other header rejects the file before a row is read.
         If Mid(strLine, 12, 14) <> "RapporteNummer" Then
             MsgBox("Die Datei " & strFilename & " hat das falsche Format und kann nicht gelesen werden!", MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            sr.Close()
             Exit Sub
         End If
 
@@ -403,6 +404,12 @@ Partial Public Class frmAdmin
                                     ' A save error stops the import and shows the offending line.
                                     ' The rows after it are not read.
                                     MsgBox("Fehler beim Speichern der neuen Leistung: " & objError.Message & vbCr & strLine, MsgBoxStyle.Critical, "SIEMI")
+                                    Try
+                                        If Not SQLCommand.Transaction Is Nothing AndAlso Not SQLCommand.Transaction.Connection Is Nothing Then SQLCommand.Transaction.Rollback()
+                                    Catch
+                                    End Try
+                                    SQLCommand.Dispose()
+                                    myConnection.Close()
                                     Exit Do
                                 End Try
                             End If

@@ -364,6 +364,8 @@ Partial Public Class frmAdmin
                 Catch ex As Exception
                     MsgBox("Fehler beim Anpassen der Adressen (gesperrt=0): " & ex.Message, vbCritical + vbOKOnly, "SIEMI Fehlermeldung!")
                     txtInfo.Text += "** Fehler beim Anpassen der Adressen (gesperrt=0)!" & vbCrLf
+                    MsSqlConnection.Close()
+                    Cursor.Current = Cursors.Default
                     Exit Sub 'Ende der Prozedur
 
                 End Try
@@ -1592,6 +1594,7 @@ Partial Public Class frmAdmin
                 Catch ex As Exception
                     MsgBox("Fehler beim Einfügen der Länder in die Ländertabelle: " & ex.Message, vbCritical + vbOKOnly, "SIEMI")
                     txtInfo.Text += "** Fehler beim Einfügen der Länder in die Ländertabelle!" & strCtrlReturn
+                    ifehler = ifehler + 1
                 End Try
                 MsSqlCmd.Dispose()
             End If
@@ -1710,6 +1713,8 @@ Partial Public Class frmAdmin
             Catch ex As Exception
                 MsgBox("Fehler beim Ergänzen der Menupunkte Pendenzenliste: " & ex.Message, vbExclamation + vbOKOnly)
                 txtInfo.Text += "** Fehler beim Ergänzen der Menupunkte Pendenzenliste!" & strCtrlReturn
+                MsSqlConnection.Close()
+                Cursor.Current = Cursors.Default
                 Exit Sub
             End Try
 
@@ -1744,12 +1749,14 @@ Partial Public Class frmAdmin
             Catch ex As Exception
                 MsgBox("Fehler beim Ergänzen des Menupunkts Auswertungen-Datei: " & ex.Message, vbExclamation + vbOKOnly)
                 txtInfo.Text += "** Fehler beim Ergänzen des Menupunkts Auswertungen-Datei!" & strCtrlReturn
+                MsSqlConnection.Close()
+                Cursor.Current = Cursors.Default
                 Exit Sub
             End Try
 
             '--- Menupunkte Auswertungen - Datei - Firma anpassen !!!!!!
 
-            mysql = "select MenuId from mMenu2 where MenuName = 'mnuAusDatFirma'"
+            mysql = "select MenuId from mMenu2 where MenuName = 'mnuAusDatFirma' or MenuName = 'mnuAusStaFirmen'"
 
             Try
                 Dim MsSqlCmd1 As New SqlClient.SqlCommand
@@ -1778,6 +1785,8 @@ Partial Public Class frmAdmin
             Catch ex As Exception
                 MsgBox("Fehler beim Ergänzen des Menupunkts Auswertungen-Datei: " & ex.Message, vbExclamation + vbOKOnly)
                 txtInfo.Text += "** Fehler beim Ergänzen des Menupunkts Auswertungen-Datei!" & strCtrlReturn
+                MsSqlConnection.Close()
+                Cursor.Current = Cursors.Default
                 Exit Sub
             End Try
 
@@ -1810,19 +1819,23 @@ Partial Public Class frmAdmin
             Catch ex As Exception
                 MsgBox("Fehler beim Ergänzen des Menupunkts Auswertungen-Datei: " & ex.Message, vbExclamation + vbOKOnly)
                 txtInfo.Text += "** Fehler beim Ergänzen des Menupunkts Auswertungen-Datei!" & strCtrlReturn
+                MsSqlConnection.Close()
+                Cursor.Current = Cursors.Default
                 Exit Sub
             End Try
 
 
             '--- Umnumerierung der Menupunkte in mMenu2
-            mysql = "select MenuId from mMenu2 where MenuLevel=509000 "
+            mysql = "select MenuId from mMenu2 where MenuLevel=509000 or (MenuName like 'mnuAusSta%' and MenuLevel>=502000 and MenuLevel<503000) "
             Try
                 Dim MsSqlCmd1 As New SqlClient.SqlCommand
 
                 MsSqlCmd1.Connection = MsSqlConnection
                 MsSqlCmd1.CommandText = mysql
-                ' Any row at exactly MenuLevel 509000 is taken to mean that the shift has already
-                ' run. After a shift, such a row can only come from an entry that was at 508000.
+                ' Any row at exactly MenuLevel 509000, or any mnuAusSta entry in the 502000 range
+                ' where the fixed levels further on put them, is taken to mean that the shift has
+                ' already run. After a shift, a row at 509000 can only come from an entry that was
+                ' at 508000.
                 If MsSqlCmd1.ExecuteScalar > 0 Then
                     MsSqlCmd1.Dispose()
                     'Update nicht durchführen!
@@ -1845,6 +1858,8 @@ Partial Public Class frmAdmin
             Catch ex As Exception
                 MsgBox("Fehler bei der Umnumerierung der Menupunkte Auswertungen: " & ex.Message, vbExclamation + vbOKOnly)
                 txtInfo.Text += "** Fehler bei der Umnumerierung der Menupunkte Auswertungen!" & strCtrlReturn
+                MsSqlConnection.Close()
+                Cursor.Current = Cursors.Default
                 Exit Sub
             End Try
 
@@ -1969,6 +1984,8 @@ Partial Public Class frmAdmin
             Catch ex As Exception
                 MsgBox("Fehler beim Einfügen des Menupunkts Länder: " & ex.Message, vbExclamation + vbOKOnly)
                 txtInfo.Text += "** Fehler beim Einfügen des Menupunkts Länder!" & strCtrlReturn
+                MsSqlConnection.Close()
+                Cursor.Current = Cursors.Default
                 Exit Sub
             End Try
 
@@ -2210,12 +2227,15 @@ Partial Public Class frmAdmin
                         txtInfo.Text += ">> Erste Reports für SIEMI web eingefügt!" & vbCrLf
                     Catch ex As Exception
                         MsgBox(ex.Message, vbCritical + vbOKOnly, "SIEMI")
+                        ifehler = ifehler + 1
                     End Try
                     MsSqlCmd.Dispose()
                 End If
             Catch ex As Exception
                 MsgBox("Fehler beim Einfügen der ersten Auswertungen für SIEMI WEB: " & ex.Message, vbExclamation + vbOKOnly)
                 txtInfo.Text += "** Erste Auswertungen für SIEMI WEB konnten nicht eingefügt werden!" & strCtrlReturn
+                MsSqlConnection.Close()
+                Cursor.Current = Cursors.Default
                 Exit Sub
             End Try
 

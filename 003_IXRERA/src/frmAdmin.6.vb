@@ -9,6 +9,8 @@ Imports Infragistics.Win
 Partial Public Class frmAdmin
     Inherits System.Windows.Forms.Form
 
+    Private lastTabIndex As Integer = -1
+
     ''' <summary>
     ''' The late-bound SelectAll call works for any sender that has that method.
     ''' </summary>
@@ -48,10 +50,11 @@ Partial Public Class frmAdmin
         ElseIf Me.TabControl1.SelectedIndex = 4 Then
             Me.AcceptButton = btnFlagEinAus
             Me.CancelButton = btnClose5
-            ' Tab 4 reloads the invoice numbers on every click of the tab strip, which drops any
-            ' range the user had picked.
-            PopulateFakNr()
+            ' Tab 4 reloads the invoice numbers only when it is entered from another tab, so a
+            ' range the user had picked is kept.
+            If lastTabIndex <> 4 Then PopulateFakNr()
         End If
+        lastTabIndex = Me.TabControl1.SelectedIndex
     End Sub
 
     Private Sub PopulateFakNr()
@@ -457,9 +460,8 @@ Partial Public Class frmAdmin
         ' Flag is written as the text "0" or "1" into BuchungFibu and/or ZahlungFibu.
         Dim Flag As Char = "0"
 
-        ' Date.Now is turned into text in the current culture here, and that text is what
-        ' UpdatedDate receives.
-        Dim dtDatum As String = Date.Now
+        ' Date.Now is kept as a date value, and that value is what UpdatedDate receives.
+        Dim dtDatum As Date = Date.Now
         Dim SQL1 As New SqlClient.SqlConnection
         Dim SQL2 As New SqlCommand
         Dim iFak1, iFak2 As Long
@@ -530,10 +532,11 @@ Partial Public Class frmAdmin
                     strSQL &= " BuchungFibu = @Flag, " & " ZahlungFibu = @Flag,"
                 End If
                 strSQL &= " UpdatedBy = @UpdatedBy, UpdatedDate = @UpdatedDate"
-                ' The range is matched on FakturenNummer alone, with no FirmaId or FakturenArt
-                ' condition, and includes both ends. If von is greater than bis, no row matches
+                ' The range is matched on FakturenNummer, leaving out invoices of other firms'
+                ' projects, with no FakturenArt condition, and includes both ends. If von is greater than bis, no row matches
                 ' and nothing says so; for example, 1005 to 1001 changes nothing.
                 strSQL &= " Where FakturenNummer >= @VonFakNr AND FakturenNummer <= @BisFakNr"
+                strSQL &= " AND NOT EXISTS (SELECT ProjekteId FROM mProjekte WHERE mProjekte.ProjekteId = mRechnung.ProjekteId AND mProjekte.FirmaId <> @FirmaId)"
 
                 Try
                     SQL2.Connection = SQL1
@@ -543,6 +546,7 @@ Partial Public Class frmAdmin
                     SQL2.Parameters.AddWithValue("@UpdatedDate", dtDatum)
                     SQL2.Parameters.AddWithValue("@VonFakNr", iFak1)
                     SQL2.Parameters.AddWithValue("@BisFakNr", iFak2)
+                    SQL2.Parameters.AddWithValue("@FirmaId", gFirma)
                     SQL2.ExecuteNonQuery()
                     SQL2.Dispose()
                 Catch ex As Exception
@@ -567,7 +571,7 @@ Partial Public Class frmAdmin
         Dim SQL1 As New SqlClient.SqlConnection
 
         Dim strSQL As String
-        Dim ReadAcc As SqlDataReader
+        Dim ReadAcc As SqlDataReader = Nothing
         Dim SQL4 As New SqlCommand
 
         i = 0
@@ -599,10 +603,11 @@ Partial Public Class frmAdmin
                 End If
 
             End While
-            ReadAcc.Close()
-            SQL1.Close()
         Catch ex As SqlException
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+        Finally
+            If ReadAcc IsNot Nothing Then ReadAcc.Close()
+            SQL1.Close()
         End Try
 
     End Sub

@@ -113,6 +113,8 @@ Partial Public Class frmAdmin
             conLookup.Close()
         Catch ex As Exception
             strOK = False
+            cmdLookup.Dispose()
+            conLookup.Close()
         End Try
 
         DatenSpeichernProjekt = strOK

@@ -229,6 +229,7 @@ Partial Public Class frmAdmin
                     sqlCon1.Close()
                     txtInfo.Text &= "- Leistungscode " & intLstCode & " mutiert" & vbNewLine
                 Catch exp As Exception
+                    sqlCon1.Close()
                     MsgBox("Fehler beim Updaten der Leistungen! " & exp.Message, MsgBoxStyle.Critical, "SIEMI")
                     txtInfo.Text &= ">> Fehler beim Updaten der LeistungenId " & lstId & " LeistungsCode " & intLstCode & " Bezeichnung " & strBez & "!" & vbNewLine
                     flgOK = False
@@ -273,6 +274,7 @@ Partial Public Class frmAdmin
                     sqlCon1.Close()
                     txtInfo.Text &= "- Leistung " & intLstCode & " " & strBez & " erstellt" & vbNewLine
                 Catch exp As Exception
+                    sqlCon1.Close()
                     MsgBox(exp.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung 1!")
                     txtInfo.Text &= ">> Fehler beim Erstellen der Leistung " & intLstCode & vbNewLine
                     flgOK = False
@@ -371,6 +373,7 @@ Partial Public Class frmAdmin
             txtInfo.Text &= "Total " & iTel & " Mitarbetier übernommen!" & vbNewLine
 
         Catch ex As SqlException
+            sqlCon.Close()
             MsgBox("Fehler beim Einlesen der Mitarbeiter: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
         End Try
     End Sub
@@ -455,6 +458,9 @@ Partial Public Class frmAdmin
             sqlCon.Close()
 
         Catch exp As Exception
+            sqlCon1.Close()
+            sqlCon.Close()
+            MsgBox("Fehler beim Erstellen des Mitarbeiters " & strSuchschluessel & " :" & exp.Message, MsgBoxStyle.Critical, "SIEMI")
             flgOK = False
         End Try
 

@@ -367,6 +367,7 @@ Partial Public Class frmAdmin
                     cmdComP.Connection = connectionP
                     cmdComP.CommandText = strSql
                     cmdComP.ExecuteNonQuery()
+                    LeistungenInLeistungsgruppeEinfuegen = True
                 Catch ex As Exception
                     MsgBox("Fehler beim Einfügen der neuen Leistungen in der Leistungsgrupppe: " & ex.Message, MsgBoxStyle.Critical)
                 End Try

@@ -28,6 +28,7 @@ Partial Public Class frmAdressen
                     }
                     test.Parameters.AddWithValue("@PLZ", txtPLZ.Text.Trim)
                     test.Parameters.AddWithValue("@Ort", txtOrt.Text.Trim)
+                    Try
                     ' The first column of the first matching row decides. A value above zero means
                     ' the pair already exists, so no lookup is needed.
                     If test.ExecuteScalar > 0 Then
@@ -40,6 +41,9 @@ Partial Public Class frmAdressen
                     PLZ()
                     n.Close()
                     n.Dispose()
+                    Finally
+                        n.Dispose()
+                    End Try
                 Else
                     PLZ()
                 End If
@@ -111,6 +115,8 @@ Partial Public Class frmAdressen
                             End If
                         End If
                     Catch ex As Exception
+                        If PLZreader IsNot Nothing Then PLZreader.Close()
+                        PLZConnection.Dispose()
                         MsgBox(ex.Message, MsgBoxStyle.Critical, "SIEMI")
                         Exit Sub
                     End Try
@@ -139,6 +145,7 @@ Partial Public Class frmAdressen
                     }
                     test.Parameters.AddWithValue("@PLZ", txtPLZ.Text.Trim)
                     test.Parameters.AddWithValue("@Ort", txtOrt.Text.Trim)
+                    Try
                     If test.ExecuteScalar > 0 Then
                         n.Close()
                         n.Dispose()
@@ -149,6 +156,9 @@ Partial Public Class frmAdressen
 
                     n.Close()
                     n.Dispose()
+                    Finally
+                        n.Dispose()
+                    End Try
                 Else
                     Ort()
                 End If
@@ -210,6 +220,8 @@ Partial Public Class frmAdressen
                             End If
                         End If
                     Catch ex As Exception
+                        If PLZreader IsNot Nothing Then PLZreader.Close()
+                        PLZConnection.Dispose()
                         MsgBox(ex.Message, MsgBoxStyle.Critical, "SIEMI")
                         Exit Sub
                     End Try

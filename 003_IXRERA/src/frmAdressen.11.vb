@@ -32,7 +32,7 @@ Partial Public Class frmAdressen
                             ' For example "TEL;WORK;FAX:0441234567" gives tz
                             ' "WORK;FAX:0441234567", so ts2(0) = "WORK;FAX" holds the types and
                             ' ts2(1) holds the number.
-                            tz = Mid(ts(i), 5, ts(i).Length - 4)
+                            tz = If(Mid(ts(i), 4, 1) = ":", Mid(ts(i), 4), Mid(ts(i), 5, ts(i).Length - 4))
                             If InStr(tz, ":") <> 0 Then
                                 ts2 = Split(tz, ":")
                             Else
@@ -58,7 +58,7 @@ Partial Public Class frmAdressen
 
                             End If
                         ElseIf (Mid(ts(i), 1, 5) = "TITLE") Or (Mid(ts(i), 1, 4) = "NOTE") Then
-                            tz = Mid(ts(i), 7, ts(i).Length - 6)
+                            tz = If(Mid(ts(i), 1, 4) = "NOTE", Mid(ts(i), 6), Mid(ts(i), 7))
                             If InStr(tz, ":") <> 0 Then
                                 ts2 = Split(tz, ":")
                                 ' The first part before a "\" is kept, so escaped line breaks cut

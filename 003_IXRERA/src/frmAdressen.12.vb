@@ -233,8 +233,8 @@ Partial Public Class frmAdressen
                         Next
                     End If
                     ucSeite.SelectedIndex = intSeitenNummer
-                    ' The stream is kept open because Image.FromStream needs its stream for the
-                    ' whole life of the image.
+                    ' The page image is copied into its own bitmap, so the stream can be released
+                    ' once the image has been read.
                     Dim imageStream As MemoryStream = New MemoryStream
 
                     ' The page index is zero-based and matches the combo index. Values 0 to 8 pass
@@ -261,7 +261,12 @@ Partial Public Class frmAdressen
                         Case Else
                             document.Save(imageStream, New ImageSaveOptions(ImageSaveFormat.Png) With {.PageNumber = 9})
                     End Select
-                    UltraPictureBoxPreview.Image = Image.FromStream(imageStream)
+                    Using imgTemp As Image = Image.FromStream(imageStream)
+                        Dim oldImage As Image = TryCast(UltraPictureBoxPreview.Image, Image)
+                        UltraPictureBoxPreview.Image = New Bitmap(imgTemp)
+                        If oldImage IsNot Nothing Then oldImage.Dispose()
+                    End Using
+                    imageStream.Dispose()
                     UltraPictureBoxPreview.AutoSize = True
                     intPictureW = UltraPictureBoxPreview.Image.Width()
                     intPictureH = UltraPictureBoxPreview.Image.Height()
@@ -498,7 +503,7 @@ Partial Public Class frmAdressen
                     ' The attachment number is everything after the first two characters of the
                     ' file name, e.g. "RE1234.docx" gives 1234. Names whose remainder is not
                     ' numeric leave the number at 0, and no lookup happens.
-                    If IsNumeric(Mid$(strTemp(0), 3, strTemp(0).Length - 2)) Then
+                    If IsNumeric(Mid$(strTemp(0), 3, Math.Max(0, strTemp(0).Length - 2))) Then
                         intAnhangNr = Mid$(strTemp(0), 3, strTemp(0).Length - 2)
                     End If
                 End If

@@ -56,7 +56,9 @@ Partial Public Class frmAdressen
             End If
             intExpTree = keyCurrentUsr.GetValue("ExpTree")
             intZoomVorschau = keyCurrentUsr.GetValue("ZoomVorschau")
+            intUAdressen = keyCurrentUsr.GetValue("UnterAdressen")
 
+            keyCurrentUsr.Close()
             keyCurrentUsr = Nothing
             GoTo L1
         End If
@@ -89,6 +91,7 @@ L0:
         intZoomVorschau = 6
 
 L1:
+        On Error GoTo 0
         ' The zoom stays between 1 and 10. Anything outside that, including a 0 from a missing
         ' value, becomes 6.
         If intZoomVorschau < 1 Or intZoomVorschau > 10 Then
@@ -214,7 +217,7 @@ L1:
         Dim intW As Integer
         Dim intR As Integer
 
-        If TabControl1.TabIndex <> 4 Then
+        If TabControl1.SelectedIndex <> 4 Then
             UltraPictureBoxPreview.Image = Nothing
             intSeitenNummer = 0
         End If
@@ -376,6 +379,7 @@ L1:
         keyCurrentUsr.SetValue("ZoomVorschau", intZoomVorschau)
         keyCurrentUsr.SetValue("ExpTree", intExpTree)
 
+        keyCurrentUsr.Close()
         keyCurrentUsr = Nothing
     End Sub
 

@@ -51,7 +51,12 @@ Partial Public Class frmAdressen
             myCommandmsSQL.Parameters.AddWithValue("@Suche", If(strSuche, ""))
             ' Opening the connection and executing the query happen outside the Try, so their
             ' errors reach the caller instead of the message box.
-            myReadermsSQL = myCommandmsSQL.ExecuteReader
+            Try
+                myReadermsSQL = myCommandmsSQL.ExecuteReader
+            Catch
+                myConnection.Dispose()
+                Throw
+            End Try
             Try
                 ' The column indexes below follow the order of the SELECT list. Adding or moving a
                 ' column there shifts every index after it.
@@ -343,6 +348,9 @@ Partial Public Class frmAdressen
                 ' Any read or conversion error lands here. The form may then be only partly
                 ' filled, and strSuchschluesselAlt is not updated.
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "SIEMI")
+            Finally
+                myReadermsSQL.Close()
+                myConnection.Dispose()
             End Try
         End If
         ' This only applies when a tab other than the first is selected. Then bolChange is set

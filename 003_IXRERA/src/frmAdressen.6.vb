@@ -175,6 +175,8 @@ Partial Public Class frmAdressen
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "SIEMI")
+        Finally
+            SqlConnection1.Close()
         End Try
 
 
@@ -272,6 +274,7 @@ Partial Public Class frmAdressen
 
             SqlConnection1.ConnectionString = myConnectionString
             SqlConnection1.Open()
+            Try
 
             SqlString = "SELECT mAdressen.Suchschluessel, mAdressenUnterAdressen.UnterAdressenCode, mAdressenUnterAdressen.UnterAdressenId "
             SqlString &= " From mAdressenUnterAdressen INNER JOIN mAdressen ON mAdressen.AdressenId = mAdressenUnterAdressen.UnterId Where "
@@ -308,7 +311,9 @@ Partial Public Class frmAdressen
                 ToolStripStatusLabel2.Text = intdatatable & " Eintrag gefunden"
             End If
 
-            SqlConnection1.Close()
+            Finally
+                SqlConnection1.Close()
+            End Try
 
             ' Unlike the address list, formatting runs here even when no rows were found.
             FormatDataGridUnterAdressen()
@@ -351,6 +356,7 @@ Partial Public Class frmAdressen
 
             SqlConnection1.ConnectionString = myConnectionString
             SqlConnection1.Open()
+            Try
 
             SqlString = "Select AdressenGruppenId, Code, " & _
                 "Beschreibung From mAdressenGruppen Where "
@@ -392,7 +398,9 @@ Partial Public Class frmAdressen
                 ToolStripStatusLabel2.Text = intdatatable & " Eintrag gefunden"
             End If
 
-            SqlConnection1.Close()
+            Finally
+                SqlConnection1.Close()
+            End Try
 
             FormatDataGridAdressenGruppen()
 
@@ -455,6 +463,7 @@ Partial Public Class frmAdressen
 
                 SqlConnection1.ConnectionString = myConnectionString
                 SqlConnection1.Open()
+                Try
 
                 SqlString = "Select mAdressen.AdressenId, mAdressen.Suchschluessel, mAdressenBemerkung.Bemerkung "
                 SqlString &= " FROM mAdressenBemerkung INNER JOIN mAdressen ON mAdressen.AdressenId = mAdressenBemerkung.AdressenId"
@@ -486,7 +495,9 @@ Partial Public Class frmAdressen
                     ToolStripStatusLabel2.Text = intdatatable & " Eintrag gefunden"
                 End If
 
-                SqlConnection1.Close()
+                Finally
+                    SqlConnection1.Close()
+                End Try
 
                 FormatDataGridBemerkung()
 

@@ -2253,7 +2253,7 @@ Partial Class frmAdressen
         'btnZusatzfelderDefinieren
         '
         Me.btnZusatzfelderDefinieren.ButtonStyle = Infragistics.Win.UIElementButtonStyle.Office2007RibbonButton
-        Me.btnZusatzfelderDefinieren.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.btnZusatzfelderDefinieren.DialogResult = System.Windows.Forms.DialogResult.None
         Me.btnZusatzfelderDefinieren.Location = New System.Drawing.Point(478, 7)
         Me.btnZusatzfelderDefinieren.Name = "btnZusatzfelderDefinieren"
         Me.btnZusatzfelderDefinieren.Size = New System.Drawing.Size(178, 23)
@@ -3383,7 +3383,7 @@ Partial Class frmAdressen
         '
         Me.txtSucheText.BorderStyle = Infragistics.Win.UIElementBorderStyle.Solid
         Me.txtSucheText.Location = New System.Drawing.Point(177, 9)
-        Me.txtSucheText.MaxLength = 3
+        Me.txtSucheText.MaxLength = 0
         Me.txtSucheText.Name = "txtSucheText"
         Me.txtSucheText.Size = New System.Drawing.Size(279, 19)
         Me.txtSucheText.TabIndex = 2

@@ -53,15 +53,20 @@ Partial Public Class frmAdressen
 
             ' ExecuteScalar returns the ProjekteId of the first match. With no match it returns
             ' Nothing, which does not compare greater than zero, so the insert goes ahead.
-            If myDbCommand2.ExecuteScalar > 0 Then
-                Refresh()
-                MsgBox(gProjektBezeichnungEZ & " mit diesem Suchschlüssel bereits vorhanden!", MsgBoxStyle.Exclamation, "NORRATIA")
-                ' The connection is closed here because the early exit skips the close at the end.
+            Try
+                If myDbCommand2.ExecuteScalar > 0 Then
+                    Refresh()
+                    MsgBox(gProjektBezeichnungEZ & " mit diesem Suchschlüssel bereits vorhanden!", MsgBoxStyle.Exclamation, "NORRATIA")
+                    ' The connection is closed here because the early exit skips the close at the end.
+                    myDbConnection.Close()
+                    Exit Sub
+                End If
+                ' A new project always gets the lead currency.
+                intWaehrungId = WaehrungIdLesen(gLeitWaehrung)
+            Catch
                 myDbConnection.Close()
-                Exit Sub
-            End If
-            ' A new project always gets the lead currency.
-            intWaehrungId = WaehrungIdLesen(gLeitWaehrung)
+                Throw
+            End Try
 
             'Insert
             strText = "Insert Into " & "mProjekte" & " (" _
@@ -258,9 +263,9 @@ Partial Public Class frmAdressen
             frmPro.Show()
 
             'SuchText übergeben
-            If gstrProjekteId.Trim.Length > 0 Then
-                ' "**DIVERSE**" is set whenever any id was collected, even for a single project.
-                ' strCode is used only when no id was read.
+            If intI > 1 Then
+                ' "**DIVERSE**" is set when more than one project code was read.
+                ' Otherwise strCode is used.
                 frmPro.txtProjektCode.Text = "**DIVERSE**"
             Else
                 If strCode.Trim = "" Then

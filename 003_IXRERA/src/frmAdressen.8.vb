@@ -63,10 +63,10 @@ Partial Public Class frmAdressen
             Exit Sub
         End If
         If MsgBox("Soll die Adresse '" & strAdresse & "' definitiv gelöscht werden?", MsgBoxStyle.YesNo, "SIEMI") = MsgBoxResult.Yes Then
-            ' The TAX check takes its id from the search field text. The usage checks and the
-            ' delete below use the id of strAdresse, which comes from the grid when strTabWoher is
+            ' The TAX check, the usage checks and the delete below all use the id of strAdresse,
+            ' which comes from the grid when strTabWoher is
             ' "Seite1".
-            intAdrressenId = AdressenIdLesen(txtSuchschluessel.Text)
+            intAdrressenId = AdressenIdLesen(strAdresse)
             ' When the lookup gives 0 or less, the TAX check is skipped and the usage checks still
             ' run.
             If intAdrressenId > 0 Then
@@ -236,7 +236,7 @@ Partial Public Class frmAdressen
                         ' This branch runs only when no smaller key exists in this firm. The first
                         ' row read is the one shown.
                         SqlString = "SELECT Suchschluessel From mAdressen Where Suchschluessel > @Suchschluessel"
-                        SqlString = SqlString & " AND FirmaId = " & gFirma & " order by Suchschluessel desc"
+                        SqlString = SqlString & " AND FirmaId = " & gFirma & " order by Suchschluessel asc"
                         cmd.Connection = SQLConnection1
                         cmd.CommandText = SqlString
                         cmd.Parameters.AddWithValue("@Suchschluessel", strAdresse)
@@ -528,6 +528,8 @@ Partial Public Class frmAdressen
                                 delOK = False
                                 MsgBox("Code wird noch verwendet und kann nicht gelöscht werden!", MsgBoxStyle.Exclamation, "SIEMI")
                                 ' Leaves before the delete and without refreshing the grid.
+                                myReader.Close()
+                                SQLConnection1.Close()
                                 Exit Sub
                             End If
                         Next

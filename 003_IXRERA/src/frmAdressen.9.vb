@@ -318,7 +318,7 @@ Partial Public Class frmAdressen
 
         ' Rekursives Löschen von Unterverzeichnisse und Dateien
         Dim sTemp As String
-        sTemp = Dir(sFolder & "\*.*", FileAttribute.Directory)
+        sTemp = Dir(sFolder & "\*.*", FileAttribute.Directory Or FileAttribute.Hidden Or FileAttribute.System)
         Do While Len(sTemp) > 0
             If sTemp <> "." And sTemp <> ".." Then
                 ' Entries carrying the Directory attribute are handled recursively. Everything
@@ -329,9 +329,9 @@ Partial Public Class frmAdressen
                     ' Dir keeps a single enumeration, and the recursive call has used it up. The
                     ' scan therefore restarts from the top, which only moves on because the
                     ' subfolder just handled has been removed.
-                    sTemp = Dir(sFolder & "\*.*", FileAttribute.Directory)
+                    sTemp = Dir(sFolder & "\*.*", FileAttribute.Directory Or FileAttribute.Hidden Or FileAttribute.System)
                 Else
-                    Kill(sFolder & "\" & sTemp)
+                    System.IO.File.Delete(sFolder & "\" & sTemp)
                     sTemp = Dir()
                 End If
             Else
@@ -562,16 +562,16 @@ Partial Public Class frmAdressen
             ' folder checked above.
             System.IO.File.Copy(strVorlagenPfad & "Text.txt", ExpTree1.SelectedItem.Path & "\" & fName & ".txt", False)
             newFile = ExpTree1.SelectedItem.Path & "\" & fName
-            ' fName becomes the path relative to the main path. Example: main "D:\Dok\", node
-            ' "D:\Dok\K1", input "Notiz" gives "K1\Notiz", which is reopened below as
-            ' "D:\Dok\K1\Notiz.txt". This assumes the node path starts with the main path.
-            fName = Strings.Right(newFile, newFile.Length - gstrHauptPfad.Length)
+            ' fName becomes the full path without extension. Example: node "D:\Dok\K1", input
+            ' "Notiz" gives "D:\Dok\K1\Notiz", which is opened below as
+            ' "D:\Dok\K1\Notiz.txt".
+            fName = newFile
         Catch
             MsgBox("Datei mit diesem Namen existiert bereits!", MsgBoxStyle.Critical, "SIEMI")
             Exit Sub
         End Try
 
-        newFile = gstrHauptPfad & fName & ".txt"
+        newFile = fName & ".txt"
         Process.Start(newFile)
 
         AfterNodeSelect(ExpTree1.SelectedItem.Path, LastSelectedCSI)

@@ -47,6 +47,7 @@ Public Class frmAdressenAnsprechpersonen
             intSpalten(2) = regKey.GetValue("Spalte2w")
             intSpalten(3) = regKey.GetValue("Spalte3w")
             intSpalten(4) = regKey.GetValue("Spalte4w")
+            regKey.Close()
             regKey = Nothing
             GoTo Weiter1
         End If
@@ -97,6 +98,7 @@ Weiter1:
         regKey.SetValue("Spalte2w", intSpalten(2))
         regKey.SetValue("Spalte3w", intSpalten(3))
         regKey.SetValue("Spalte4w", intSpalten(4))
+        regKey.Close()
     End Sub
 
     Private Sub btnQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQuit.Click
@@ -316,9 +318,9 @@ Weiter1:
                 Dim intAnzZeilen As Integer
                 intAnzZeilen = DataGridAnsprechpersonen.BindingContext(DataGridAnsprechpersonen.DataSource, DataGridAnsprechpersonen.DataMember).Count
                 For i = 0 To intAnzZeilen - 1
-                    ' Compares against column 2, which holds the Name in the grid's query. When no
+                    ' Compares against column 3, which holds the Code in the grid's query. When no
                     ' row matches, the first row is selected instead.
-                    If strCode = DataGridAnsprechpersonen.Item(2, i).Value Then
+                    If strCode = DataGridAnsprechpersonen.Item(3, i).Value Then
                         ' The current cell is set in column 1 because column 0 is hidden, and the
                         ' grid does not accept an invisible cell as current cell.
                         DataGridAnsprechpersonen.CurrentCell = DataGridAnsprechpersonen.Rows(i).Cells(1)
@@ -410,7 +412,7 @@ Weiter1:
                             strSql = strSql & " Tel_Natel = @Tel_Natel,"
                             strSql = strSql & " EMail = @EMail,"
                             strSql = strSql & " UpdatedBy = " & gUserId & ","
-                            strSql = strSql & " UpdatedDate = '" & strAktuellerCode & "'"
+                            strSql = strSql & " UpdatedDate = @UpdatedDate"
                             strSql = strSql & " Where AnsprechpersonenId = " & intAnsprechpersonenId
 
                             Dim cmdChange As New SqlCommand
@@ -423,6 +425,7 @@ Weiter1:
                                 cmdChange.Parameters.AddWithValue("@Tel_direkt", txtTel_direkt.Text)
                                 cmdChange.Parameters.AddWithValue("@Tel_Natel", txtTel_Natel.Text)
                                 cmdChange.Parameters.AddWithValue("@EMail", txtEMail.Text)
+                                cmdChange.Parameters.Add("@UpdatedDate", SqlDbType.DateTime).Value = CDate(strAktuellerCode)
                                 cmdChange.ExecuteNonQuery()
                                 ' DialogResult None keeps the window open after saving, since
                                 ' btnSpeichern is the AcceptButton.
@@ -430,6 +433,8 @@ Weiter1:
                                 PopulateDataGridAnsprechpersonen()
                             Catch ex As Exception
                                 MsgBox(ex.Message)
+                                SqlConnection1.Close()
+                                Exit Sub
                             End Try
                             SqlConnection1.Close()
                         End If
@@ -481,6 +486,9 @@ Weiter1:
                             PopulateDataGridAnsprechpersonen()
                         Catch ex As Exception
                             MsgBox(ex.Message, MsgBoxStyle.Critical)
+                            SqlConnection1.Close()
+                            cmdNew.Dispose()
+                            Exit Sub
                         End Try
 
                         SqlConnection1.Close()
@@ -562,6 +570,8 @@ Weiter1:
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try
+            SqlConnection1.Close()
+            SqlConnection1.Dispose()
         End If
         bolChange = True
     End Sub
@@ -670,12 +680,14 @@ Weiter1:
                     ' strAnachCode empty, and then no row is selected.
                     strSql = "SELECT Code FROM mAdressenAnsprechpersonen "
                     strSql += " WHERE Code < @Code"
+                    strSql += " AND FirmaId = " & gFirma
+                    strSql += " AND AdressenId = " & intAdressenId
                     strSql += " ORDER BY Code Desc"
 
                     Try
                         cmd.Connection = SqlConnection1
                         cmd.CommandText = strSql
-                        cmd.Parameters.AddWithValue("@Code", strCode)
+                        cmd.Parameters.AddWithValue("@Code", DataGridAnsprechpersonen.Item(3, i).Value)
                         readerSql = cmd.ExecuteReader
                         bolReaderSqlok = False
                         Do While bolReaderSqlok = False And readerSql.Read = True

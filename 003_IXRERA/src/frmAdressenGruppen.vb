@@ -87,6 +87,7 @@ Public Class frmAdressenGruppen
             If intAdressenGruppenId > 0 Then
                 strSQL2 = "SELECT AdressenGruppenId, Code from mAdressenGruppen where Code = @Code"
                 strSQL2 = strSQL2 & " and AdressenGruppenId <> " & intAdressenGruppenId
+                strSQL2 = strSQL2 & " and FirmaId = " & gFirma
                 If myDatabase = "MSSQL" Then
                     Dim myConnection As New SqlConnection()
                     Dim myCommand As New SqlCommand()
@@ -177,6 +178,9 @@ Public Class frmAdressenGruppen
                         myCommand.ExecuteNonQuery()
                     Catch ex As Exception
                         MsgBox(ex.Message)
+                        myConnection.Close()
+                        Cursor.Current = Cursors.Default
+                        Exit Sub
                     End Try
                     myConnection.Close()
                     Cursor.Current = Cursors.Default
@@ -217,6 +221,8 @@ Public Class frmAdressenGruppen
                         myCommand.ExecuteNonQuery()
                     Catch ex As Exception
                         MsgBox(ex.Message)
+                        myConnection.Close()
+                        Exit Sub
                     End Try
                     myConnection.Close()
                 End If

@@ -298,8 +298,8 @@ L0:
         Dim strSQL As String
         Dim strSQLCheck As String
         Dim intSpracheId As Short
-        ' Taken once per row as text in the current culture. The address list update passes it to
-        ' the server as that text.
+        ' Taken once per row as text in the current culture. The updates convert it back to a date
+        ' before passing it to the server.
         Dim strToday As String = CStr(Date.Now)
         Dim gemischt As Boolean = False
         Dim datGeburtstag As Date
@@ -310,8 +310,8 @@ L0:
         ' With any other database setting nothing is written and the result stays False, so no row
         ' is counted.
         If myDatabase = "MSSQL" Then
+            Dim con As New SqlConnection
             Try
-                Dim con As New SqlConnection
                 Dim cmd As New SqlCommand
                 Dim cmd2 As New SqlCommand
                 con.ConnectionString = myConnectionString
@@ -319,7 +319,7 @@ L0:
 
                 'Check ob Adresse bereits vorhanden
                 gemischt = False
-                strSQLCheck = "SELECT AdressenId, Suchschluessel from mAdressen where Suchschluessel = @Suchschluessel"
+                strSQLCheck = "SELECT AdressenId, Suchschluessel from mAdressen where Suchschluessel = @Suchschluessel and FirmaID = " & gFirma
 
                 cmd2.Connection = con
                 cmd2.CommandText = strSQLCheck
@@ -329,9 +329,9 @@ L0:
                 ' ExecuteScalar returns the AdressenId of the first matching row. With no match it
                 ' returns Nothing, which compares as 0, so the row counts as new.
                 If cmd2.ExecuteScalar > 0 Then
-                    ' With the checkbox set, the existing row is updated in place, matched only by
-                    ' Suchschluessel. Without it, each duplicate shows a message and is not
-                    ' counted.
+                    ' With the checkbox set, the existing row is updated in place, matched by
+                    ' Suchschluessel within gFirma. Without it, each duplicate shows a message and
+                    ' is not counted.
                     If cbMutieren.Checked Then
                         gemischt = True
                     Else
@@ -430,7 +430,7 @@ L0:
                         strSQL += " UpdatedDate = @UpdatedDate,"
                         strSQL += " Status = 0, "
                         strSQL += " gesperrt = 0 "
-                        strSQL += " Where Suchschluessel = @Suchschluessel"
+                        strSQL += " Where Suchschluessel = @Suchschluessel and FirmaID = " & gFirma
 
                         ' AddWithValue sets no Size, so update values reach the server at full
                         ' length. Only the fields cut with Mid$ are shortened here.
@@ -451,7 +451,7 @@ L0:
                         cmd.Parameters.AddWithValue("@FrauName", fncText(arrAdr(14)))
                         cmd.Parameters.AddWithValue("@FrauVorName", fncText(arrAdr(15)))
                         cmd.Parameters.AddWithValue("@SpracheId", CStr(intSpracheId))
-                        cmd.Parameters.AddWithValue("@UpdatedDate", strToday)
+                        cmd.Parameters.AddWithValue("@UpdatedDate", CDate(strToday))
                         cmd.Parameters.AddWithValue("@Suchschluessel", fncText2(Mid$(arrAdr(0).Trim.ToUpper, 1, 50)))
 
                         Try
@@ -556,7 +556,7 @@ L0:
                         If IsDate(datGeburtstag) = True And datGeburtstag > CDate("01.01.1900") Then
                             strSQL += " Geburtstag = @Geburtstag,"
                             ' The parameter is added only when its placeholder is in the SQL text.
-                            cmd.Parameters.AddWithValue("@Geburtstag", CStr(datGeburtstag))
+                            cmd.Parameters.AddWithValue("@Geburtstag", datGeburtstag)
                         Else
                             strSQL += " Geburtstag = NULL,"
                         End If
@@ -588,7 +588,7 @@ L0:
                         strSQL += " FrauVorName = @FrauVorName,"
                         If IsDate(datFrauGeburtstag) = True And datFrauGeburtstag > CDate("01.01.1900") Then
                             strSQL += " FrauGeburtstag = @FrauGeburtstag,"
-                            cmd.Parameters.AddWithValue("@FrauGeburtstag", CStr(datFrauGeburtstag))
+                            cmd.Parameters.AddWithValue("@FrauGeburtstag", datFrauGeburtstag)
                         Else
                             strSQL += " FrauGeburtstag = NULL,"
                         End If
@@ -598,7 +598,7 @@ L0:
                         strSQL += " UpdatedDate = @UpdatedDate,"
                         strSQL += " Status = 0, "
                         strSQL += " gesperrt = 0 "
-                        strSQL += " Where Suchschluessel = @Suchschluessel"
+                        strSQL += " Where Suchschluessel = @Suchschluessel and FirmaID = " & gFirma
 
                         cmd.Parameters.AddWithValue("@Anrede", fncText(arrAdr(1).Trim))
                         ' In the detail update only Name, VorName, the Zusatz fields and the
@@ -643,7 +643,7 @@ L0:
                         cmd.Parameters.AddWithValue("@FrauVorName", fncText(arrAdr(40)))
                         cmd.Parameters.AddWithValue("@FrauVerwenden", strFrauVerwenden)
                         cmd.Parameters.AddWithValue("@UID", fncText(arrAdr(43)))
-                        cmd.Parameters.AddWithValue("@UpdatedDate", strToday)
+                        cmd.Parameters.AddWithValue("@UpdatedDate", CDate(strToday))
                         cmd.Parameters.AddWithValue("@Suchschluessel", fncText2(Mid$(arrAdr(0).Trim.ToUpper, 1, 50)))
 
                         Try
@@ -778,6 +778,7 @@ L0:
                 ' connection, the duplicate lookup or a short row. The row is reported by its key
                 ' and not counted.
                 MsgBox("Suchschlüssel <" & fncText2(arrAdr(0)) & " > konnte nicht gespeichert werden! " & exc.Message, MsgBoxStyle.Exclamation, "SIEMI")
+                con.Close()
                 Return False
             End Try
         End If

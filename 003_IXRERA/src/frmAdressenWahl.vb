@@ -58,6 +58,7 @@ Public Class frmAdressenWahl
             intSpalten(7) = regKey.GetValue("Spalte7w")
             intSpalten(8) = regKey.GetValue("Spalte8w")
 
+            regKey.Close()
             regKey = Nothing
             GoTo MyEXIT
 
@@ -126,14 +127,16 @@ MyEXIT:
         ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         ' Wert des DataGrid
-        intSpalten(1) = DataGridAdressen.Columns(1).Width
-        intSpalten(2) = DataGridAdressen.Columns(2).Width
-        intSpalten(3) = DataGridAdressen.Columns(3).Width
-        intSpalten(4) = DataGridAdressen.Columns(4).Width
-        intSpalten(5) = DataGridAdressen.Columns(5).Width
-        intSpalten(6) = DataGridAdressen.Columns(6).Width
-        intSpalten(7) = DataGridAdressen.Columns(7).Width
-        intSpalten(8) = DataGridAdressen.Columns(8).Width
+        If DataGridAdressen.ColumnCount > 8 Then
+            intSpalten(1) = DataGridAdressen.Columns(1).Width
+            intSpalten(2) = DataGridAdressen.Columns(2).Width
+            intSpalten(3) = DataGridAdressen.Columns(3).Width
+            intSpalten(4) = DataGridAdressen.Columns(4).Width
+            intSpalten(5) = DataGridAdressen.Columns(5).Width
+            intSpalten(6) = DataGridAdressen.Columns(6).Width
+            intSpalten(7) = DataGridAdressen.Columns(7).Width
+            intSpalten(8) = DataGridAdressen.Columns(8).Width
+        End If
 
         'Zeigt wo sich Register und Unterschlüssel befinden
         Dim regKey As Microsoft.Win32.RegistryKey
@@ -144,13 +147,13 @@ MyEXIT:
 
         Call regKey.SetValue("Top", Me.Top)
         Call regKey.SetValue("Left", Me.Left)
-        Call regKey.SetValue("Width", Me.Width)
-        Call regKey.SetValue("Height", Me.Height)
+        Call regKey.SetValue("Width", If(Me.WindowState = FormWindowState.Minimized, Me.RestoreBounds.Width, Me.Width))
+        Call regKey.SetValue("Height", If(Me.WindowState = FormWindowState.Minimized, Me.RestoreBounds.Height, Me.Height))
 
         If Me.WindowState = FormWindowState.Maximized Then
             Call regKey.SetValue("WindowState", 0)
         ElseIf Me.WindowState = FormWindowState.Minimized Then
-            Call regKey.SetValue("WindowState", 1)
+            Call regKey.SetValue("WindowState", 2)
         ElseIf Me.WindowState = FormWindowState.Normal Then
             Call regKey.SetValue("WindowState", 2)
         End If
@@ -164,6 +167,7 @@ MyEXIT:
         Call regKey.SetValue("Spalte7w", intSpalten(7))
         Call regKey.SetValue("Spalte8w", intSpalten(8))
 
+        regKey.Close()
         regKey = Nothing
 
     End Sub
@@ -246,39 +250,42 @@ MyEXIT:
 
             SqlConnection1.ConnectionString = myConnectionString
             SqlConnection1.Open()
+            Try
 
-            SQLString = SqlStringAdressen()
+                SQLString = SqlStringAdressen()
 
-            Dim mySqlDataAdapter As New SqlDataAdapter
-            mySqlDataAdapter = CreateSqlDataAdapter(SqlConnection1)
-            mySqlDataAdapter.SelectCommand.CommandText = SQLString
-            SuchParameterSetzen(mySqlDataAdapter.SelectCommand)
+                Dim mySqlDataAdapter As New SqlDataAdapter
+                mySqlDataAdapter = CreateSqlDataAdapter(SqlConnection1)
+                mySqlDataAdapter.SelectCommand.CommandText = SQLString
+                SuchParameterSetzen(mySqlDataAdapter.SelectCommand)
 
-            mySqlDataAdapter.SelectCommand.ExecuteReader()
-            mySqlDataAdapter.SelectCommand.Connection.Close()
+                mySqlDataAdapter.SelectCommand.ExecuteReader()
+                mySqlDataAdapter.SelectCommand.Connection.Close()
 
-            Dim mySQLDataTable As New DataTable
-            mySQLDataTable.Locale = CultureInfo.InvariantCulture
+                Dim mySQLDataTable As New DataTable
+                mySQLDataTable.Locale = CultureInfo.InvariantCulture
 
 
-            ' Fill the DataTable.
-            Dim intFillCount As Integer
-            ' Fill opens the connection itself if it is closed and closes it again afterwards; it
-            ' returns the number of rows loaded.
-            intFillCount = mySqlDataAdapter.Fill(mySQLDataTable)
-            DataGridAdressen.DataSource = mySQLDataTable
+                ' Fill the DataTable.
+                Dim intFillCount As Integer
+                ' Fill opens the connection itself if it is closed and closes it again afterwards; it
+                ' returns the number of rows loaded.
+                intFillCount = mySqlDataAdapter.Fill(mySQLDataTable)
+                DataGridAdressen.DataSource = mySQLDataTable
 
-            ' Zero, one and several matches each get their own wording in the status bar.
-            If intFillCount = 0 Then
-                ToolStripStatusLabel2.Text = "Keine Adressen gefunden"
-                gIntRow = 0
-            ElseIf intFillCount > 1 Then
-                ToolStripStatusLabel2.Text = intFillCount & " Adressen gefunden"
-            Else
-                ToolStripStatusLabel2.Text = intFillCount & " Adresse gefunden"
-            End If
+                ' Zero, one and several matches each get their own wording in the status bar.
+                If intFillCount = 0 Then
+                    ToolStripStatusLabel2.Text = "Keine Adressen gefunden"
+                    gIntRow = 0
+                ElseIf intFillCount > 1 Then
+                    ToolStripStatusLabel2.Text = intFillCount & " Adressen gefunden"
+                Else
+                    ToolStripStatusLabel2.Text = intFillCount & " Adresse gefunden"
+                End If
 
-            SqlConnection1.Close()
+            Finally
+                SqlConnection1.Close()
+            End Try
 
             ' DataGridAdressen formatieren
             FormatDataGridAdressen()
@@ -525,6 +532,8 @@ MyEXIT:
             Catch SQLException
 
                 MsgBox(SQLException.Message, MsgBoxStyle.Critical + MsgBoxStyle.ApplicationModal, "DormeZo")
+                SqlConnection1.Close()
+                Exit Sub
 
             End Try
 

@@ -29,6 +29,7 @@ Public Class frmAdressenWahlSQL
                 intWindowState = objRegistryKey.GetValue("WindowState")
                 strSQLAlt = objRegistryKey.GetValue("SQL")
                 strBezeichnung = objRegistryKey.GetValue("SQLBezeichnung")
+                objRegistryKey.Close()
                 objRegistryKey = Nothing
             Else
                 intLeft = 0
@@ -106,6 +107,7 @@ Public Class frmAdressenWahlSQL
         End If
         objRegistryKey.SetValue("SQL", strSQLAlt)
         objRegistryKey.SetValue("SQLBezeichnung", txtBezFunk.Text)
+        objRegistryKey.Close()
         objRegistryKey = Nothing
 
     End Sub
@@ -134,6 +136,7 @@ Public Class frmAdressenWahlSQL
         Dim objRegistryKey1 As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\IXRERA\ExtrasAdressenExport", True)
         objRegistryKey1.SetValue("SQL", strSQL)
         objRegistryKey1.SetValue("SQLBezeichnung", txtBezFunk.Text)
+        objRegistryKey1.Close()
 
         For i = 0 To ListBoxAuswahl.Items.Count - 1
             strText = ListBoxAuswahl.Items(i)
@@ -493,7 +496,7 @@ Public Class frmAdressenWahlSQL
                     strCriteria = "Geburtstag Frau"
                 ElseIf s.IndexOf("mAdressen.FrauName") > 0 Then
                     strCriteria = "Name Frau"
-                ElseIf s.IndexOf("mAdressen.FrauVorname") > 0 Then
+                ElseIf s.IndexOf("mAdressen.FrauVorname", StringComparison.OrdinalIgnoreCase) > 0 Then
                     strCriteria = "Vorname Frau"
                 ElseIf s.IndexOf("mAdressen.FrauVerwenden") > 0 Then
                     strCriteria = "Frau in Adresse"
@@ -548,9 +551,11 @@ Public Class frmAdressenWahlSQL
         Dim arrTemp() As String
 
         If ListBoxAuswahl.Items.Count = 0 AndAlso Not IsNothing(strSQLAlt) AndAlso strSQLAlt.Trim.Length > 0 Then
-            arrTemp = Split(strSQLAlt, " ")
+            arrTemp = Split(strSQLAlt, "¦")
             For i = 0 To arrTemp.Length - 1
-                ListBoxAuswahl.Items.Add(arrTemp(i))
+                If arrTemp(i).Trim.Length > 0 Then
+                    ListBoxAuswahl.Items.Add(arrTemp(i))
+                End If
             Next i
         End If
     End Sub
@@ -824,6 +829,8 @@ Public Class frmAdressenWahlSQL
     Private Sub PopulateFeld()
         Dim strSQL As String
         Dim i As Integer
+        Dim CN As SqlConnection = Nothing
+        Dim dr As SqlDataReader = Nothing
 
         Try
             cbFeld.Items.Clear()
@@ -873,7 +880,6 @@ Public Class frmAdressenWahlSQL
             cbFeld.Items.Add("Adress-ID Steuern")
 
             Try
-                Dim CN As SqlConnection
                 CN = New SqlConnection
                 Dim CM As SqlCommand
                 CM = New SqlCommand
@@ -889,10 +895,13 @@ Public Class frmAdressenWahlSQL
                 CM.Connection = CN
                 CM.CommandType = CommandType.Text
 
-                Dim dr As SqlDataReader
                 dr = CM.ExecuteReader()
 
                 Do While dr.Read()
+                    If intZusatz > UBound(arrDetail) Then
+                        ReDim Preserve arrDetail(intZusatz)
+                        ReDim Preserve arrDetailId(intZusatz)
+                    End If
                     arrDetailId(intZusatz) = dr.GetInt32(0)
                     If Not dr.IsDBNull(1) Then
                         arrDetail(intZusatz) = dr.GetString(1)
@@ -908,6 +917,8 @@ Public Class frmAdressenWahlSQL
                 CN.Close()
 
             Catch ex As Exception
+                If Not dr Is Nothing Then dr.Close()
+                If Not CN Is Nothing Then CN.Close()
                 MsgBox("Fehler beim Einlesen der Zusätze! " & ex.Message, MsgBoxStyle.Information, "SIEMI Information")
                 Exit Sub
             End Try

@@ -415,7 +415,7 @@ Public Class frmAdressenZusatzdefinition
         bolChange = True
     End Sub
     ''' <summary>
-    ''' Fills the boxes from all mAdressenZusatz rows in name order and records their ids. Rows
+    ''' Fills the boxes from all mAdressenZusatz rows of gFirma in name order and records their ids. Rows
     ''' after the twentieth fill no box, but their ids are still added to arrZusatzDefID.
     ''' </summary>
     Private Sub DatenLesen()
@@ -425,9 +425,12 @@ Public Class frmAdressenZusatzdefinition
         ' Cleared so the indexes match this read only. Otherwise DatenSpeichern would pair boxes
         ' with ids from an earlier load.
         arrZusatzDefID.Clear()
+        strText1 = "" : strText2 = "" : strText3 = "" : strText4 = "" : strText5 = "" : strText6 = "" : strText7 = "" : strText8 = "" : strText9 = "" : strText10 = ""
+        strText11 = "" : strText12 = "" : strText13 = "" : strText14 = "" : strText15 = "" : strText16 = "" : strText17 = "" : strText18 = "" : strText19 = "" : strText20 = ""
 
         strSQL = "Select mAdressenZusatz.AdressenZusatzId, mAdressenZusatz.Bezeichnung"
         strSQL = strSQL & " From mAdressenZusatz"
+        strSQL = strSQL & " Where mAdressenZusatz.FirmaId = " & gFirma
         ' This ORDER BY defines which box shows which definition. The id list is built in the same
         ' pass, so the pairing holds as long as both come from this one reader.
         strSQL = strSQL & " order by mAdressenZusatz.Bezeichnung"
@@ -820,11 +823,10 @@ Public Class frmAdressenZusatzdefinition
         Dim strSQL As String
 
         strSQL = "Delete From mAdressenDetail"
-        strSQL = strSQL & " Where mAdressenDetail.AdressenZusatzId = ("
-        ' Matches on Bezeichnung alone. The = subquery expects one definition with this name; if
-        ' several share it, SQL Server raises an error, which is shown, and the second delete
-        ' below still runs.
-        strSQL = strSQL & " Select AdressenZusatzId From mAdressenZusatz where Bezeichnung = @Bezeichnung)"
+        strSQL = strSQL & " Where mAdressenDetail.AdressenZusatzId In ("
+        ' Matches on Bezeichnung within gFirma. Every definition with this name loses its address
+        ' values here, matching the definitions removed by the second delete below.
+        strSQL = strSQL & " Select AdressenZusatzId From mAdressenZusatz where Bezeichnung = @Bezeichnung and FirmaId = " & gFirma & ")"
 
         If myDatabase = "MSSQL" Then
             Dim cmd As New SqlCommand
@@ -846,8 +848,8 @@ Public Class frmAdressenZusatzdefinition
 
         End If
 
-        ' Removes every mAdressenZusatz row with exactly this name.
-        strSQL = "Delete From mAdressenZusatz where Bezeichnung = @Bezeichnung"
+        ' Removes every mAdressenZusatz row of gFirma with exactly this name.
+        strSQL = "Delete From mAdressenZusatz where Bezeichnung = @Bezeichnung and FirmaId = " & gFirma
 
         If myDatabase = "MSSQL" Then
             Dim cmd2 As New SqlCommand

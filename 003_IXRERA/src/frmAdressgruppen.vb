@@ -18,9 +18,9 @@ Public Class frmAdressgruppen
         Dim intWindowsWidth As Integer
         Dim intWindowsHeight As Integer
         Dim intWindowsState As Integer
+        Dim c As Microsoft.Win32.RegistryKey = Nothing
 
         If funcRegistry("CurrentUser", "Adressgruppen", "WindowState", "IXRERA") Then
-            Dim c As Microsoft.Win32.RegistryKey
             c = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\IXRERA\Adressgruppen", True)
 
             ' A value missing from the key reads as 0 through CType, not as the defaults at L0.
@@ -44,6 +44,10 @@ L0:
         intWindowsState = 2
 
 L1:
+        If c IsNot Nothing Then
+            c.Close()
+            c = Nothing
+        End If
         Me.Left = intWindowsLeft
         Me.Top = intWindowsTop
         Me.Width = intWindowsWidth
@@ -78,6 +82,7 @@ L1:
         ElseIf Me.WindowState = FormWindowState.Normal Then
             Registry.SetValue("WindowState", 2)
         End If
+        Registry.Close()
         Registry = Nothing
     End Sub
 

@@ -70,6 +70,8 @@ Public Class frmAusArbGesamtRpt
             End With
         Catch ex As Exception
             MsgBox("Fehler beim Erstellen der Auswertung: " & ex.Message, vbCritical, "SIEMI Fehlermeldung!")
+            If bolDirekt = True Then If gDruckerSIEMI <> gDefaultDrucker Then SetDefaultPrinter(gDefaultDrucker)
+            Exit Sub
         End Try
 
         '****************************************************************************************************************************************************

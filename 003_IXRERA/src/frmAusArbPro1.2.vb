@@ -58,6 +58,7 @@ Partial Public Class frmAusArbPro1
                 cbkomprimiert.Checked = False
             End If
 
+            rkSubKeyForApp.Close()
             rkSubKeyForApp = Nothing
         Else
 ' Any runtime error from the registry reads above jumps here through On Error, so a missing or
@@ -70,6 +71,7 @@ EndRegSub:
             strSortPro = "pro"
             cbkomprimiert.Checked = False
         End If
+        On Error GoTo 0
 
         ' A report year greater than 0 shows the extra report field, with the caption taken from
         ' gRapportZusatz.
@@ -181,6 +183,7 @@ EndRegSub:
         Else
             rkSubKeyForApp.SetValue("komprimiert", 0)
         End If
+        rkSubKeyForApp.Close()
         rkSubKeyForApp = Nothing
     End Sub
 
@@ -233,6 +236,8 @@ EndRegSub:
             End If
         Catch ex As SqlClient.SqlException
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+        Finally
+            SqlConnection1.Close()
         End Try
     End Sub
 
@@ -276,7 +281,9 @@ EndRegSub:
                 End If
             End If
         Catch ex As SqlClient.SqlException
-
+            MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+        Finally
+            SqlConnection1.Close()
         End Try
     End Sub
 
@@ -327,8 +334,10 @@ EndRegSub:
             VerbindungMSSQL.Close()
             ' The default range covers all services: the first and the last code, because the
             ' query sorts by LeistungenCode ascending. For example, 12 rows give indexes 0 to 11.
-            cmbVonLst.SelectedIndex = 0
-            cmbBisLst.SelectedIndex = LeistungenRemaining - 1
+            If LeistungenRemaining > 0 Then
+                cmbVonLst.SelectedIndex = 0
+                cmbBisLst.SelectedIndex = LeistungenRemaining - 1
+            End If
 
         ElseIf myDatabase = "Pervasive" Then
 
@@ -420,7 +429,7 @@ EndRegSub:
         End If
         ' The default employee range runs from the first to the last abbreviation in Kurzzeichen
         ' order. With gEigeneDaten set, both ends are the user's own entry.
-        cmbVonMit.SelectedIndex = 0
+        If cmbVonMit.Items.Count > 0 Then cmbVonMit.SelectedIndex = 0
         cmbBisMit.SelectedIndex = cmbBisMit.Items.Count - 1
     End Sub
 

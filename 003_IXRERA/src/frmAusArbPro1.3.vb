@@ -70,6 +70,7 @@ Partial Public Class frmAusArbPro1
             pro_sta_DataReader.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            pro_sta_Connection.Close()
             Exit Sub
         End Try
 
@@ -141,6 +142,8 @@ Partial Public Class frmAusArbPro1
                 strProjektIds = Strings.Left(strProjektIds, strProjektIds.Length - 1)
             Else
                 MsgBox("Keine Projekte vorhanden")
+                pro_Reader.Close()
+                pro_sta_Connection.Close()
                 Exit Sub
             End If
 
@@ -148,6 +151,7 @@ Partial Public Class frmAusArbPro1
             pro_Reader.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            pro_sta_Connection.Close()
             Exit Sub
         End Try
         '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
@@ -172,9 +176,9 @@ Partial Public Class frmAusArbPro1
                 strProjektIdsArs = "Select Distinct ProjekteId from mRapporte Where (FakturenArt = '9')"
             End If
             If cbFakDat.Checked = True Then
-                strSelect = strSelect & " and (FakturenDatum >= '" & dtpVonDat.Value & "' and FakturenDatum <= '" & dtpBisDat.Value & "') "
+                strProjektIdsArs = strProjektIdsArs & " and (FakturenDatum >= '" & dtpVonDat.Value & "' and FakturenDatum <= '" & dtpBisDat.Value & "') "
             Else
-                strSelect = strSelect & " and (RapporteDatum >= '" & dtpVonDat.Value & "' and RapporteDatum <= '" & dtpBisDat.Value & "') "
+                strProjektIdsArs = strProjektIdsArs & " and (RapporteDatum >= '" & dtpVonDat.Value & "' and RapporteDatum <= '" & dtpBisDat.Value & "') "
             End If
             ' Restricts the result to the projects from the first selection.
             strProjektIdsArs = strProjektIdsArs & " and ProjekteId in (" & strProjektIds & ")"
@@ -206,6 +210,7 @@ Partial Public Class frmAusArbPro1
                 pro_Reader.Close()
             Catch ex As Exception
                 MsgBox("Fehler beim Einlesen der Projekteauswahl: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+                pro_sta_Connection.Close()
                 Exit Sub
             End Try
             '######################################################################################
@@ -213,7 +218,7 @@ Partial Public Class frmAusArbPro1
             ' Falls Projektgruppen gewählt.
             '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
 
-            If lbProjektgruppen.Items.Count > 0 Then
+            If lbProjektgruppen.Items.Count > 0 And strProjektIds.Length > 0 Then
 
                 strProjektIdsArs = "Select distinct ProjekteId,ProjekteGruppen From mProjekte where ProjekteId in ( " & strProjektIds & ")"
 
@@ -329,6 +334,7 @@ Partial Public Class frmAusArbPro1
                     strProjektIds = strAdrProjekteIds
                 Else
                     MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "SIEMI Hinweis!")
+                    pro_sta_Connection.Close()
                     Exit Sub
                 End If
             End If
@@ -339,6 +345,7 @@ Partial Public Class frmAusArbPro1
         ' Stops when the selection steps left no projects.
         If strProjektIds.Trim = "" Or IsNothing(strProjektIds) Then
             MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "SIEMI Hinweis!")
+            pro_sta_Connection.Close()
             Exit Sub
         End If
 
@@ -382,6 +389,7 @@ Partial Public Class frmAusArbPro1
             pro_Reader.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Leistungen: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            pro_sta_Connection.Close()
             Exit Sub
         End Try
 
@@ -398,6 +406,11 @@ Partial Public Class frmAusArbPro1
         '++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
         ' Selektions-Strings vervollständigen
         '------------------------------------------------------------------------------------------------------------------
+        If strMitarbeiterIds = "" Or strLeistungenIds = "" Then
+            MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "SIEMI Hinweis!")
+            pro_sta_Connection.Close()
+            Exit Sub
+        End If
         strProjektId = "A.ProjekteId in (" & strProjektIds & ") "
         Dim strProjektIdR As String
         strProjektIdR = "mRapporte.ProjekteId in (" & strProjektIds & ") "
@@ -458,7 +471,7 @@ Partial Public Class frmAusArbPro1
         ' value when this filter is used.
         If Me.txtRapZusatz.Text.Trim.Length > 0 Then
             strProjektId = strProjektId & " and A.Jahr = @Jahr"
-            strProjektIdR = strProjektIdR & " and mRapporte.Jahr = @Jahr"
+            strProjektIdR = strProjektIdR & " and mRapporte.Jahr = @Jahr "
             If strWhereClause.Length > 0 Then
                 strWhereClause = strWhereClause & ", " & Me.lblRapZusatz.Text & " = " & Me.txtRapZusatz.Text
             Else

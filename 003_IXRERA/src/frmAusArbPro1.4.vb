@@ -380,7 +380,7 @@ Partial Public Class frmAusArbPro1
         If cmbBisProNr.Text.Length > 0 Then
             If cmbBisProNr.SelectedIndex < 0 Then
                 MsgBox("Bis " & gProjektBezeichnungEZ & "-Nr. nicht vorhanden!", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "SIEMI")
-                cmbBisProNr.SelectedIndex = cmbBisProNr.SelectedIndex
+                cmbBisProNr.SelectedIndex = cmbVonProNr.SelectedIndex
             Else
                 cmbBisProNr.Text = cmbBisProNr.Items(cmbBisProNr.SelectedIndex).DisplayText
                 cmbBisProNr.Refresh()
@@ -498,6 +498,9 @@ Partial Public Class frmAusArbPro1
         If ComboInstalledPrinters.Text.Trim.Length = 0 Then
             ' An emptied printer field is filled again and reselects the remembered or default
             ' printer.
+            Dim strDrucker As String = gDruckerSIEMI
+            ComboInstalledPrinters.Items.Clear()
+            gDruckerSIEMI = strDrucker
             PopulateInstalledPrintersCombo()
         Else
             If ComboInstalledPrinters.SelectedIndex < 0 Then

@@ -37,7 +37,10 @@ Public Class frmAusArbPro1Rpt
 		' until the window closes.
 		If gDruckerNORRATIA <> gDefaultDrucker Then SetDefaultPrinter(gDruckerNORRATIA)
 
-		Dim rptDocument As New ReportDocument
+		oRpt.Close()
+		oRpt.Dispose()
+		oRpt = New ReportDocument
+		Dim rptDocument As ReportDocument = oRpt
 		Try
 			With rptDocument
 			    '--- Initialisieren des Berichtes

@@ -96,6 +96,7 @@ Public Class frmAusFakDetOffeneLeistungen
             ' "pro" means selecting by project code and "pronr" by project number. This must be
             ' set before the Populate calls, which use it to choose the leading combo.
             strSortPro = rkFakturenDetail.GetValue("SortPro", "pro")
+            rkFakturenDetail.Close()
             rkFakturenDetail = Nothing
         Else
 Init:       rbDetail.Checked = True
@@ -235,6 +236,7 @@ Init:       rbDetail.Checked = True
 
         rkFakturenDetail.SetValue("SortPro", strSortPro)
 
+        rkFakturenDetail.Close()
         rkFakturenDetail = Nothing
     End Sub
 
@@ -648,6 +650,8 @@ Init:       rbDetail.Checked = True
                 strProList = Microsoft.VisualBasic.Left(strProList, strProList.Length - 1)
             Else
                 MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+                reader.Close()
+                cn.Close()
                 Exit Sub
             End If
 
@@ -656,6 +660,7 @@ Init:       rbDetail.Checked = True
 
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+            cn.Close()
             Exit Sub
         End Try
 
@@ -751,6 +756,7 @@ Init:       rbDetail.Checked = True
                 pGruTexte = strProjekte
             Else
                 MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "NORRATIA Hinweis!")
+                cn.Close()
                 Exit Sub
             End If
 
@@ -760,6 +766,7 @@ Init:       rbDetail.Checked = True
         ' Falls keine Projekte vorhanden, Prozedur abbrechen
         If pGruTexte.Trim = "" Or IsNothing(pGruTexte) Then
             MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "NORRATIA Hinweis!")
+            cn.Close()
             Exit Sub
         End If
 
@@ -781,7 +788,7 @@ Init:       rbDetail.Checked = True
         End If
 
         ' Zeitbereich
-        strSQL2 = " and (mRapporte.RapporteDatum >= '" & dtpVonDat.Value & "' and mRapporte.RapporteDatum <= '" & dtpBisDat.Value & "') "
+        strSQL2 = " and (mRapporte.RapporteDatum >= @VonDat and mRapporte.RapporteDatum <= @BisDat) "
 
         ' FakturenArt '0' marks services not yet invoiced. It is the same filter the project
         ' combos are filled with.
@@ -869,6 +876,8 @@ Init:       rbDetail.Checked = True
             cmd1.CommandText = strSQL1
             cmd1.Connection = cn
             cmd1.CommandType = CommandType.Text
+            cmd1.Parameters.Add("@VonDat", SqlDbType.DateTime).Value = dtpVonDat.Value
+            cmd1.Parameters.Add("@BisDat", SqlDbType.DateTime).Value = dtpBisDat.Value
             If txtRapZusatz.Text.Trim <> "" Then
                 cmd1.Parameters.Add("@Jahr", SqlDbType.VarChar).Value = txtRapZusatz.Text
             End If
@@ -885,6 +894,7 @@ Init:       rbDetail.Checked = True
                 End If
             Catch ex As Exception
                 MsgBox("Fehler beim Einlesen der Rapporte :" & ex.Message)
+                cn.Close()
                 Exit For
             End Try
             ' The connection is closed after every fill. On the second pass da.Fill opens the
@@ -1049,7 +1059,7 @@ Init:       rbDetail.Checked = True
                 pAktion = "Auswertungen-Fakturen-Proformafaktura"
             End If
             'Bericht ausdrucken
-            If ds.Tables(0).Rows.Count = 0 Then
+            If ds.Tables(If(m = 2, "auswertungpro", "auswertung")).Rows.Count = 0 Then
                 MsgBox("Keine Daten vorhanden!")
                 Exit Sub
             End If
@@ -1218,6 +1228,7 @@ Init:       rbDetail.Checked = True
         ' one. If that is not found either, the first entry is selected.
         If ComboInstalledPrinters.SelectedIndex < 0 Then
             gDruckerNORRATIA = pd.PrinterSettings.PrinterName
+            ComboInstalledPrinters.Items.Clear()
             For i = 0 To PrinterSettings.InstalledPrinters.Count - 1
                 strInstalledPrinter = PrinterSettings.InstalledPrinters(i)
                 ComboInstalledPrinters.Items.Add(strInstalledPrinter)
@@ -1458,6 +1469,7 @@ Init:       rbDetail.Checked = True
 
     Private Sub ComboInstalledPrinters_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboInstalledPrinters.Leave
         If Me.ComboInstalledPrinters.Text.Trim.Length = 0 Then
+            Me.ComboInstalledPrinters.Items.Clear()
             PopulateInstalledPrintersCombo()
         ElseIf Me.ComboInstalledPrinters.SelectedIndex < 0 Then
             If Me.ComboInstalledPrinters.Items.Count >= 0 Then

@@ -314,6 +314,7 @@ Public Class frmAusFakDetZuFakRpt
                         ' All other ranges change only the amount. Example: code 150000 with
                         ' LSTANZAHL 2, LSTFAK 3 and AnsatzBetrag 50 adds 300 to the amount and 6
                         ' to the quantity.
+                        RaBetrag = 0
                         Select Case LstCode
                             Case 100000 To 399999 '1.Nebenerznisse
                                 RaBetrag = Menge * Anzahl * AnsatzBetrag

@@ -141,10 +141,10 @@ L0:
 
             strSelect = "SELECT A.FakturenNummer, A.FakturenBetrag, A.Kommentar, A.FakturenText, A.FakturenDatum, A.FakturenArt,"
             strSelect += " B.ProjekteCode,"
-            strSelect += " (select sum(Fakturenbetrag) From mRechnung where FakturenNummer = A.FakturenNummer and A.FakturenArt in ('1','2') ) as Bill,"
-            strSelect += " (select sum(Fakturenbetrag) From mRechnung where FakturenNummer = A.FakturenNummer and A.FakturenArt = '3' and FakturenBetrag < 0) as neg3,"
-            strSelect += " (select sum(Fakturenbetrag) From mRechnung where FakturenNummer = A.FakturenNummer and  FakturenBetrag > 0 and A.FakturenArt ='3' )as pos3,"
-            strSelect += " (select sum(Fakturenbetrag) From mRechnung where FakturenNummer = A.FakturenNummer and (A.FakturenArt = '4' or A.FakturenArt = '5')) as pay4, "
+            strSelect += " (select sum(Fakturenbetrag) From mRechnung where FakturenNummer = A.FakturenNummer and FakturenArt in ('1','2') ) as Bill,"
+            strSelect += " (select sum(Fakturenbetrag) From mRechnung where FakturenNummer = A.FakturenNummer and FakturenArt = '3' and FakturenBetrag < 0) as neg3,"
+            strSelect += " (select sum(Fakturenbetrag) From mRechnung where FakturenNummer = A.FakturenNummer and  FakturenBetrag > 0 and FakturenArt ='3' )as pos3,"
+            strSelect += " (select sum(Fakturenbetrag) From mRechnung where FakturenNummer = A.FakturenNummer and (FakturenArt = '4' or FakturenArt = '5')) as pay4, "
             ' DaysLeft counts the days from the type 1 or 2 invoice date to the reference date. An
             ' invoice dated 1 March with a reference date of 15 April gives 45. The inner select
             ' must find at most one such row per number, or SQL Server raises an error, which the
@@ -167,6 +167,9 @@ L0:
                 sqlDataAdp.Fill(dsAuswertung, "MahnListe")
             Catch myException As Exception
                 MsgBox("Fehler beim Einlesen der Rechnungen :" & myException.Message)
+                sqlDataAdp.Dispose()
+                myCommand1.Dispose()
+                Connection.Close()
                 Exit Sub
             End Try
             Connection.Close()

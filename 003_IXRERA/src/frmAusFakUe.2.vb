@@ -76,9 +76,11 @@ Partial Public Class frmAusFakUe
             End If
             ' Falls back to "pro" when SortPro has never been saved.
             strSortPro = lyKey.GetValue("SortPro", "pro")
+            lyKey.Close()
             lyKey = Nothing
         Else
 Init:
+            If lyKey IsNot Nothing Then lyKey.Close()
             rbAlle.Checked = True
             rbSortFakNr.Checked = True
             cbKomm.Checked = False
@@ -86,6 +88,7 @@ Init:
             cbNurProNr.Checked = False
             strSortPro = "pro"
         End If
+        On Error GoTo 0
 
         dtpVonDat.Value = setVonDatum()
         dtpBisDat.Value = Today
@@ -207,6 +210,7 @@ Init:
             lyKey.SetValue("MWSTproLst", 0)
         End If
         lyKey.SetValue("SortPro", strSortPro)
+        lyKey.Close()
         lyKey = Nothing
     End Sub
 
@@ -259,6 +263,7 @@ Init:
                 End If
             End If
         Catch err As SqlClient.SqlException
+            SqlConnection1.Close()
             MsgBox("Fehler beim Einlesen der Projekte: " & err.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
         End Try
 
@@ -309,6 +314,8 @@ Init:
                 End If
             End If
         Catch err As SqlClient.SqlException
+            SqlConnection1.Close()
+            MsgBox("Fehler beim Einlesen der Projekte: " & err.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
         End Try
 
     End Sub

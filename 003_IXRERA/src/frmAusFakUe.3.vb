@@ -162,6 +162,9 @@ Partial Public Class frmAusFakUe
             readRdr.Close()
 
         Catch ex As Exception
+            If readRdr IsNot Nothing Then readRdr.Close()
+            readCmd.Dispose()
+            dbConnection.Close()
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
             Exit Sub
         End Try
@@ -254,12 +257,14 @@ Partial Public Class frmAusFakUe
             Else
                 ' When no address matches, the run stops here before strBer could be emptied.
                 MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "SIEMI Hinweis!")
+                dbConnection.Close()
                 Exit Sub
             End If
         End If
 
         If strBer.Trim = "" Or IsNothing(strBer) Then
             MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "SIEMI Hinweis!")
+            dbConnection.Close()
             Exit Sub
         End If
 
@@ -509,6 +514,7 @@ Partial Public Class frmAusFakUe
             ' more than 999 numbers (2994 to 3992).
             If lngCount > 3992 Then
                 MsgBox("Es können max. 4000 Rechnungen pro Durchlauf verarbeitet werden!", MsgBoxStyle.Information, "SIEMI")
+                dbConnection.Close()
                 Exit Sub
             End If
 
@@ -560,6 +566,9 @@ Partial Public Class frmAusFakUe
             End If
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Rapporte :" & ex.Message)
+            da_Rep.Dispose()
+            subCmd.Dispose()
+            dbConnection.Close()
             Exit Sub
         End Try
 
@@ -583,7 +592,7 @@ Partial Public Class frmAusFakUe
             strSort3 = "faknr"
         End If
 
-        If uneVonBetrag.Value <> 0 Or uneVonBetrag.Value <> 0 Then
+        If uneVonBetrag.Value <> 0 Or uneBisBetrag.Value <> 0 Then
             If strKriterien.Length > 0 Then
                 strKriterien += ", von/bis Beträge eingeschränkt"
             Else

@@ -122,6 +122,7 @@ Partial Public Class frmAusFakUe
         Dim Drucker As String
         Dim DruckerDefault As Printing.PrintDocument = New Printing.PrintDocument
 
+        ComboInstalledPrinters.Items.Clear()
         If gDruckerSIEMI = "" Then
             gDruckerSIEMI = DruckerDefault.PrinterSettings.PrinterName
         End If
@@ -139,6 +140,7 @@ Partial Public Class frmAusFakUe
         ' The stored printer is not installed, so the system default printer is tried next, and
         ' the first entry after that.
         If ComboInstalledPrinters.SelectedIndex < 0 Then
+            ComboInstalledPrinters.Items.Clear()
             gDruckerSIEMI = DruckerDefault.PrinterSettings.PrinterName
             For n = 0 To Printing.PrinterSettings.InstalledPrinters.Count - 1
                 Drucker = Printing.PrinterSettings.InstalledPrinters.Item(n)

@@ -216,8 +216,8 @@ Partial Public Class frmAusFakUe
             cmdResults.CommandText = strSQL
             cmdResults.Parameters.Clear()
             cmdResults.Parameters.AddWithValue("@FakturenNummer", tempArray(i))
-            rdrResults = cmdResults.ExecuteReader
             Try
+                rdrResults = cmdResults.ExecuteReader
                 intMWSTStatus = 0
                 intProAnzahl = 0
                 dblbetrag = 0
@@ -427,6 +427,7 @@ Partial Public Class frmAusFakUe
                     strRENrMWST2 = strRENrMWST2 & CStr(dblMWSTBasis) & ";" 'expmwstbasis
                 End If
             Catch ex As Exception
+                If rdrResults IsNot Nothing AndAlso Not rdrResults.IsClosed Then rdrResults.Close()
                 ' Errors are reported per invoice, and the loop continues with the next number.
                 MsgBox("Fehler beim Erstellen der MWST Anteile: " & ex.Message, vbCritical, "NORRATIA")
             End Try

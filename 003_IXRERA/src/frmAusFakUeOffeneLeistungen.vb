@@ -70,6 +70,7 @@ Public Class frmAusFakUeOffeneLeistungen
             strSortPro = rReg.GetValue("SortPro", "pro")
 
 
+            rReg.Close()
             rReg = Nothing
         Else
 Exitsub:
@@ -177,6 +178,7 @@ Exitsub:
         rReg.SetValue("Liste", aLIndex)
         rReg.SetValue("SortPro", strSortPro)
 
+        rReg.Close()
         rReg = Nothing
     End Sub
 
@@ -298,6 +300,7 @@ Exitsub:
                 End If
             End If
         Catch ex As SqlException
+            MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
         End Try
     End Sub
 
@@ -837,6 +840,7 @@ Exitsub:
                 strProIn = ProList
             Else
                 MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "SIEMI Hinweis!")
+                cn.Close()
                 Return
 
             End If
@@ -995,6 +999,7 @@ Exitsub:
             da.Fill(ds, "FakturenReport")
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Rapporte :" & ex.Message)
+            cn.Close()
             Return
         End Try
         cn.Close()
@@ -1100,7 +1105,7 @@ Exitsub:
     Public Sub ErsteLeistungProjekteLesen()
         Dim ErsteDate As Date
 
-        sqlString = "SELECT TOP 1 RapporteDatum FROM mRapporte WHERE  FakturenArt = '0' Order by RapporteDatum Asc"
+        sqlString = "SELECT TOP 1 RapporteDatum FROM mRapporte WHERE  FakturenArt = '0' and ProjekteId in (SELECT ProjekteId FROM mProjekte WHERE FirmaId = " & gFirma & ") Order by RapporteDatum Asc"
         If myDatabase = "MSSQL" Then
             Dim objConnection As New SqlConnection
             Dim myCommand As New SqlCommand
@@ -1141,6 +1146,7 @@ Exitsub:
         Dim strPrinter As String
         Dim Drucker As New PrintDocument
 
+        ComboInstalledPrinters.Items.Clear()
         If gDruckerSIEMI = "" Then gDruckerSIEMI = Drucker.PrinterSettings.PrinterName
         For intPrinter = 0 To PrinterSettings.InstalledPrinters.Count - 1
             strPrinter = PrinterSettings.InstalledPrinters(intPrinter)
@@ -1154,6 +1160,7 @@ Exitsub:
             gDruckerSIEMI = Drucker.PrinterSettings.PrinterName
 
             'Prüfen ob Standarddrucker jetzt vorhanden ist (wenn USB-Drucker eingesteckt ist!)
+            ComboInstalledPrinters.Items.Clear()
             For intPrinter = 0 To PrinterSettings.InstalledPrinters.Count - 1
                 strPrinter = PrinterSettings.InstalledPrinters(intPrinter)
                 ComboInstalledPrinters.Items.Add(strPrinter)
@@ -1318,7 +1325,7 @@ Exitsub:
                 cmbBisProNr.Refresh()
             End If
         End If
-        setVonProjekteNummerItem()
+        setbisProjekteCodeItem()
         intLastField = sender.tabindex
     End Sub
 

@@ -155,7 +155,14 @@ Public Class frmAusFakUeRpt
         ' opens.
         Try
 
+            Dim rptAlt As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
+
             CRViewer1.ReportSource = rptDokument
+
+            If rptAlt IsNot Nothing AndAlso rptAlt IsNot rptDokument Then
+                rptAlt.Close()
+                rptAlt.Dispose()
+            End If
 
             CRViewer1.Zoom(gZoomCrystalReports)
 
@@ -192,7 +199,12 @@ Public Class frmAusFakUeRpt
     Private Sub frmAusFakUeRpt_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'Wieder auf den ursprünglichen Standarddrucker 
         If gDruckerSIEMI <> gDefaultDrucker Then SetDefaultPrinter(gDefaultDrucker)
+        Dim rptAktuell As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
         CRViewer1.Dispose()
+        If rptAktuell IsNot Nothing Then
+            rptAktuell.Close()
+            rptAktuell.Dispose()
+        End If
     End Sub
 
     Private Sub frmAusFakUeRpt_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles MyBase.HelpRequested

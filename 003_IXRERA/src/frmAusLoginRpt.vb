@@ -35,29 +35,37 @@ Public Class frmAusLoginRpt
         ' closed right after Fill.
         SQLConnection.ConnectionString = myConnectionString
 
-        SQLConnection.Open()
+        Try
+            SQLConnection.Open()
 
-        ' The inner joins drop any login without a matching employee, user or company row. Only
-        ' companies with Version 2018 are listed, sorted by user name.
-        strSQL = "SELECT mLogin.LoginId, mBenutzer.BenutzerName, mMitarbeiter.Kurzzeichen, mLogin.StartZeit, mFirma2012.FirmaName, mLogin.Produkt "
-        strSQL &= "FROM mLogin INNER JOIN mMitarbeiter ON mMitarbeiter.MitarbeiterId = mLogin.MitarbeiterId "
-        strSQL &= "INNER JOIN mBenutzer ON mBenutzer.BenutzerName = mLogin.BenutzerName "
-        strSQL &= "INNER JOIN mFirma2012 ON mFirma2012.FirmaId = mMitarbeiter.FirmaId "
-        strSQL &= "where mFirma2012.Version = 2018 "
-        strSQL &= "Order By mBenutzer.BenutzerName "
+            ' The inner joins drop any login without a matching employee, user or company row. Only
+            ' companies with Version 2018 are listed, sorted by user name.
+            strSQL = "SELECT mLogin.LoginId, mBenutzer.BenutzerName, mMitarbeiter.Kurzzeichen, mLogin.StartZeit, mFirma2012.FirmaName, mLogin.Produkt "
+            strSQL &= "FROM mLogin INNER JOIN mMitarbeiter ON mMitarbeiter.MitarbeiterId = mLogin.MitarbeiterId "
+            strSQL &= "INNER JOIN mBenutzer ON mBenutzer.BenutzerName = mLogin.BenutzerName "
+            strSQL &= "INNER JOIN mFirma2012 ON mFirma2012.FirmaId = mMitarbeiter.FirmaId "
+            strSQL &= "where mFirma2012.Version = 2018 "
+            strSQL &= "Order By mBenutzer.BenutzerName "
 
-        objCmd.CommandText = strSQL
-        objCmd.Connection = SQLConnection
-        objCmd.CommandType = CommandType.Text
+            objCmd.CommandText = strSQL
+            objCmd.Connection = SQLConnection
+            objCmd.CommandType = CommandType.Text
 
-        oDA.SelectCommand = objCmd
-        oDA.Fill(dts, "Login")
-        SQLConnection.Close()
+            oDA.SelectCommand = objCmd
+            oDA.Fill(dts, "Login")
+        Catch ex As Exception
+            MsgBox("Fehler beim Lesen der Daten: " & ex.Message, vbCritical, "SIEMI Fehlermeldung!")
+            rptDokument.Dispose()
+            Exit Sub
+        Finally
+            SQLConnection.Close()
+        End Try
 
         ' Tables(0) is the "Login" table filled above. Leaving here happens before the printer
         ' switch, so the default printer stays unchanged and the viewer stays empty.
         If dts.Tables(0).Rows.Count = 0 Then
             MsgBox("Keine Daten vorhanden!")
+            rptDokument.Dispose()
             Exit Sub
         End If
 
@@ -118,6 +126,12 @@ Public Class frmAusLoginRpt
         'Wieder auf den ursprünglichen Standarddrucker 
         If gDruckerSIEMI <> gDefaultDrucker Then
             SetDefaultPrinter(gDefaultDrucker)
+        End If
+
+        Dim rpt As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
+        If rpt IsNot Nothing Then
+            rpt.Close()
+            rpt.Dispose()
         End If
 
         CRViewer1.Dispose()

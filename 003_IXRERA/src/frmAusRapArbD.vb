@@ -263,14 +263,13 @@ L0:
 
         End If
 
-        If cmbGJahr.Items.Count >= 1 Then
+        If cmbGJahr.Items.Count >= 2 Then
             ' Index 0 is the empty entry, so index 1 is the newest year.
             Me.cmbGJahr.SelectedIndex = 1
         Else
-            ' This is reached only when nothing was added, that is for a database other than
-            ' MSSQL. The current year is then offered.
+            ' This is reached when no year was found. The current year is then offered.
             Me.cmbGJahr.Items.Add(CStr(DateAndTime.Year(DateTime.Today)))
-            Me.cmbGJahr.SelectedIndex = 0
+            Me.cmbGJahr.SelectedIndex = Me.cmbGJahr.Items.Count - 1
         End If
 
     End Sub
@@ -355,6 +354,7 @@ L0:
             myReader.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            sqlConn1.Close()
             Exit Sub
         End Try
         'MitarbeiterAbteilung einlesen
@@ -428,6 +428,7 @@ L0:
                 myDataAdapter.Fill(ds, "JobDetailMonat")
             Catch ex As Exception
                 MsgBox("Fehler beim Einlesen der Rapporte :" & ex.Message)
+                sqlConn1.Close()
                 Exit Sub
             End Try
             sqlConn1.Close()
@@ -479,6 +480,7 @@ L0:
                 myDataAdapter.Fill(ds, "JobDetailMonat")
             Catch ex As Exception
                 MsgBox("Fehler beim Einlesen der Rapporte :" & ex.Message)
+                sqlConn1.Close()
                 Exit Sub
             End Try
             sqlConn1.Close()
@@ -500,11 +502,12 @@ L0:
             ' becomes NULL columns, and the employee's month row is kept. If these filters moved
             ' to WHERE, months without matching reports would drop out of the working-time report.
             sqlString += " Left outer join mRapporte ON ( Month(mRapporte.RapporteDatum)=M.MonthNo  and mRapporte.MitarbeiterId=M.MitarbeiterId  "
-            ' Both dates are inserted as text in the client's current date format, so the server
-            ' must be able to read that format. When either date equals gdtpLeer, no date limit
-            ' applies.
+            ' Both dates are passed as parameters, so no date text format is involved. When
+            ' either date equals gdtpLeer, no date limit applies.
             If dtpVonDat.Value <> gdtpLeer And dtpBisDat.Value <> gdtpLeer Then
-                sqlString += " and (mRapporte.RapporteDatum >= '" & dtpVonDat.Value & "' and mRapporte.RapporteDatum <= '" & dtpBisDat.Value & "' )"
+                sqlString += " and (mRapporte.RapporteDatum >= @VonDat and mRapporte.RapporteDatum <= @BisDat )"
+                myCommand.Parameters.AddWithValue("@VonDat", dtpVonDat.Value)
+                myCommand.Parameters.AddWithValue("@BisDat", dtpBisDat.Value)
             End If
             If Me.rbAlle.Checked = True Then
                 sqlString += " and (mRapporte.FakturenArt = '0' or mRapporte.FakturenArt = '1')"
@@ -555,6 +558,7 @@ L0:
                 myDataAdapter.Fill(ds, "JobDetail")
             Catch ex As Exception
                 MsgBox("Fehler beim Einlesen der Rapporte :" & ex.Message)
+                sqlConn1.Close()
                 Exit Sub
             End Try
             sqlConn1.Close()
@@ -588,7 +592,13 @@ L0:
             myReportName = GetAuswertung("rap_arb3.rpt")
         End If
         myDescription = "Auswertungen-Rapporte-Arbeitszeitkontrolle Detail"
-        myKriteriumHeader = "Zeitbereich: " & dtpVonDat.Value & " - " & dtpBisDat.Value
+        If Me.cbProUebersicht.Checked = False And Me.cbProUebersichtJahr.Checked = False Then
+            If myKriteriumHeader.Length > 0 Then
+                myKriteriumHeader = "Zeitbereich: " & dtpVonDat.Value & " - " & dtpBisDat.Value & ", " & myKriteriumHeader
+            Else
+                myKriteriumHeader = "Zeitbereich: " & dtpVonDat.Value & " - " & dtpBisDat.Value
+            End If
+        End If
         ' Only one table is filled per run, so Tables(0) is the one from the chosen branch.
         If ds.Tables(0).Rows.Count = 0 Then
             MsgBox("Keine Daten, keine SollZeit oder kein Geschäftsjahr zu den gewählten Kriterien vorhanden!", MsgBoxStyle.Critical, "SIEMI")
@@ -694,6 +704,8 @@ L0:
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Leistungscodes: " & ex.Message, MsgBoxStyle.Critical, "SIEMI")
             Exit Sub
+        Finally
+            sqlConn1.Close()
         End Try
     End Sub
     ''' <summary>

@@ -120,8 +120,10 @@ Weiter:
         End If
         ' From defaults to the first entry and to defaults to the last, so the full employee range
         ' is preselected.
-        cmbVonMit.SelectedIndex = 0
-        cmbBisMit.SelectedIndex = cmbBisMit.Items.Count - 1
+        If cmbVonMit.Items.Count > 0 Then
+            cmbVonMit.SelectedIndex = 0
+            cmbBisMit.SelectedIndex = cmbBisMit.Items.Count - 1
+        End If
     End Sub
 
     Private Sub PopulateAbteilungen()
@@ -218,7 +220,7 @@ Weiter:
         ' collation. This is the same order the combos get from ORDER BY Kurzzeichen.
         sqlString = "SELECT MitarbeiterId FROM mMitarbeiter "
         sqlString = sqlString & " WHERE Kurzzeichen >= @VonMit AND "
-        sqlString = sqlString & " Kurzzeichen <= @BisMit"
+        sqlString = sqlString & " Kurzzeichen <= @BisMit AND FirmaId = @FirmaId"
         Try
             With cmdDB
                 .CommandText = sqlString
@@ -226,6 +228,7 @@ Weiter:
                 .CommandType = CommandType.Text
                 .Parameters.AddWithValue("@VonMit", cmbVonMit.Text.Trim)
                 .Parameters.AddWithValue("@BisMit", cmbBisMit.Text.Trim)
+                .Parameters.AddWithValue("@FirmaId", gFirma)
                 drDB = cmdDB.ExecuteReader
             End With
             strMitarbeiterId = ""
@@ -241,6 +244,7 @@ Weiter:
             drDB.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+            cn.Close()
             Exit Sub
         End Try
 
@@ -366,6 +370,7 @@ Weiter:
             End If
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Rapporte :" & ex.Message)
+            cn.Close()
             Exit Sub
         End Try
         cn.Close()
@@ -428,6 +433,7 @@ Weiter:
         ' fallback here.
         Dim km As New PrintDocument() ' Temporary Drucker bekommen
 
+        ComboInstalledPrinters.Items.Clear()
         If gDruckerNORRATIA = "" Then gDruckerNORRATIA = km.PrinterSettings.PrinterName ' Default einsetzen
 
         ' The combo index equals the InstalledPrinters index, because items are added in the same
@@ -495,13 +501,13 @@ Weiter:
 
         End If
         ' The first item is the empty entry, and the years are sorted descending. Index 1 is
-        ' therefore the newest year. The Else branch runs only when nothing was added, e.g. on a
+        ' therefore the newest year. The Else branch runs only when no year was added, e.g. on a
         ' non-MSSQL database, and then offers the current year.
-        If cmbGJahr.Items.Count >= 1 Then
+        If cmbGJahr.Items.Count > 1 Then
             cmbGJahr.SelectedIndex = 1
         Else
             cmbGJahr.Items.Add(CStr(Year(Date.Today)))
-            cmbGJahr.SelectedIndex = 0
+            cmbGJahr.SelectedIndex = cmbGJahr.Items.Count - 1
         End If
 
     End Sub

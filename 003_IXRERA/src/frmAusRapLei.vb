@@ -35,6 +35,9 @@ Public Class frmAusRapLei
         ' Add list of installed printers found to the combo box.
         ' The pkInstalledPrinters string will be used to provide the display string.
         Dim objPrinters As New System.Drawing.Printing.PrintDocument
+        Dim strGespeichert As String = gDruckerSIEMI
+        ComboInstalledPrinters.Items.Clear()
+        gDruckerSIEMI = strGespeichert
         If gDruckerSIEMI = "" Then 'creating DruckerSIEMI location in registry
             gDruckerSIEMI = objPrinters.PrinterSettings.PrinterName
         End If
@@ -52,6 +55,7 @@ Public Class frmAusRapLei
         ' The stored printer is no longer installed. Fall back to the system default, and to the
         ' first entry if that is not listed either.
         If ComboInstalledPrinters.SelectedIndex < 0 Then
+            ComboInstalledPrinters.Items.Clear()
             gDruckerSIEMI = objPrinters.PrinterSettings.PrinterName
             Dim intK As Integer = System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count - 1
             For intI As Integer = 0 To intK
@@ -635,7 +639,7 @@ Public Class frmAusRapLei
 
             ' Falls back to "pro" when the value is missing.
             strSortPro = regLeistungen.GetValue("SortPro", "pro")
-            regLeistungen = Nothing
+            regLeistungen.Close()
         Else
 ' Reached both when funcRegistry returns False and through On Error from the reads above. The
 ' defaults here check rbmitBetr, unlike the designer default.
@@ -760,7 +764,7 @@ L0:
         End If
 
         regLeistungen.SetValue("SortPro", strSortPro)
-        regLeistungen = Nothing
+        regLeistungen.Close()
 
     End Sub
 #End Region
@@ -817,6 +821,7 @@ L0:
             End If
 
         Catch ex As SqlException
+            SqlConnection1.Close()
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
             Exit Sub
         End Try
@@ -865,13 +870,14 @@ L0:
                 End If
             End If
         Catch ex As SqlException
+            SqlConnection1.Close()
             Exit Sub
         End Try
     End Sub
 
     ''' <summary>
     ''' Fills both service-code lists with "code - Bezeichnung" in ascending code order. btnOK_Click
-    ''' reads the code back from the first six characters.
+    ''' reads the code back from the text before the separator.
     ''' </summary>
     Private Sub PopulateLeistungen()
         Dim strItem As String
@@ -1006,7 +1012,9 @@ L0:
         ElseIf myDatabase = "Pervasive" Then
 
         End If
-        cmbVonMit.SelectedIndex = 0
+        If cmbVonMit.Items.Count > 0 Then
+            cmbVonMit.SelectedIndex = 0
+        End If
         cmbBisMit.SelectedIndex = cmbBisMit.Items.Count - 1
     End Sub
 #End Region
@@ -1046,6 +1054,7 @@ L0:
         ' lists use.
         sqlstring = sqlstring & " WHERE Kurzzeichen >= @VonMit AND "
         sqlstring = sqlstring & " Kurzzeichen <= @BisMit"
+        sqlstring = sqlstring & " AND FirmaId = @FirmaId"
         Dim selectCmd As New SqlCommand
         Dim reader As SqlDataReader
         Dim strGefMitId As String
@@ -1055,6 +1064,7 @@ L0:
             selectCmd.CommandType = System.Data.CommandType.Text
             selectCmd.Parameters.AddWithValue("@VonMit", cmbVonMit.Text.Trim)
             selectCmd.Parameters.AddWithValue("@BisMit", cmbBisMit.Text.Trim)
+            selectCmd.Parameters.AddWithValue("@FirmaId", gFirma)
             reader = selectCmd.ExecuteReader
             strGefMitId = ""
             Do While reader.Read()
@@ -1069,6 +1079,8 @@ L0:
             reader.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            cnSelect.Close()
+            Cursor.Current = Cursors.Default
             Exit Sub
         End Try
         ' The default staff range is the first to the last Kurzzeichen. Any other pair is reported
@@ -1102,6 +1114,8 @@ L0:
             selectCmdProd.Parameters.AddWithValue("@VonPro", cmbVonPro.Text.Trim)
             selectCmdProd.Parameters.AddWithValue("@BisPro", cmbBisPro.Text.Trim)
         End If
+        sqlstring = sqlstring & " AND FirmaId = @FirmaId"
+        selectCmdProd.Parameters.AddWithValue("@FirmaId", gFirma)
         Try
             selectCmdProd.CommandText = sqlstring
             selectCmdProd.Connection = cnSelect
@@ -1118,6 +1132,8 @@ L0:
             readerProd.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            cnSelect.Close()
+            Cursor.Current = Cursors.Default
             Exit Sub
         End Try
         ' The project range counts as narrowed unless the code combos span first to last entry.
@@ -1130,14 +1146,15 @@ L0:
             End If
         End If
         '-------------------------select the LeistungenIds for the intervall selected--------------------------
-        intVon = Microsoft.VisualBasic.Left(cmbVonLst.Text.Trim, 6)
-        intBis = Microsoft.VisualBasic.Left(cmbBisLst.Text.Trim, 6)
+        intVon = Microsoft.VisualBasic.Split(cmbVonLst.Text.Trim, " ")(0)
+        intBis = Microsoft.VisualBasic.Split(cmbBisLst.Text.Trim, " ")(0)
 
         Dim readerLst As SqlDataReader
         Dim strGefLstId As String
         sqlstring = "SELECT LeistungenId FROM mLeistungen "
         sqlstring = sqlstring & " WHERE LeistungenCode >= " & intVon & " AND "
         sqlstring = sqlstring & " LeistungenCode <= " & intBis
+        sqlstring = sqlstring & " AND FirmaId = " & gFirma
         Try
             selectCmd.CommandText = sqlstring
             selectCmd.Connection = cnSelect
@@ -1154,6 +1171,8 @@ L0:
             readerLst.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Leistungen: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            cnSelect.Close()
+            Cursor.Current = Cursors.Default
             Exit Sub
         End Try
         '---------------------------------------------------------------------------------
@@ -1173,6 +1192,8 @@ L0:
         ' range that matched nothing stops here with a message.
         If strGefMitId.Length = 0 Or strGefProId.Length = 0 Or strGefLstId.Length = 0 Then
             MsgBox("Keine Daten zu diesen Kriterien vorhanden!", MsgBoxStyle.Exclamation, "SIEMI")
+            cnSelect.Close()
+            Cursor.Current = Cursors.Default
             Exit Sub
         End If
         Dim strSqlStr As String
@@ -1215,9 +1236,8 @@ L0:
             End If
         End If
 
-        ' Both dates go into the SQL as text in the current culture's date format, so the server
-        ' has to read that format.
-        strSqlStr = strSqlStr & " and (mRapporte.RapporteDatum >= '" & dtpVonDat.Value & "' and mRapporte.RapporteDatum <= '" & dtpBisDat.Value & "') "
+        ' Both dates are passed as parameters, which are added further down with the command.
+        strSqlStr = strSqlStr & " and (mRapporte.RapporteDatum >= @VonDat and mRapporte.RapporteDatum <= @BisDat) "
         ' FakturenArt per option: alle = '0' or '1', offene = '0', fakturierte = '1', Aufgaben =
         ' '8', Budget = '9'. The Else branch repeats the alle filter for the case where no option
         ' is checked.
@@ -1266,6 +1286,8 @@ L0:
         selectCmdDS.CommandText = strSqlStr
         selectCmdDS.Connection = cnSelect
         selectCmdDS.CommandType = System.Data.CommandType.Text
+        selectCmdDS.Parameters.AddWithValue("@VonDat", CDate(dtpVonDat.Value))
+        selectCmdDS.Parameters.AddWithValue("@BisDat", CDate(dtpBisDat.Value))
         ' Must match the condition that put @Jahr into the SQL text above.
         If txtRapZusatz.Text.Length > 0 Then
             selectCmdDS.Parameters.AddWithValue("@Jahr", txtRapZusatz.Text.Trim)
@@ -1275,6 +1297,8 @@ L0:
             da.Fill(ds, "LeistungenActivityPrintRpt")
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Rapporte :" & ex.Message, MsgBoxStyle.OkOnly, Nothing)
+            cnSelect.Close()
+            Cursor.Current = Cursors.Default
             Exit Sub
         End Try
         cnSelect.Close()

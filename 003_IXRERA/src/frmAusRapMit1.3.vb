@@ -76,6 +76,7 @@ Mitarbeiter:
 
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            dbLey.Close()
             Exit Sub
         End Try
 
@@ -115,6 +116,7 @@ Projekte:
 
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            dbLey.Close()
             Exit Sub
 
         End Try
@@ -123,6 +125,7 @@ Projekte:
         If projekte.Trim.Length = 0 Then
             MsgBox("Keine Leistungen zu den gewählten Kriterien vorhanden! ",
                    MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            dbLey.Close()
             Exit Sub
         End If
 
@@ -229,6 +232,7 @@ Leistungen:
 
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Leistungen: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            dbLey.Close()
             Exit Sub
         End Try
 
@@ -388,6 +392,7 @@ Leistungen:
 
         Catch Excp As Exception
             MsgBox("Fehler beim Einlesen der Rapporte :" & Excp.Message)
+            dbLey.Close()
             Exit Sub
         End Try
 
@@ -534,6 +539,7 @@ Leistungen:
         ' kein Drucker aus Profile ist installiert, dann Standard-Drucker selektieren
         If ComboInstalledPrinters.SelectedIndex < 0 Then
             gDruckerSIEMI = PrintDoc.PrinterSettings.PrinterName
+            ComboInstalledPrinters.Items.Clear()
 
             For i = 0 To System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count - 1
                 gDruckerPrinters = System.Drawing.Printing.PrinterSettings.InstalledPrinters.Item(i)

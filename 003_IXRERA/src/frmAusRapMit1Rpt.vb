@@ -60,8 +60,14 @@ Public Class frmAusRapMit1Rpt
                     .PrintToPrinter(1, False, 0, 0)
                 End If
             End With
+        Catch ex_LoadSaveReportException As LoadSaveReportException
+            MsgBox("Falscher Pfad in Auswertung beim Laden der Auswertung!", MsgBoxStyle.Critical, "SIEMI FehlerMeldung")
+            If bolDirekt AndAlso Not gDruckerSIEMI = gDefaultDrucker Then SetDefaultPrinter(gDefaultDrucker)
+            Exit Sub
         Catch ex As Exception
             MsgBox("Fehler beim Erstellen der Auswertung: " & ex.Message, vbCritical, "SIEMI Fehlermeldung!")
+            If bolDirekt AndAlso Not gDruckerSIEMI = gDefaultDrucker Then SetDefaultPrinter(gDefaultDrucker)
+            Exit Sub
         End Try
 
         Try

@@ -126,6 +126,7 @@ Public Class frmAusRapPro1
             strSortPro = SubKey.GetValue("SortPro", "pro")
 
 
+            SubKey.Close()
             SubKey = Nothing
         Else
 L0:
@@ -264,6 +265,7 @@ L0:
 
         SubKey.SetValue("SortPro", strSortPro)
 
+        SubKey.Close()
         SubKey = Nothing
 
     End Sub
@@ -432,7 +434,7 @@ L0:
                         LeistungenCode = LeistungenCode & sqlRead1.GetString(1)
                     End If
 
-                    If LeistungenCode.Trim.Length > 0 Then            ' Leistungen ohne Bezeichnung müssen ausgeschlossen werden
+                    If Not sqlRead1.IsDBNull(1) AndAlso sqlRead1.GetString(1).Trim.Length > 0 Then            ' Leistungen ohne Bezeichnung müssen ausgeschlossen werden
                         cmbVonLst.Items.Add(LeistungenCode)
                         cmbBisLst.Items.Add(LeistungenCode)
                         Zaehler += 1
@@ -619,8 +621,8 @@ L0:
             sqlSelectCommand.CommandText = SQL
             sqlSelectCommand.Connection = sqlConnection
             sqlSelectCommand.CommandType = CommandType.Text
-            sqlSelectCommand.Parameters.Add("@VonKurzzeichen", SqlDbType.VarChar).Value = cmbVonMit.Text.Trim
-            sqlSelectCommand.Parameters.Add("@BisKurzzeichen", SqlDbType.VarChar).Value = cmbBisMit.Text.Trim
+            sqlSelectCommand.Parameters.Add("@VonKurzzeichen", SqlDbType.VarChar).Value = IIf(gEigeneDaten, gKurzz, cmbVonMit.Text.Trim)
+            sqlSelectCommand.Parameters.Add("@BisKurzzeichen", SqlDbType.VarChar).Value = IIf(gEigeneDaten, gKurzz, cmbBisMit.Text.Trim)
             Dim sqlDataReaderMit As SqlDataReader = sqlSelectCommand.ExecuteReader
 
             strMitarbeiterIds = ""
@@ -636,6 +638,8 @@ L0:
             sqlDataReaderMit.Close()
         Catch myErrorMit As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter: " & myErrorMit.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            sqlConnection.Close()
+            Cursor.Current = Cursors.Default
             Exit Sub
         End Try
 
@@ -654,16 +658,17 @@ L0:
         ' blue one and both number fields hold text. Otherwise the code range applies.
         ' strMitarbeiterId collects ProjekteId values from here on.
         If gProjektNrAktiv = True And lblVonProNr.ForeColor = Color.Blue And cmbVonProNr.Text.Trim.Length > 0 And cmbBisProNr.Text.Trim.Length > 0 Then
-            SQL = SQL & " WHERE ProjekteNummer >= @VonProjekt AND "
+            SQL = SQL & " WHERE FirmaId = @FirmaId AND ProjekteNummer >= @VonProjekt AND "
             SQL = SQL & " ProjekteNummer <= @BisProjekt"
             sqlCommandMit.Parameters.Add("@VonProjekt", SqlDbType.VarChar).Value = cmbVonProNr.Text.Trim
             sqlCommandMit.Parameters.Add("@BisProjekt", SqlDbType.VarChar).Value = cmbBisProNr.Text.Trim
         Else
-            SQL = SQL & " WHERE ProjekteCode >= @VonProjekt AND "
+            SQL = SQL & " WHERE FirmaId = @FirmaId AND ProjekteCode >= @VonProjekt AND "
             SQL = SQL & " ProjekteCode <= @BisProjekt"
             sqlCommandMit.Parameters.Add("@VonProjekt", SqlDbType.VarChar).Value = cmbVonPro.Text.Trim
             sqlCommandMit.Parameters.Add("@BisProjekt", SqlDbType.VarChar).Value = cmbBisPro.Text.Trim
         End If
+        sqlCommandMit.Parameters.Add("@FirmaId", SqlDbType.Int).Value = gFirma
 
         Try
             sqlCommandMit.CommandText = SQL
@@ -686,12 +691,16 @@ L0:
             sqlDataReaderMit.Close()
         Catch myErrorMit As Exception
             MsgBox("Fehler beim Einlesen der Projekte: " & myErrorMit.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            sqlConnection.Close()
+            Cursor.Current = Cursors.Default
             Exit Sub
         End Try
 
 
         If strMitarbeiterId.Trim.Length = 0 Then
             MsgBox("Keine " & gProjektBezeichnungMZ & " mit diesen Kriterien vorhanden!", MsgBoxStyle.Information, "SIEMI")
+            sqlConnection.Close()
+            Cursor.Current = Cursors.Default
             Exit Sub
         End If
 
@@ -713,7 +722,7 @@ L0:
             ReDim Preserve strProjekteGruppen(0)
             While sqlReaderMit.Read
                 iProjekteIds(iNext) = sqlReaderMit("ProjekteId")
-                strProjekteGruppen(iNext) = sqlReaderMit("ProjekteGruppen")
+                strProjekteGruppen(iNext) = sqlReaderMit("ProjekteGruppen").ToString
                 iNext = iNext + 1
                 ReDim Preserve iProjekteIds(iNext)
                 ReDim Preserve strProjekteGruppen(iNext)
@@ -767,6 +776,8 @@ L0:
             sqlDataReaderMit.Close()
         Catch myErrorMit As Exception
             MsgBox("Fehler beim Einlesen der Leistungen: " & myErrorMit.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            sqlConnection.Close()
+            Cursor.Current = Cursors.Default
             Exit Sub
         End Try
 
@@ -858,7 +869,7 @@ L0:
 
         ' Zeitabgrenzung Rapport 
         If dtpVonDat.Value <> Nothing And dtpBisDat.Value <> Nothing Then
-            SQL = SQL & " and (mRapporte.RapporteDatum >= '" & dtpVonDat.Value & "' and mRapporte.RapporteDatum <= '" & dtpBisDat.Value & "') "
+            SQL = SQL & " and (mRapporte.RapporteDatum >= '" & CDate(dtpVonDat.Value).ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and mRapporte.RapporteDatum <= '" & CDate(dtpBisDat.Value).ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "') "
         End If
 
         ' FakturenArt '0' is open, '1' invoiced, '8' tasks and '9' budget. "alle" and the fallback
@@ -919,6 +930,8 @@ L0:
             myDataAdapter.Fill(myDataSet, "RapportePrintProjectRpt")
         Catch mySQLException As System.Exception
             MsgBox("Fehler beim Einlesen der Rapporte :" & mySQLException.Message)
+            sqlConnection.Close()
+            Cursor.Current = Cursors.Default
             Exit Sub
         End Try
 
@@ -1269,7 +1282,7 @@ L0:
         If cmbBisProNr.Text.Length > 0 Then
             If cmbBisProNr.SelectedIndex < 0 Then
                 MsgBox("Bis " & gProjektBezeichnungEZ & "-Nr. nicht vorhanden!", MsgBoxStyle.Critical, "SIEMI")
-                cmbBisProNr.SelectedIndex = cmbBisProNr.SelectedIndex
+                cmbBisProNr.SelectedIndex = cmbBisProNr.Items.Count - 1
             Else
                 cmbBisProNr.Text = cmbBisProNr.Items(cmbBisProNr.SelectedIndex).DisplayText
                 cmbBisProNr.Refresh()
@@ -1286,7 +1299,7 @@ L0:
                 cmbBisProNr.Refresh()
             End If
         End If
-        setVonProjekteNummerItem()
+        setbisProjekteCodeItem()
 
         intLastField = (CType(sender, System.Windows.Forms.Control).tabindex)
 

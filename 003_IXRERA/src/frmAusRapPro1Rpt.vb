@@ -53,8 +53,14 @@ Public Class frmAusRapPro1Rpt
                     .PrintToPrinter(1, False, 0, 0)
                 End If
             End With
+        Catch ex As CrystalDecisions.CrystalReports.Engine.LoadSaveReportException
+            MsgBox("Falscher Pfad in Auswertung beim Laden der Auswertung!", MsgBoxStyle.Critical, "SIEMI FehlerMeldung")
+            If bolDirekt AndAlso gDruckerSIEMI <> gDefaultDrucker Then SetDefaultPrinter(gDefaultDrucker)
+            Exit Sub
         Catch ex As Exception
             MsgBox("Fehler beim Erstellen der Auswertung: " + ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            If bolDirekt AndAlso gDruckerSIEMI <> gDefaultDrucker Then SetDefaultPrinter(gDefaultDrucker)
+            Exit Sub
         End Try
 
         Try

@@ -36,6 +36,7 @@ Public Class frmAusRapSpesen
 
             cmbGruppe.Text = oReg.GetValue("Gruppe")
 
+            oReg.Close()
             oReg = Nothing
 
         Else
@@ -94,6 +95,7 @@ Err_ReadRegistry:
         oReg.SetValue("ohne", mNohne)
         oReg.SetValue("mitTotal", mNomitTotal)
         oReg.SetValue("Gruppe", cmbGruppe.Text.Trim)
+        oReg.Close()
     End Sub
 
     Private Sub PopulateMitarbeiter()
@@ -335,6 +337,7 @@ Err_ReadRegistry:
             sqlReader.Close()
         Catch Exception1 As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter: " & Exception1.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            sqlConnection1.Close()
             Exit Sub
         End Try
 
@@ -423,6 +426,7 @@ Err_ReadRegistry:
             sqlDataAdapter1.Fill(dsAuswertung, "Spesen")
         Catch Exception1 As Exception
             MsgBox("Fehler beim Einlesen der Rapporte :" & Exception1.Message)
+            sqlConnection1.Close()
             Exit Sub
         End Try
 
@@ -553,6 +557,7 @@ Err_ReadRegistry:
 
 
         Dim installedPrinter As Integer
+        Me.ComboInstalledPrinters.Items.Clear()
         For installedPrinter = 0 To PrinterSettings.InstalledPrinters.Count - 1
             PrinterName = PrinterSettings.InstalledPrinters.Item(installedPrinter)
             Me.ComboInstalledPrinters.Items.Add(PrinterName)
@@ -565,6 +570,7 @@ Err_ReadRegistry:
         ' is not found either, the first entry is used.
         If Me.ComboInstalledPrinters.SelectedIndex < 0 Then
             gDruckerSIEMI = doPrint.PrinterSettings.PrinterName
+            Me.ComboInstalledPrinters.Items.Clear()
             For installedPrinter = 0 To PrinterSettings.InstalledPrinters.Count - 1
                 PrinterName = PrinterSettings.InstalledPrinters.Item(installedPrinter)
                 Me.ComboInstalledPrinters.Items.Add(PrinterName)

@@ -63,6 +63,7 @@ Public Class frmAusSollIst
             ' the value is missing.
             strSortPro = rkSIEMI.GetValue("SortPro", "pro")
 
+            rkSIEMI.Close()
             rkSIEMI = Nothing
         Else
 L0:
@@ -165,6 +166,7 @@ L0:
         rkSIEMI.SetValue("MitZusammen", intMitZusammen)
         rkSIEMI.SetValue("Liste", intListe)
         rkSIEMI.SetValue("SortPro", strSortPro)
+        rkSIEMI.Close()
 
         Exit Sub
     End Sub
@@ -323,6 +325,7 @@ L0:
                 End If
             End If
         Catch objException As System.Data.SqlClient.SqlException
+            MsgBox("Fehler beim Einlesen der Projekte: " & objException.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
         End Try
     End Sub
 
@@ -419,6 +422,7 @@ L0:
             objSQLReaderJob.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            objSqlConnection.Close()
             Exit Sub
         End Try
 
@@ -426,6 +430,7 @@ L0:
         ' instead.
         If strMitId.Length = 0 Then
             MsgBox("Keine Mitarbeiter zu diesen Suchkriterien vorhanden!", MsgBoxStyle.Critical, "SIEMI")
+            objSqlConnection.Close()
             Exit Sub
         End If
 
@@ -475,12 +480,14 @@ L0:
             objSQLReaderPro.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            objSqlConnection.Close()
             Exit Sub
         End Try
 
         ' Same rule as for the employees: an empty project list must never reach the IN clause.
         If strProjektId.Length = 0 Then
             MsgBox("Keine " & gProjektBezeichnungMZ & " zu diesen Suchkriterien vorhanden!", MsgBoxStyle.Critical, "SIEMI")
+            objSqlConnection.Close()
             Exit Sub
         End If
 
@@ -583,6 +590,7 @@ L0:
             objDA.Fill(objDS, "SollIstPrintRpt")
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Rapporte :" & ex.Message)
+            objSqlConnection.Close()
             Exit Sub
         End Try
 
@@ -689,6 +697,7 @@ L0:
         ' the first list entry.
         If ComboInstalledPrinters.SelectedIndex < 0 Then
             gDruckerSIEMI = pd.PrinterSettings.PrinterName
+            ComboInstalledPrinters.Items.Clear()
             For i = 0 To System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count - 1
                 pkInstalledPrinters = System.Drawing.Printing.PrinterSettings.InstalledPrinters.Item(i)
                 ComboInstalledPrinters.Items.Add(pkInstalledPrinters)
@@ -845,7 +854,7 @@ L0:
         If cmbBisProNr.Text.Length > 0 Then
             If cmbBisProNr.SelectedIndex < 0 Then
                 MsgBox("Bis " & gProjektBezeichnungEZ & "-Nr. nicht vorhanden!", MsgBoxStyle.Critical, "SIEMI")
-                cmbBisProNr.SelectedIndex = cmbBisProNr.SelectedIndex
+                cmbBisProNr.SelectedIndex = cmbVonProNr.SelectedIndex
             Else
                 cmbBisProNr.Text = cmbBisProNr.Items(cmbBisProNr.SelectedIndex).DisplayText
                 cmbBisProNr.Refresh()
@@ -920,6 +929,7 @@ L0:
 
     Private Sub ComboInstalledPrinters_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboInstalledPrinters.Leave
         If ComboInstalledPrinters.Text.Trim.Length = 0 Then
+            ComboInstalledPrinters.Items.Clear()
             PopulateInstalledPrintersCombo()
         Else
             If ComboInstalledPrinters.SelectedIndex < 0 Then

@@ -83,6 +83,7 @@ Public Class frmAusStaAdr
                 cbmitAnsprechpersonen.Checked = False
             End If
 
+            regKey.Close()
             regKey = Nothing
             ' Skips the defaults so the restored choices are kept.
             GoTo l1
@@ -149,6 +150,7 @@ l1:
             regKey.SetValue("mitAnsprechpersonen", 0)
         End If
 
+        regKey.Close()
         regKey = Nothing
     End Sub
     Private Sub btnQuit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnQuit.Click
@@ -688,6 +690,7 @@ l1:
             ed3.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der AdressGruppen: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "NORRATIA Fehlermeldung!")
+            msConnection.Close()
             Return
         End Try
 
@@ -761,12 +764,15 @@ l1:
                 strAdresse = Strings.Left(strAdresse, strAdresse.Length - 1)
             Else
                 MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+                ed1.Close()
+                msConnection.Close()
                 Exit Sub
             End If
             myCmd1.Dispose()
             ed1.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+            msConnection.Close()
             Return
         End Try
 
@@ -895,6 +901,7 @@ l1:
         ' If all three lists are empty, the click stops before any report query is built.
         If strAdrGru1.Trim = "" And strAdrGru2.Trim = "" And strAdrGru3.Trim = "" Then
             MsgBox("Keine Einträge gefunden!", MsgBoxStyle.Information, "NORRATIA Information")
+            msConnection.Close()
             Exit Sub
         Else
             ' Index 0 and the last index are the defaults set by PopulateVonAdressen and
@@ -1115,6 +1122,7 @@ l1:
                 End If
             Catch ex As Exception
                 MsgBox("Fehler beim Einlesen der Adressen :" & ex.Message)
+                msConnection.Close()
                 Exit Sub
             End Try
             msConnection.Close()
@@ -1227,6 +1235,7 @@ l1:
             If cbDirekt.Checked Then
                 frmAusStaAdr.bolDirekt = True
                 frmAusStaAdr.Drucken()
+                frmAusStaAdr.Dispose()
             Else
                 frmAusStaAdr.bolDirekt = False
                 frmAusStaAdr.Drucken()
@@ -1260,6 +1269,7 @@ l1:
         Next
         If ComboInstalledPrinters.SelectedIndex < 0 Then
             gDruckerNORRATIA = (pd.PrinterSettings.PrinterName)
+            ComboInstalledPrinters.Items.Clear()
             Dim i1 As Integer
             For i1 = 0 To System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count - 1
                 Dim printerName As String = System.Drawing.Printing.PrinterSettings.InstalledPrinters.Item(i1)
@@ -1385,6 +1395,7 @@ l1:
 #Disable Warning BC42016 ' Impliziter Konvertierungstyp "DialogResult" in "String".
     Private Sub ComboInstalledPrinters_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboInstalledPrinters.Leave
         If ComboInstalledPrinters.Text.Trim.Length = 0 Then
+            ComboInstalledPrinters.Items.Clear()
             Call PopulateInstalledPrintersCombo()
         Else
             If ComboInstalledPrinters.SelectedIndex < 0 Then

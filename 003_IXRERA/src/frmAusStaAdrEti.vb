@@ -65,6 +65,7 @@ Public Class frmAusStaAdrEti
             intSpalten(9) = CInt(registryKey.GetValue("Spalte9w"))
             intSpalten(10) = CInt(registryKey.GetValue("Spalte10w"))
             intSpalten(11) = CInt(registryKey.GetValue("Spalte11w"))
+            registryKey.Close()
             registryKey = Nothing
         Else
 defaultwert:
@@ -167,10 +168,14 @@ defaultwert:
         'Aktuelle Fensterposition auslesen und in Registry schreiben, um bei Start wieder die letzte Fensterposition anzeigen
         Dim registryKey As Microsoft.Win32.RegistryKey
         registryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\IXRERA\AuswertungenStammdatenAdressenEti", True)
-        registryKey.SetValue("Top", CInt(Me.Top))
-        registryKey.SetValue("Left", CInt(Me.Left))
-        registryKey.SetValue("Width", CInt(Me.Width))
-        registryKey.SetValue("Height", CInt(Me.Height))
+        Dim rcFenster As System.Drawing.Rectangle = Me.Bounds
+        If Me.WindowState = FormWindowState.Minimized Then
+            rcFenster = Me.RestoreBounds
+        End If
+        registryKey.SetValue("Top", CInt(rcFenster.Top))
+        registryKey.SetValue("Left", CInt(rcFenster.Left))
+        registryKey.SetValue("Width", CInt(rcFenster.Width))
+        registryKey.SetValue("Height", CInt(rcFenster.Height))
         registryKey.SetValue("Vorlage", CStr(strVorlage))
         registryKey.SetValue("Spalte0w", CInt(intSpalten(0)))
         registryKey.SetValue("Spalte1w", CInt(intSpalten(1)))
@@ -184,6 +189,7 @@ defaultwert:
         registryKey.SetValue("Spalte9w", CInt(intSpalten(9)))
         registryKey.SetValue("Spalte10w", CInt(intSpalten(10)))
         registryKey.SetValue("Spalte11w", CInt(intSpalten(11)))
+        registryKey.Close()
 
     End Sub
     ''' <summary>
@@ -634,7 +640,7 @@ exitproc:
                     ComboInstalledPrinters.SelectedIndex = i
                 End If
             Next
-            If ComboInstalledPrinters.SelectedIndex < 0 Then
+            If ComboInstalledPrinters.SelectedIndex < 0 AndAlso ComboInstalledPrinters.Items.Count > 0 Then
                 ComboInstalledPrinters.SelectedIndex = 0
             End If
         End If

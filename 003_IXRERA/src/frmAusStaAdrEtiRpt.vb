@@ -36,20 +36,23 @@ Public Class frmAusStaAdrEtiRpt
         str = Split(strAdressen, ", ")
         SQLConnection.ConnectionString = myConnectionString
         SQLConnection.Open()
-        DsAuswertung.Clear()
-        ' The split is on comma plus space: "12, 5" gives two ids, and each must convert with
-        ' CInt.
-        For i = LBound(str) To UBound(str)
-            strSQL = "Select * from mAdressen where AdressenId = " & CInt(str(i)) & " Order By " & SortType
-            objCmd.CommandText = strSQL
-            objCmd.Connection = SQLConnection
-            objCmd.CommandType = CommandType.Text
-            da.SelectCommand = objCmd
-            ' All queries fill one "AdressenEti" table, so labels follow the order passed ("12, 5"
-            ' puts 12 first); Order By sorts only within one id.
-            da.Fill(DsAuswertung, "AdressenEti")
-        Next
-        SQLConnection.Close()
+        Try
+            DsAuswertung.Clear()
+            ' The split is on comma plus space: "12, 5" gives two ids, and each must convert with
+            ' CInt.
+            For i = LBound(str) To UBound(str)
+                strSQL = "Select * from mAdressen where AdressenId = " & CInt(str(i)) & " Order By " & SortType
+                objCmd.CommandText = strSQL
+                objCmd.Connection = SQLConnection
+                objCmd.CommandType = CommandType.Text
+                da.SelectCommand = objCmd
+                ' All queries fill one "AdressenEti" table, so labels follow the order passed ("12, 5"
+                ' puts 12 first); Order By sorts only within one id.
+                da.Fill(DsAuswertung, "AdressenEti")
+            Next
+        Finally
+            SQLConnection.Close()
+        End Try
         ' The program's printer stays the Windows default until it is restored below or when the
         ' form closes.
         If gDruckerSIEMI <> gDefaultDrucker Then
@@ -107,6 +110,11 @@ Public Class frmAusStaAdrEtiRpt
     Private Sub frmAusStaAdrEtiRpt_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         If gDruckerSIEMI <> gDefaultDrucker Then
             SetDefaultPrinter(gDefaultDrucker)
+        End If
+        Dim doc = TryCast(CRViewer1.ReportSource, ReportDocument)
+        If doc IsNot Nothing Then
+            doc.Close()
+            doc.Dispose()
         End If
         CType(Me.CRViewer1, CrystalDecisions.Windows.Forms.ReportViewer).Dispose()
     End Sub

@@ -33,18 +33,23 @@ Public Class frmAusStaAdrGruRpt
 
         'DataTable laden
         SQLConnection.ConnectionString = myConnectionString
-        SQLConnection.Open()
-        strSQL = "SELECT * FROM mAdressenGruppen"
-        objCmd.CommandText = strSQL
-        objCmd.Connection = SQLConnection
-        objCmd.CommandType = CommandType.Text
-        SQLAdapter.SelectCommand = objCmd
+        Try
+            SQLConnection.Open()
+            strSQL = "SELECT * FROM mAdressenGruppen"
+            objCmd.CommandText = strSQL
+            objCmd.Connection = SQLConnection
+            objCmd.CommandType = CommandType.Text
+            SQLAdapter.SelectCommand = objCmd
 
-        SQLAdapter.Fill(DsAuswertung, "AdrGru")
-        SQLConnection.Close()
+            SQLAdapter.Fill(DsAuswertung, "AdrGru")
+        Finally
+            SQLConnection.Close()
+        End Try
         ' Test if there is any row in the Table
         If DsAuswertung.Tables(0).Rows.Count() = 0 Then
             MsgBox("Keine Daten vorhanden!")
+            rpt.Close()
+            rpt.Dispose()
             Exit Sub
         End If
         ' Stays switched while the form is open so viewer printing uses the program's printer;
@@ -67,6 +72,9 @@ Public Class frmAusStaAdrGruRpt
         Catch ex As Exception
 
             MsgBox("Fehler beim Erstellen der Auswertung: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            rpt.Close()
+            rpt.Dispose()
+            Exit Sub
 
         End Try
 
@@ -103,6 +111,11 @@ Public Class frmAusStaAdrGruRpt
     Private Sub frmAusStaAdrGruRpt_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         If gDruckerSIEMI <> gDefaultDrucker Then
             SetDefaultPrinter(gDefaultDrucker)
+        End If
+        Dim rptDoc As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
+        If rptDoc IsNot Nothing Then
+            rptDoc.Close()
+            rptDoc.Dispose()
         End If
         CType(Me.CRViewer1, CrystalDecisions.Windows.Forms.ReportViewer).Dispose()
     End Sub

@@ -15,6 +15,7 @@ Public Class frmAusStaBenRpt
         Me.Text = "Auswertung: " & strDatei
         SQLConnection.ConnectionString = myConnectionString
         SQLConnection.Open()
+        Try
         strSQL = "SELECT mBenutzer.BenutzerName, mMitarbeiter.Kurzzeichen, mMitarbeiter.FirmaId, mStatus.StatusName, mBenutzer.BenutzerId "
         strSQL += "FROM mBenutzer INNER JOIN mMitarbeiter ON ((mBenutzer.FirmaId = mMitarbeiter.FirmaId) "
         strSQL += "AND (mBenutzer.MitarbeiterId = mMitarbeiter.MitarbeiterId)) "
@@ -30,12 +31,16 @@ Public Class frmAusStaBenRpt
         objCmd.CommandType = CommandType.Text
         myDataAdapter.SelectCommand = objCmd
         myDataAdapter.Fill(myDataSet, "UserPrint") ' UserPrint ist das DataSet in User_Rpt (Daten)
-        SQLConnection.Close()
+        Finally
+            SQLConnection.Close()
+        End Try
 
         ' With no rows the window stays open with an empty viewer and the printer is left
         ' unchanged.
         If myDataSet.Tables(0).Rows.Count = 0 Then
             MsgBox("Keine Daten vorhanden!")
+            cryReport.Close()
+            cryReport.Dispose()
             Exit Sub
         End If
 
@@ -53,6 +58,9 @@ Public Class frmAusStaBenRpt
             cryReport.SetParameterValue("NoRecords", "Keine Datensätze gefunden!")
         Catch ex As Exception
             MsgBox("Fehler beim Erstellen der Auswertung: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            cryReport.Close()
+            cryReport.Dispose()
+            Exit Sub
         End Try
 
         Try
@@ -84,6 +92,14 @@ Public Class frmAusStaBenRpt
     Private Sub frmAusStaBenRpt_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
         If gDruckerSIEMI <> gDefaultDrucker Then SetDefaultPrinter(gDefaultDrucker)
         ' Closing restores the printer before the viewer is disposed.
+        Dim rpt As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
+        If rpt IsNot Nothing Then
+            CRViewer1.ReportSource = Nothing
+            rpt.Close()
+            rpt.Dispose()
+        End If
         CRViewer1.Dispose()
+        objCmd.Dispose()
+        SQLConnection.Dispose()
     End Sub
 End Class

@@ -44,7 +44,7 @@ Public Class frmAusStaDok
             myData.Fill(ds, "mAdressen")
             cmbVonAdr.DataSource = ds
             cmbVonAdr.DisplayMember = "mAdressen.Suchschluessel"
-            cmbVonAdr.ValueMember = "Suchschluessel"
+            cmbVonAdr.ValueMember = "mAdressen.Suchschluessel"
             SqlConnection1.Close()
         Catch ex As SqlClient.SqlException
             MsgBox("Fehler beim Einlesen der Adressen: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
@@ -58,7 +58,7 @@ Public Class frmAusStaDok
         Dim arrUnterordner() As System.IO.DirectoryInfo = objOrdner.GetDirectories()
 
 
-        If arrUnterordner.GetUpperBound(0) > 0 Then 'so kann ich die Bedingung entscheiden!!
+        If arrUnterordner.GetUpperBound(0) >= 0 Then 'so kann ich die Bedingung entscheiden!!
             For intOrdner = 0 To arrUnterordner.GetUpperBound(0)
                 OrdnerSuchen(arrUnterordner(intOrdner))
             Next
@@ -114,6 +114,7 @@ Public Class frmAusStaDok
             lstDateien.Items.Clear()
             ' DateienAuflisten appends at this counter, so it is reset to 0 before each search.
             intDateienZähler = 0
+            ReDim arrDatei(-1)
             ' The documents path is joined directly with the address, so it has to end with a
             ' backslash for the subfolder to resolve.
             strPfad = (txtPfadDokumente.Text.Trim)
@@ -133,6 +134,7 @@ Public Class frmAusStaDok
 
                 Dim objWord As Object
                 Dim strFileExt As String
+                Dim bolWordGestartet As Boolean
                 Dim i As Integer
 
 
@@ -147,6 +149,7 @@ Public Class frmAusStaDok
 
                     For i = 0 To UBound(arrDatei)
                         strFileName = arrDatei(i)
+                        Try
                         ' Empty or Nothing entries are skipped.
                         If strFileName <> "" Then
                             If strFileName.Length > 4 Then
@@ -157,21 +160,27 @@ Public Class frmAusStaDok
                                 strFileExt = strFileName.Substring(strFileName.Length - 4, 4).ToUpper
                                 ' Excel files are skipped. Every type that is neither Excel nor
                                 ' Word is read as plain text.
-                                If strFileExt = ".XLS" Then
+                                If strFileExt = ".XLS" Or strFileExt = "XLSX" Then
                                 ElseIf strFileExt = ".DOC" Or strFileExt = "DOCX" Then
                                     'gibt es schon ein Word??
+                                    bolWordGestartet = False
                                     Try
                                         ' Reuse a Word instance that is already running. Only if
                                         ' none is running is a new one started.
                                         objWordNEU = GetObject(, "Word.Application")
                                     Catch ex As Exception
                                         objWordNEU = CreateObject("Word.Application")
+                                        bolWordGestartet = True
                                     End Try
 
-                                    objWord = objWordNEU.Documents().Open(strFileName)
-                                    strFileContent = objWord.Range.Text
-
-                                    objWord.Close()
+                                    objWord = Nothing
+                                    Try
+                                        objWord = objWordNEU.Documents().Open(strFileName)
+                                        strFileContent = objWord.Range.Text
+                                    Finally
+                                        If objWord IsNot Nothing Then objWord.Close()
+                                        If bolWordGestartet Then objWordNEU.Quit()
+                                    End Try
 
                                     strFileContent = strFileContent.ToUpper
                                     ' Both sides are upper-cased, so the match ignores case.
@@ -194,6 +203,9 @@ Public Class frmAusStaDok
                                 End If
                             End If
                         End If
+                        Catch exDatei As Exception
+                            MsgBox("Fehler beim Durchsuchen der Datei " & strFileName & ": " & exDatei.Message)
+                        End Try
                     Next
                     arrUnterordner = Nothing
 
@@ -208,8 +220,10 @@ Public Class frmAusStaDok
                     End If
 
                     Exit Sub
-                Catch
+                Catch ex As System.IO.DirectoryNotFoundException
                     MsgBox("Das ausgewählte Verzeichnis ist nicht vorhanden!")
+                Catch ex As Exception
+                    MsgBox(ex.Message)
                 End Try
             End If
         Else

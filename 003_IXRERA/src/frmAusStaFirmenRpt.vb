@@ -84,6 +84,7 @@ Public Class frmAusStaFirmenRpt
         If dstAusStaFirmen.Tables(0).Rows.Count = 0 Then
             MsgBox("Keine Daten vorhanden!")
             ' Leaves before the default printer is changed, so an empty result switches nothing.
+            rptAusStaFirmen.Dispose()
             Exit Sub
         End If
 
@@ -123,6 +124,8 @@ Public Class frmAusStaFirmenRpt
             End With
         Catch ex As Exception
             MsgBox("Fehler beim Erstellen der Auswertung: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            rptAusStaFirmen.Dispose()
+            Exit Sub
         End Try
 
         'Report starten
@@ -159,6 +162,11 @@ Public Class frmAusStaFirmenRpt
         'Default Drucker auf Windows einstellen
         If gDruckerSIEMI <> gDefaultDrucker Then
             SetDefaultPrinter(gDefaultDrucker)
+        End If
+
+        Dim rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = TryCast(Me.CRViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+        If rpt IsNot Nothing Then
+            rpt.Dispose()
         End If
 
         Me.CRViewer1.Dispose()

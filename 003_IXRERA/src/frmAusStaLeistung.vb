@@ -16,12 +16,13 @@ Public Class frmAusStaLeistung
     Private Sub frmAusStaLeistung_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Dim Liste As Short
+        Dim rkSIEMI As RegistryKey = Nothing
 
         Call PopulateInstalledPrintersCombo()
 
         If funcRegistry("CurrentUser", "AuswertungenStammdatenLeistungen", "Liste", "IXRERA") Then
 
-            Dim rkSIEMI As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\IXRERA\AuswertungenStammdatenLeistungen", True)
+            rkSIEMI = Registry.CurrentUser.OpenSubKey("Software\IXRERA\AuswertungenStammdatenLeistungen", True)
 
             ' Any error while reading the saved choices, such as a missing value or one that won't
             ' convert, jumps to the defaults below instead of stopping the load.
@@ -43,12 +44,14 @@ Public Class frmAusStaLeistung
             Else
                 cbGesperrt.Checked = False
             End If
+            rkSIEMI.Close()
             rkSIEMI = Nothing
             GoTo RegistryDone
         End If
 ' Reached both from the error handler and by falling through when funcRegistry reports no saved
 ' entry, so both cases get the same defaults.
 RegistryError:
+        If rkSIEMI IsNot Nothing Then rkSIEMI.Close()
         rbUeber.Checked = True
         cbGesperrt.Checked = False
 RegistryDone:
@@ -80,6 +83,7 @@ RegistryDone:
             rkSIEMI.SetValue("Gesperrt", 0)
         End If
 
+        rkSIEMI.Close()
         rkSIEMI = Nothing
     End Sub
 
@@ -209,9 +213,9 @@ RegistryDone:
         myCmd.Connection = myConn
         myCmd.CommandType = CommandType.Text
         myCmd.Parameters.AddWithValue("@FirmaId", gFirma)
-        ' Takes the first six characters of the entry built in PopulateLeistungen.
-        myCmd.Parameters.AddWithValue("@VonCode", Microsoft.VisualBasic.Left(cmbVonLst.Text, 6))
-        myCmd.Parameters.AddWithValue("@BisCode", Microsoft.VisualBasic.Left(cmbBisLst.Text, 6))
+        ' Takes the code before the first space within the first six characters of the entry built in PopulateLeistungen.
+        myCmd.Parameters.AddWithValue("@VonCode", Microsoft.VisualBasic.Left(cmbVonLst.Text, 6).Split(" "c)(0))
+        myCmd.Parameters.AddWithValue("@BisCode", Microsoft.VisualBasic.Left(cmbBisLst.Text, 6).Split(" "c)(0))
 
         Try
             SQLDaten.SelectCommand = myCmd
@@ -219,6 +223,9 @@ RegistryDone:
 
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter :" & ex.Message)
+            myConn.Close()
+            SQLDaten.Dispose()
+            myCmd.Dispose()
             Exit Sub
         End Try
         myConn.Close()
@@ -281,6 +288,11 @@ RegistryDone:
         Dim pkInstalledPrinters As String
         Dim pd As New System.Drawing.Printing.PrintDocument()
 
+        ' Clearing can raise SelectionChanged with an empty text, so the remembered printer is kept.
+        Dim strDrucker As String = gDruckerSIEMI
+        ComboInstalledPrinters.Items.Clear()
+        gDruckerSIEMI = strDrucker
+
         ' When no printer is remembered yet, the system default printer is used as the one to
         ' preselect.
         If gDruckerSIEMI = "" Then gDruckerSIEMI = pd.PrinterSettings.PrinterName()
@@ -294,6 +306,7 @@ RegistryDone:
         ' The remembered printer is not installed here, so the code falls back to the system
         ' default. If that is not found either, it takes the first entry.
         If ComboInstalledPrinters.SelectedIndex < 0 Then
+            ComboInstalledPrinters.Items.Clear()
             gDruckerSIEMI = pd.PrinterSettings.PrinterName()
 
             For i = 0 To System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count - 1

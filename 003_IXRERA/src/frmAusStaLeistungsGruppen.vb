@@ -65,7 +65,7 @@ Public Class frmAusStaLeistungsGruppen
             conSql.Close()
 
             ' The default selection is the full range, from the first name to the last.
-            cmbVonLstGru.SelectedIndex = 0
+            If cmbVonLstGru.Items.Count > 0 Then cmbVonLstGru.SelectedIndex = 0
             cmbBisLstGru.SelectedIndex = cmbBisLstGru.Items.Count - 1
 
         ElseIf myDatabase = "Pervasive" Then
@@ -160,6 +160,7 @@ Public Class frmAusStaLeistungsGruppen
             myDataAdapter.Fill(dsMyReport, "LeistDruck")
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Leistungsgruppen :" & ex.Message)
+            myConnection.Close()
             Exit Sub
         End Try
         myConnection.Close()

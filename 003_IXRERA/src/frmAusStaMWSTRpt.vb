@@ -27,6 +27,7 @@ Public Class frmAusStaMWSTRpt
 
         SQLConnection.ConnectionString = myConnectionString
         SQLConnection.Open()
+        Try
 
         strSQL = "SELECT * FROM dMWST WHERE dMWST.FirmaId = @FirmaId"
 
@@ -40,7 +41,9 @@ Public Class frmAusStaMWSTRpt
 
         daData.SelectCommand = objCmd
         daData.Fill(DsAuswertung, "MWST")
-        SQLConnection.Close()
+        Finally
+            SQLConnection.Close()
+        End Try
 
         ' Daten vorhanden ?
         If DsAuswertung.Tables(0).Rows.Count = 0 Then
@@ -102,6 +105,12 @@ Public Class frmAusStaMWSTRpt
 
         If gDruckerSIEMI <> gDefaultDrucker Then ' Drucker gesetzt
             ModuleTools.SetDefaultPrinter(gDefaultDrucker)
+        End If
+
+        Dim rpt As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
+        If rpt IsNot Nothing Then
+            rpt.Close()
+            rpt.Dispose()
         End If
 
         CRViewer1.Dispose()

@@ -56,6 +56,7 @@ ErrHandler:
             Me.rbUeber.Checked = True
             Me.cbGesperrt.Checked = False
 EventExitSub:
+            If Not regkey Is Nothing Then regkey.Close()
 
         End If
 
@@ -88,6 +89,7 @@ EventExitSub:
             regkey.SetValue("Gesperrt", 0)
         End If
 
+        regkey.Close()
         regkey = Nothing
 
     End Sub
@@ -388,6 +390,7 @@ EventExitSub:
             daMitarbeiter.Fill(dsMitarbeiter, "MitDrucken")
         Catch myException As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter :" & myException.Message)
+            cnMitarbeiter.Close()
             Exit Sub
         End Try
 
@@ -598,6 +601,9 @@ EventExitSub:
     Private Sub ComboInstalledPrinters_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboInstalledPrinters.Leave
         ' A blank printer box is refilled and reselected through PopulateInstalledPrintersCombo.
         If Me.ComboInstalledPrinters.Text.Trim.Length = 0 Then
+            Dim strDrucker As String = gDruckerSIEMI
+            Me.ComboInstalledPrinters.Items.Clear()
+            gDruckerSIEMI = strDrucker
             PopulateInstalledPrintersCombo()
             Exit Sub
         End If

@@ -37,8 +37,11 @@ Public Class frmAusStaPendenzArtenRpt
         objCmd.CommandType = CommandType.Text
 
         daData.SelectCommand = objCmd
-        daData.Fill(DsAuswertung, "PendenzArten")
-        SQLConnection.Close()
+        Try
+            daData.Fill(DsAuswertung, "PendenzArten")
+        Finally
+            SQLConnection.Close()
+        End Try
 
         ' Daten vorhanden ?
         If DsAuswertung.Tables(0).Rows.Count = 0 Then
@@ -102,6 +105,12 @@ Public Class frmAusStaPendenzArtenRpt
 
         If gDruckerSIEMI <> gDefaultDrucker Then ' Drucker gesetzt
             ModuleTools.SetDefaultPrinter(gDefaultDrucker)
+        End If
+
+        Dim rptOffen As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
+        If rptOffen IsNot Nothing Then
+            rptOffen.Close()
+            rptOffen.Dispose()
         End If
 
         CRViewer1.Dispose()

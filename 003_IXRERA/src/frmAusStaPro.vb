@@ -70,6 +70,7 @@ Standardliste:
 
         strSortPro = CStr(objReg.GetValue("SortPro", "pro"))
 
+        objReg.Close()
         objReg = Nothing
 
         ' von/Bis Projekte einlesen
@@ -169,6 +170,7 @@ Standardfilter:
 
         objReg.SetValue("SortPro", strSortPro)
 
+        objReg.Close()
         objReg = Nothing
 
     End Sub
@@ -220,6 +222,7 @@ Standardfilter:
             End If
 
         Catch ex As SqlClient.SqlException
+            SqlConnection1.Close()
             MsgBox("Fehler beim Einlesen der Projekte: " + ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
 
         End Try
@@ -273,6 +276,8 @@ Standardfilter:
             End If
 
         Catch ex As SqlClient.SqlException
+            SqlConnection1.Close()
+            MsgBox("Fehler beim Einlesen der Projekte: " + ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
 
         End Try
 
@@ -585,6 +590,7 @@ Standardfilter:
             sqlreaderProGru.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Projektgruppen: " + ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            ConnectionSQL.Close()
             Exit Sub
         End Try
 
@@ -644,6 +650,8 @@ Standardfilter:
             Else
                 ' Bedingung erzeugt keinen Datensatz
                 MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+                sqlreader.Close()
+                ConnectionSQL.Close()
                 Exit Sub
             End If
 
@@ -654,6 +662,7 @@ Standardfilter:
 
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Projekte: " + ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            ConnectionSQL.Close()
             Exit Sub
         End Try
 
@@ -693,7 +702,7 @@ Standardfilter:
             While sqlreader.Read
 
                 intId(intAnz) = sqlreader("ProjekteId")
-                strGruppari(intAnz) = sqlreader("ProjekteGruppen")
+                strGruppari(intAnz) = sqlreader("ProjekteGruppen").ToString
 
                 intAnz += 1
 
@@ -713,6 +722,7 @@ Standardfilter:
 
                 If strProjekteIds = "" Then
                     MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+                    ConnectionSQL.Close()
                     Exit Sub
                 End If
 
@@ -793,8 +803,8 @@ Standardfilter:
         ' Both ends of the Auftragseingang range are inclusive.
         If datVon <> Nothing And datBis <> Nothing Then
 
-            sqlString += " and (mProjekte.Auftragseingang >= '" + CStr(datVon) + _
-                         "' AND mProjekte.Auftragseingang <= '" + CStr(datBis) + "') "
+            sqlString += " and (mProjekte.Auftragseingang >= @VonDat" + _
+                         " AND mProjekte.Auftragseingang <= @BisDat) "
 
             If strAuswahl.Length > 0 Then
                 strAuswahl += ", " + gProjektBezeichnungEW + "eröffnung " + CStr(datVon) + "-" + CStr(datBis) + " "
@@ -816,12 +826,17 @@ Standardfilter:
         commandSQL.CommandText = sqlString
         commandSQL.Connection = ConnectionSQL
         commandSQL.CommandType = CommandType.Text
+        If datVon <> Nothing And datBis <> Nothing Then
+            commandSQL.Parameters.Add("@VonDat", SqlDbType.DateTime).Value = datVon
+            commandSQL.Parameters.Add("@BisDat", SqlDbType.DateTime).Value = datBis
+        End If
 
         Try
             dataAdapter.SelectCommand = commandSQL
             dataAdapter.Fill(dataSet, "ProjektPrintRpt")
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Projekte :" + ex.Message)
+            ConnectionSQL.Close()
             Exit Sub
         End Try
 
@@ -905,6 +920,8 @@ Standardfilter:
         Dim sPrinter As String
         Dim PrintDoc As New Printing.PrintDocument
 
+        ComboInstalledPrinters.Items.Clear()
+
         ' Gibt es Standard-Drucker schon in der DB
         If gDruckerSIEMI = "" Then
             gDruckerSIEMI = PrintDoc.PrinterSettings.PrinterName
@@ -921,6 +938,7 @@ Standardfilter:
 
         ' Wurden oben Drucker ausgewählt
         If ComboInstalledPrinters.SelectedIndex < 0 Then
+            ComboInstalledPrinters.Items.Clear()
             gDruckerSIEMI = PrintDoc.PrinterSettings.PrinterName
             For i = 0 To Printing.PrinterSettings.InstalledPrinters.Count - 1
                 sPrinter = System.Drawing.Printing.PrinterSettings.InstalledPrinters.Item(i)

@@ -32,8 +32,11 @@ Public Class frmAusStaProGruRpt
         da.SelectCommand = objCmd
         ' The DataSet is new on each load, so the "ProGru" table filled here is the one checked as
         ' Tables(0) below.
-        da.Fill(ds, "ProGru")
-        SQLConnection.Close()
+        Try
+            da.Fill(ds, "ProGru")
+        Finally
+            SQLConnection.Close()
+        End Try
 
         ' No rows only shows a message. The report is still loaded and shown, with the NoRecords
         ' text passed to it.
@@ -57,8 +60,14 @@ Public Class frmAusStaProGruRpt
             rptReport.SetParameterValue("ProEW", gProjektBezeichnungEW)
             rptReport.SetParameterValue("NoRecords", "Keine Datensätze gefunden!")
 
+        Catch nwLsr As CrystalDecisions.CrystalReports.Engine.LoadSaveReportException
+            MsgBox("Falscher Pfad in Auswertung beim Laden der Auswertung!", MsgBoxStyle.Critical, "SIEMI")
+            rptReport.Dispose()
+            Exit Sub
         Catch ex As Exception
             MsgBox("Fehler beim Erstellen der Auswertung: " & ex.Message, MsgBoxStyle.Critical, "SIEMI")
+            rptReport.Dispose()
+            Exit Sub
         End Try
 
 
@@ -92,6 +101,13 @@ Public Class frmAusStaProGruRpt
             Call ModuleTools.SetDefaultPrinter(gDefaultDrucker)
         End If
 
+        Dim rptShown As CrystalDecisions.CrystalReports.Engine.ReportDocument = TryCast(CRViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+        If rptShown IsNot Nothing Then
+            rptShown.Close()
+            rptShown.Dispose()
+        End If
+
         CRViewer1.Dispose()
+        SQLConnection.Dispose()
     End Sub
 End Class

@@ -34,8 +34,11 @@ Public Class frmAusStaTextRpt
         TextkonservenDataAdapter.SelectCommand = objCmd
 
         'DataSet füllen
-        TextkonservenDataAdapter.Fill(Textkonserven, "TextKonserven")
-        SQLConnection.Close()
+        Try
+            TextkonservenDataAdapter.Fill(Textkonserven, "TextKonserven")
+        Finally
+            SQLConnection.Close()
+        End Try
 
         ' Leaving here skips both the printer switch and the Show call at the end.
         If Textkonserven.Tables(0).Rows.Count = 0 Then
@@ -102,6 +105,12 @@ Public Class frmAusStaTextRpt
         If gDruckerSIEMI <> gDefaultDrucker Then
             'Default Drucker zur Anmeldung wieder zurück setzen
             SetDefaultPrinter(gDefaultDrucker)
+        End If
+        Dim geladenerReport As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
+        If geladenerReport IsNot Nothing Then
+            CRViewer1.ReportSource = Nothing
+            geladenerReport.Close()
+            geladenerReport.Dispose()
         End If
         CRViewer1.Dispose()
     End Sub

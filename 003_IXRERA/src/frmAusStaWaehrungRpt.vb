@@ -35,8 +35,11 @@ Public Class frmAusStaWaehrungRpt
         WaehrungDataAdapter.SelectCommand = objCmd
 
         'DataSet füllen
-        WaehrungDataAdapter.Fill(Waehrung, "Waehrung")
-        SQLConnection.Close()
+        Try
+            WaehrungDataAdapter.Fill(Waehrung, "Waehrung")
+        Finally
+            SQLConnection.Close()
+        End Try
 
         ' Leaving here skips both the printer switch and the Show call at the end.
         If Waehrung.Tables(0).Rows.Count = 0 Then
@@ -102,6 +105,11 @@ Public Class frmAusStaWaehrungRpt
         If gDruckerSIEMI <> gDefaultDrucker Then
             'Default Drucker zur Anmeldung wieder zurück setzen
             SetDefaultPrinter(gDefaultDrucker)
+        End If
+        Dim LoadedReport As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
+        If LoadedReport IsNot Nothing Then
+            LoadedReport.Close()
+            LoadedReport.Dispose()
         End If
         CRViewer1.Dispose()
     End Sub

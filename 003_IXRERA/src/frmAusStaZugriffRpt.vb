@@ -42,8 +42,11 @@ Public Class frmAusStaZugriffRpt
         UserRightsDataAdapter.SelectCommand = objCmd
 
         'DataSet füllen
-        UserRightsDataAdapter.Fill(UserRights, "UserRightsPrint")
-        SQLConnection.Close()
+        Try
+            UserRightsDataAdapter.Fill(UserRights, "UserRightsPrint")
+        Finally
+            SQLConnection.Close()
+        End Try
 
         ' Leaving here skips both the printer switch and the Show call at the end.
         If UserRights.Tables(0).Rows.Count = 0 Then
@@ -71,9 +74,11 @@ Public Class frmAusStaZugriffRpt
             UserRightsReport.SetParameterValue("Zeile2", "Auswertungen-Stammdaten-Zugriffsrechte drucken")
         Catch exp As Exception
             MsgBox("Fehler beim Erstellen der Auswertung: " & exp.Message, vbCritical, "SIEMI Fehlermeldung!")
+            UserRightsReport.Dispose()
+            Exit Sub
         End Try
 
-        ' This block runs even when loading the report above has already shown an error.
+        ' This block runs only after the report above has loaded.
         Try
             CRViewer1.ReportSource = UserRightsReport
             CRViewer1.Zoom(gZoomCrystalReports)
@@ -105,6 +110,11 @@ Public Class frmAusStaZugriffRpt
         If gDruckerSIEMI <> gDefaultDrucker Then
             'Default Drucker zur Anmeldung wieder zurück setzen
             SetDefaultPrinter(gDefaultDrucker)
+        End If
+        Dim UserRightsReport As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
+        If UserRightsReport IsNot Nothing Then
+            UserRightsReport.Close()
+            UserRightsReport.Dispose()
         End If
         CRViewer1.Dispose()
     End Sub

@@ -67,6 +67,7 @@ Public Class frmAusStuMit
             intCode3 = key.GetValue("intCode3")
             intCode4 = key.GetValue("intCode4")
 
+            key.Close()
             key = Nothing
         Else
 ini:
@@ -137,14 +138,14 @@ ini:
         End If
 
         Try
-            ' Takes at most the first four items, and from each the first six characters. These
-            ' begin with the service code because LstDefinition builds items as code, tab,
+            ' Takes at most the first four items, and from each the text before the tab. That
+            ' is the service code because LstDefinition builds items as code, tab,
             ' description.
             For i As Integer = 0 To lbSelected.Items.Count - 1
                 If i = 4 Then
                     Exit For
                 End If
-                strLst = strLst & Mid(lbSelected.Items(i), 1, 6) & ","
+                strLst = strLst & Split(CStr(lbSelected.Items(i)), vbTab)(0) & ","
             Next
 
             If strLst.Trim <> "" Then
@@ -204,6 +205,7 @@ ini:
             key.SetValue("NachFakturaDatum", 0)
         End If
 
+        key.Close()
         key = Nothing
     End Sub
 
@@ -247,8 +249,12 @@ ini:
         End If
 
         ' Preselects the first employee; Load then replaces the text with gKurzz.
-        cmbVonMit.SelectedIndex = 0
-        cmbBisMit.SelectedIndex = 0
+        If cmbVonMit.Items.Count > 0 Then
+            cmbVonMit.SelectedIndex = 0
+        End If
+        If cmbBisMit.Items.Count > 0 Then
+            cmbBisMit.SelectedIndex = 0
+        End If
     End Sub
 
     Private Sub LstDefinition(ByVal intCode1 As Integer, ByVal intCode2 As Integer, ByVal intCode3 As Integer, ByVal intCode4 As Integer)
@@ -287,7 +293,7 @@ ini:
                     lbSelected.Items.Clear()
                     While myReader.Read
                         ' Item text is the code, a tab and the description. Closing and btnOK read
-                        ' the code back from the first six characters, and both lists sort by this
+                        ' the code back from the text before the tab, and both lists sort by this
                         ' text.
                         strJoin = CStr(myReader.GetInt32(0))
                         strJoin &= vbTab
@@ -472,7 +478,7 @@ ini:
             ' from and to values select one employee.
             strSQL = "SELECT MitarbeiterId FROM mMitarbeiter "
             strSQL &= " WHERE Kurzzeichen >= @VonMit AND "
-            strSQL &= " Kurzzeichen <= @BisMit"
+            strSQL &= " Kurzzeichen <= @BisMit AND FirmaId = " & gFirma
 
             ' An empty department text, including the blank first entry from PopulateAbteilungen,
             ' adds no department filter.
@@ -512,6 +518,8 @@ ini:
                 Connection.Close()
             Catch objExcp As Exception
                 MsgBox("Fehler beim Einlesen der Mitarbeiter: " & objExcp.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+                Connection.Close()
+                Cursor.Current = Cursors.Default
                 Exit Sub
             End Try
 
@@ -523,7 +531,7 @@ ini:
                     If i = 4 Then
                         Exit For
                     End If
-                    strLstTemp2 = strLstTemp2 & Mid(lbSelected.Items(i), 1, 6) & ","
+                    strLstTemp2 = strLstTemp2 & Split(CStr(lbSelected.Items(i)), vbTab)(0) & ","
                 Next
 
                 If strLstTemp2.Trim <> "" Then
@@ -554,7 +562,7 @@ ini:
             ' holds 900000 and is looked up like the others.
             If intCodes(0) <> Nothing Then
                 Connection.Open()
-                strSQL = "Select mLeistungen.Bezeichnung from mLeistungen where mLeistungen.LeistungenCode = @Code"
+                strSQL = "Select mLeistungen.Bezeichnung from mLeistungen where mLeistungen.LeistungenCode = @Code and mLeistungen.FirmaID = " & gFirma
                 command.CommandText = strSQL
                 command.Connection = Connection
                 command.CommandType = CommandType.Text
@@ -576,7 +584,7 @@ ini:
             strLeistungC2 = ""
             If intCodes(1) <> Nothing Then
                 Connection.Open()
-                strSQL = "Select mLeistungen.Bezeichnung from mLeistungen where mLeistungen.LeistungenCode = @Code"
+                strSQL = "Select mLeistungen.Bezeichnung from mLeistungen where mLeistungen.LeistungenCode = @Code and mLeistungen.FirmaID = " & gFirma
                 command.CommandText = strSQL
                 command.Connection = Connection
                 command.CommandType = CommandType.Text
@@ -596,7 +604,7 @@ ini:
             strLeistungC3 = ""
             If intCodes(2) <> Nothing Then
                 Connection.Open()
-                strSQL = "Select mLeistungen.Bezeichnung from mLeistungen where mLeistungen.LeistungenCode = @Code"
+                strSQL = "Select mLeistungen.Bezeichnung from mLeistungen where mLeistungen.LeistungenCode = @Code and mLeistungen.FirmaID = " & gFirma
                 command.CommandText = strSQL
                 command.Connection = Connection
                 command.CommandType = CommandType.Text
@@ -616,7 +624,7 @@ ini:
             strLeistungC4 = ""
             If intCodes(3) <> Nothing Then
                 Connection.Open()
-                strSQL = "Select mLeistungen.Bezeichnung from mLeistungen where mLeistungen.LeistungenCode = @Code"
+                strSQL = "Select mLeistungen.Bezeichnung from mLeistungen where mLeistungen.LeistungenCode = @Code and mLeistungen.FirmaID = " & gFirma
                 command.CommandText = strSQL
                 command.Connection = Connection
                 command.CommandType = CommandType.Text
@@ -636,7 +644,7 @@ ini:
             strLeistungC5 = ""
             If intCodes(4) <> Nothing Then
                 Connection.Open()
-                strSQL = "Select mLeistungen.Bezeichnung from mLeistungen where mLeistungen.LeistungenCode = @Code"
+                strSQL = "Select mLeistungen.Bezeichnung from mLeistungen where mLeistungen.LeistungenCode = @Code and mLeistungen.FirmaID = " & gFirma
                 command.CommandText = strSQL
                 command.Connection = Connection
                 command.CommandType = CommandType.Text
@@ -694,21 +702,23 @@ ini:
             ' With cbFakDat the range applies to FakturenDatum instead of RapporteDatum. Both
             ' bounds are inclusive.
             If cbFakDat.Checked = True Then
-                strSQL &= " and mrapporte.FakturenDatum >= '" & dtpVonDat.Value & "'"
-                strSQL &= " and mrapporte.FakturenDatum <= '" & dtpBisDat.Value & "'"
+                strSQL &= " and mrapporte.FakturenDatum >= @VonDat"
+                strSQL &= " and mrapporte.FakturenDatum < @BisDat"
                 If strTitel4.Length > 0 Then
                     strTitel4 &= ", Zeitbereich nach Fakturadatum"
                 Else
                     strTitel4 &= "Auswahl: Zeitbereich nach Fakturadatum"
                 End If
             Else
-                strSQL &= " and mrapporte.RapporteDatum >= '" & dtpVonDat.Value & "'"
-                strSQL &= " and mrapporte.RapporteDatum <= '" & dtpBisDat.Value & "'"
+                strSQL &= " and mrapporte.RapporteDatum >= @VonDat"
+                strSQL &= " and mrapporte.RapporteDatum < @BisDat"
             End If
 
             ' The command still carries @Code from the description lookups, so its parameters are
-            ' cleared before @Jahr may be added.
+            ' cleared before the date parameters and @Jahr are added.
             command.Parameters.Clear()
+            command.Parameters.AddWithValue("@VonDat", CDate(dtpVonDat.Value).Date)
+            command.Parameters.AddWithValue("@BisDat", CDate(dtpBisDat.Value).Date.AddDays(1))
             ' The year filter applies only when the year field holds text; that field is shown
             ' only when gRapportJahr is above 0.
             If txtRapZusatz.Text.Trim.Length > 0 Then

@@ -78,6 +78,7 @@ LastDate:
 
         ' strSortPro must be set before these calls, because they use it to decide which combo is
         ' positioned first and which one is synced to it.
+        If gProjektNrAktiv = False Then strSortPro = "pro"
         PopulateVonProjekteCode()
         PopulateBisProjekteCode()
         PopulateAbteilungen()
@@ -405,12 +406,15 @@ LastDate:
                 strProjekte = Microsoft.VisualBasic.Left(strProjekte, strProjekte.Length - 1)
             Else
                 MsgBox("Keine Projekte vorhanden")
+                myReader.Close()
+                myConnection.Close()
                 Exit Sub
             End If
             myCommand.Dispose()
             myReader.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "SIEMI Fehlermeldung!")
+            myConnection.Close()
             Exit Sub
         End Try
 
@@ -462,10 +466,11 @@ LastDate:
                 myReader.Close()
             Catch ex As Exception
                 MsgBox("Fehler beim Einlesen der Projekteauswahl: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "SIEMI Fehlermeldung!")
+                myConnection.Close()
                 Exit Sub
             End Try
 
-            If lbProjektgruppen.Items.Count > 0 Then
+            If lbProjektgruppen.Items.Count > 0 And strSQLProjekte.Length > 0 Then
                 'Verarbeitung der Projekt-Gruppen
                 strArchive = "Select distinct ProjekteId,ProjekteGruppen From mProjekte where ProjekteId in ( " & strSQLProjekte & ")"
 
@@ -555,6 +560,7 @@ LastDate:
                     strSQLProjekte = strAdrProjekte
                 Else
                     MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "SIEMI Hinweis!")
+                    myConnection.Close()
                     Exit Sub
                 End If
             End If
@@ -567,6 +573,7 @@ LastDate:
         ' A single guard for every path that leaves no project ids.
         If strSQLProjekte.Trim = "" Or IsNothing(strSQLProjekte) Then
             MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "SIEMI Hinweis!")
+            myConnection.Close()
             Exit Sub
         End If
 
@@ -613,16 +620,16 @@ LastDate:
 
         'FakturaZeitbereich
         If cbFakDat.Checked = True Then
-            ' The dates are put into the SQL as text through VB's date-to-string conversion, so
-            ' their form follows the current culture. Both ends are inclusive.
-            strSQL = strSQL & " and (mRapporte.FakturenDatum >= '" & dtpVonDat.Value & "' and mRapporte.FakturenDatum <= '" & dtpBisDat.Value & "') "
+            ' The dates go to the server as typed parameters (@VonDat, @BisDat added below), so
+            ' the date format setting does not matter. Both ends are inclusive.
+            strSQL = strSQL & " and (mRapporte.FakturenDatum >= @VonDat and mRapporte.FakturenDatum <= @BisDat) "
             If strKriterien.Length > 0 Then
                 strKriterien &= ", Zeitbereich nach Fakturadatum"
             Else
                 strKriterien &= "Auswahl: Zeitbereich nach Fakturadatum"
             End If
         Else
-            strSQL = strSQL & " and (mRapporte.RapporteDatum >= '" & dtpVonDat.Value & "' and mRapporte.RapporteDatum <= '" & dtpBisDat.Value & "') "
+            strSQL = strSQL & " and (mRapporte.RapporteDatum >= @VonDat and mRapporte.RapporteDatum <= @BisDat) "
         End If
 
         'Zusatz
@@ -651,6 +658,8 @@ LastDate:
         ' Kurzzeichen, so first and last cover everyone.
         myCommandAuswert.Parameters.Add("@VonMit", SqlDbType.VarChar, 50).Value = cmbVonMit.Text.Trim
         myCommandAuswert.Parameters.Add("@BisMit", SqlDbType.VarChar, 50).Value = cmbBisMit.Text.Trim
+        myCommandAuswert.Parameters.Add("@VonDat", SqlDbType.DateTime).Value = dtpVonDat.Value
+        myCommandAuswert.Parameters.Add("@BisDat", SqlDbType.DateTime).Value = dtpBisDat.Value
         If txtRapZusatz.Text.Trim.Length > 0 Then
             myCommandAuswert.Parameters.Add("@Jahr", SqlDbType.VarChar, 50).Value = txtRapZusatz.Text.Trim
         End If
@@ -661,6 +670,7 @@ LastDate:
             myAdapter.Fill(myDataset, "StuKontrPro")
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Rapporte :" & ex.Message)
+            myConnection.Close()
             Exit Sub
         End Try
         myConnection.Close()
@@ -698,12 +708,12 @@ LastDate:
         'Kopfkategorie
         strFirmaKategorie = gFirmaName & strKategorie
 
-        ' The period text uses the same date-to-string conversion as the query, so the header
-        ' matches the filter.
+        ' The period text uses VB's date-to-string conversion, so its form follows the current
+        ' culture.
         strZeitbereich = "Zeitbereich: " & dtpVonDat.Value & " - " & dtpBisDat.Value
 
         'Titel définieren
-        If strKriterien.Trim.Length > 0 Then strKriterien = "Auswahl: " & strKriterien
+        If strKriterien.Trim.Length > 0 And Not strKriterien.StartsWith("Auswahl: ") Then strKriterien = "Auswahl: " & strKriterien
         strReportName = GetAuswertung("aus_st2.rpt")
         Dim strFakDat As String
         ' "1" or "0" tells the report whether the time range refers to the invoice date.
@@ -1055,6 +1065,7 @@ LastDate:
         ' the first entry.
         If ComboInstalledPrinters.SelectedIndex < 0 Then
             gDruckerSIEMI = myPrintDocument.PrinterSettings.PrinterName
+            ComboInstalledPrinters.Items.Clear()
 
             For i = 0 To System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count - 1
                 sDrucker = System.Drawing.Printing.PrinterSettings.InstalledPrinters.Item(i)
@@ -1261,6 +1272,7 @@ LastDate:
     End Sub
     Private Sub ComboInstalledPrinters_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboInstalledPrinters.Leave
         If ComboInstalledPrinters.Text.Trim.Length = 0 Then
+            ComboInstalledPrinters.Items.Clear()
             Call PopulateInstalledPrintersCombo()
         Else
             If ComboInstalledPrinters.SelectedIndex < 0 Then

@@ -41,6 +41,8 @@ Public Class frmAusStuProRpt
                     .PrintToPrinter(1, False, 0, 0)
                 End If
             End With
+        Catch ex As LoadSaveReportException
+            MsgBox("Falscher Pfad in Auswertung beim Laden der Auswertung!", MsgBoxStyle.Critical, "SIEMI FehlerMeldung")
         Catch ex As Exception
             MsgBox("Fehler beim Erstellen der Auswertung: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
         End Try

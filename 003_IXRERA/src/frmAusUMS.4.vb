@@ -127,6 +127,7 @@ Partial Public Class frmAusUms
 
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            myConnection.Close()
             Exit Sub
         End Try
 
@@ -195,6 +196,7 @@ Partial Public Class frmAusUms
             drPro.Close()
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+            myConnection.Close()
             Exit Sub
         End Try
 
@@ -257,6 +259,7 @@ Partial Public Class frmAusUms
                 drPro.Close()
             Catch ex As Exception
                 MsgBox("Fehler beim Einlesen der Projekteauswahl: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
+                myConnection.Close()
                 Exit Sub
             End Try
 
@@ -283,7 +286,7 @@ Partial Public Class frmAusUms
                 ReDim Preserve ongruppen(0)
                 Do While drPro.Read
                     magPrId(jPr) = drPro.Item("ProjekteId")
-                    ongruppen(jPr) = drPro.Item("ProjekteGruppen")
+                    ongruppen(jPr) = drPro.Item("ProjekteGruppen").ToString()
                     jPr = jPr + 1
                     ReDim Preserve magPrId(jPr)
                     ReDim Preserve ongruppen(jPr)
@@ -322,7 +325,7 @@ Partial Public Class frmAusUms
                 ' Same growth pattern as the project arrays: one spare element at the end.
                 Do While drPro.Read
                     magAdId(jAd) = drPro.GetInt32(0)
-                    onAdressgruppen(jAd) = drPro.GetString(1)
+                    onAdressgruppen(jAd) = If(drPro.IsDBNull(1), "", drPro.GetString(1))
                     jAd = jAd + 1
                     ReDim Preserve magAdId(jAd)
                     ReDim Preserve onAdressgruppen(jAd)
@@ -366,6 +369,7 @@ Partial Public Class frmAusUms
 
                 Else
                     MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "SIEMI Hinweis!")
+                    myConnection.Close()
                     Exit Sub
                 End If
 
@@ -377,6 +381,7 @@ Partial Public Class frmAusUms
         ' Last guard before the large query: every narrowing path that produced no ids stops here.
         If strProjektGruppenText.Trim = "" Or IsNothing(strProjektGruppenText) = True Then
             MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "SIEMI Hinweis!")
+            myConnection.Close()
             Exit Sub
         End If
 
@@ -483,7 +488,7 @@ Partial Public Class frmAusUms
                 End If
 
                 ' Each sum covers every project of the row's address.
-                strProAdr = " (B.ProjekteId In (select ProjekteId from mProjekte where AdressenId=A.AdressenId)) "
+                strProAdr = " (B.ProjekteId In (select ProjekteId from mProjekte where AdressenId=A.AdressenId)) and (B.MitarbeiterId in (" & strMitarbeiter & ")) "
 
             Else
                 strSQLP = strSQLP & _
@@ -1032,6 +1037,7 @@ Partial Public Class frmAusUms
             AdapterAuswertung.Fill(DataSetAuswertung, "UMLM")
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Rapporte :" & ex.Message, , )
+            myConnection.Close()
             Exit Sub
         End Try
 

@@ -98,6 +98,7 @@ Partial Public Class frmAusUms
 
             Me.txtProBudget.Value = regSoftware.GetValue("ProzentBudget", 0)
 
+            regSoftware.Close()
             regSoftware = Nothing
         Else
 ' Both the "no stored settings" branch and the error jump land here, so every control gets a
@@ -276,6 +277,7 @@ Fehler:
         regSoftware.SetValue("SortPro", strSortPro)
         ' A non-numeric entry is not written, so the last numeric value stays in the registry.
         If IsNumeric(txtProBudget.Value) Then regSoftware.SetValue("ProzentBudget", txtProBudget.Value)
+        regSoftware.Close()
         regSoftware = Nothing
 
     End Sub
@@ -332,6 +334,7 @@ Fehler:
 
         Catch exc As SqlClient.SqlException
             MsgBox("Fehler beim Einlesen der Projekte: " & exc.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+            SqlConnection1.Close()
         End Try
     End Sub
 
@@ -382,7 +385,8 @@ Fehler:
             End If
 
         Catch exc As SqlClient.SqlException
-
+            MsgBox("Fehler beim Einlesen der Projekte: " & exc.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+            SqlConnection1.Close()
         End Try
     End Sub
 
@@ -426,11 +430,11 @@ Fehler:
         ElseIf myDatabase = "Pervasive" Then
 
         End If
-        Me.cmbZust.SelectedIndex = 0
+        If Me.cmbZust.Items.Count > 0 Then Me.cmbZust.SelectedIndex = 0
 
         ' "From" gets the first employee and "to" the last, so the default covers all employees in
         ' Kurzzeichen order.
-        Me.cmbVonMit.SelectedIndex = 0
+        If Me.cmbVonMit.Items.Count > 0 Then Me.cmbVonMit.SelectedIndex = 0
         Me.cmbBisMit.SelectedIndex = Me.cmbBisMit.Items.Count - 1
     End Sub
 
@@ -497,7 +501,7 @@ Fehler:
             myConnection.Close()
 
 
-            Me.cmbVonLst.SelectedIndex = 0
+            If Me.cmbVonLst.Items.Count > 0 Then Me.cmbVonLst.SelectedIndex = 0
             Me.cmbBisLst.SelectedIndex = zaehler - 1
 
         ElseIf myDatabase = "Pervasive" Then

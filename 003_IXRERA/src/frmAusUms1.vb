@@ -351,6 +351,7 @@ Partial Public Class frmAusUms
     Private Sub ComboInstalledPrinters_Leave(sender As Object, e As EventArgs) Handles ComboInstalledPrinters.Leave
         If ComboInstalledPrinters.Text.Trim.Length = 0 Then
             'Dafür führt er beim ersten Start immer die PopulateInstalledPrinters Routine aus!!
+            ComboInstalledPrinters.Items.Clear()
             PopulateInstalledPrintersCombo()
         Else
             If ComboInstalledPrinters.SelectedIndex < 0 Then

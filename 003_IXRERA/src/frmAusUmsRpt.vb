@@ -121,6 +121,8 @@ Public Class frmAusUmsRpt
                 End If
 
             End With
+        Catch ex As CrystalDecisions.CrystalReports.Engine.LoadSaveReportException
+            MsgBox("Falscher Pfad in Auswertung beim Laden der Auswertung!", MsgBoxStyle.Critical, "SIEMI FehlerMeldung")
         Catch Ex As Exception
             MsgBox("Fehler beim Erstellen der Auswertung: " & Ex.Message, vbCritical, "SIEMI Fehlermeldung!")
         End Try

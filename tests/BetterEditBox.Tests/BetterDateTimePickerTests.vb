@@ -57,6 +57,9 @@ Public Class BetterDateTimePickerTests
                 Assert.Equal(typed, picker.Value)
                 Assert.Equal("2006/03/04", picker.SQLValue)
                 Assert.Equal({4S, 3S, 2006S}, {picker.Day, picker.Month, picker.Year})
+                picker.clear()
+                picker.Value = typed
+                Assert.Equal("2006/03/04", picker.SQLValue)
             End Sub)
     End Sub
 
@@ -64,10 +67,15 @@ Public Class BetterDateTimePickerTests
     Public Sub InvalidDate_IsReportedAndMarksNotValid()
         WithPicker("en-GB", BetterDateTimePicker.DateFormatTypes.DMY, True,
             Sub(picker, box)
+                box.Text = "04/03/2006"
+                Leave(box)
                 box.Text = "31/02/2006"
                 Assert.Equal("NORRATIA", Leave(box))
                 Assert.False(picker.isValid)
                 Assert.Equal(Color.Red, box.ForeColor)
+                box.Text = "04/03/2006"
+                Assert.Null(Leave(box))
+                Assert.True(picker.isValid)
             End Sub)
     End Sub
 

@@ -276,6 +276,13 @@ Public Class StammdatenMoreTests
             a.txtFAdressId.Text = "077"
             ProgramSession.Click(a.KnopfSesamAdr)
             Assert.Equal("77", a.txtFAdressId.Text)
+            ' TAF numbers the addresses itself: after 9 and 10 comes 11
+            session.NewAddress(ProgramSession.Unique("TAF"))
+            session.Scalar("UPDATE mAdressen SET FAdressenId = CASE WHEN AdressenId = (SELECT MIN(AdressenId) FROM mAdressen WHERE FirmaId = 1) THEN '9' ELSE '10' END WHERE FirmaId = 1")
+            mySchnittstelle = "TAF"
+            ProgramSession.Click(a.KnopfSesamAdr)
+            mySchnittstelle = ""
+            Assert.Equal("11", a.txtFAdressId.Text)
             a.Close()
             Assert.Equal({"Sage Mandant konnte nicht geöffnet werden!", "Wollen Sie die Projekt-Nr. '" & nr & "' wirklich überschreiben?"}, boxes.Texts.Take(2))
         End Using

@@ -258,4 +258,24 @@ Public Class ExtrasTests
             f.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SageImportRunTwiceCreatesTheProjectOfADebtorOnce()
+        ' The account's description differs from its address's company name, which is the project code.
+        Dim client = Path.Combine(ExtrasFolder, "sage", "P8Projekte")
+        Directory.CreateDirectory(client)
+        IO.File.WriteAllLines(Path.Combine(client, "PK.txt"), {"PkNr=1003" & vbTab & "AdressID=9" & vbTab & "KontoNr=1100" & vbTab & "Bezeichnung=P8KONTO" & vbTab & "KundenNr=K9" & vbTab & "IstKredi=False"})
+        IO.File.WriteAllLines(Path.Combine(client, "Adressen.txt"), {"ID=9" & vbTab & "Firma=P8 Projekt AG" & vbTab & "PLZ=6300" & vbTab & "Ort=Zug" & vbTab & "Land=CH"})
+        Environment.SetEnvironmentVariable("IXRERA_SAGE50", Path.GetDirectoryName(client))
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdmin)()
+            f.TabControl1.SelectedTab = f.tpDiverses
+            f.lblSage50Mandant.Text = "C:\Sage\P8Projekte" : f.cbnurAdressen.Checked = False
+            ProgramSession.Click(f.btnSageDebi)
+            ProgramSession.Click(f.btnSageDebi)
+            Assert.Empty(boxes.Texts)
+            Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mProjekte WHERE ProjekteCode = 'P8 PROJEKT AG'")))
+            f.Close()
+        End Using
+    End Sub
 End Class

@@ -278,4 +278,22 @@ Public Class ExtrasTests
             f.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TransferFlagsLeaveTheInvoicesOfAnotherFirmAlone()
+        Dim own = CInt(session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, WaehrungId, Gesperrt, Status, ProjekteGruppen, UpdatedBy, UpdatedDate) VALUES (1, 'P8FLAG1', 'P8FLAG1', 1, 1, '0', '0', '', 1, GETDATE()); SELECT CAST(SCOPE_IDENTITY() AS int)"))
+        Dim other = CInt(session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, WaehrungId, Gesperrt, Status, ProjekteGruppen, UpdatedBy, UpdatedDate) VALUES (2, 'P8FLAG2', 'P8FLAG2', 1, 1, '0', '0', '', 1, GETDATE()); SELECT CAST(SCOPE_IDENTITY() AS int)"))
+        session.Scalar("INSERT INTO mRechnung (FakturenNummer, ProjekteId, BuchungFibu, ZahlungFibu) VALUES (880101, @p0, '0', '0')", own)
+        session.Scalar("INSERT INTO mRechnung (FakturenNummer, ProjekteId, BuchungFibu, ZahlungFibu) VALUES (880102, @p0, '0', '0')", other)
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdmin)()
+            f.TabControl1.SelectedTab = f.tpDiverses
+            f.cmbVonFakNr.Text = "880101" : f.cmbBisFakNr.Text = "880102"
+            f.rbSetFlag.Checked = True : f.cbLeistungen.Checked = True : f.cbZahlungen.Checked = False
+            ProgramSession.Click(f.btnFlagEinAus)
+            Assert.Equal("1", session.Scalar("SELECT BuchungFibu FROM mRechnung WHERE FakturenNummer = 880101"))
+            Assert.Equal("0", session.Scalar("SELECT BuchungFibu FROM mRechnung WHERE FakturenNummer = 880102"))
+            f.Close()
+        End Using
+    End Sub
 End Class

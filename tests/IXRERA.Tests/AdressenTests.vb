@@ -138,7 +138,7 @@ Public Class AdressenTests
             Assert.Equal("Keine Projekte zu dieser Adresse definiert!", boxes.Texts.Single())
             ProgramSession.Click(f.btnProErstellen)
             ProgramSession.Click(f.btnProBearbeiten)
-            Assert.Equal({"", "**DIVERSE**"}, session.Main.MdiChildren.OfType(Of frmProjekte)().Select(Function(p) p.txtProjektCode.Text))
+            Assert.Equal({"", "P2 PROJEKT"}, session.Main.MdiChildren.OfType(Of frmProjekte)().Select(Function(p) p.txtProjektCode.Text))
             Assert.Equal(session.Scalar("SELECT AdressenId FROM mAdressen WHERE Suchschluessel = @p0", "P2 PROJEKT"), session.Scalar("SELECT AdressenId FROM mProjekte WHERE ProjekteCode = @p0", "P2 PROJEKT"))
             ProgramSession.Click(f.btnDelete1)
             Assert.Equal(1, Anzahl("P2 PROJEKT"))

@@ -447,4 +447,21 @@ Public Class AdressenTests
     Private Shared Function UebersichtZeilen(f As frmAdressen) As Integer
         Return f.TabPage1.Controls.OfType(Of Infragistics.Win.UltraWinGrid.UltraGrid)().Single().Rows.Count
     End Function
+
+    <Fact>
+    Public Sub LoeschenDerKleinstenAdresseZeigtDieNaechste()
+        Using boxes As New MessageBoxes
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
+            AdresseErfassen(f, "!P3 ERSTE", "Erste")
+            AdresseErfassen(f, "!P3 ZWEITE", "Zweite")
+            ProgramSession.Click(f.btnPrev1)
+            Assert.Equal("!P3 ERSTE", f.txtSuchschluessel.Text)
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(0, Anzahl("!P3 ERSTE"))
+            Assert.Equal("!P3 ZWEITE", f.txtSuchschluessel.Text)
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(0, Anzahl("!P3 ZWEITE"))
+            ProgramSession.CloseAdressen(f, boxes)
+        End Using
+    End Sub
 End Class

@@ -464,4 +464,23 @@ Public Class AdressenTests
             ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AdressgruppeAendernTrotzGleichemCodeEinerAnderenFirma()
+        session.Scalar("INSERT INTO mAdressenGruppen (FirmaID, Code, Beschreibung) VALUES (2, '38R', 'P3 andere Firma'), (1, '38R', 'P3 Gruppe')")
+        Using boxes As New MessageBoxes
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
+            ProgramSession.ClickTab(f.TabControl1, 6)
+            f.txtSucheCode.Text = "38R"
+            Using New ModalDialog(Of frmAdressenGruppen)(Sub(d)
+                                                             d.txtBeschreibung.Text = "P3 Gruppe neu"
+                                                             ProgramSession.Click(d.btnSpeichern)
+                                                         End Sub)
+                ProgramSession.Click(f.btnChange6)
+            End Using
+            Assert.Empty(boxes.Texts)
+            Assert.Equal("P3 Gruppe neu", session.Scalar("SELECT Beschreibung FROM mAdressenGruppen WHERE Code = '38R' AND FirmaID = 1"))
+            ProgramSession.CloseAdressen(f, boxes)
+        End Using
+    End Sub
 End Class

@@ -414,4 +414,26 @@ Public Class AuswertungenTests
         End Using
     End Sub
 
+    ' A-28: an invoice with a part payment: every row of it shows the invoice's sums per kind (billed, paid).
+    <Fact>
+    Public Sub A28_MahnlisteMitTeilzahlung()
+        Seed()
+        For Each r In {New Object() {"1", 500.0, #4/2/2018#}, New Object() {"4", 200.0, #5/2/2018#}}
+            session.Scalar("INSERT INTO mRechnung (FakturenNummer, FakturenDatum, ProjekteId, AdressenId, FakturenArt, FakturenBetrag, FakturenBetragFW, FakturenText, DatumVon, DatumBis, WaehrungId, BankId, MWSTB1, UpdatedBy, UpdatedDate) VALUES (7281, @p0, @p1, @p2, @p3, @p4, @p4, 'P7 Teilzahlung', @p0, @p0, 1, 1, 0, 1, @p0)", r(2), ids("Pro"), ids("Adr"), r(0), r(1))
+        Next
+        Try
+            Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+                Dim f = session.MenuChild(Of frmAusFakMahn)(session.Main.mnuAusFakMahn)
+                f.dtpVonDat.Value = #6/30/2018#
+                Assert.True(RunReport(f, f.btnOK))
+                Dim rows = shownTables(0).Select("FakturenNummer = 7281")
+                Assert.Equal(2, rows.Length)
+                For Each r In rows
+                    Assert.Equal({500.0, 200.0}, {CDbl(r("Bill")), CDbl(r("pay4"))})
+                Next
+            End Using
+        Finally
+            session.Scalar("DELETE FROM mRechnung WHERE FakturenNummer = 7281")
+        End Try
+    End Sub
 End Class

@@ -436,4 +436,39 @@ Public Class AuswertungenTests
             session.Scalar("DELETE FROM mRechnung WHERE FakturenNummer = 7281")
         End Try
     End Sub
+
+    ' A-26: only an upper amount limit entered: the criteria on the report tell that the amounts are restricted.
+    <Fact>
+    Public Sub A26_UebersichtFakturenNurBisBetrag()
+        Seed()
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = session.MenuChild(Of frmAusFakUe)(session.Main.mnuAusFakUeF)
+            f.rbAlle.Checked = True
+            f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
+            Pick(f.cmbVonPro, "P7-PROJEKT") : Pick(f.cmbBisPro, "P7-PROJEKT")
+            f.uneBisBetrag.Value = 1000
+            Assert.True(RunReport(f, f.btnOK))
+            Assert.Contains(shownLines, Function(l) l.StartsWith("Kriterien: ") AndAlso l.Contains("von/bis Beträge eingeschränkt"))
+        End Using
+    End Sub
+
+    ' A-21: with the report year field (firm option) filled, the criteria of the detail report name it after the time range.
+    <Fact>
+    Public Sub A21_ArbeitszeitkontrolleDetailMitRapportjahr()
+        Seed()
+        gRapportJahr = 1
+        Try
+            Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+                Dim f = session.MenuChild(Of frmAusRapArbD)(session.Main.mnuAusRapArbD)
+                f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
+                Pick(f.cmbVonMit, "P7X") : Pick(f.cmbBisMit, "P7X")
+                Pick(f.cmbGJahr, "2018")
+                f.txtRapZusatz.Text = "2018"
+                Assert.True(RunReport(f, f.btnOK))
+                Assert.Contains("Kriterien: Zeitbereich: 01.01.2018 - 31.12.2018, Auswahl: Rapportjahr = 2018", shownLines)
+            End Using
+        Finally
+            gRapportJahr = 0
+        End Try
+    End Sub
 End Class

@@ -471,4 +471,29 @@ Public Class AuswertungenTests
             gRapportJahr = 0
         End Try
     End Sub
+
+    ' A-19: a service code of fewer than six digits is read back whole from its list entry (the separator in the first six
+    ' characters stopped the report with a cast error).
+    <Fact>
+    Public Sub A19_RapporteLeistungenKurzerCode()
+        Seed()
+        Dim lei = CInt(session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Deutsch, Einheit, Faktor, StundenAnsatz1, MWSTId, Gesperrt, Status, Gruppe, UpdatedBy, UpdatedDate) VALUES (1, 4711, 'P7 Kurz', 'P7 Kurz', 'Std', 1, 100, 1, '0', '0', '1', 1, @p0); SELECT CAST(SCOPE_IDENTITY() AS int)", #1/1/2018#))
+        Dim rap = CInt(session.Scalar("INSERT INTO mRapporte (RapporteNummer, MitarbeiterId, RapporteDatum, ProjekteId, AnsatzNummer, AnsatzBetrag, LeistungenId, LeistungenFlag, LeistungenFaktor, Jahr, Anzahl, ProAnzahl, Rabatt, AnzahlFW, WaehrungId, WaehrungFaktor, Kommentar, ZeitIn, ZeitOut, FixSpesen, FakturenArt, SternFak, Visum1, Visum2, SessionId, Completed, UpdatedBy, UpdatedDate) " &
+            "VALUES ('1', @p0, @p1, @p2, 1, 100, @p3, '1', 1, '2017', 2, 1, 0, 0, 1, 1, 'P7', '', '', '0', '0', 0, 0, 0, '', 1, 1, @p1); SELECT CAST(SCOPE_IDENTITY() AS int)", ids("Mit"), #6/1/2017#, ids("Pro"), lei))
+        Try
+            Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+                Dim f = session.MenuChild(Of frmAusRapLei)(session.Main.mnuAusRapLei)
+                f.dtpVonDat.Value = #1/1/2017# : f.dtpBisDat.Value = #12/31/2017#
+                Pick(f.cmbVonMit, "P7X") : Pick(f.cmbBisMit, "P7X")
+                Pick(f.cmbVonLst, "4711") : Pick(f.cmbBisLst, "4711")
+                f.rbmitBetr.Checked = True : f.rbAlle.Checked = True
+                Assert.True(RunReport(f, f.btnOK))
+                Assert.Equal(2.0, ColumnSum(shownTables(0), "Anzahl", "LeistungenCode = 4711"))
+                Assert.Equal(1, shownTables(0).Rows.Count)
+            End Using
+        Finally
+            session.Scalar("DELETE FROM mRapporte WHERE RapporteId = @p0", rap)
+            session.Scalar("DELETE FROM mLeistungen WHERE LeistungenId = @p0", lei)
+        End Try
+    End Sub
 End Class

@@ -391,6 +391,35 @@ Public Class AuswertungenStammdatenTests
         End Using
     End Sub
 
+    ' A-18: with a project group chosen, a project of the range that has no groups at all is left out (reading its empty
+    ' group value stopped the report).
+    <Fact>
+    Public Sub RapporteProjekteReportKeepsTheChosenProjectGroup()
+        Dim k = NewRapporte()
+        session.Scalar("UPDATE mProjekte SET ProjekteGruppen = @p0 WHERE ProjekteCode = @p1", New String("."c, 35) & "P....", "P6RAP" & k)
+        session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, WaehrungId, Gesperrt, Status, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p0, 1, 1, '0', '0', 1, GETDATE())", "P6RAP" & k & "N")
+        session.Scalar("INSERT INTO mProjekteGruppen (Code, Beschreibung, FirmaID, UpdatedBy, UpdatedDate) VALUES ('36P', 'P6 Gruppe', 1, 1, GETDATE())")
+        Using boxes As New MessageBoxes
+            Dim f = session.MenuChild(Of frmAusRapPro1)(session.Main.mnuAusRapPro)
+            f.rbmitBetr.Checked = True : f.rbGruppeKeine.Checked = True : f.rbAlle.Checked = True : f.cbDetailQuer.Checked = False : f.cbDirekt.Checked = False
+            f.cmbVonPro.Text = "P6RAP" & k : f.cmbBisPro.Text = "P6RAP" & k & "N"
+            f.dtpVonDat.Value = #3/1/2024# : f.dtpBisDat.Value = #3/31/2024#
+            Using New ModalDialog(Of frmProjektGruppen)(Sub(dlg)
+                                                             dlg.lbAll.SelectedItem = dlg.lbAll.Items.Cast(Of Object).First(Function(x) CStr(x).StartsWith("36P"))
+                                                             ProgramSession.Click(dlg.btnSelOne)
+                                                             ProgramSession.Click(dlg.btnOK)
+                                                         End Sub)
+                ProgramSession.Click(f.btnProGru)
+            End Using
+            Assert.Single(f.lbProjektgruppen.Items)
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            Dim rows = ProgramSession.ReportTables(rpt).Single(Function(t) t.TableName = "RapportePrintProjectRpt").Rows.Cast(Of DataRow).ToList()
+            Assert.Equal({216.0, 360.0}, rows.Select(Function(r) CDbl(r("Betrag"))).OrderBy(Function(x) x))
+            rpt.Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
     ''' <summary>Clicks a menu item as the user does and gives the windows it opened.</summary>
     Private Shared Function OpenFromMenu(item As ToolStripMenuItem) As List(Of Form)
         Dim before = Application.OpenForms.Cast(Of Form).ToList()

@@ -428,4 +428,59 @@ Public Class AuswertungenStammdatenTests
         Application.DoEvents()
         Return Application.OpenForms.Cast(Of Form).Except(before).ToList()
     End Function
+
+    ' A-09: a service with a four-digit code, chosen from the lists as the user does, is printed (the cut of its entry took
+    ' the separator with it).
+    <Fact>
+    Public Sub LeistungenReportTakesAFourDigitCode()
+        Dim code = 1000 + New Random().Next(8999)
+        session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, MWSTId, Gesperrt, StundenAnsatz1, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p1, 1, '0', 150, 1, GETDATE())", code, "P6KURZ" & code)
+        Using boxes As New MessageBoxes
+            Dim f = session.MenuChild(Of frmAusStaLeistung)(session.Main.mnuAusStaLei)
+            f.rbUeber.Checked = True : f.cbDirekt.Checked = False
+            f.cmbVonLst.Text = code & " - P6KURZ" & code : f.cmbBisLst.Text = code & " - P6KURZ" & code
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            Assert.True(rpt IsNot Nothing, String.Join("|", boxes.Texts))
+            Assert.Contains("P6KURZ" & code, ProgramSession.ReportTables(rpt).Single(Function(t) t.TableName = "LeistDruck").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Bezeichnung"))))
+            rpt.Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    ' A-04: a file in the only subfolder of a subfolder is searched too.
+    <Fact>
+    Public Sub DokumenteSearchFindsTheFileInANestedOnlySubfolder()
+        Dim root = Path.Combine(session.DataFolder, "Dok-" & Guid.NewGuid().ToString("N").Substring(0, 6)) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(Path.Combine(root, "Meier", "Offerten"))
+        File.WriteAllText(Path.Combine(root, "Meier", "Offerten", "Brief.txt"), "Baubewilligung erteilt")
+        Using boxes As New MessageBoxes
+            Dim f = session.MenuChild(Of frmAusStaDok)(session.Main.mnuAusStaDok)
+            f.txtPfadDokumente.Text = root : f.cmbVonAdr.Text = "alle" : f.txtSuchText.Text = "baubewilligung"
+            ProgramSession.Click(f.btnOK)
+            Assert.Equal({"Meier/Offerten/Brief.txt"}, f.lstDateien.Items.Cast(Of Object).Select(Function(x) CStr(x).Replace("\", "/")))
+            Assert.Empty(boxes.Texts)
+            f.Close()
+        End Using
+    End Sub
+
+    ' A-04: a second search over a folder without files lists nothing of the first search.
+    <Fact>
+    Public Sub DokumenteSearchOverAnEmptyFolderListsNothingOfTheSearchBefore()
+        Dim root = Path.Combine(session.DataFolder, "Dok-" & Guid.NewGuid().ToString("N").Substring(0, 6)) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(Path.Combine(root, "Leer"))
+        File.WriteAllText(Path.Combine(root, "Notiz.txt"), "Baubewilligung erteilt")
+        Using boxes As New MessageBoxes
+            Dim f = session.MenuChild(Of frmAusStaDok)(session.Main.mnuAusStaDok)
+            f.cmbVonAdr.Text = "alle" : f.txtSuchText.Text = "baubewilligung"
+            f.txtPfadDokumente.Text = root
+            ProgramSession.Click(f.btnOK)
+            Assert.Single(f.lstDateien.Items)
+            f.txtPfadDokumente.Text = Path.Combine(root, "Leer") & Path.DirectorySeparatorChar
+            ProgramSession.Click(f.btnOK)
+            Assert.Empty(f.lstDateien.Items)
+            Assert.Equal("Keine Einträge gefunden", f.ToolStripStatusLabel2.Text)
+            Assert.Empty(boxes.Texts)
+            f.Close()
+        End Using
+    End Sub
 End Class

@@ -517,4 +517,28 @@ Public Class AuswertungenTests
         End Using
     End Sub
 
+    ' A-35: per address with a restricted employee range, the sums take only the chosen employees' entries.
+    <Fact>
+    Public Sub A35_UmsatzlisteProAdresseNurGewaehlteMitarbeiter()
+        Seed()
+        Dim k = ProgramSession.Unique("UA")
+        session.NewClientProject(k)
+        session.NewEmployee(k & "A") : session.NewEmployee(k & "B")
+        session.NewEntry(k & "A", 1, #6/4/2018#, k, 100100, 2, "UA")
+        session.NewEntry(k & "B", 1, #6/4/2018#, k, 100100, 5, "UA")
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = session.MenuChild(Of frmAusUms)(session.Main.mnuAusUms)
+            f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
+            Pick(f.cmbVonMit, k & "A") : Pick(f.cmbBisMit, k & "A")
+            Pick(f.cmbVonPro, k) : Pick(f.cmbBisPro, k)
+            f.cbProAdr.Checked = True
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            f.cbProAdr.Checked = False ' the next opening of the form starts per project again
+            f.Close()
+            Assert.NotNull(rpt)
+            Dim t = ProgramSession.ReportTables(rpt)(0)
+            rpt.Close()
+            Assert.Equal(2.0, CDbl(t.Select("ADRCODE = '" & k & "'").Single()("Stunden")))
+        End Using
+    End Sub
 End Class

@@ -1,7 +1,8 @@
 ' Stand-in for the Word host program (COM "Word.Application", not to be had here). Only the late-bound
 ' members IXRERA calls: Documents.Open, a document's Range.Text and BuiltInDocumentProperties("Title"),
-' and Close. It reads .docx with DocumentFormat.OpenXml, Word 97-2003 .doc from its compound file
-' (piece table and summary information), and anything else as plain text. It never shows a window.
+' Close, and the application's Quit. It reads .docx with DocumentFormat.OpenXml, Word 97-2003 .doc
+' from its compound file (piece table and summary information), and anything else as plain text. It
+' never shows a window.
 Imports System.IO
 Imports System.Text
 Imports W = DocumentFormat.OpenXml.Wordprocessing
@@ -12,6 +13,10 @@ Namespace OfficeStandIns.Word
     Public Class Application
         Public Property Visible As Boolean
         Public ReadOnly Property Documents As New Documents
+
+        ' Ends the instance; it holds no window and no open file.
+        Public Sub Quit()
+        End Sub
     End Class
 
     Public Class Documents

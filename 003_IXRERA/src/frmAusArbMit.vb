@@ -648,6 +648,7 @@ done:
         ' then to the first entry.
         If ComboInstalledPrinters.SelectedIndex < 0 Then
             gDruckerNORRATIA = pdFehler.PrinterSettings.PrinterName
+            ComboInstalledPrinters.Items.Clear()
             For i = 0 To PrinterSettings.InstalledPrinters.Count - 1
                 pkInstalledPrinters = PrinterSettings.InstalledPrinters(i)
                 ComboInstalledPrinters.Items.Add(pkInstalledPrinters)
@@ -734,6 +735,9 @@ done:
     Private Sub ComboInstalledPrinters_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboInstalledPrinters.Leave
         If ComboInstalledPrinters.Text.Trim.Length = 0 Then
             ' Empty text rebuilds the list and reselects the saved or default printer.
+            Dim strDrucker As String = gDruckerNORRATIA
+            ComboInstalledPrinters.Items.Clear()
+            gDruckerNORRATIA = strDrucker
             Call PopulateInstalledPrintersCombo()
         ElseIf ComboInstalledPrinters.SelectedIndex < 0 Then
             If ComboInstalledPrinters.Items.Count >= 0 Then

@@ -176,6 +176,9 @@ Partial Public Class frmAusRapMit1
 
         ' An empty printer entry calls PopulateInstalledPrintersCombo instead of showing an error.
         If ComboInstalledPrinters.Text.Trim.Length = 0 Then
+            Dim strDrucker As String = gDruckerSIEMI
+            ComboInstalledPrinters.Items.Clear()
+            gDruckerSIEMI = strDrucker
             PopulateInstalledPrintersCombo()
 
         Else

@@ -227,6 +227,7 @@ Partial Public Class frmFakturenBearbeiten
         Next
         If ComboInstalledPrinters.SelectedIndex < 0 Then
             strDruckerEZ = PrintDoc.PrinterSettings.PrinterName
+            ComboInstalledPrinters.Items.Clear()
             For i = 0 To PrinterSettings.InstalledPrinters.Count - 1
                 strPrinter = PrinterSettings.InstalledPrinters(i)
                 ComboInstalledPrinters.Items.Add(strPrinter)
@@ -343,6 +344,9 @@ Partial Public Class frmFakturenBearbeiten
     ''' </summary>
     Private Sub ComboInstalledPrinters_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboInstalledPrinters.Leave
         If ComboInstalledPrinters.Text.Trim.Length = 0 Then
+            Dim strDrucker As String = strDruckerEZ
+            ComboInstalledPrinters.Items.Clear()
+            strDruckerEZ = strDrucker
             PopulateInstalledPrintersCombo()
         ElseIf ComboInstalledPrinters.SelectedIndex < 0 Then
             If ComboInstalledPrinters.Items.Count >= 0 Then

@@ -274,7 +274,7 @@ Partial Public Class frmAusFakUe
         If cmbBisProNr.Text.Length > 0 Then
             If cmbBisProNr.SelectedIndex < 0 Then
                 MsgBox("Bis " & gProjektBezeichnungEZ & "-Nr. nicht vorhanden!", MsgBoxStyle.Critical, "SIEMI")
-                cmbBisProNr.SelectedIndex = cmbBisProNr.SelectedIndex
+                cmbBisProNr.SelectedIndex = cmbVonProNr.SelectedIndex
             Else
                 cmbBisProNr.Text = cmbBisProNr.Items(cmbBisProNr.SelectedIndex).DisplayText
                 cmbBisProNr.Refresh()

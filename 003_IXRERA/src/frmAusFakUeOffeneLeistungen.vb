@@ -1308,7 +1308,7 @@ Exitsub:
         If cmbBisProNr.Text.Length > 0 Then
             If cmbBisProNr.SelectedIndex < 0 Then
                 MsgBox("Bis " & gProjektBezeichnungEZ & "-Nr. nicht vorhanden!", MsgBoxStyle.Critical, "SIEMI")
-                cmbBisProNr.SelectedIndex = cmbBisProNr.SelectedIndex
+                cmbBisProNr.SelectedIndex = cmbBisProNr.Items.Count - 1
             Else
                 cmbBisProNr.Text = cmbBisProNr.Items(cmbBisProNr.SelectedIndex).DisplayText
                 cmbBisProNr.Refresh()

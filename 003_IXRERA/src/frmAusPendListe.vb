@@ -873,7 +873,7 @@ SubKeyListeVorhanden:
         If cmbBisProNr.Text.Length > 0 Then
             If cmbBisProNr.SelectedIndex < 0 Then
                 MsgBox("Bis " & gProjektBezeichnungEZ & "-Nr. nicht vorhanden!", MsgBoxStyle.Critical, "SIEMI")
-                cmbBisProNr.SelectedIndex = cmbBisProNr.SelectedIndex
+                cmbBisProNr.SelectedIndex = cmbVonProNr.SelectedIndex
                 Me.cmbBisProNr.Focus()
             Else
                 cmbBisProNr.Text = cmbBisProNr.Items.Item(cmbBisProNr.SelectedIndex).DisplayText

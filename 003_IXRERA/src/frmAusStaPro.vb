@@ -1101,7 +1101,7 @@ Standardfilter:
         Else
             If cmbBisProNr.SelectedIndex < 0 Then
                 MsgBox("Bis " + gProjektBezeichnungEZ + "-Nr. nicht vorhanden!", MsgBoxStyle.Critical, "SIEMI")
-                cmbBisProNr.SelectedIndex = cmbBisProNr.SelectedIndex
+                cmbBisProNr.SelectedIndex = cmbVonProNr.SelectedIndex
             Else
                 cmbBisProNr.Text = cmbBisProNr.Items(cmbBisProNr.SelectedIndex).DisplayText
                 cmbBisProNr.Refresh()

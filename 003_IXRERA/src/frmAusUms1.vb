@@ -239,7 +239,7 @@ Partial Public Class frmAusUms
         If cmbBisProNr.Text.Length > 0 Then
             If cmbBisProNr.SelectedIndex < 0 Then
                 MsgBox("Bis " & gProjektBezeichnungEZ & "-Nr. nicht vorhanden!", MsgBoxStyle.Critical, "SIEMI")
-                cmbBisProNr.SelectedIndex = cmbBisProNr.SelectedIndex
+                cmbBisProNr.SelectedIndex = cmbVonProNr.SelectedIndex
                 cmbBisProNr.Focus()
             Else
                 cmbBisProNr.Text = cmbBisProNr.Items.Item(cmbBisProNr.SelectedIndex).DisplayText

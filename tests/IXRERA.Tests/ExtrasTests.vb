@@ -296,4 +296,20 @@ Public Class ExtrasTests
             f.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AddressImportWithUpdateLeavesTheSameKeyOfAnotherCompany()
+        session.Scalar("INSERT INTO mAdressen (FirmaID, Suchschluessel, Name, Ort, Status, Gesperrt) VALUES (2, 'P8IMPFREMD', 'Fremd', 'Basel', '0', '0')")
+        Dim datei = ExtrasAdressDatei("fremd.csv", "P8IMPFREMD;Herr;Eigen;Hans;;;Weg 1;;CH;8000;Zuerich;;;;;;;;")
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdressenImport)()
+            f.rbAdresse.Checked = True : f.rbAscii.Checked = True : f.cbMutieren.Checked = True
+            f.txtFileName.Text = datei
+            ProgramSession.Click(f.btnOK)
+            f.Close()
+            Assert.Equal({"Total 1 Adressen importiert."}, boxes.Texts)
+        End Using
+        Assert.Equal("Basel", session.Scalar("SELECT Ort FROM mAdressen WHERE Suchschluessel = 'P8IMPFREMD' AND FirmaID = 2"))
+        Assert.Equal("Zuerich", session.Scalar("SELECT Ort FROM mAdressen WHERE Suchschluessel = 'P8IMPFREMD' AND FirmaID = 1"))
+    End Sub
 End Class

@@ -483,4 +483,34 @@ Public Class AdressenTests
             ProgramSession.CloseAdressen(f, boxes)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AnsprechpersonAendernMarkiertIhreZeileUndSpeichert()
+        Using boxes As New MessageBoxes
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
+            AdresseErfassen(f, "P2 KONTAKTE", "Kontakte AG")
+            Dim nachNeu = ""
+            Using New ModalDialog(Of frmAdressenAnsprechpersonen)(Sub(d)
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                      d.txtCode.Text = "A" : d.txtName.Text = "Anna Alt"
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                      d.txtCode.Text = "B" : d.txtName.Text = "Bruno Berg"
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                      ' the saved person's row is selected and shown, and a change of it is saved
+                                                                      nachNeu = d.txtName.Text
+                                                                      d.txtName.Text = "Bruno Berg-Meier"
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                      d.Close()
+                                                                  End Sub)
+                ProgramSession.Click(f.btnAnsprechpersonen)
+            End Using
+            Assert.Equal("Bruno Berg", nachNeu)
+            Assert.Equal("Bruno Berg-Meier", session.Scalar("SELECT Name FROM mAdressenAnsprechpersonen WHERE AdressenId = @p0 AND Code = 'B'", AdressenId("P2 KONTAKTE")))
+            Assert.Equal("Anna Alt", session.Scalar("SELECT Name FROM mAdressenAnsprechpersonen WHERE AdressenId = @p0 AND Code = 'A'", AdressenId("P2 KONTAKTE")))
+            Assert.Empty(boxes.Texts)
+            ProgramSession.CloseAdressen(f, boxes)
+        End Using
+    End Sub
+
 End Class

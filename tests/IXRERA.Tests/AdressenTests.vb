@@ -513,4 +513,22 @@ Public Class AdressenTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ZusatzdefinitionZeigtUndSpeichertNurDieDerFirma()
+        session.Scalar("INSERT INTO mAdressenZusatz (Bezeichnung, FirmaId, UpdatedBy, UpdatedDate) VALUES ('P2 Fremdfirma', 2, 1, GETDATE())")
+        Using boxes As New MessageBoxes
+            Using New ModalDialog(Of frmAdressenZusatzdefinition)(Sub(d)
+                                                                      Dim frei = Enumerable.Range(1, 20).Select(Function(i) d.Controls.Find("txtZusDef" & i, True)(0)).First(Function(c) c.Text = "")
+                                                                      frei.Text = "P2 Eigene"
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                  End Sub)
+                Using z As New frmAdressenZusatzdefinition
+                    z.ShowDialog(session.Main)
+                End Using
+            End Using
+            Assert.Empty(boxes.Texts)
+        End Using
+        Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mAdressenZusatz WHERE Bezeichnung = 'P2 Eigene' AND FirmaId = 1")))
+        Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mAdressenZusatz WHERE Bezeichnung = 'P2 Fremdfirma' AND FirmaId = 1")))
+    End Sub
 End Class

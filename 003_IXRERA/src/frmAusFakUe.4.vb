@@ -122,6 +122,7 @@ Partial Public Class frmAusFakUe
         Dim Drucker As String
         Dim DruckerDefault As Printing.PrintDocument = New Printing.PrintDocument
 
+        ComboInstalledPrinters.Items.Clear()
         If gDruckerSIEMI = "" Then
             gDruckerSIEMI = DruckerDefault.PrinterSettings.PrinterName
         End If
@@ -139,6 +140,7 @@ Partial Public Class frmAusFakUe
         ' The stored printer is not installed, so the system default printer is tried next, and
         ' the first entry after that.
         If ComboInstalledPrinters.SelectedIndex < 0 Then
+            ComboInstalledPrinters.Items.Clear()
             gDruckerSIEMI = DruckerDefault.PrinterSettings.PrinterName
             For n = 0 To Printing.PrinterSettings.InstalledPrinters.Count - 1
                 Drucker = Printing.PrinterSettings.InstalledPrinters.Item(n)
@@ -272,7 +274,7 @@ Partial Public Class frmAusFakUe
         If cmbBisProNr.Text.Length > 0 Then
             If cmbBisProNr.SelectedIndex < 0 Then
                 MsgBox("Bis " & gProjektBezeichnungEZ & "-Nr. nicht vorhanden!", MsgBoxStyle.Critical, "SIEMI")
-                cmbBisProNr.SelectedIndex = cmbBisProNr.SelectedIndex
+                cmbBisProNr.SelectedIndex = cmbVonProNr.SelectedIndex
             Else
                 cmbBisProNr.Text = cmbBisProNr.Items(cmbBisProNr.SelectedIndex).DisplayText
                 cmbBisProNr.Refresh()

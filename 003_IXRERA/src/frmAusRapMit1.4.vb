@@ -40,7 +40,7 @@ Partial Public Class frmAusRapMit1
         If cmbBisProNr.Text.Length > 0 Then
             If cmbBisProNr.SelectedIndex < 0 Then
                 MsgBox("Bis " & gProjektBezeichnungEZ & "-Nr. nicht vorhanden!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "SIEMI")
-                cmbBisProNr.SelectedIndex = cmbBisProNr.SelectedIndex
+                cmbBisProNr.SelectedIndex = cmbBisProNr.Items.Count - 1
             Else
                 cmbBisProNr.Text = cmbBisProNr.Items(cmbBisProNr.SelectedIndex).DisplayText
                 cmbBisProNr.Refresh()
@@ -176,6 +176,9 @@ Partial Public Class frmAusRapMit1
 
         ' An empty printer entry calls PopulateInstalledPrintersCombo instead of showing an error.
         If ComboInstalledPrinters.Text.Trim.Length = 0 Then
+            Dim strDrucker As String = gDruckerSIEMI
+            ComboInstalledPrinters.Items.Clear()
+            gDruckerSIEMI = strDrucker
             PopulateInstalledPrintersCombo()
 
         Else

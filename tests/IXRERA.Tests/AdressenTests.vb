@@ -138,7 +138,7 @@ Public Class AdressenTests
             Assert.Equal("Keine Projekte zu dieser Adresse definiert!", boxes.Texts.Single())
             ProgramSession.Click(f.btnProErstellen)
             ProgramSession.Click(f.btnProBearbeiten)
-            Assert.Equal({"", "**DIVERSE**"}, session.Main.MdiChildren.OfType(Of frmProjekte)().Select(Function(p) p.txtProjektCode.Text))
+            Assert.Equal({"", "P2 PROJEKT"}, session.Main.MdiChildren.OfType(Of frmProjekte)().Select(Function(p) p.txtProjektCode.Text))
             Assert.Equal(session.Scalar("SELECT AdressenId FROM mAdressen WHERE Suchschluessel = @p0", "P2 PROJEKT"), session.Scalar("SELECT AdressenId FROM mProjekte WHERE ProjekteCode = @p0", "P2 PROJEKT"))
             ProgramSession.Click(f.btnDelete1)
             Assert.Equal(1, Anzahl("P2 PROJEKT"))
@@ -447,4 +447,88 @@ Public Class AdressenTests
     Private Shared Function UebersichtZeilen(f As frmAdressen) As Integer
         Return f.TabPage1.Controls.OfType(Of Infragistics.Win.UltraWinGrid.UltraGrid)().Single().Rows.Count
     End Function
+
+    <Fact>
+    Public Sub LoeschenDerKleinstenAdresseZeigtDieNaechste()
+        Using boxes As New MessageBoxes
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
+            AdresseErfassen(f, "!P3 ERSTE", "Erste")
+            AdresseErfassen(f, "!P3 ZWEITE", "Zweite")
+            ProgramSession.Click(f.btnPrev1)
+            Assert.Equal("!P3 ERSTE", f.txtSuchschluessel.Text)
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(0, Anzahl("!P3 ERSTE"))
+            Assert.Equal("!P3 ZWEITE", f.txtSuchschluessel.Text)
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(0, Anzahl("!P3 ZWEITE"))
+            ProgramSession.CloseAdressen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AdressgruppeAendernTrotzGleichemCodeEinerAnderenFirma()
+        session.Scalar("INSERT INTO mAdressenGruppen (FirmaID, Code, Beschreibung) VALUES (2, '38R', 'P3 andere Firma'), (1, '38R', 'P3 Gruppe')")
+        Using boxes As New MessageBoxes
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
+            ProgramSession.ClickTab(f.TabControl1, 6)
+            f.txtSucheCode.Text = "38R"
+            Using New ModalDialog(Of frmAdressenGruppen)(Sub(d)
+                                                             d.txtBeschreibung.Text = "P3 Gruppe neu"
+                                                             ProgramSession.Click(d.btnSpeichern)
+                                                         End Sub)
+                ProgramSession.Click(f.btnChange6)
+            End Using
+            Assert.Empty(boxes.Texts)
+            Assert.Equal("P3 Gruppe neu", session.Scalar("SELECT Beschreibung FROM mAdressenGruppen WHERE Code = '38R' AND FirmaID = 1"))
+            ProgramSession.CloseAdressen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnsprechpersonAendernMarkiertIhreZeileUndSpeichert()
+        Using boxes As New MessageBoxes
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
+            AdresseErfassen(f, "P2 KONTAKTE", "Kontakte AG")
+            Dim nachNeu = ""
+            Using New ModalDialog(Of frmAdressenAnsprechpersonen)(Sub(d)
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                      d.txtCode.Text = "A" : d.txtName.Text = "Anna Alt"
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                      d.txtCode.Text = "B" : d.txtName.Text = "Bruno Berg"
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                      ' the saved person's row is selected and shown, and a change of it is saved
+                                                                      nachNeu = d.txtName.Text
+                                                                      d.txtName.Text = "Bruno Berg-Meier"
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                      d.Close()
+                                                                  End Sub)
+                ProgramSession.Click(f.btnAnsprechpersonen)
+            End Using
+            Assert.Equal("Bruno Berg", nachNeu)
+            Assert.Equal("Bruno Berg-Meier", session.Scalar("SELECT Name FROM mAdressenAnsprechpersonen WHERE AdressenId = @p0 AND Code = 'B'", AdressenId("P2 KONTAKTE")))
+            Assert.Equal("Anna Alt", session.Scalar("SELECT Name FROM mAdressenAnsprechpersonen WHERE AdressenId = @p0 AND Code = 'A'", AdressenId("P2 KONTAKTE")))
+            Assert.Empty(boxes.Texts)
+            ProgramSession.CloseAdressen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ZusatzdefinitionZeigtUndSpeichertNurDieDerFirma()
+        session.Scalar("INSERT INTO mAdressenZusatz (Bezeichnung, FirmaId, UpdatedBy, UpdatedDate) VALUES ('P2 Fremdfirma', 2, 1, GETDATE())")
+        Using boxes As New MessageBoxes
+            Using New ModalDialog(Of frmAdressenZusatzdefinition)(Sub(d)
+                                                                      Dim frei = Enumerable.Range(1, 20).Select(Function(i) d.Controls.Find("txtZusDef" & i, True)(0)).First(Function(c) c.Text = "")
+                                                                      frei.Text = "P2 Eigene"
+                                                                      ProgramSession.Click(d.btnSpeichern)
+                                                                  End Sub)
+                Using z As New frmAdressenZusatzdefinition
+                    z.ShowDialog(session.Main)
+                End Using
+            End Using
+            Assert.Empty(boxes.Texts)
+        End Using
+        Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mAdressenZusatz WHERE Bezeichnung = 'P2 Eigene' AND FirmaId = 1")))
+        Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mAdressenZusatz WHERE Bezeichnung = 'P2 Fremdfirma' AND FirmaId = 1")))
+    End Sub
 End Class

@@ -391,6 +391,35 @@ Public Class AuswertungenStammdatenTests
         End Using
     End Sub
 
+    ' A-18: with a project group chosen, a project of the range that has no groups at all is left out (reading its empty
+    ' group value stopped the report).
+    <Fact>
+    Public Sub RapporteProjekteReportKeepsTheChosenProjectGroup()
+        Dim k = NewRapporte()
+        session.Scalar("UPDATE mProjekte SET ProjekteGruppen = @p0 WHERE ProjekteCode = @p1", New String("."c, 35) & "P....", "P6RAP" & k)
+        session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, WaehrungId, Gesperrt, Status, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p0, 1, 1, '0', '0', 1, GETDATE())", "P6RAP" & k & "N")
+        session.Scalar("INSERT INTO mProjekteGruppen (Code, Beschreibung, FirmaID, UpdatedBy, UpdatedDate) VALUES ('36P', 'P6 Gruppe', 1, 1, GETDATE())")
+        Using boxes As New MessageBoxes
+            Dim f = session.MenuChild(Of frmAusRapPro1)(session.Main.mnuAusRapPro)
+            f.rbmitBetr.Checked = True : f.rbGruppeKeine.Checked = True : f.rbAlle.Checked = True : f.cbDetailQuer.Checked = False : f.cbDirekt.Checked = False
+            f.cmbVonPro.Text = "P6RAP" & k : f.cmbBisPro.Text = "P6RAP" & k & "N"
+            f.dtpVonDat.Value = #3/1/2024# : f.dtpBisDat.Value = #3/31/2024#
+            Using New ModalDialog(Of frmProjektGruppen)(Sub(dlg)
+                                                             dlg.lbAll.SelectedItem = dlg.lbAll.Items.Cast(Of Object).First(Function(x) CStr(x).StartsWith("36P"))
+                                                             ProgramSession.Click(dlg.btnSelOne)
+                                                             ProgramSession.Click(dlg.btnOK)
+                                                         End Sub)
+                ProgramSession.Click(f.btnProGru)
+            End Using
+            Assert.Single(f.lbProjektgruppen.Items)
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            Dim rows = ProgramSession.ReportTables(rpt).Single(Function(t) t.TableName = "RapportePrintProjectRpt").Rows.Cast(Of DataRow).ToList()
+            Assert.Equal({216.0, 360.0}, rows.Select(Function(r) CDbl(r("Betrag"))).OrderBy(Function(x) x))
+            rpt.Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
     ''' <summary>Clicks a menu item as the user does and gives the windows it opened.</summary>
     Private Shared Function OpenFromMenu(item As ToolStripMenuItem) As List(Of Form)
         Dim before = Application.OpenForms.Cast(Of Form).ToList()
@@ -399,4 +428,59 @@ Public Class AuswertungenStammdatenTests
         Application.DoEvents()
         Return Application.OpenForms.Cast(Of Form).Except(before).ToList()
     End Function
+
+    ' A-09: a service with a four-digit code, chosen from the lists as the user does, is printed (the cut of its entry took
+    ' the separator with it).
+    <Fact>
+    Public Sub LeistungenReportTakesAFourDigitCode()
+        Dim code = 1000 + New Random().Next(8999)
+        session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, MWSTId, Gesperrt, StundenAnsatz1, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p1, 1, '0', 150, 1, GETDATE())", code, "P6KURZ" & code)
+        Using boxes As New MessageBoxes
+            Dim f = session.MenuChild(Of frmAusStaLeistung)(session.Main.mnuAusStaLei)
+            f.rbUeber.Checked = True : f.cbDirekt.Checked = False
+            f.cmbVonLst.Text = code & " - P6KURZ" & code : f.cmbBisLst.Text = code & " - P6KURZ" & code
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            Assert.True(rpt IsNot Nothing, String.Join("|", boxes.Texts))
+            Assert.Contains("P6KURZ" & code, ProgramSession.ReportTables(rpt).Single(Function(t) t.TableName = "LeistDruck").Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Bezeichnung"))))
+            rpt.Close() : f.Close()
+            Assert.Empty(boxes.Texts)
+        End Using
+    End Sub
+
+    ' A-04: a file in the only subfolder of a subfolder is searched too.
+    <Fact>
+    Public Sub DokumenteSearchFindsTheFileInANestedOnlySubfolder()
+        Dim root = Path.Combine(session.DataFolder, "Dok-" & Guid.NewGuid().ToString("N").Substring(0, 6)) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(Path.Combine(root, "Meier", "Offerten"))
+        File.WriteAllText(Path.Combine(root, "Meier", "Offerten", "Brief.txt"), "Baubewilligung erteilt")
+        Using boxes As New MessageBoxes
+            Dim f = session.MenuChild(Of frmAusStaDok)(session.Main.mnuAusStaDok)
+            f.txtPfadDokumente.Text = root : f.cmbVonAdr.Text = "alle" : f.txtSuchText.Text = "baubewilligung"
+            ProgramSession.Click(f.btnOK)
+            Assert.Equal({"Meier/Offerten/Brief.txt"}, f.lstDateien.Items.Cast(Of Object).Select(Function(x) CStr(x).Replace("\", "/")))
+            Assert.Empty(boxes.Texts)
+            f.Close()
+        End Using
+    End Sub
+
+    ' A-04: a second search over a folder without files lists nothing of the first search.
+    <Fact>
+    Public Sub DokumenteSearchOverAnEmptyFolderListsNothingOfTheSearchBefore()
+        Dim root = Path.Combine(session.DataFolder, "Dok-" & Guid.NewGuid().ToString("N").Substring(0, 6)) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(Path.Combine(root, "Leer"))
+        File.WriteAllText(Path.Combine(root, "Notiz.txt"), "Baubewilligung erteilt")
+        Using boxes As New MessageBoxes
+            Dim f = session.MenuChild(Of frmAusStaDok)(session.Main.mnuAusStaDok)
+            f.cmbVonAdr.Text = "alle" : f.txtSuchText.Text = "baubewilligung"
+            f.txtPfadDokumente.Text = root
+            ProgramSession.Click(f.btnOK)
+            Assert.Single(f.lstDateien.Items)
+            f.txtPfadDokumente.Text = Path.Combine(root, "Leer") & Path.DirectorySeparatorChar
+            ProgramSession.Click(f.btnOK)
+            Assert.Empty(f.lstDateien.Items)
+            Assert.Equal("Keine Einträge gefunden", f.ToolStripStatusLabel2.Text)
+            Assert.Empty(boxes.Texts)
+            f.Close()
+        End Using
+    End Sub
 End Class

@@ -398,4 +398,147 @@ Public Class AuswertungenTests
             Assert.Equal("admin", t.Select("Produkt = 'P7-Test'").Single()("BenutzerName"))
         End Using
     End Sub
+
+    ' A-30: the additional report field (the report year) narrows the totals per project too.
+    <Fact>
+    Public Sub A30_ArbeitsstatistikProjekteMitRapportjahr()
+        Seed()
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = session.MenuChild(Of frmAusArbPro1)(session.Main.mnuAusArbPro)
+            f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
+            Pick(f.cmbVonMit, "P7X") : Pick(f.cmbBisMit, "P7X")
+            Pick(f.cmbVonPro, "P7-PROJEKT") : Pick(f.cmbBisPro, "P7-PROJEKT")
+            f.txtRapZusatz.Text = "2018"
+            Assert.True(RunReport(f, f.btnOK))
+            Assert.Contains("TotalBetrag: 1505", shownLines)
+        End Using
+    End Sub
+
+    ' A-28: an invoice with a part payment: every row of it shows the invoice's sums per kind (billed, paid).
+    <Fact>
+    Public Sub A28_MahnlisteMitTeilzahlung()
+        Seed()
+        For Each r In {New Object() {"1", 500.0, #4/2/2018#}, New Object() {"4", 200.0, #5/2/2018#}}
+            session.Scalar("INSERT INTO mRechnung (FakturenNummer, FakturenDatum, ProjekteId, AdressenId, FakturenArt, FakturenBetrag, FakturenBetragFW, FakturenText, DatumVon, DatumBis, WaehrungId, BankId, MWSTB1, UpdatedBy, UpdatedDate) VALUES (7281, @p0, @p1, @p2, @p3, @p4, @p4, 'P7 Teilzahlung', @p0, @p0, 1, 1, 0, 1, @p0)", r(2), ids("Pro"), ids("Adr"), r(0), r(1))
+        Next
+        Try
+            Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+                Dim f = session.MenuChild(Of frmAusFakMahn)(session.Main.mnuAusFakMahn)
+                f.dtpVonDat.Value = #6/30/2018#
+                Assert.True(RunReport(f, f.btnOK))
+                Dim rows = shownTables(0).Select("FakturenNummer = 7281")
+                Assert.Equal(2, rows.Length)
+                For Each r In rows
+                    Assert.Equal({500.0, 200.0}, {CDbl(r("Bill")), CDbl(r("pay4"))})
+                Next
+            End Using
+        Finally
+            session.Scalar("DELETE FROM mRechnung WHERE FakturenNummer = 7281")
+        End Try
+    End Sub
+
+    ' A-26: only an upper amount limit entered: the criteria on the report tell that the amounts are restricted.
+    <Fact>
+    Public Sub A26_UebersichtFakturenNurBisBetrag()
+        Seed()
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = session.MenuChild(Of frmAusFakUe)(session.Main.mnuAusFakUeF)
+            f.rbAlle.Checked = True
+            f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
+            Pick(f.cmbVonPro, "P7-PROJEKT") : Pick(f.cmbBisPro, "P7-PROJEKT")
+            f.uneBisBetrag.Value = 1000
+            Assert.True(RunReport(f, f.btnOK))
+            Assert.Contains(shownLines, Function(l) l.StartsWith("Kriterien: ") AndAlso l.Contains("von/bis Beträge eingeschränkt"))
+        End Using
+    End Sub
+
+    ' A-21: with the report year field (firm option) filled, the criteria of the detail report name it after the time range.
+    <Fact>
+    Public Sub A21_ArbeitszeitkontrolleDetailMitRapportjahr()
+        Seed()
+        gRapportJahr = 1
+        Try
+            Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+                Dim f = session.MenuChild(Of frmAusRapArbD)(session.Main.mnuAusRapArbD)
+                f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
+                Pick(f.cmbVonMit, "P7X") : Pick(f.cmbBisMit, "P7X")
+                Pick(f.cmbGJahr, "2018")
+                f.txtRapZusatz.Text = "2018"
+                Assert.True(RunReport(f, f.btnOK))
+                Assert.Contains("Kriterien: Zeitbereich: 01.01.2018 - 31.12.2018, Auswahl: Rapportjahr = 2018", shownLines)
+            End Using
+        Finally
+            gRapportJahr = 0
+        End Try
+    End Sub
+
+    ' A-19: a service code of fewer than six digits is read back whole from its list entry (the separator in the first six
+    ' characters stopped the report with a cast error).
+    <Fact>
+    Public Sub A19_RapporteLeistungenKurzerCode()
+        Seed()
+        Dim lei = CInt(session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Deutsch, Einheit, Faktor, StundenAnsatz1, MWSTId, Gesperrt, Status, Gruppe, UpdatedBy, UpdatedDate) VALUES (1, 4711, 'P7 Kurz', 'P7 Kurz', 'Std', 1, 100, 1, '0', '0', '1', 1, @p0); SELECT CAST(SCOPE_IDENTITY() AS int)", #1/1/2018#))
+        Dim rap = CInt(session.Scalar("INSERT INTO mRapporte (RapporteNummer, MitarbeiterId, RapporteDatum, ProjekteId, AnsatzNummer, AnsatzBetrag, LeistungenId, LeistungenFlag, LeistungenFaktor, Jahr, Anzahl, ProAnzahl, Rabatt, AnzahlFW, WaehrungId, WaehrungFaktor, Kommentar, ZeitIn, ZeitOut, FixSpesen, FakturenArt, SternFak, Visum1, Visum2, SessionId, Completed, UpdatedBy, UpdatedDate) " &
+            "VALUES ('1', @p0, @p1, @p2, 1, 100, @p3, '1', 1, '2017', 2, 1, 0, 0, 1, 1, 'P7', '', '', '0', '0', 0, 0, 0, '', 1, 1, @p1); SELECT CAST(SCOPE_IDENTITY() AS int)", ids("Mit"), #6/1/2017#, ids("Pro"), lei))
+        Try
+            Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+                Dim f = session.MenuChild(Of frmAusRapLei)(session.Main.mnuAusRapLei)
+                f.dtpVonDat.Value = #1/1/2017# : f.dtpBisDat.Value = #12/31/2017#
+                Pick(f.cmbVonMit, "P7X") : Pick(f.cmbBisMit, "P7X")
+                Pick(f.cmbVonLst, "4711") : Pick(f.cmbBisLst, "4711")
+                f.rbmitBetr.Checked = True : f.rbAlle.Checked = True
+                Assert.True(RunReport(f, f.btnOK))
+                Assert.Equal(2.0, ColumnSum(shownTables(0), "Anzahl", "LeistungenCode = 4711"))
+                Assert.Equal(1, shownTables(0).Rows.Count)
+            End Using
+        Finally
+            session.Scalar("DELETE FROM mRapporte WHERE RapporteId = @p0", rap)
+            session.Scalar("DELETE FROM mLeistungen WHERE LeistungenId = @p0", lei)
+        End Try
+    End Sub
+
+    ' A-32: the employee range takes only this company's employees, even where another company has one in the range.
+    <Fact>
+    Public Sub A32_StundenkontrolleMitarbeiterNurDieserFirma()
+        Seed()
+        Dim k = ProgramSession.Unique("SM")
+        session.NewClientProject(k)
+        session.NewEmployee(k & "A") : session.NewEmployee(k & "C")
+        session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (2, @p0, 'Test', @p0, '0', 1, @p1)", "Mitarbeiter " & k & "B", #1/1/2018#)
+        session.Scalar("INSERT INTO mMitarbeiter (FirmaId, AdressenId, Kurzzeichen, Status, Eintritt, UpdatedBy, UpdatedDate) VALUES (2, (SELECT MAX(AdressenId) FROM mAdressen), @p0, '0', @p1, 1, @p1)", k & "B", #1/1/2018#)
+        session.NewEntry(k & "A", 1, #6/4/2018#, k, 100100, 2, "SM")
+        session.NewEntry(k & "B", 1, #6/4/2018#, k, 100100, 5, "SM")
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = session.MenuChild(Of frmAusStuMit)(session.Main.mnuAusStuMit)
+            f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
+            Pick(f.cmbVonMit, k & "A") : Pick(f.cmbBisMit, k & "C")
+            Assert.True(RunReport(f, f.btnOK))
+            Assert.Equal({k & "A"}, shownTables(0).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Kurzzeichen"))).Distinct().ToArray())
+        End Using
+    End Sub
+
+    ' A-35: per address with a restricted employee range, the sums take only the chosen employees' entries.
+    <Fact>
+    Public Sub A35_UmsatzlisteProAdresseNurGewaehlteMitarbeiter()
+        Seed()
+        Dim k = ProgramSession.Unique("UA")
+        session.NewClientProject(k)
+        session.NewEmployee(k & "A") : session.NewEmployee(k & "B")
+        session.NewEntry(k & "A", 1, #6/4/2018#, k, 100100, 2, "UA")
+        session.NewEntry(k & "B", 1, #6/4/2018#, k, 100100, 5, "UA")
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = session.MenuChild(Of frmAusUms)(session.Main.mnuAusUms)
+            f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
+            Pick(f.cmbVonMit, k & "A") : Pick(f.cmbBisMit, k & "A")
+            Pick(f.cmbVonPro, k) : Pick(f.cmbBisPro, k)
+            f.cbProAdr.Checked = True
+            Dim rpt = ProgramSession.ReportWindow(f.btnOK)
+            f.cbProAdr.Checked = False ' the next opening of the form starts per project again
+            f.Close()
+            Assert.NotNull(rpt)
+            Dim t = ProgramSession.ReportTables(rpt)(0)
+            rpt.Close()
+            Assert.Equal(2.0, CDbl(t.Select("ADRCODE = '" & k & "'").Single()("Stunden")))
+        End Using
+    End Sub
 End Class

@@ -258,4 +258,58 @@ Public Class ExtrasTests
             f.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SageImportRunTwiceCreatesTheProjectOfADebtorOnce()
+        ' The account's description differs from its address's company name, which is the project code.
+        Dim client = Path.Combine(ExtrasFolder, "sage", "P8Projekte")
+        Directory.CreateDirectory(client)
+        IO.File.WriteAllLines(Path.Combine(client, "PK.txt"), {"PkNr=1003" & vbTab & "AdressID=9" & vbTab & "KontoNr=1100" & vbTab & "Bezeichnung=P8KONTO" & vbTab & "KundenNr=K9" & vbTab & "IstKredi=False"})
+        IO.File.WriteAllLines(Path.Combine(client, "Adressen.txt"), {"ID=9" & vbTab & "Firma=P8 Projekt AG" & vbTab & "PLZ=6300" & vbTab & "Ort=Zug" & vbTab & "Land=CH"})
+        Environment.SetEnvironmentVariable("IXRERA_SAGE50", Path.GetDirectoryName(client))
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdmin)()
+            f.TabControl1.SelectedTab = f.tpDiverses
+            f.lblSage50Mandant.Text = "C:\Sage\P8Projekte" : f.cbnurAdressen.Checked = False
+            ProgramSession.Click(f.btnSageDebi)
+            ProgramSession.Click(f.btnSageDebi)
+            Assert.Empty(boxes.Texts)
+            Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mProjekte WHERE ProjekteCode = 'P8 PROJEKT AG'")))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TransferFlagsLeaveTheInvoicesOfAnotherFirmAlone()
+        Dim own = CInt(session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, WaehrungId, Gesperrt, Status, ProjekteGruppen, UpdatedBy, UpdatedDate) VALUES (1, 'P8FLAG1', 'P8FLAG1', 1, 1, '0', '0', '', 1, GETDATE()); SELECT CAST(SCOPE_IDENTITY() AS int)"))
+        Dim other = CInt(session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, WaehrungId, Gesperrt, Status, ProjekteGruppen, UpdatedBy, UpdatedDate) VALUES (2, 'P8FLAG2', 'P8FLAG2', 1, 1, '0', '0', '', 1, GETDATE()); SELECT CAST(SCOPE_IDENTITY() AS int)"))
+        session.Scalar("INSERT INTO mRechnung (FakturenNummer, ProjekteId, BuchungFibu, ZahlungFibu) VALUES (880101, @p0, '0', '0')", own)
+        session.Scalar("INSERT INTO mRechnung (FakturenNummer, ProjekteId, BuchungFibu, ZahlungFibu) VALUES (880102, @p0, '0', '0')", other)
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdmin)()
+            f.TabControl1.SelectedTab = f.tpDiverses
+            f.cmbVonFakNr.Text = "880101" : f.cmbBisFakNr.Text = "880102"
+            f.rbSetFlag.Checked = True : f.cbLeistungen.Checked = True : f.cbZahlungen.Checked = False
+            ProgramSession.Click(f.btnFlagEinAus)
+            Assert.Equal("1", session.Scalar("SELECT BuchungFibu FROM mRechnung WHERE FakturenNummer = 880101"))
+            Assert.Equal("0", session.Scalar("SELECT BuchungFibu FROM mRechnung WHERE FakturenNummer = 880102"))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AddressImportWithUpdateLeavesTheSameKeyOfAnotherCompany()
+        session.Scalar("INSERT INTO mAdressen (FirmaID, Suchschluessel, Name, Ort, Status, Gesperrt) VALUES (2, 'P8IMPFREMD', 'Fremd', 'Basel', '0', '0')")
+        Dim datei = ExtrasAdressDatei("fremd.csv", "P8IMPFREMD;Herr;Eigen;Hans;;;Weg 1;;CH;8000;Zuerich;;;;;;;;")
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdressenImport)()
+            f.rbAdresse.Checked = True : f.rbAscii.Checked = True : f.cbMutieren.Checked = True
+            f.txtFileName.Text = datei
+            ProgramSession.Click(f.btnOK)
+            f.Close()
+            Assert.Equal({"Total 1 Adressen importiert."}, boxes.Texts)
+        End Using
+        Assert.Equal("Basel", session.Scalar("SELECT Ort FROM mAdressen WHERE Suchschluessel = 'P8IMPFREMD' AND FirmaID = 2"))
+        Assert.Equal("Zuerich", session.Scalar("SELECT Ort FROM mAdressen WHERE Suchschluessel = 'P8IMPFREMD' AND FirmaID = 1"))
+    End Sub
 End Class

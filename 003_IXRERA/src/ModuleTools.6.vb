@@ -143,6 +143,7 @@ Partial Module ModuleTools
         Return foundPrinter
     End Function
 
+
     Public Function FunktionenIdLesen(ByVal strBez As String, ByVal strFenster As String) As Integer
         Dim strSql As String
         Dim intWert As Integer = 0
@@ -634,15 +635,12 @@ Partial Module ModuleTools
                 End While
             End If
 
-            dr.Close()
             cmd.Dispose()
-            SqlCnT.Close()
-            SqlCnT.Dispose()
         Catch ex As Exception When dr IsNot Nothing
 
         Finally
             If dr IsNot Nothing Then dr.Close()
-            SqlCnT.Close()
+            SqlCnT.Dispose()
         End Try
 
         Return strValue
@@ -682,15 +680,12 @@ Partial Module ModuleTools
                 End While
             End If
 
-            dr.Close()
             cmd.Dispose()
-            SqlCnT.Close()
-            SqlCnT.Dispose()
         Catch ex As Exception
 
         Finally
             dr.Close()
-            SqlCnT.Close()
+            SqlCnT.Dispose()
         End Try
 
         Return strValue

@@ -32,15 +32,11 @@ Partial Public Class frmAdressen
                     ' The first column of the first matching row decides. A value above zero means
                     ' the pair already exists, so no lookup is needed.
                     If test.ExecuteScalar > 0 Then
-                        n.Close()
-                        n.Dispose()
                         Exit Sub
                     End If
                     ' PLZ opens its own connection, so n is still open while the lookup and any
                     ' dialog run.
                     PLZ()
-                    n.Close()
-                    n.Dispose()
                     Finally
                         n.Dispose()
                     End Try
@@ -147,15 +143,11 @@ Partial Public Class frmAdressen
                     test.Parameters.AddWithValue("@Ort", txtOrt.Text.Trim)
                     Try
                     If test.ExecuteScalar > 0 Then
-                        n.Close()
-                        n.Dispose()
                         Exit Sub
                     End If
 
                     Ort()
 
-                    n.Close()
-                    n.Dispose()
                     Finally
                         n.Dispose()
                     End Try

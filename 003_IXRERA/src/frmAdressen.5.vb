@@ -337,18 +337,15 @@ Partial Public Class frmAdressen
                     ' is passed when the column is NULL.
                     AdressenGruppenLesen(strAdressGruppen)
                 End While
-                'Verbindung zur Datenbank schliessen
-                myReadermsSQL.Close()
                 ' Runs after the loop even when no row matched. In that case it takes the key
                 ' still left from the previous load.
                 strSuchschluesselAlt = strSuchschluessel
-                myConnection.Close()
-                myConnection.Dispose()
             Catch ex As System.Exception
                 ' Any read or conversion error lands here. The form may then be only partly
                 ' filled, and strSuchschluesselAlt is not updated.
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "SIEMI")
             Finally
+                'Verbindung zur Datenbank schliessen
                 myReadermsSQL.Close()
                 myConnection.Dispose()
             End Try

@@ -143,6 +143,18 @@ Partial Module ModuleTools
         Return foundPrinter
     End Function
 
+    ''' <summary>
+    ''' Releases a report window's viewer and the report that it shows; the report windows call
+    ''' this when they close.
+    ''' </summary>
+    Public Sub AuswertungFreigeben(ByVal viewer As CrystalDecisions.Windows.Forms.CrystalReportViewer)
+        Dim rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = TryCast(viewer.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+        viewer.Dispose()
+        If rpt IsNot Nothing Then
+            rpt.Close()
+            rpt.Dispose()
+        End If
+    End Sub
 
     Public Function FunktionenIdLesen(ByVal strBez As String, ByVal strFenster As String) As Integer
         Dim strSql As String

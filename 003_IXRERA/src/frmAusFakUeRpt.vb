@@ -199,12 +199,7 @@ Public Class frmAusFakUeRpt
     Private Sub frmAusFakUeRpt_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         'Wieder auf den ursprünglichen Standarddrucker 
         If gDruckerSIEMI <> gDefaultDrucker Then SetDefaultPrinter(gDefaultDrucker)
-        Dim rptAktuell As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
-        CRViewer1.Dispose()
-        If rptAktuell IsNot Nothing Then
-            rptAktuell.Close()
-            rptAktuell.Dispose()
-        End If
+        AuswertungFreigeben(CRViewer1)
     End Sub
 
     Private Sub frmAusFakUeRpt_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles MyBase.HelpRequested

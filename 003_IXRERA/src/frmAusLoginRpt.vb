@@ -128,12 +128,6 @@ Public Class frmAusLoginRpt
             SetDefaultPrinter(gDefaultDrucker)
         End If
 
-        Dim rpt As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
-        If rpt IsNot Nothing Then
-            rpt.Close()
-            rpt.Dispose()
-        End If
-
-        CRViewer1.Dispose()
+        AuswertungFreigeben(CRViewer1)
     End Sub
 End Class

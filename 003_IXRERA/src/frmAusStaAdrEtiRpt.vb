@@ -111,11 +111,6 @@ Public Class frmAusStaAdrEtiRpt
         If gDruckerSIEMI <> gDefaultDrucker Then
             SetDefaultPrinter(gDefaultDrucker)
         End If
-        Dim doc = TryCast(CRViewer1.ReportSource, ReportDocument)
-        If doc IsNot Nothing Then
-            doc.Close()
-            doc.Dispose()
-        End If
-        CType(Me.CRViewer1, CrystalDecisions.Windows.Forms.ReportViewer).Dispose()
+        AuswertungFreigeben(CRViewer1)
     End Sub
 End Class

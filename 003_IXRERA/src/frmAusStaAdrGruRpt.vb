@@ -112,11 +112,6 @@ Public Class frmAusStaAdrGruRpt
         If gDruckerSIEMI <> gDefaultDrucker Then
             SetDefaultPrinter(gDefaultDrucker)
         End If
-        Dim rptDoc As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
-        If rptDoc IsNot Nothing Then
-            rptDoc.Close()
-            rptDoc.Dispose()
-        End If
-        CType(Me.CRViewer1, CrystalDecisions.Windows.Forms.ReportViewer).Dispose()
+        AuswertungFreigeben(CRViewer1)
     End Sub
 End Class

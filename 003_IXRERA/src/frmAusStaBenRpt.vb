@@ -92,13 +92,7 @@ Public Class frmAusStaBenRpt
     Private Sub frmAusStaBenRpt_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
         If gDruckerSIEMI <> gDefaultDrucker Then SetDefaultPrinter(gDefaultDrucker)
         ' Closing restores the printer before the viewer is disposed.
-        Dim rpt As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
-        If rpt IsNot Nothing Then
-            CRViewer1.ReportSource = Nothing
-            rpt.Close()
-            rpt.Dispose()
-        End If
-        CRViewer1.Dispose()
+        AuswertungFreigeben(CRViewer1)
         objCmd.Dispose()
         SQLConnection.Dispose()
     End Sub

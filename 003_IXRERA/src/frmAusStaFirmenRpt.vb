@@ -164,12 +164,7 @@ Public Class frmAusStaFirmenRpt
             SetDefaultPrinter(gDefaultDrucker)
         End If
 
-        Dim rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = TryCast(Me.CRViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
-        If rpt IsNot Nothing Then
-            rpt.Dispose()
-        End If
-
-        Me.CRViewer1.Dispose()
+        AuswertungFreigeben(CRViewer1)
 
     End Sub
 End Class

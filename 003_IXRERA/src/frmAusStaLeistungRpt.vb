@@ -86,13 +86,7 @@ Public Class frmAusStaLeistungRpt
         If gDruckerSIEMI <> gDefaultDrucker Then
             SetDefaultPrinter(gDefaultDrucker)
         End If
-        Dim rptDoc As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
-        CRViewer1.ReportSource = Nothing
-        If rptDoc IsNot Nothing Then
-            rptDoc.Close()
-            rptDoc.Dispose()
-        End If
-        CRViewer1.Dispose()
+        AuswertungFreigeben(CRViewer1)
     End Sub
 
 

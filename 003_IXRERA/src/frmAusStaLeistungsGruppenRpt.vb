@@ -79,12 +79,7 @@ Public Class frmAusStaLeistungsGruppenRpt
         If gDruckerSIEMI <> gDefaultDrucker Then SetDefaultPrinter(gDefaultDrucker)
 
         ' Dispose the viewer here, then close and dispose the report it held.
-        Dim rpt As CrystalDecisions.CrystalReports.Engine.ReportDocument = TryCast(CRViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
-        CRViewer1.Dispose()
-        If rpt IsNot Nothing Then
-            rpt.Close()
-            rpt.Dispose()
-        End If
+        AuswertungFreigeben(CRViewer1)
 
     End Sub
 

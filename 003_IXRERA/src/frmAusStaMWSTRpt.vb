@@ -107,13 +107,7 @@ Public Class frmAusStaMWSTRpt
             ModuleTools.SetDefaultPrinter(gDefaultDrucker)
         End If
 
-        Dim rpt As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
-        If rpt IsNot Nothing Then
-            rpt.Close()
-            rpt.Dispose()
-        End If
-
-        CRViewer1.Dispose()
+        AuswertungFreigeben(CRViewer1)
     End Sub
 
 End Class

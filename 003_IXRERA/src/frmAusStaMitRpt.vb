@@ -100,14 +100,7 @@ Public Class frmAusStaMitRpt
             ModuleTools.SetDefaultPrinter(gDefaultDrucker)
         End If
 
-        Dim rptGeladen As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
-        If rptGeladen IsNot Nothing Then
-            CRViewer1.ReportSource = Nothing
-            rptGeladen.Close()
-            rptGeladen.Dispose()
-        End If
-
-        CRViewer1.Dispose()
+        AuswertungFreigeben(CRViewer1)
     End Sub
 
 End Class

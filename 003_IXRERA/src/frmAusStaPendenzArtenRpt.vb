@@ -107,13 +107,7 @@ Public Class frmAusStaPendenzArtenRpt
             ModuleTools.SetDefaultPrinter(gDefaultDrucker)
         End If
 
-        Dim rptOffen As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
-        If rptOffen IsNot Nothing Then
-            rptOffen.Close()
-            rptOffen.Dispose()
-        End If
-
-        CRViewer1.Dispose()
+        AuswertungFreigeben(CRViewer1)
     End Sub
 
 End Class

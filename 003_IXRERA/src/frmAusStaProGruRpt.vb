@@ -101,13 +101,7 @@ Public Class frmAusStaProGruRpt
             Call ModuleTools.SetDefaultPrinter(gDefaultDrucker)
         End If
 
-        Dim rptShown As CrystalDecisions.CrystalReports.Engine.ReportDocument = TryCast(CRViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
-        If rptShown IsNot Nothing Then
-            rptShown.Close()
-            rptShown.Dispose()
-        End If
-
-        CRViewer1.Dispose()
+        AuswertungFreigeben(CRViewer1)
         SQLConnection.Dispose()
     End Sub
 End Class

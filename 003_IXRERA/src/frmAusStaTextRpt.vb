@@ -106,13 +106,7 @@ Public Class frmAusStaTextRpt
             'Default Drucker zur Anmeldung wieder zurück setzen
             SetDefaultPrinter(gDefaultDrucker)
         End If
-        Dim geladenerReport As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
-        If geladenerReport IsNot Nothing Then
-            CRViewer1.ReportSource = Nothing
-            geladenerReport.Close()
-            geladenerReport.Dispose()
-        End If
-        CRViewer1.Dispose()
+        AuswertungFreigeben(CRViewer1)
     End Sub
 
 End Class

@@ -106,12 +106,7 @@ Public Class frmAusStaWaehrungRpt
             'Default Drucker zur Anmeldung wieder zurück setzen
             SetDefaultPrinter(gDefaultDrucker)
         End If
-        Dim LoadedReport As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
-        If LoadedReport IsNot Nothing Then
-            LoadedReport.Close()
-            LoadedReport.Dispose()
-        End If
-        CRViewer1.Dispose()
+        AuswertungFreigeben(CRViewer1)
     End Sub
 
 End Class

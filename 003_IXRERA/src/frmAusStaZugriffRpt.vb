@@ -111,12 +111,7 @@ Public Class frmAusStaZugriffRpt
             'Default Drucker zur Anmeldung wieder zurück setzen
             SetDefaultPrinter(gDefaultDrucker)
         End If
-        Dim UserRightsReport As ReportDocument = TryCast(CRViewer1.ReportSource, ReportDocument)
-        If UserRightsReport IsNot Nothing Then
-            UserRightsReport.Close()
-            UserRightsReport.Dispose()
-        End If
-        CRViewer1.Dispose()
+        AuswertungFreigeben(CRViewer1)
     End Sub
 
 End Class

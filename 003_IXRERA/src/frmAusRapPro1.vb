@@ -869,7 +869,7 @@ L0:
 
         ' Zeitabgrenzung Rapport 
         If dtpVonDat.Value <> Nothing And dtpBisDat.Value <> Nothing Then
-            SQL = SQL & " and (mRapporte.RapporteDatum >= '" & CDate(dtpVonDat.Value).ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' and mRapporte.RapporteDatum <= '" & CDate(dtpBisDat.Value).ToString("yyyyMMdd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "') "
+            SQL = SQL & " and (mRapporte.RapporteDatum >= @VonDat and mRapporte.RapporteDatum <= @BisDat) "
         End If
 
         ' FakturenArt '0' is open, '1' invoiced, '8' tasks and '9' budget. "alle" and the fallback
@@ -922,6 +922,10 @@ L0:
         SQLAbteilungCommand.CommandType = CommandType.Text
         If Me.txtRapZusatz.Text.Length > 0 Then
             SQLAbteilungCommand.Parameters.Add("@Jahr", SqlDbType.VarChar).Value = Me.txtRapZusatz.Text.Trim
+        End If
+        If dtpVonDat.Value <> Nothing And dtpBisDat.Value <> Nothing Then
+            SQLAbteilungCommand.Parameters.Add("@VonDat", SqlDbType.DateTime).Value = CDate(dtpVonDat.Value)
+            SQLAbteilungCommand.Parameters.Add("@BisDat", SqlDbType.DateTime).Value = CDate(dtpBisDat.Value)
         End If
 
         'Ausführen der Abfrage

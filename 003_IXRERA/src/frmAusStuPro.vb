@@ -713,7 +713,6 @@ LastDate:
         strZeitbereich = "Zeitbereich: " & dtpVonDat.Value & " - " & dtpBisDat.Value
 
         'Titel définieren
-        If strKriterien.Trim.Length > 0 And Not strKriterien.StartsWith("Auswahl: ") Then strKriterien = "Auswahl: " & strKriterien
         strReportName = GetAuswertung("aus_st2.rpt")
         Dim strFakDat As String
         ' "1" or "0" tells the report whether the time range refers to the invoice date.

@@ -152,9 +152,8 @@ MyEXIT:
 
         If Me.WindowState = FormWindowState.Maximized Then
             Call regKey.SetValue("WindowState", 0)
-        ElseIf Me.WindowState = FormWindowState.Minimized Then
-            Call regKey.SetValue("WindowState", 2)
-        ElseIf Me.WindowState = FormWindowState.Normal Then
+        Else
+            ' A minimized window is stored as normal, so the dialog opens normal again.
             Call regKey.SetValue("WindowState", 2)
         End If
 

@@ -287,14 +287,18 @@ Public Class AuswertungenTests
     Public Sub A30_ArbeitsstatistikProjekte()
         Seed()
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = session.MenuChild(Of frmAusArbPro1)(session.Main.mnuAusArbPro)
-            f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
-            Pick(f.cmbVonMit, "P7X") : Pick(f.cmbBisMit, "P7X")
-            Pick(f.cmbVonPro, "P7-PROJEKT") : Pick(f.cmbBisPro, "P7-PROJEKT")
-            Assert.True(RunReport(f, f.btnOK))
-            Assert.Contains("Bericht aus_ar1p", shownLines)
-            Assert.Contains("TotalBetrag: 1505", shownLines)
-            Assert.Equal(9.5, ColumnSum(shownTables(0), "Anzahl", "LeistungenCode < 400000"))
+            ' Without and with the additional report field (the report year), which narrows the totals too.
+            For Each jahr In {"", "2018"}
+                Dim f = session.MenuChild(Of frmAusArbPro1)(session.Main.mnuAusArbPro)
+                f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
+                Pick(f.cmbVonMit, "P7X") : Pick(f.cmbBisMit, "P7X")
+                Pick(f.cmbVonPro, "P7-PROJEKT") : Pick(f.cmbBisPro, "P7-PROJEKT")
+                f.txtRapZusatz.Text = jahr
+                Assert.True(RunReport(f, f.btnOK))
+                Assert.Contains("Bericht aus_ar1p", shownLines)
+                Assert.Contains("TotalBetrag: 1505", shownLines)
+                Assert.Equal(9.5, ColumnSum(shownTables(0), "Anzahl", "LeistungenCode < 400000"))
+            Next
         End Using
     End Sub
 
@@ -396,21 +400,6 @@ Public Class AuswertungenTests
             Dim t = ProgramSession.ReportTables(rpt)(0)
             rpt.Close()
             Assert.Equal("admin", t.Select("Produkt = 'P7-Test'").Single()("BenutzerName"))
-        End Using
-    End Sub
-
-    ' A-30: the additional report field (the report year) narrows the totals per project too.
-    <Fact>
-    Public Sub A30_ArbeitsstatistikProjekteMitRapportjahr()
-        Seed()
-        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
-            Dim f = session.MenuChild(Of frmAusArbPro1)(session.Main.mnuAusArbPro)
-            f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
-            Pick(f.cmbVonMit, "P7X") : Pick(f.cmbBisMit, "P7X")
-            Pick(f.cmbVonPro, "P7-PROJEKT") : Pick(f.cmbBisPro, "P7-PROJEKT")
-            f.txtRapZusatz.Text = "2018"
-            Assert.True(RunReport(f, f.btnOK))
-            Assert.Contains("TotalBetrag: 1505", shownLines)
         End Using
     End Sub
 

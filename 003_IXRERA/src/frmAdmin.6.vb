@@ -533,8 +533,9 @@ Partial Public Class frmAdmin
                 End If
                 strSQL &= " UpdatedBy = @UpdatedBy, UpdatedDate = @UpdatedDate"
                 ' The range is matched on FakturenNummer, leaving out invoices of other firms'
-                ' projects, with no FakturenArt condition, and includes both ends. If von is greater than bis, no row matches
-                ' and nothing says so; for example, 1005 to 1001 changes nothing.
+                ' projects, with no FakturenArt condition, and includes both ends. If von is
+                ' greater than bis, no row matches and nothing says so; for example, 1005 to 1001
+                ' changes nothing.
                 strSQL &= " Where FakturenNummer >= @VonFakNr AND FakturenNummer <= @BisFakNr"
                 strSQL &= " AND NOT EXISTS (SELECT ProjekteId FROM mProjekte WHERE mProjekte.ProjekteId = mRechnung.ProjekteId AND mProjekte.FirmaId <> @FirmaId)"
 

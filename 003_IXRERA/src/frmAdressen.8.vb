@@ -64,8 +64,7 @@ Partial Public Class frmAdressen
         End If
         If MsgBox("Soll die Adresse '" & strAdresse & "' definitiv gelöscht werden?", MsgBoxStyle.YesNo, "SIEMI") = MsgBoxResult.Yes Then
             ' The TAX check, the usage checks and the delete below all use the id of strAdresse,
-            ' which comes from the grid when strTabWoher is
-            ' "Seite1".
+            ' which comes from the grid when strTabWoher is "Seite1".
             intAdrressenId = AdressenIdLesen(strAdresse)
             ' When the lookup gives 0 or less, the TAX check is skipped and the usage checks still
             ' run.

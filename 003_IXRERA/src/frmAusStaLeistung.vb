@@ -213,7 +213,8 @@ RegistryDone:
         myCmd.Connection = myConn
         myCmd.CommandType = CommandType.Text
         myCmd.Parameters.AddWithValue("@FirmaId", gFirma)
-        ' Takes the code before the first space within the first six characters of the entry built in PopulateLeistungen.
+        ' Takes the code before the first space within the first six characters of the entry
+        ' built in PopulateLeistungen.
         myCmd.Parameters.AddWithValue("@VonCode", Microsoft.VisualBasic.Left(cmbVonLst.Text, 6).Split(" "c)(0))
         myCmd.Parameters.AddWithValue("@BisCode", Microsoft.VisualBasic.Left(cmbBisLst.Text, 6).Split(" "c)(0))
 

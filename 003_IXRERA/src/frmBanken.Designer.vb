@@ -540,7 +540,7 @@ Partial Class frmBanken
         Me.btnLast1.Cursor = System.Windows.Forms.Cursors.Hand
         Me.btnLast1.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnLast1.ForeColor = System.Drawing.SystemColors.Control
-        Me.btnLast1.Image = My.Resources.Resources.branevo_siemi_icons_20px_pfeil_vor
+        Me.btnLast1.Image = My.Resources.Resources.branevo_siemi_icons_20px_pfeil_ende
         Me.btnLast1.Location = New System.Drawing.Point(82, 4)
         Me.btnLast1.Name = "btnLast1"
         Me.btnLast1.Size = New System.Drawing.Size(25, 25)
@@ -576,7 +576,7 @@ Partial Class frmBanken
         Me.btnNext1.Cursor = System.Windows.Forms.Cursors.Hand
         Me.btnNext1.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.btnNext1.ForeColor = System.Drawing.SystemColors.Control
-        Me.btnNext1.Image = My.Resources.Resources.branevo_siemi_icons_20px_pfeil_ende
+        Me.btnNext1.Image = My.Resources.Resources.branevo_siemi_icons_20px_pfeil_vor
         Me.btnNext1.Location = New System.Drawing.Point(56, 4)
         Me.btnNext1.Name = "btnNext1"
         Me.btnNext1.Size = New System.Drawing.Size(25, 25)

@@ -74,13 +74,16 @@ Public Class frmBanken
             intSpalten(4) = RKey.GetValue("Spalte4w")
             intSpalten(5) = RKey.GetValue("Spalte5w")
             intSpalten(6) = RKey.GetValue("Spalte6w")
+            RKey.Close()
             RKey = Nothing
+            On Error GoTo 0
             ' Skips the defaults once all values have been read.
             GoTo weiter
         End If
 ' Also reached directly when funcRegistry returns False. Column 0 gets width 0 because it holds
 ' the hidden BankId.
 Defaultbereich:
+        If Not RKey Is Nothing Then RKey.Close()
         intLeft = 0
         intTop = 0
         intWidth = 850
@@ -147,6 +150,7 @@ weiter:
             RKey.SetValue("Spalte4w", intSpalten(4))
             RKey.SetValue("Spalte5w", intSpalten(5))
             RKey.SetValue("Spalte6w", intSpalten(6))
+            RKey.Close()
         Else
             e.Cancel = True
         End If
@@ -266,7 +270,7 @@ weiter:
             xRows = DataGridBanken.BindingContext(DataGridBanken.DataSource, DataGridBanken.DataMember).Count
             intRow = DataGridBanken.CurrentCellAddress.Y
             If intRow >= 0 And intRow < xRows Then
-                strBankId = DataGridBanken.Item(1, 0).Value
+                strBankId = DataGridBanken.Item(0, intRow).Value
                 DatenLesen(fncInteger(strBankId))
             End If
         End If
@@ -393,9 +397,9 @@ weiter:
 
     ''' <summary>
     ''' Settles a pending edit before the user leaves it. It acts only while btnNeu1 reads
-    ''' "Speichern", which is the flag for an open edit or new entry. It returns True only when the
-    ''' user chooses Cancel. Yes and No both return False, even when saving fails and the detail tab
-    ''' is shown again.
+    ''' "Speichern", which is the flag for an open edit or new entry. It returns True when the user
+    ''' chooses Cancel or when saving after Yes fails, and the detail tab is then shown again. No and
+    ''' a successful Yes return False.
     ''' </summary>
     Private Function FunkStop() As Boolean
         Dim bolStop As Boolean = False
@@ -407,6 +411,7 @@ weiter:
                         strMode = ""
                         Seite1Sperren()
                     Else
+                        bolStop = True
                         TabControl1.SelectedTab = TabPage2
                     End If
                 Case MsgBoxResult.No
@@ -432,9 +437,9 @@ weiter:
         Dim SqlString As String
         Dim Konto As String
         Dim intBankCode0 As Integer
-        ' Now is converted to text in the current culture. It goes into the UPDATE statements as a
-        ' quoted literal, so SQL Server has to read that date format.
-        Dim myTime As String = System.DateTime.Now
+        ' Now is converted to ISO 8601 text, which SQL Server reads the same under every language
+        ' setting. It goes into the UPDATE statements as a quoted literal.
+        Dim myTime As String = System.DateTime.Now.ToString("yyyy-MM-ddTHH:mm:ss", Globalization.CultureInfo.InvariantCulture)
         Dim bolStandard As Boolean
 
         bolStandard = False
@@ -551,6 +556,7 @@ weiter:
                     Catch er1 As Exception
                         MsgBox("Fehler beim Speichern in dBank: " & er1.Message, MsgBoxStyle.Critical, "SIEMI")
                         bolOk = False
+                        sqlConnection0.Close()
                         Exit Function
                     End Try
 
@@ -677,10 +683,10 @@ weiter:
                         Exit Function
                     End Try
                     'Bank-Nr lesen
-                    SqlString = "Select BankCode from mBank where BankNummer = @BankNummerSuche AND Bank = @BankSuche AND ESR = @ESRSuche AND Konto = @KontoSuche"
+                    SqlString = "Select BankCode from mBank where BankNummer = @BankNummerSuche AND Bank = @BankSuche AND ESR = @ESRSuche AND Konto = @KontoSuche ORDER BY BankCode"
                     ' The new BankCode is found again by matching BankNummer, Bank, ESR and Konto.
-                    ' When several rows match, the last one read wins. When none matches,
-                    ' intBankCode keeps its earlier value.
+                    ' When several rows match, the last one read, the highest and so the newest
+                    ' BankCode, wins. When none matches, intBankCode keeps its earlier value.
                     Try
                         sqlDeleteCommand0.Connection = sqlConnection0
                         sqlDeleteCommand0.CommandText = SqlString
@@ -922,7 +928,7 @@ weiter:
                         strBank = DataGridBanken.Item(0, intRow).Value
                         DatenLesen(fncInteger(strBank))
                     ElseIf xRows > 0 Then
-                        strBank = DataGridBanken.Item(1, 0).Value
+                        strBank = DataGridBanken.Item(0, 0).Value
                         DatenLesen(fncInteger(strBank))
                     End If
                 End If
@@ -949,6 +955,7 @@ weiter:
 
         If intSuche = 0 Then
             MsgBox("Bank nicht gefunden!", MsgBoxStyle.Exclamation, "SIEMI")
+            bolChange = True
             Exit Sub
         End If
 
@@ -1435,6 +1442,7 @@ weiter:
                 ' removed bank.
                 SqlString = "SELECT BankCode FROM dBank "
                 SqlString &= " WHERE BankCode < " & intBankCode
+                SqlString &= " AND FirmaId = " & gFirma
                 SqlString &= " ORDER BY BankCode Desc"
                 Try
                     sqlCommand.Connection = sqlConnection1
@@ -1481,6 +1489,9 @@ weiter:
                         sqlDeleteCommand.Dispose()
                     Catch er1 As Exception
                         MsgBox("Fehler beim Löschen der dBank: " & er1.Message, MsgBoxStyle.Critical, "SIEMI")
+                        sqlConnection1.Close()
+                        sqlConnection1.Dispose()
+                        System.Windows.Forms.Cursor.Current = Cursors.Default
                         Exit Sub
                     End Try
                     SqlString = "DELETE FROM mBank Where BankCode = " & intBankCode
@@ -1491,6 +1502,9 @@ weiter:
                         sqlDeleteCommand.Dispose()
                     Catch er1 As Exception
                         MsgBox("Fehler beim Löschen der mBank: " & er1.Message, MsgBoxStyle.Critical, "SIEMI")
+                        sqlConnection1.Close()
+                        sqlConnection1.Dispose()
+                        System.Windows.Forms.Cursor.Current = Cursors.Default
                         Exit Sub
                     End Try
                     ' Datenrekord laden

@@ -36,7 +36,9 @@ Partial Public Class frmBenutzer
             intSpaltenStatus(11) = CInt(regkey.GetValue("Spalte11StatusW"))
             intSpaltenStatus(12) = CInt(regkey.GetValue("Spalte12StatusW"))
             intSpaltenStatus(13) = CInt(regkey.GetValue("Spalte13StatusW"))
+            On Error GoTo 0
 
+            regkey.Close()
             regkey = Nothing
         Else
 Fehler:
@@ -156,6 +158,7 @@ Fehler:
             regkey.SetValue("Spalte12StatusW", intSpaltenStatus(12))
             regkey.SetValue("Spalte13StatusW", intSpaltenStatus(13))
 
+            regkey.Close()
             regkey = Nothing
         Else
             e.Cancel = True
@@ -193,7 +196,7 @@ Fehler:
             SqlConnection1.ConnectionString = myConnectionString
             SqlConnection1.Open()
             If txtBenutzer.Text.Trim.Length > 0 Then
-                Dim readerD As System.Data.SqlClient.SqlDataReader
+                Dim readerD As System.Data.SqlClient.SqlDataReader = Nothing
                 Dim command As System.Data.SqlClient.SqlCommand
 
                 command = New System.Data.SqlClient.SqlCommand()
@@ -216,6 +219,7 @@ Fehler:
 
                     readerD.Close()
                 Catch ex As Exception
+                    If readerD IsNot Nothing Then readerD.Close()
                     MsgBox(ex.Message, MsgBoxStyle.Critical, "NORRATIA")
                 End Try
             End If
@@ -450,10 +454,10 @@ Fehler:
 
     Private Sub DataGridBenutzer_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         If bolChange = True Then
-            If intSortExpression > 0 Then
-                ' This stores the width of the column at index intSortExpression, the last header
-                ' clicked. Before any click it is 0 and nothing is stored.
-                intSpalten(intSortExpression) = DataGridBenutzer.Columns(intSortExpression).Width
+            Dim col As DataGridViewColumn = DirectCast(e, DataGridViewColumnEventArgs).Column
+            If col.Index > 0 Then
+                ' This stores the width of the column that was resized. Column 0 is never stored.
+                intSpalten(col.Index) = col.Width
             End If
         End If
     End Sub
@@ -465,6 +469,8 @@ Fehler:
         ' A ' becomes %, which LIKE treats as a wildcard, so the name can match any text at that
         ' position. Without wildcards LIKE matches the whole name. When several rows match, the
         ' last row read is the one left in the fields.
+        ' Brackets, _ and % in the name itself are taken literally.
+        strSuche = Replace(Replace(Replace(strSuche, "[", "[[]"), "_", "[_]"), "%", "[%]")
         strSuche = Replace(strSuche, "'", "%")
         Dim sqlStr As String = "SELECT mBenutzer.BenutzerId, mBenutzer.BenutzerName, mMitarbeiter.Kurzzeichen, mStatus.StatusName, mStatus.StatusId, mMitarbeiter.MitarbeiterId,mBenutzer.Passwort FROM mBenutzer INNER JOIN mMitarbeiter ON mBenutzer.MitarbeiterId = mMitarbeiter.MitarbeiterId Left Outer JOIN mStatus ON mBenutzer.StatusId = mStatus.StatusId WHERE mBenutzer.BenutzerName LIKE @BenutzerName" & " AND mBenutzer.FirmaId =" & gFirma
 
@@ -557,6 +563,8 @@ Fehler:
                     ' either test fails, Exit Function returns False, because the return value is
                     ' never set on that path.
                     If TestObBenutzerVorhanden(txtBenutzer.Text.Trim, intBenutzerId) = False OrElse TestObKurzzVorhanden(intMitarbeiterId, intBenutzerId) = False Then
+                        connection.Close()
+                        connection.Dispose()
                         Exit Function
                     End If
                     strSQLUpdate = "UPDATE mBenutzer Set MitarbeiterId=" & intMitarbeiterId & ","
@@ -596,6 +604,8 @@ Fehler:
                     connection2.ConnectionString = myConnectionString
                     connection2.Open()
                     If TestObBenutzerVorhanden(txtBenutzer.Text.Trim, 0) = False OrElse TestObKurzzVorhanden(intMitarbeiterId, 0) = False Then
+                        connection2.Close()
+                        connection2.Dispose()
                         Exit Function
                     End If
                     strSQLInsert = "Insert Into mBenutzer (MitarbeiterId,FirmaId,StatusId,StatusIdTaxJ,BenutzerName,Passwort,StatusFlag)"

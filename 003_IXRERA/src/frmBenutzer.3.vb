@@ -685,8 +685,8 @@ Partial Public Class frmBenutzer
 
             ' Ausgabe der Spalten
             Dim sqlLevel As String
-            sqlReader = sqlCom.ExecuteReader()
             Try
+                sqlReader = sqlCom.ExecuteReader()
                 DataGridStatus.Rows.Clear()
                 While sqlReader.Read()
                     intId = sqlReader.GetInt32(0)
@@ -750,7 +750,9 @@ Partial Public Class frmBenutzer
                 .Dispose()
             End With
 
-            sqlReader.Close()
+            If sqlReader IsNot Nothing Then
+                sqlReader.Close()
+            End If
         ElseIf myDatabase = "Pervasive" Then
         End If
 

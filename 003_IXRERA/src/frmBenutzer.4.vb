@@ -541,6 +541,7 @@ Partial Public Class frmBenutzer
                         mySqlConnection.Close()
                     Catch exec As System.Exception
                         MsgBox(exec.Message, MsgBoxStyle.Critical, "SIEMI")
+                        mySqlConnection.Close()
                     End Try
                     For iRow = 0 To DataGridStatus.Rows.Count - 1
                         cell = DataGridStatus(0, iRow)
@@ -603,6 +604,7 @@ Partial Public Class frmBenutzer
                         mySqlConnection.Close()
                     Catch exec As System.Exception
                         MsgBox(exec.Message, MsgBoxStyle.Critical, "SIEMI")
+                        mySqlConnection.Close()
                     End Try
                     For iRow = 0 To DataGridStatus.Rows.Count - 1
                         cell = DataGridStatus(0, iRow)

@@ -47,6 +47,8 @@ Partial Public Class frmBenutzer
                     myConnection.Close()
                 Catch exc As Exception
                     MsgBox(exc.Message, MsgBoxStyle.Critical, "SIEMI")
+                Finally
+                    myConnection.Close()
                 End Try
             Next
 

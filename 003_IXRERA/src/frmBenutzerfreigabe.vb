@@ -26,6 +26,7 @@ Public Class frmBenutzerfreigabe
             If Not StartDBSQL() Then
                 MsgBox("Datenbank konnte nicht gestartet werden!", MsgBoxStyle.Critical)
                 Application.Exit()
+                Exit Sub
             End If
             myConnection.ConnectionString = myConnectionString
             myConnection.Open()

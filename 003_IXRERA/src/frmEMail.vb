@@ -36,6 +36,8 @@ Public Class frmEMail
                 txtTimeout.Text = .GetValue("Timeout")
                 txtUseDefaultCredentials.Text = .GetValue("UseDefaultCredentials")
 
+                .Close()
+                On Error GoTo 0
             End With
 
         Else
@@ -58,7 +60,7 @@ rp1:            txtFrom.Text = ""
 
             txtClientCertificates.Text = "Max Muster"
             txtCredentials.Text = ""
-            txtEnableSsl.Text = "false"
+            txtEnableSsl.Text = "true"
             txtHost.Text = "smtpauth.bluewin.ch"
             txtPort.Text = "587"
             txtTimeout.Text = ""
@@ -114,6 +116,7 @@ rp1:            txtFrom.Text = ""
             .SetValue("Port", txtPort.Text)
             .SetValue("Timeout", txtTimeout.Text)
             .SetValue("UseDefaultCredentials", txtUseDefaultCredentials.Text)
+            .Close()
         End With
 
     End Sub
@@ -149,11 +152,12 @@ rp1:            txtFrom.Text = ""
             Exit Sub
         End If
 
+        Dim oSmtpClient As System.Net.Mail.SmtpClient = Nothing
+        Dim oMailMsg As System.Net.Mail.MailMessage = Nothing
+        Dim attachment1 As System.Net.Mail.Attachment = Nothing
+        Dim attachment2 As System.Net.Mail.Attachment = Nothing
         Try
-            Dim oSmtpClient As New System.Net.Mail.SmtpClient
-            Dim oMailMsg As New System.Net.Mail.MailMessage
-            Dim attachment1 As System.Net.Mail.Attachment = Nothing
-            Dim attachment2 As System.Net.Mail.Attachment = Nothing
+            oSmtpClient = New System.Net.Mail.SmtpClient
             If txtAnhang1.Text.Trim.Length > 0 Then
                 attachment1 = New System.Net.Mail.Attachment(txtAnhang1.Text)
             End If
@@ -210,6 +214,11 @@ rp1:            txtFrom.Text = ""
             ' On failure DialogResult stays unchanged and the user can correct the fields and send
             ' again.
             MsgBox("Fehler beim Senden der E-Mail: " & ex.ToString, MsgBoxStyle.Exclamation, "SIEMI")
+        Finally
+            If attachment1 IsNot Nothing Then attachment1.Dispose()
+            If attachment2 IsNot Nothing Then attachment2.Dispose()
+            If oMailMsg IsNot Nothing Then oMailMsg.Dispose()
+            If oSmtpClient IsNot Nothing Then oSmtpClient.Dispose()
         End Try
 
     End Sub

@@ -46,6 +46,7 @@ Public Class frmFakturenAkonto
             intFakNrVon = objKey.GetValue("VonFakturaNrKreis")
             intFakNrBis = objKey.GetValue("BisFakturaNrKreis")
             intBearbeiten = objKey.GetValue("WordDirekt")
+            objKey.Close()
             objKey = Nothing
         Else
 ErrorHandler:
@@ -139,6 +140,7 @@ ErrorHandler:
             objKey.SetValue("WordDirekt", 0)
         End If
 
+        objKey.Close()
         objKey = Nothing
 
         ' This closes the designer connection that PopulateProjekte uses.
@@ -471,6 +473,7 @@ ErrorHandler:
                         SqlCmd.Dispose()
                     Catch ex As Exception
                         MsgBox("Fehler beim Testen der gewählten Faktura-Nr.: " & ex.Message)
+                        SqlConn.Close()
                         Exit Sub
                     End Try
 
@@ -492,6 +495,7 @@ ErrorHandler:
                             End While
                         Catch ex As Exception
                             MsgBox("Fehler beim Einlesen der höchsten Faktura-Nr.: " & ex.Message)
+                            SqlConn.Close()
                             Exit Sub
                         End Try
                         ' The reader must be closed before the next command runs on this
@@ -616,6 +620,7 @@ ErrorHandler:
                         SqlCmd.Dispose()
                     Catch ex As Exception
                         MsgBox("Fehler beim Lesen des Leistungscode: " & ex.Message, MsgBoxStyle.Critical, "Fehlermeldung!")
+                        SqlConn.Close()
                         Exit Sub
                     End Try
 
@@ -717,8 +722,8 @@ ErrorHandler:
                         Dim SqlCmdUpdate As New SqlClient.SqlCommand
                         ' This first report line is tied to the new invoice through FakturenNummer
                         ' and FakturenDatum. It carries LeistungenFlag "0" and FakturenArt "2".
-                        SqlString = "Insert into mRapporte(RapporteNummer, MitarbeiterId, RapporteDatum, ProjekteId, AnsatzNummer, AnsatzBetrag, LeistungenId, LeistungenFlag, LeistungenFaktor, Jahr, Anzahl, ProAnzahl, Rabatt, AnzahlFw, WaehrungId, Kommentar, FakturenNummer, FakturenDatum, MWSTId, FixSpesen, FakturenArt, SessionId, Completed, UpdatedBy, UpdatedDate)"
-                        SqlString += " Values (@RapporteNummer, @MitarbeiterId, @RapporteDatum, @ProjekteId, @AnsatzNummer, @AnsatzBetrag, @LeistungenId, @LeistungenFlag, @LeistungenFaktor, @Jahr, @Anzahl, @ProAnzahl, @Rabatt, @AnzahlFw, @WaehrungId, @Kommentar, @FakturenNummer, @FakturenDatum, @MWSTId, @FixSpesen, @FakturenArt, @SessionId, @Completed, @UpdatedBy, @UpdatedDate)"
+                        SqlString = "Insert into mRapporte(RapporteNummer, MitarbeiterId, RapporteDatum, ProjekteId, AnsatzNummer, AnsatzBetrag, LeistungenId, LeistungenFlag, LeistungenFaktor, Jahr, Anzahl, ProAnzahl, Rabatt, AnzahlFw, WaehrungId, WaehrungFaktor, Kommentar, FakturenNummer, FakturenDatum, MWSTId, FixSpesen, FakturenArt, SessionId, Completed, UpdatedBy, UpdatedDate)"
+                        SqlString += " Values (@RapporteNummer, @MitarbeiterId, @RapporteDatum, @ProjekteId, @AnsatzNummer, @AnsatzBetrag, @LeistungenId, @LeistungenFlag, @LeistungenFaktor, @Jahr, @Anzahl, @ProAnzahl, @Rabatt, @AnzahlFw, @WaehrungId, @WaehrungFaktor, @Kommentar, @FakturenNummer, @FakturenDatum, @MWSTId, @FixSpesen, @FakturenArt, @SessionId, @Completed, @UpdatedBy, @UpdatedDate)"
                         Try
                             SqlCmdUpdate.Connection = SqlConn
                             SqlCmdUpdate.CommandText = SqlString
@@ -823,6 +828,9 @@ ErrorHandler:
                         Me.txtKommentar.Text = ""
                         Me.uneFakNr.Focus()
                     Catch myException As SqlClient.SqlException
+                        MsgBox("Fehler beim Speichern: " & myException.Message, MsgBoxStyle.Critical, "Fehlermeldung!")
+                        SqlConn.Close()
+                        Exit Sub
                     Catch myException As Exception
                         MsgBox("Fehler beim Speichern: " & myException.Message, MsgBoxStyle.Critical, "Fehlermeldung!")
                     End Try
@@ -834,10 +842,8 @@ ErrorHandler:
                 '--------EndeDB-------------------
                 If cbWordBearbeiten.Checked Then
                     Cursor.Current = Cursors.AppStarting
-                    ' The number handed to the edit form is the current proposal minus one. It
-                    ' equals the saved invoice only when the proposal is the saved number plus
-                    ' one. Example: saved 5124, proposal 5125, handed over 5124.
-                    gFakturenNummer = uneFakNr.Text - 1
+                    ' The number handed to the edit form is the number of the invoice just saved.
+                    gFakturenNummer = FakNr
                     Dim myForm As New frmFakturenBearbeiten()
                     myForm.MdiParent = Me.MdiParent
                     myForm.Show()
@@ -1209,7 +1215,7 @@ ErrorHandler:
     End Sub
 
     Private Sub dtpFakDat_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dtpFakDat.MouseClick
-        If intLastField <> 5 Then
+        If intLastField <> dtpFakDat.TabIndex Then
             If dtpFakDat.SelectionStart = 0 Or dtpFakDat.SelectionStart = 1 Or dtpFakDat.SelectionStart = 2 Then
                 dtpFakDat.SelectionStart = 0
                 dtpFakDat.SelectionLength = 2
@@ -1220,7 +1226,7 @@ ErrorHandler:
                 dtpFakDat.SelectionStart = 6
                 dtpFakDat.SelectionLength = 4
             End If
-            intLastField = 5
+            intLastField = dtpFakDat.TabIndex
         End If
     End Sub
 
@@ -1462,9 +1468,9 @@ ErrorHandler:
             MsgBox("Speichern abgebrochen!", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "SIEMI")
             Exit Sub
         End If
-        FunktionenId = FunktionenIdLesen(strBezeichnung, Me.Name)
+        FunktionenId = FunktionenIdLesen(strBezeichnung, "frmFakturenFakturieren")
         If FunktionenId <= 99999 Then
-            FunktionenId = FunktionenIdLesen(strBezeichnung, Me.Name)
+            FunktionenId = FunktionenIdLesen(strBezeichnung, "frmFakturenFakturieren")
             If FunktionenId > 0 Then
                 If myDatabase = "MSSQL" Then
                     SqlString = "SELECT FunktionenId,Bezeichnung from mFunktionen where Bezeichnung = @Bezeichnung AND"

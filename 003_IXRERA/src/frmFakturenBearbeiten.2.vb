@@ -88,6 +88,7 @@ Partial Public Class frmFakturenBearbeiten
             If Not (IsNothing(regSiemi.GetValue("DruckerEZ"))) Then
                 strDruckerEZ = regSiemi.GetValue("DruckerEZ")
             End If
+            regSiemi.Close()
             regSiemi = Nothing
         Else
 ExitRegRead:
@@ -232,6 +233,7 @@ ExitRegRead:
         ' strDruckerEZ is written back as loaded. After a failed read it is "", and that is what
         ' gets saved.
         regSiemi.SetValue("DruckerEZ", strDruckerEZ)
+        regSiemi.Close()
         regSiemi = Nothing
     End Sub
     Private Sub PopulateProjekte()
@@ -331,12 +333,12 @@ ExitRegRead:
             Catch myException As Exception
                 MsgBox(myException.Message)
             End Try
-            If uneVonFakNr.Items.Count > 0 Then
+            If uneVonFakNr.Items.Count > 1 Then
                 ' Index 0 is the empty entry, so index 1 is the highest invoice number because of
                 ' the descending sort.
                 uneVonFakNr.SelectedIndex = 1
             End If
-            If uneBisFakNr.Items.Count > 0 Then
+            If uneBisFakNr.Items.Count > 1 Then
                 uneBisFakNr.SelectedIndex = 1
             End If
             If (intProjektId > 0) Then

@@ -70,7 +70,11 @@ Partial Public Class frmFakturenBearbeiten
                     iAnzTab = 0
                 End If
 
-                strDatum = dvFakturen.Item(s).Row.Item("RapporteDatum")
+                If Not IsDBNull(dvFakturen.Item(s).Row.Item("RapporteDatum")) Then
+                    strDatum = dvFakturen.Item(s).Row.Item("RapporteDatum")
+                Else
+                    strDatum = ""
+                End If
 
                 'wenn ein MWST-Code definiert ist, wird dieser in der Tabelle Leistungen nachgefragt,
                 'ansonsten wird der im Kunden definierte MWST-Code gebraucht, der aktuelle wird dann als
@@ -129,7 +133,7 @@ Partial Public Class frmFakturenBearbeiten
                 If Not IsDBNull(dvFakturen.Item(s).Row.Item("Rabatt")) Then
                     Rabatt = dvFakturen.Item(s).Row.Item("Rabatt")
                 Else
-                    Rabatt = 1
+                    Rabatt = 0
                 End If
 
                 If Not IsDBNull(dvFakturen.Item(s).Row.Item("WaehrungFaktor")) Then
@@ -351,10 +355,10 @@ Partial Public Class frmFakturenBearbeiten
                         If cbMitNichtVerrLst.Checked Then
                             If cbZuAb.Checked Then
                                 bolZeile = (strLeistCode >= 100000 And strLeistCode <= 699999 Or _
-                                       strLeistCode = 700000 Or strLeistCode = 700100 Or strLeistCode = 700200 Or strLeistCode > 900000)
+                                       strLeistCode = 700000 Or strLeistCode = 700100 Or strLeistCode = 700200 Or strLeistCode >= 900000)
                             Else
                                 bolZeile = (strLeistCode >= 100000 And strLeistCode <= 699999 Or _
-                                       strLeistCode = 700000 Or strLeistCode > 900000)
+                                       strLeistCode = 700000 Or strLeistCode >= 900000)
                             End If
                         Else
                             If cbZuAb.Checked Then

@@ -108,7 +108,7 @@ Partial Public Class frmFakturenBearbeiten
         t2 = strKom.Length
         If t2 > 0 Then
             For t1 = 1 To t2
-                If Asc(Mid(strKom, t1, 1)) = 9 Then
+                If Asc(Mid(strKom, t1, 1)) = 9 Or Asc(Mid(strKom, t1, 1)) = 13 Then
                     'Wir schmeissen die Tab-Zeichen raus
                 ElseIf Asc(Mid(strKom, t1, 1)) = 10 Then
                     'Zeilenumbruch
@@ -508,7 +508,7 @@ Partial Public Class frmFakturenBearbeiten
 
         ' BisProjektAnzeigen treats index 0 as no invoice, so a lost selection falls back to index
         ' 1.
-        If uneVonFakNr.SelectedIndex = -1 And uneVonFakNr.Items.Count > 0 Then uneVonFakNr.SelectedIndex = 1
+        If uneVonFakNr.SelectedIndex = -1 And uneVonFakNr.Items.Count > 1 Then uneVonFakNr.SelectedIndex = 1
         VonProjektAnzeigen()
         ' Setting the index raises uneBisFakNr.SelectionChanged, which refreshes the second label
         ' as well.

@@ -179,6 +179,9 @@ Partial Public Class frmFakturenBearbeiten
                 Catch ex As Exception
                     MsgBox("Fehler beim Lesen der Bank für den Einzahlungsschein:" & ex.Message, MsgBoxStyle.Critical, "SIEMI")
                     Exit Sub
+                Finally
+                    If myReader IsNot Nothing Then myReader.Close()
+                    Conn.Close()
                 End Try
                 Conn.Close()
             Else
@@ -253,7 +256,7 @@ Partial Public Class frmFakturenBearbeiten
             Exit Sub
         End If
         If uneVonFakNr.Text = "" Then
-            If uneVonFakNr.Items.Count > 0 Then
+            If uneVonFakNr.Items.Count > 1 Then
                 uneVonFakNr.SelectedIndex = 1
             Else
                 Exit Sub

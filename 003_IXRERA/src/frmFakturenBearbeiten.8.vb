@@ -30,8 +30,8 @@ Partial Public Class frmFakturenBearbeiten
         lo_bolLinieEinfach = False
         lo_bolLinieDoppelt = False
 
-        ' Each column gets its own TabStop and Tabs element. Any column whose arrTab value is
-        ' above zero appends its own Tabs block to Props.
+        ' Each column gets its own TabStop. Any column whose arrTab value is above zero adds its
+        ' stop to the single Tabs block in Props.
         Dim Tab0 As New Wordprocessing.TabStop()
         Dim Tab1 As New Wordprocessing.TabStop()
         Dim Tab2 As New Wordprocessing.TabStop()
@@ -188,7 +188,7 @@ Partial Public Class frmFakturenBearbeiten
                             Tab0.Val = TabStopValues.Left
                         End If
                         Tabs0.Append(Tab0)
-                        Props.Append(Tabs0)
+                        If Tabs0.Parent Is Nothing Then Props.Append(Tabs0)
                     Case 1
                         Tab1.Position = CInt(System.Math.Ceiling(arrTab(intB) * kFakTab))
                         If arrTabArt(intB) = 3 Then
@@ -198,8 +198,8 @@ Partial Public Class frmFakturenBearbeiten
                         Else
                             Tab1.Val = TabStopValues.Left
                         End If
-                        Tabs1.Append(Tab1)
-                        Props.Append(Tabs1)
+                        Tabs0.Append(Tab1)
+                        If Tabs0.Parent Is Nothing Then Props.Append(Tabs0)
                     Case 2
                         Tab2.Position = CInt(System.Math.Ceiling(arrTab(intB) * kFakTab))
                         If arrTabArt(intB) = 3 Then
@@ -209,8 +209,8 @@ Partial Public Class frmFakturenBearbeiten
                         Else
                             Tab2.Val = TabStopValues.Left
                         End If
-                        Tabs2.Append(Tab2)
-                        Props.Append(Tabs2)
+                        Tabs0.Append(Tab2)
+                        If Tabs0.Parent Is Nothing Then Props.Append(Tabs0)
                     Case 3
                         Tab3.Position = CInt(System.Math.Ceiling(arrTab(intB) * kFakTab))
                         If arrTabArt(intB) = 3 Then
@@ -220,8 +220,8 @@ Partial Public Class frmFakturenBearbeiten
                         Else
                             Tab3.Val = TabStopValues.Left
                         End If
-                        Tabs3.Append(Tab3)
-                        Props.Append(Tabs3)
+                        Tabs0.Append(Tab3)
+                        If Tabs0.Parent Is Nothing Then Props.Append(Tabs0)
                     Case 4
                         Tab4.Position = CInt(System.Math.Ceiling(arrTab(intB) * kFakTab))
                         If arrTabArt(intB) = 3 Then
@@ -231,8 +231,8 @@ Partial Public Class frmFakturenBearbeiten
                         Else
                             Tab4.Val = TabStopValues.Left
                         End If
-                        Tabs4.Append(Tab4)
-                        Props.Append(Tabs4)
+                        Tabs0.Append(Tab4)
+                        If Tabs0.Parent Is Nothing Then Props.Append(Tabs0)
                     Case 5
                         Tab5.Position = CInt(System.Math.Ceiling(arrTab(intB) * kFakTab))
                         If arrTabArt(intB) = 3 Then
@@ -242,8 +242,8 @@ Partial Public Class frmFakturenBearbeiten
                         Else
                             Tab5.Val = TabStopValues.Left
                         End If
-                        Tabs5.Append(Tab5)
-                        Props.Append(Tabs5)
+                        Tabs0.Append(Tab5)
+                        If Tabs0.Parent Is Nothing Then Props.Append(Tabs0)
                     Case 6
                         Tab6.Position = CInt(System.Math.Ceiling(arrTab(intB) * kFakTab))
                         If arrTabArt(intB) = 3 Then
@@ -253,8 +253,8 @@ Partial Public Class frmFakturenBearbeiten
                         Else
                             Tab6.Val = TabStopValues.Left
                         End If
-                        Tabs6.Append(Tab6)
-                        Props.Append(Tabs6)
+                        Tabs0.Append(Tab6)
+                        If Tabs0.Parent Is Nothing Then Props.Append(Tabs0)
                     Case 7
                         Tab7.Position = CInt(System.Math.Ceiling(arrTab(intB) * kFakTab))
                         If arrTabArt(intB) = 3 Then
@@ -264,8 +264,8 @@ Partial Public Class frmFakturenBearbeiten
                         Else
                             Tab7.Val = TabStopValues.Left
                         End If
-                        Tabs7.Append(Tab7)
-                        Props.Append(Tabs7)
+                        Tabs0.Append(Tab7)
+                        If Tabs0.Parent Is Nothing Then Props.Append(Tabs0)
                 End Select
                 'Im nächsten Durchgang Tabulator und Zeichenformat prüfen
             End If
@@ -275,7 +275,7 @@ Partial Public Class frmFakturenBearbeiten
         _WordPara = _WordBody.AppendChild(Of Paragraph)(New Paragraph())
         _WordPara.Append(Props)
 
-        ' All columns of the line go into this one run, separated by tab characters.
+        ' Each column of the line goes into its own run, starting with this one.
         _WordRun = _WordPara.AppendChild(Of Run)(New Run())
 
         For intB = 0 To intAnz - 1
@@ -383,14 +383,16 @@ Partial Public Class frmFakturenBearbeiten
                             R5.Append(Underline1)
                         Case 6
                             R6.Append(Underline1)
+                        Case 7
+                            R7.Append(Underline1)
                     End Select
                 End If
             End If
 
-            ' For each column the order is: the tab character if the column has a stop, then that
-            ' column's run properties, then its text.
-            If arrTab(intB) > 0 Then
-                _WordRun.AppendChild(Of TabChar)(New TabChar())
+            ' For each column the order is: that column's run properties, then the tab character
+            ' if the column has a stop, then its text.
+            If intB > 0 Then
+                _WordRun = _WordPara.AppendChild(Of Run)(New Run())
             End If
             Select Case intB
                 Case 0
@@ -410,6 +412,9 @@ Partial Public Class frmFakturenBearbeiten
                 Case 7
                     _WordRun.Append(R7)
             End Select
+            If arrTab(intB) > 0 Then
+                _WordRun.AppendChild(Of TabChar)(New TabChar())
+            End If
 
 
             Dim _WordText As New Wordprocessing.Text()

@@ -383,6 +383,11 @@ Partial Public Class frmFakturenBearbeiten
             intFakNr = 0
         End Try
 
+        If intFakNr = 0 Then
+            MsgBox("Bitte zuerst eine Faktura wählen!", MsgBoxStyle.Information, "SIEMI")
+            Return
+        End If
+
         strAnhangDaten = ModuleTools.AnhangDatenLesen(intFakNr, "F")
         ' The reply ";0", which means no attachment, is shorter than 4 characters and so skips
         ' this block.
@@ -484,7 +489,10 @@ Partial Public Class frmFakturenBearbeiten
                     End If
                 Else
                     MsgBox("Es können nur PDF-Dateien zusammengefügt werden!", MsgBoxStyle.Critical, "SIEMI")
+                    AnhangZurueckschreiben(strAnhangDateiOld, intFakNr)
                 End If
+            Else
+                AnhangZurueckschreiben(strAnhangDateiOld, intFakNr)
             End If
         End If
 
@@ -532,6 +540,13 @@ Partial Public Class frmFakturenBearbeiten
             Me.cmbProjekteNummer.SelectedItem = Me.cmbProjekteNummer.Items(tmpIndex)
         End If
 
+    End Sub
+
+    Private Sub AnhangZurueckschreiben(ByVal strDateiAlt As String, ByVal intFakturaNr As Integer)
+        ' Zuvor gesicherten Anhang wieder einlesen, wenn kein neuer Anhang angefuegt wurde
+        If strDateiAlt.Trim.Length > 0 AndAlso File.Exists(strDateiAlt) Then
+            ModuleTools.SqlBlobWrite(strDateiAlt, intFakturaNr, "", "F")
+        End If
     End Sub
 
     Private Sub AnzeigeAnhang(ByVal intFakNr As Integer)

@@ -17,6 +17,7 @@ Public Class frmFakturenBearbeitenBESR
     Public bolDirekt As Boolean
     Public bolPDF As Boolean
     Public strExportDatei As String
+    Private mReport As ReportDocument
 
     Public Sub Drucken()
 
@@ -27,7 +28,9 @@ Public Class frmFakturenBearbeitenBESR
             Call ModuleTools.SetDefaultPrinter(strDrucker)
         End If
 
+        Call BerichtSchliessen()
         Dim Report As New CrystalDecisions.CrystalReports.Engine.ReportDocument
+        mReport = Report
 
         Try
 
@@ -98,10 +101,13 @@ Public Class frmFakturenBearbeitenBESR
         ' The default printer is restored here only for direct printing. The Closing handler
         ' restores it in every other case.
         If bolDirekt Then
-            If gDruckerSIEMI <> gDefaultDrucker Then
+            If strDrucker <> gDefaultDrucker Then
                 Call ModuleTools.SetDefaultPrinter(gDefaultDrucker)
             End If
         End If
+
+        ' PDF export and direct printing show no viewer, so the report is released here.
+        If bolPDF Or bolDirekt Then Call BerichtSchliessen()
 
     End Sub
 
@@ -119,7 +125,20 @@ Public Class frmFakturenBearbeitenBESR
 
         ' The viewer is disposed here so the report it holds is released with the form.
         Me.CRViewer1.Dispose()
+        Call BerichtSchliessen()
 
+    End Sub
+
+    Private Sub frmFakturenBearbeitenBESR_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        Call BerichtSchliessen()
+    End Sub
+
+    Private Sub BerichtSchliessen()
+        If mReport IsNot Nothing Then
+            mReport.Close()
+            mReport.Dispose()
+            mReport = Nothing
+        End If
     End Sub
 
 #End Region

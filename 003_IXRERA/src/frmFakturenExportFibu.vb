@@ -49,10 +49,11 @@ Public Class frmFakturenExportFibu
             Else
                 cbTextmitProNr.Checked = False
             End If
-            RegKey = Nothing
+            RegKey.Close()
             GoTo L1
 
 L0:
+            If RegKey IsNot Nothing Then RegKey.Close()
             intLeft = 0
             intTop = 0
             intWidth = 800
@@ -156,7 +157,7 @@ L1:
             RegKey.SetValue("mitProNr", 0)
         End If
 
-        RegKey = Nothing
+        RegKey.Close()
 
     End Sub
 
@@ -413,6 +414,7 @@ L1:
                     sSQL = sSQL & " FROM mProjekte INNER JOIN mRechnung ON mProjekte.ProjekteId = mRechnung.ProjekteId "
                     sSQL = sSQL & " where mProjekte.FirmaId=" & gFirma & " and mProjekte.Gesperrt = '0'"
                     sSQL = sSQL & " and mRechnung.BuchungFibu = '0' "
+                    sSQL = sSQL & " and (mRechnung.FakturenArt = '1' or mRechnung.FakturenArt = '2') "
                     ' A selection takes precedence over the number range. The selection string is
                     ' inserted as it stands into the IN list, so it must be a comma-separated list
                     ' of invoice numbers.
@@ -447,6 +449,8 @@ L1:
                             ' sent.
                             If intFakNrIndex > 999 Then
                                 MsgBox("Es werden nur 1000 Fakturen pro Mal transferiert!", MsgBoxStyle.Information, "NORRATIA")
+                                objSQLDataReader.Close()
+                                objSQLConnection.Close()
                                 GoTo L0
                             End If
                         End While
@@ -455,6 +459,7 @@ L1:
 
                     Catch ex As Exception
                         MsgBox("Fehler beim Einlesen der gewählten Fakturen: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA")
+                        objSQLConnection.Close()
                         GoTo L0
                     End Try
 
@@ -485,9 +490,9 @@ L1:
                         Try
                             ' If the header query returns no row, aktBetrag stays 0 and the
                             ' invoice takes the zero branch below and is marked as transferred.
-                            ' This happens when FakturenArt is not 1 or 2, because the selection
-                            ' query does not filter on it. If several rows come back, the last one
-                            ' wins.
+                            ' The selection query filters on FakturenArt 1 or 2 as well, so a
+                            ' selected number normally returns a row. If several rows come back,
+                            ' the last one wins.
                             While objSQLDataReader.Read()
                                 If Not objSQLDataReader.IsDBNull(0) Then
                                     aktDatum = objSQLDataReader.GetDateTime(0)
@@ -557,6 +562,7 @@ L1:
                             objSQLCommand.Dispose()
                         Catch ex As Exception
                             MsgBox("Fehler beim Lesen des Rechnungskopfes! " & ex.Message, MsgBoxStyle.Critical, "NORRATIA")
+                            objSQLConnection.Close()
                             GoTo L0
                         End Try
 
@@ -579,6 +585,7 @@ L1:
                                 objSQLCommand.Dispose()
                             Catch ex As Exception
                                 MsgBox("Fehler beim Setzen der Rechnung als in Fibu transferiert! " & ex.Message, MsgBoxStyle.Critical, "NORRATIA")
+                                objSQLConnection.Close()
                                 GoTo L0
                             End Try
                             Me.RichTextBox1.Text = Me.RichTextBox1.Text & "......Betrag Null, nicht transferiert " & aktFak & vbLf
@@ -713,9 +720,8 @@ L1:
                         objSQLDataReader = objSQLCommand.ExecuteReader()
 
                         While objSQLDataReader.Read()
-                            ' On a NULL column, intLeist and intFibu keep the value from the
-                            ' previous row (0 on the first row). Such a row is therefore checked
-                            ' against the previous account.
+                            ' On a NULL code, intLeist keeps the value from the previous row (0 on
+                            ' the first row). A NULL account is reported as missing.
                             If Not objSQLDataReader.IsDBNull(0) Then
                                 intLeist = objSQLDataReader.GetInt32(0)
                             End If
@@ -724,11 +730,13 @@ L1:
                             End If
                             If Not objSQLDataReader.IsDBNull(2) Then
                                 intFibu = objSQLDataReader.GetInt32(2)
+                            Else
+                                intFibu = 0
                             End If
                             Try
                                 Dim konto As SesamFibuSDK.OKonto
                                 konto = sesam.NeuKonto()
-                                If konto.Lesen(intFibu) <> 0 Then
+                                If objSQLDataReader.IsDBNull(2) OrElse konto.Lesen(intFibu) <> 0 Then
                                     RichTextBox1.Text = RichTextBox1.Text & "Fehler Leistungscode " & intLeist & " Fibukonto " & intFibu & " !" & vbLf
                                     bolAlleKontenOK = False
                                 End If

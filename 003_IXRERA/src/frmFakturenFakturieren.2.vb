@@ -25,6 +25,7 @@ Partial Public Class frmFakturenFakturieren
 
             End Try
             intWord = i.GetValue("WordDirekt")
+            i.Close()
             i = Nothing
         Else
             intFakNrVon = 0
@@ -161,6 +162,7 @@ Partial Public Class frmFakturenFakturieren
         Else
             i.SetValue("WordDirekt", 0)
         End If
+        i.Close()
         i = Nothing
     End Sub
 
@@ -307,6 +309,7 @@ Partial Public Class frmFakturenFakturieren
                 MsgBox("Keine offenen Leistungen vorhanden!", MsgBoxStyle.Information, "SIEMI")
             End If
         Catch ex As SqlClient.SqlException
+            Me.SqlConnection1.Close()
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
         End Try
 
@@ -333,6 +336,7 @@ Partial Public Class frmFakturenFakturieren
             Me.cmbBisProNr.DataSource = Me.DsBisProjekt1
 
         Catch ex As SqlException
+            Me.SqlConnection1.Close()
         End Try
 
     End Sub

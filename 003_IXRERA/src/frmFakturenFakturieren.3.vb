@@ -100,6 +100,7 @@ Partial Public Class frmFakturenFakturieren
             ' Stops when the project is not in the groups chosen in lbProjektgruppen.
             If Not ProjektInGruppe(cmbVonPro.Text, ProjektGruppe) Then
                 MsgBox("Projekt nicht in gewählter Projektgruppe!", MsgBoxStyle.Critical, "SIEMI Hinweis")
+                SqlConnection.Close()
                 Exit Sub
             End If
 
@@ -223,6 +224,8 @@ Partial Public Class frmFakturenFakturieren
                     ' No matching rows for the project stops here with a message.
                     MsgBox("Keine offenen Leistungen für " & cmbVonPro.Text.Trim & " vorhanden!", MsgBoxStyle.Critical, "SIEMI Hinweis")
                     Zaehler = 0
+                    RowsReader.Close()
+                    SqlConnection.Close()
                     Exit Sub
                 End If
                 RowsReader.Close()
@@ -308,9 +311,9 @@ Partial Public Class frmFakturenFakturieren
                 Exit Sub
             End Try
 
-            ' The group filter runs only when groups are listed. Its result replaces strProjekte,
-            ' so an empty result ends the run with the "no projects" message.
-            If lbProjektgruppen.Items.Count > 0 Then
+            ' The group filter runs only when groups are listed and projects were found. Its result
+            ' replaces strProjekte, so an empty result ends the run with the "no projects" message.
+            If lbProjektgruppen.Items.Count > 0 AndAlso strProjekte.Trim.Length > 0 Then
 
                 ' Programm muss abgleichen, ob die ProjektId in der Projektgruppe enthalten ist! - wenn nicht kicken!
 
@@ -334,7 +337,7 @@ Partial Public Class frmFakturenFakturieren
 
                 Do While RowsReader.Read()
                     ap(ip) = RowsReader.Item("ProjekteId")
-                    ag(ip) = RowsReader.Item("ProjekteGruppen")
+                    ag(ip) = Convert.ToString(RowsReader.Item("ProjekteGruppen"))
 
                     ip = ip + 1
                     ReDim Preserve ap(ip)
@@ -361,6 +364,7 @@ Partial Public Class frmFakturenFakturieren
             ' of them.
             If strProjekte.Trim.Length < 1 Then
                 MsgBox("Keine Projekte mit diesen Kriterien vorhanden!", MsgBoxStyle.Critical, "SIEMI Hinweis")
+                SqlConnection.Close()
                 Exit Sub
             End If
 
@@ -475,6 +479,8 @@ Partial Public Class frmFakturenFakturieren
 
                     MsgBox("Keine offenen Leistungen mit diesen Kriterien vorhanden!", MsgBoxStyle.Critical, "SIEMI Hinweis")
                     Zaehler = 0
+                    RowsReader.Close()
+                    SqlConnection.Close()
                     Exit Sub
                 End If
                 RowsReader.Close()

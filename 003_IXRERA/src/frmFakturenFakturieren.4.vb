@@ -178,14 +178,14 @@ Partial Public Class frmFakturenFakturieren
             intLastField = 5
         End If
     End Sub
-    Private Sub dtpFakDat_Enter(sender As Object, e As EventArgs) Handles dtpVonDat.Enter
-        dtpVonDat.SelectionStart = 0
-        dtpVonDat.SelectionLength = 2
+    Private Sub dtpFakDat_Enter(sender As Object, e As EventArgs) Handles dtpFakDat.Enter
+        dtpFakDat.SelectionStart = 0
+        dtpFakDat.SelectionLength = 2
     End Sub
-    Private Sub dtpFakDat_Leave(sender As Object, e As EventArgs) Handles dtpVonDat.Leave
-        If Not IsDate(dtpVonDat.Value) Then
-            dtpVonDat.Value = gBeginnGeschaeftsJahr
-            dtpVonDat.Focus()
+    Private Sub dtpFakDat_Leave(sender As Object, e As EventArgs) Handles dtpFakDat.Leave
+        If Not IsDate(dtpFakDat.Value) Then
+            dtpFakDat.Value = Date.Today
+            dtpFakDat.Focus()
             Beep()
         End If
         intLastField = sender.tabindex
@@ -227,7 +227,7 @@ Partial Public Class frmFakturenFakturieren
         End If
     End Sub
     Private Sub dtpFakDat_MouseClick(sender As Object, e As MouseEventArgs) Handles dtpFakDat.MouseClick
-        If intLastField <> 5 Then
+        If intLastField <> 7 Then
             If dtpFakDat.SelectionStart = 0 Or dtpFakDat.SelectionStart = 1 Or dtpFakDat.SelectionStart = 2 Then
                 dtpFakDat.SelectionStart = 0
                 dtpFakDat.SelectionLength = 2
@@ -238,7 +238,7 @@ Partial Public Class frmFakturenFakturieren
                 dtpFakDat.SelectionStart = 6
                 dtpFakDat.SelectionLength = 4
             End If
-            intLastField = 5
+            intLastField = 7
         End If
     End Sub
 

@@ -223,12 +223,17 @@ Partial Public Class frmFakturenFakturieren
                         ' ExecuteScalar returns the FunktionenId of the first matching row. Any
                         ' positive id means the name is used by another preset of this window, and
                         ' the save is abandoned.
-                        If cmd2.ExecuteScalar > 0 Then
-                            Me.Refresh()
-                            MsgBox("Bezeichnung für Fenstereinstellungen bereits vorhanden!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
+                        Try
+                            If cmd2.ExecuteScalar > 0 Then
+                                Me.Refresh()
+                                MsgBox("Bezeichnung für Fenstereinstellungen bereits vorhanden!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
+                                cn.Close()
+                                Exit Sub
+                            End If
+                        Catch
                             cn.Close()
-                            Exit Sub
-                        End If
+                            Throw
+                        End Try
 
                         strSQLSave = "UPDATE mFunktionen Set Bezeichnung = @Bezeichnung,"
                         strSQLSave = strSQLSave & " FirmaId = " & gFirma & ","
@@ -270,12 +275,17 @@ Partial Public Class frmFakturenFakturieren
                     cmd2.CommandText = strSQLSearch
                     cmd2.Parameters.Add("@Bezeichnung", SqlDbType.VarChar, 100).Value = strBezeichnung.Trim
 
-                    If cmd2.ExecuteScalar > 0 Then
-                        Me.Refresh()
-                        MsgBox("Bezeichnung für Fenstereinstellungen bereits vorhanden!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "SIEMI")
+                    Try
+                        If cmd2.ExecuteScalar > 0 Then
+                            Me.Refresh()
+                            MsgBox("Bezeichnung für Fenstereinstellungen bereits vorhanden!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "SIEMI")
+                            cn.Close()
+                            Exit Sub
+                        End If
+                    Catch
                         cn.Close()
-                        Exit Sub
-                    End If
+                        Throw
+                    End Try
 
                     strSQLSave = "Insert Into mFunktionen (FirmaId, Bezeichnung, Text, Fenster, UpdatedBy, UpdatedDate)"
                     strSQLSave = strSQLSave & " Values (@FirmaId, @Bezeichnung, @Text, @Fenster, @UpdatedBy, @UpdatedDate) "

@@ -286,6 +286,7 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
       Catch ex As Exception
         MsgBox("Daten Lesen: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
       End Try
+      myConnection.Close()
 
 
     End If
@@ -319,7 +320,11 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
 
     'Global
     'Leistung
-    intLeistungenId = LeistungenIdLesen(CInt(Mid(cmbLeistungscode.Text, 1, 6)))
+    If IsNumeric(Split(cmbLeistungscode.Text, " - ")(0)) Then
+      intLeistungenId = LeistungenIdLesen(CInt(Split(cmbLeistungscode.Text, " - ")(0)))
+    Else
+      intLeistungenId = 0
+    End If
     'Mitarbeiter
     intMitarbeiterId = MitarbeiterIdLesen(cmbMitarbeiter.Text)
 
@@ -339,14 +344,16 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
       Dim dteBis2 As Date
 
       chrInklExkl = Chr(0)
-      intLea = CInt(Mid(cmbLeistungscode.Text, 1, 6))
+      intLea = CInt(Split(cmbLeistungscode.Text, " - ")(0))
       strSql = "SELECT mLeistungen.LeistungenCode, dMWST.MWSTCode, dMWST.Satz, dMWST.VonDatumSatz, dMWST.BisDatumSatz, dMWST.Satz2, dMWST.VonDatumSatz2, dMWST.BisDatumSatz2, dMWST.InklExkl, dMWST.MWSTId, mLeistungen.Faktor "
       strSql &= " FROM mLeistungen INNER JOIN dMWST ON mLeistungen.MWSTId = dMWST.MWSTId"
       strSql &= " Where mLeistungen.LeistungenCode = @LeistungenCode"
 
+      Dim myMwstConnection As SqlClient.SqlConnection = Nothing
       Try
         If myDatabase = "MSSQL" Then
           Dim myConnection As New SqlClient.SqlConnection
+          myMwstConnection = myConnection
           Dim myCommand As New SqlClient.SqlCommand
           Dim myReader As SqlClient.SqlDataReader
           myConnection.ConnectionString = myConnectionString
@@ -422,7 +429,10 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
         End If
 
       Catch ex As Exception
-        MsgBox("Fehler beim Einlesen der MWST Angaben: ", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung")
+        MsgBox("Fehler beim Einlesen der MWST Angaben: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung")
+        If myMwstConnection IsNot Nothing Then myMwstConnection.Close()
+        DialogResult = Windows.Forms.DialogResult.None
+        Exit Sub
       End Try
 
       'Anzahl
@@ -481,7 +491,7 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
           Try
             myCommand.Connection = myConnection
             myCommand.CommandText = strSql
-            myCommand.Parameters.AddWithValue("@RapporteDatum", CStr(dtpRapDat.Value))
+            myCommand.Parameters.AddWithValue("@RapporteDatum", CDate(dtpRapDat.Value))
             myCommand.Parameters.AddWithValue("@ProjekteId", intProjekteId)
             myCommand.Parameters.AddWithValue("@RapporteNummer", CStr(uneRapNr.Value))
             myCommand.Parameters.AddWithValue("@LeistungenId", intLeistungenId)
@@ -707,7 +717,9 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
         End If 'MSSQL
       End If 'Update, INSERT
 
-      DialogResult = Windows.Forms.DialogResult.OK
+      If DialogResult <> Windows.Forms.DialogResult.None Then
+        DialogResult = Windows.Forms.DialogResult.OK
+      End If
     End If 'DatenUeberpruefung
 
   End Sub
@@ -798,6 +810,8 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
         If cmbLeistungscode.SelectedIndex < 2 Then
           cmbLeistungscode.SelectedIndex = 2
           intCode = "700200"
+        Else
+          intCode = CInt(Mid(cmbLeistungscode.Items(cmbLeistungscode.SelectedIndex).DisplayText, 1, 6))
         End If
       End If
       Dim myConnection As New SqlClient.SqlConnection
@@ -861,14 +875,18 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
             chrInklExkl = myReader.GetString(8)
           End If
         End While
+        myReader.Close()
         If (dteRap >= dteVon2) And (dteRap <= dteBis2) Then
           dblaMWSTSatz = dblaExkl
         Else
           dblaMWSTSatz = dblaInkl
         End If
       Catch ex As Exception
-        MsgBox("Fehler beim Einlesen der MWST Angaben: ", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung")
+        MsgBox("Fehler beim Einlesen der MWST Angaben: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung")
+        myConnection.Close()
+        Exit Sub
       End Try
+      myConnection.Close()
 
 
       ' For a foreign customer the difference is used as it is. Otherwise, for VAT codes 2 and 4
@@ -1014,14 +1032,18 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
             chrInklExkl = myReader.GetString(8)
           End If
         End While
+        myReader.Close()
         If (dteRap >= dteVon2) And (dteRap <= dteBis2) Then
           dblaMWSTSatz = dblaExkl
         Else
           dblaMWSTSatz = dblaInkl
         End If
       Catch ex As Exception
-        MsgBox("Fehler beim Einlesen der MWST Angaben: ", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung")
+        MsgBox("Fehler beim Einlesen der MWST Angaben: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung")
+        myConnection.Close()
+        Exit Sub
       End Try
+      myConnection.Close()
 
 
       ' In the inkl. variant, VAT codes 3 and 5 are the ones where VAT is divided out: a target of

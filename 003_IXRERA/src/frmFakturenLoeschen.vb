@@ -358,6 +358,10 @@ Public Class frmFakturenLoeschen
                 AnzFak = AnzFak + 1
             End If
         Next
+        If AnzFak = 0 Then
+            MsgBox("Keine Faktura im gewählten Bereich!", MsgBoxStyle.Critical, "SIEMI")
+            Exit Sub
+        End If
         ' This drops the trailing comma, e.g. "1007,1006,1005," becomes "1007,1006,1005". The
         ' result goes into every IN (...) list below.
         strAllFak = Microsoft.VisualBasic.Left(strAllFak, strAllFak.Length - 1)

@@ -73,6 +73,7 @@ Defaults:
             intSortExpression = 0
             strSortDirection = "1"
         End If
+        On Error GoTo 0
         ' With the defaults, the form opens at the screen origin at 800 x 600.
         Me.Left = intLeft
         Me.Top = intTop
@@ -130,6 +131,7 @@ Defaults:
             RegKey.SetValue("Spalte5w", intSpalten(5))
             RegKey.SetValue("SortExpression", intSortExpression)
             RegKey.SetValue("SortDirection", strSortDirection)
+            RegKey.Close()
         Catch ex As Exception
         End Try
 
@@ -175,7 +177,7 @@ Defaults:
         ' Only the MSSQL branch loads rows. Otherwise the grid stays empty.
         If myDatabase = "MSSQL" Then
 
-            Dim SqlConn_Dev As New SqlConnection
+            Using SqlConn_Dev As New SqlConnection
             SqlConn_Dev.ConnectionString = myConnectionString
             SqlConn_Dev.Open()
 
@@ -205,6 +207,7 @@ Defaults:
                 ToolStripStatusLabel2.Text = RecAnz & " Eintrag gefunden"
             End If
             SqlConn_Dev.Close()
+            End Using
 
             ' Must follow Fill, because band 0 has its columns only once the table has a schema.
             FormatDataGridFakturen()
@@ -231,7 +234,7 @@ Defaults:
           "INSERT INTO mRechnung (FakturenNummer, FakturenDatum) VALUES (@FakturenNummer, @FakturenDatum)", connection)
 
         adapter.UpdateCommand = New SqlCommand( _
-          "UPDATE mRechnung SET FakturenNummer = @FakturenNummer, FakturenDatum = @FakturenDatum WHERE ID = @oldFakturenId", connection)
+          "UPDATE mRechnung SET FakturenNummer = @FakturenNummer, FakturenDatum = @FakturenDatum WHERE FakturenId = @oldFakturenId", connection)
 
         adapter.DeleteCommand = New SqlCommand( _
         "DELETE FROM mRechnung WHERE FakturenId = @FakturenId", connection)
@@ -241,7 +244,7 @@ Defaults:
            "@FakturenNummer", SqlDbType.Int, 0, "FakturenNummer")
 
         adapter.InsertCommand.Parameters.Add( _
-           "@FakturenDatum", SqlDbType.Date, 0, "DakturenDatum")
+           "@FakturenDatum", SqlDbType.Date, 0, "FakturenDatum")
 
 
         adapter.UpdateCommand.Parameters.Add( _

@@ -92,8 +92,8 @@ Public Class frmFakturenZahlungenBearbeiten
         Dim dblFakturenMwst2 As Double
         Dim dblFakturenMwst3 As Double
 
-        ' If any editor value fails to convert, all five amounts become 0 and the save still goes
-        ' ahead.
+        ' If any editor value fails to convert, all five amounts become 0 and the save is
+        ' cancelled.
         Try
             dblFakturenBetrag = uneAnzahl.Value
             dblFakturenBetragFW = uneAnzahlFW.Value
@@ -107,6 +107,8 @@ Public Class frmFakturenZahlungenBearbeiten
             dblFakturenMwst2 = 0
             dblFakturenMwst3 = 0
             MsgBox("Fehler in den Zahlen: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung")
+            Cursor.Current = Cursors.Default
+            Exit Sub
         End Try
 
         'Check data input

@@ -17,6 +17,7 @@ Public Class frmFakturenZahlungenUe
     Private strBezeichnungLast As String
     Private DataGridZa As New DataGridView
     Private bolFormatDataGridZa As Boolean
+    Private bolSpaltenFormat As Boolean
     ''' <summary>
     ''' True until Load has finished. Event handlers return early while it is set.
     ''' </summary>
@@ -115,6 +116,7 @@ weiter:
     ''' </summary>
     Private Sub frmFakturenZahlungenBearbeiten_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         intSpalten(0) = 0 'ID
+        If DataGridZa.ColumnCount > 11 Then
         intSpalten(1) = DataGridZa.Columns(1).Width 'Datum
         intSpalten(2) = DataGridZa.Columns(2).Width 'Fakturen-Nr.
         intSpalten(3) = DataGridZa.Columns(3).Width 'Bezeichnung
@@ -126,6 +128,7 @@ weiter:
         intSpalten(9) = DataGridZa.Columns(9).Width 'MWST1
         intSpalten(10) = DataGridZa.Columns(10).Width 'MWST2
         intSpalten(11) = DataGridZa.Columns(11).Width 'MWST3
+        End If
         intSpalten(12) = 80
         intSpalten(13) = 80
         intSpalten(14) = 80
@@ -414,10 +417,10 @@ weiter:
                         If Not myReader.IsDBNull(1) Then
                             strArt = CChar(myReader.GetString(1))
                         End If
-                        If Not myReader.IsDBNull(1) Then
+                        If Not myReader.IsDBNull(2) Then
                             strBuchFibu = CChar(myReader.GetString(2))
                         End If
-                        If Not myReader.IsDBNull(1) Then
+                        If Not myReader.IsDBNull(3) Then
                             strZahlFibu = CChar(myReader.GetString(3))
                         End If
                     Loop
@@ -445,6 +448,7 @@ weiter:
                     mySqlconnection.Close()
                     Exit Sub
                 End If
+                mySqlconnection.Close()
             End If
             Dim frmZB As New frmFakturenZahlungenBearbeiten
             frmZB.uneFakNr.Value = CInt(cmbFakNr.Text)
@@ -684,6 +688,8 @@ weiter:
                 FormatDataGridZa()
             Catch exc As Exception
                 MsgBox("Fehler beim Einlesen der Rechnungsdetails: " & exc.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung")
+                If mySqlReader IsNot Nothing Then mySqlReader.Close()
+                mySqlConnection.Close()
                 Exit Sub
             Finally
             End Try
@@ -695,6 +701,7 @@ weiter:
                 ToolStripStatusLabel2.Text = intCount & " Eintrag gefunden"
             End If
             SqlConnection1.Close()
+            mySqlConnection.Close()
         ElseIf myDatabase = "Pervasive" Then
         End If
         DataGridZa.Width = Panel1.Width - 4
@@ -706,6 +713,7 @@ weiter:
     ''' built in PopulateDataGridZa. An empty grid is skipped.
     ''' </summary>
     Public Sub FormatDataGridZa()
+        bolSpaltenFormat = True
         With DataGridZa
             If DataGridZa.ColumnCount > 0 Then
                 .Columns(0).HeaderText = "Fakturen-ID"
@@ -756,13 +764,14 @@ weiter:
                 .Columns(11).DefaultCellStyle.Format = "0.00"
             End If
         End With
+        bolSpaltenFormat = False
     End Sub
     ''' <summary>
     ''' Keeps the visible column widths 1 to 11 in intSpalten, so the next reload and the Closing
     ''' handler reuse what the user dragged.
     ''' </summary>
     Private Sub DataGridZa_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        If bolStart Then Exit Sub
+        If bolStart Or bolSpaltenFormat Then Exit Sub
         For intI As Int16 = 1 To 11
             intSpalten(intI) = DataGridZa.Columns(intI).Width
         Next
@@ -816,10 +825,10 @@ weiter:
                         If Not myReader.IsDBNull(1) Then
                             strArt = CChar(myReader.GetString(1))
                         End If
-                        If Not myReader.IsDBNull(1) Then
+                        If Not myReader.IsDBNull(2) Then
                             strBuchfibu = CChar(myReader.GetString(2))
                         End If
-                        If Not myReader.IsDBNull(1) Then
+                        If Not myReader.IsDBNull(3) Then
                             strZahlFibu = CChar(myReader.GetString(3))
                         End If
                     Loop
@@ -977,7 +986,7 @@ weiter:
             Me.CancelButton = btnChangeKom
             Me.AcceptButton = btnChangeKom
         Else
-            DatenSpeichern()
+            If Not DatenSpeichern() Then Exit Sub
             txtKommRech.Enabled = False
             btnNeu.Enabled = True
             btnChange.Enabled = True
@@ -1023,6 +1032,8 @@ weiter:
             Catch exc As Exception
                 MsgBox("Fehler beim Speichern des Kommentars: " & exc.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung")
                 DatenSpeichern = False
+                mysqlconn.Close()
+                Cursor.Current = Cursors.Default
                 Exit Function
             Finally
             End Try

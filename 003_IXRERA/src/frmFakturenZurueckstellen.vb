@@ -228,7 +228,7 @@ Public Class frmFakturenZurueckstellen
 
             ' For Pervasive nothing is read or changed after the confirmation.
             If myDatabase = "MSSQL" Then
-                Dim myConn As New SqlClient.SqlConnection
+                Using myConn As New SqlClient.SqlConnection
                 Dim myCmd As New SqlClient.SqlCommand
                 Dim mySQLst As String
 
@@ -284,6 +284,7 @@ Public Class frmFakturenZurueckstellen
                     myReader.Close()
                 Catch ex As Exception
                     MsgBox("Fehler beim Lesen der Fakturen-Art: " & ex.Message)
+                    Exit Sub
                 End Try
 
                 If i > 0 Then
@@ -588,6 +589,7 @@ Public Class frmFakturenZurueckstellen
                 ' Reloading the list drops the reversed number, since its mRechnung rows no longer
                 ' exist.
                 PopulateFakNr()
+                End Using
             ElseIf myDatabase = "Pervasive" Then
 
             End If

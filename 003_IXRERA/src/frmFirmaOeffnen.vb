@@ -36,6 +36,7 @@ Public Class frmFirmaOeffnen
 
         ' Runs on every close, so the backup path chosen in the panel is kept for the next start.
         rUser.SetValue("SicherungsDatei", txtSicherungsdatei.Text)
+        rUser.Close()
 
     End Sub
 
@@ -54,6 +55,7 @@ Public Class frmFirmaOeffnen
 
         rUser.SetValue("Name", txtServer.Text.Trim())
         rUser.SetValue("Datenbank", txtDBName.Text.Trim())
+        rUser.Close()
 
         myServer = txtServer.Text.Trim()
         myDB = txtDBName.Text.Trim()
@@ -275,8 +277,8 @@ Public Class frmFirmaOeffnen
                 sqlCmd.Connection = sqlConnection
                 sqlCmd.CommandText = strSQL
 
-                sqlSRead = sqlCmd.ExecuteReader()
                 Try
+                    sqlSRead = sqlCmd.ExecuteReader()
                     Do While sqlSRead.Read
                         ' Status must be a string column. Only rows with Status "0" count, and the
                         ' last such row supplies the name.

@@ -17,6 +17,7 @@ Public Class frmFirmaSichern
             ' SetValue stores a Boolean as the string "True" or "False", and this assignment
             ' converts it back.
             boolCheckSicherung = regKey.GetValue("CheckSicherung")
+            regKey.Close()
             regKey = Nothing
             GoTo L1
         End If
@@ -41,6 +42,7 @@ L1:
         regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\IXRERA\DateiFirmaSichern", True)
         regKey.SetValue("PfadBackup", txtOrdner.Text)
         regKey.SetValue("CheckSicherung", cbCheckSicherung.Checked)
+        regKey.Close()
     End Sub
 
     Private Sub btnBackup_Click(sender As System.Object, e As System.EventArgs) Handles btnBackup.Click

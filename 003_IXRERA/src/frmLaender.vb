@@ -105,8 +105,8 @@ L1:
     End Sub
 
     ''' <summary>
-    ''' Closing is vetoed when the user cancels the save prompt. The widths are then read from grid
-    ''' columns 1 to 3, which must exist by now.
+    ''' Closing is vetoed when the user cancels the save prompt or the save fails. The widths are
+    ''' then read from grid columns 1 to 3, which must exist by now.
     ''' </summary>
     Private Sub frmLaender_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         If FunkStop() = True Then
@@ -342,8 +342,8 @@ L1:
 #End Region
 
     ''' <summary>
-    ''' Returns True only when the user picks Cancel; callers then keep the form open or stay on the
-    ''' detail tab. A save that fails still returns False but switches to the detail tab.
+    ''' Returns True when the user picks Cancel or the save fails; callers then keep the form open
+    ''' or stay on the detail tab.
     ''' </summary>
     Private Function FunkStop() As Boolean
         FunkStop = False
@@ -357,6 +357,7 @@ L1:
                         strMode = ""
                         Seite1Sperren()
                     Else
+                        FunkStop = True
                         TabControl1.SelectedTab = Me.TabPage2
                     End If
                 Case MsgBoxResult.No
@@ -421,12 +422,15 @@ L1:
                         SqlCommand1.CommandText = strSqlString
                         SqlCommand1.Parameters.AddWithValue("@Code", fncText(Me.txtCode.Text.Trim))
                         SqlCommand1.Parameters.AddWithValue("@Name", Me.txtName.Text)
-                        SqlCommand1.Parameters.AddWithValue("@UpdatedDate", strAktuellZeit)
+                        SqlCommand1.Parameters.Add("@UpdatedDate", SqlDbType.DateTime).Value = CDate(strAktuellZeit)
                         SqlCommand1.ExecuteNonQuery()
                         SqlCommand1.Dispose()
                     Catch ex As Exception
                         MsgBox("Fehler beim Speichern in dLand: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung")
                         bolOK = False
+                        SqlConnection1.Close()
+                        SqlConnection1.Dispose()
+                        Cursor.Current = Cursors.Default
                         Exit Function
                     End Try
                     SqlConnection1.Close()
@@ -436,7 +440,7 @@ L1:
                     Seite1Sperren()
                     strMode = ""
                 End If
-            ElseIf strMode = "Neu" Then
+            ElseIf strMode = "Neu" Or strMode = "Edit" Then
                 strSqlString2 = "SELECT dLand.LandId from dLand where Code = @Code"
                 strSqlString2 &= " AND SpracheId = " & intSpracheId
                 ' In "Neu" mode intLandId is 0, so any existing row with the same code and
@@ -491,9 +495,11 @@ L1:
 
                     ' The new id is looked up by code and language, which the duplicate check
                     ' above keeps unique for saves made through this form.
-                    intLandId = LandIdLesen(Me.txtCode.Text, intSpracheId)
+                    If bolOK Then
+                        intLandId = LandIdLesen(Me.txtCode.Text, intSpracheId)
 
-                    Seite1Sperren()
+                        Seite1Sperren()
+                    End If
                 End If
             End If
             Me.Text = "Länder bearbeiten - " & Me.txtCode.Text & " " _
@@ -1124,6 +1130,9 @@ L1:
                             SqlCommand2.Dispose()
                         Catch ex As Exception
                             MsgBox("Fehler beim Löschen des Landes: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung")
+                            SqlConnection1.Close()
+                            SqlConnection1.Dispose()
+                            Cursor.Current = Cursors.Default
                             Exit Sub
                         End Try
                         If intIdNachher > 0 Then

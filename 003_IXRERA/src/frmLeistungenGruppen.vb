@@ -79,6 +79,8 @@ Public Class frmLeistungenGruppen
 
             Catch ex As Exception
                 MsgBox("Fehler beim Lesen der Leistungsgruppe: " & ex.Message, MsgBoxStyle.Critical)
+                sqlDataReader.Close()
+                sqlConnection1.Close()
                 Exit Sub
             End Try
         End If
@@ -98,7 +100,7 @@ Public Class frmLeistungenGruppen
                 lbLeistungenGruppen.Items.Clear()
                 While sqlDataReader.Read()
                     ' Each entry is "code<Tab>name". DatenSpeichern parses the code back out of
-                    ' the first six characters.
+                    ' the text before the tab.
                     strText = CType(sqlDataReader.GetValue(1), String)
                     strText = strText & vbTab
                     strText = strText & sqlDataReader.GetString(2)
@@ -187,6 +189,7 @@ Public Class frmLeistungenGruppen
                 ' dirty so the new list can be saved.
                 txtBezeichnung_TextChanged(sender, e)
             End If
+            frm.Dispose()
         Else
             MsgBox("Bitte zuerst die Leistungsgruppe speichern!", MsgBoxStyle.Exclamation, "SIEMI")
             txtBezeichnung_TextChanged(sender, e)
@@ -283,6 +286,7 @@ Public Class frmLeistungenGruppen
                         End Try
 
                         sqlConnection1.Close()
+                        strSuche = txtBezeichnung.Text
                         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                     End If
                 Else
@@ -323,6 +327,7 @@ Public Class frmLeistungenGruppen
                         sqlCommand1.ExecuteNonQuery()
                     Catch ex As Exception
                         MsgBox("Fehler beim Einfügen der neuen Leistungsgrupppe: " & ex.Message, MsgBoxStyle.Critical)
+                        sqlConnection1.Close()
                         Exit Function
                     End Try
                     sqlConnection1.Close()
@@ -332,6 +337,7 @@ Public Class frmLeistungenGruppen
 
                     ' Later saves without a rename then skip the UPDATE.
                     strAltSuche = txtBezeichnung.Text
+                    strSuche = txtBezeichnung.Text
                 End If
 
                 '
@@ -362,10 +368,9 @@ Public Class frmLeistungenGruppen
                             ' Leistungen in lbLeistungenGruppen ermitteln
                             '
                             Try
-                                ' For "123456<Tab>Name" this gives 123456. A shorter code pulls
-                                ' the tab and name into the six characters, the conversion fails
-                                ' and myId becomes 0.
-                                myId = CType(Strings.Left(CStr(lbLeistungenGruppen.Items(i)), 6), Integer)
+                                ' The code is the text before the tab, so "123456<Tab>Name" gives
+                                ' 123456. If the conversion fails, myId becomes 0.
+                                myId = CType(CStr(lbLeistungenGruppen.Items(i)).Split(ControlChars.Tab)(0), Integer)
                             Catch ex As Exception
                                 myId = 0
                             End Try

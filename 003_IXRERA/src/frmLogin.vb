@@ -131,6 +131,8 @@ RegNotUser:
         End If
         '*************************************
 RegNotUpdate:
+        On Error GoTo -1
+        On Error Resume Next
         'Autoupdate: werden nur indienenden und keine Installationen geprüft
         Dim strSchlussbuchstabe As String = Mid(gVersionAkutell, gVersionAkutell.Length, 1)
         If sngAutoUpdateAus = 0 And strSchlussbuchstabe <> "i" And dateUpdateCheck < Now.AddDays(-30) Then
@@ -162,6 +164,7 @@ RegNotUpdate:
             cbAutoUpdateAus.Visible = False
             cbAutoUpdateAus.Checked = True
         End If
+        On Error GoTo 0
 
         txtBenutzerName.Text = strUser
         txtPasswort.Text = ""
@@ -457,7 +460,10 @@ RegNotUpdate:
                     While mySQLreader.Read
                         blnFound = True
                         If mySQLreader.Item(3) = "1" Then
-                            Throw New ApplicationException("Ihr Zugriff wurde deaktiviert! Bitte Administrator kontaktieren.")
+                            MsgBox("Ihr Zugriff wurde deaktiviert! Bitte Administrator kontaktieren.", vbInformation)
+                            mySQLreader.Close()
+                            mySQLconnection.Close()
+                            Exit Sub
                         End If
                         gUserId = CInt(mySQLreader.Item(0))
                         If mySQLreader.IsDBNull(1) = False Then
@@ -618,6 +624,7 @@ RegNotUpdate:
             RegKey.SetValue("Station", "")
         End If
 
+        RegKey.Close()
         RegKey = Nothing
         If gWoher <> "Hauptmenu" Then
             ' Mono's Application.Exit raises Closing again for this form: leave this handler first so it runs once.

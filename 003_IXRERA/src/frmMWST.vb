@@ -156,6 +156,11 @@ Public Class frmMWST
 
                     MsgBox(exc.Message)
 
+                Finally
+
+                    msdrSearch.Close()
+                    msconSearch.Close()
+
                 End Try
 
         End Select
@@ -194,7 +199,7 @@ Public Class frmMWST
 
         Dim strSQL As String
         ' The time is taken once, before validation, and turned into a string in the current
-        ' culture. That string is what UpdatedDate receives.
+        ' culture. That string, read back as a date, is what UpdatedDate receives.
         Dim strTimeNow As String = Date.Now
 
         ' If a check fails, nothing is written and the form stays open with focus on the field in
@@ -239,13 +244,13 @@ Public Class frmMWST
                             mscomUpdate.Parameters.AddWithValue("@Satz2", uneSatz2.Value)
                             mscomUpdate.Parameters.AddWithValue("@VonDatumSatz", dtpVonDat.Value)
                             mscomUpdate.Parameters.AddWithValue("@BisDatumSatz", dtpBisDat.Value)
-                            mscomUpdate.Parameters.AddWithValue("@VonDatumSatz2", dtpVonDat2.Text)
-                            mscomUpdate.Parameters.AddWithValue("@BisDatumSatz2", dtpBisDat2.Text)
+                            mscomUpdate.Parameters.AddWithValue("@VonDatumSatz2", dtpVonDat2.Value)
+                            mscomUpdate.Parameters.AddWithValue("@BisDatumSatz2", dtpBisDat2.Value)
                             mscomUpdate.Parameters.AddWithValue("@InklExkl", txtInklExkl.Text)
                             mscomUpdate.Parameters.AddWithValue("@ExportCode", txtExportCode.Text)
                             mscomUpdate.Parameters.AddWithValue("@ExportCode2", txtExportCode2.Text)
                             mscomUpdate.Parameters.AddWithValue("@UpdatedBy", gUserId)
-                            mscomUpdate.Parameters.AddWithValue("@UpdatedDate", strTimeNow)
+                            mscomUpdate.Parameters.AddWithValue("@UpdatedDate", CDate(strTimeNow))
                             mscomUpdate.Parameters.AddWithValue("@MWSTId", intMWSTId)
                             mscomUpdate.ExecuteNonQuery()
 

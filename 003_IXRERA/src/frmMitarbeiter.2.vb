@@ -51,11 +51,16 @@ Partial Public Class frmMitarbeiter
             Else
                 cbMitGespSollzeit.Checked = False
             End If
+            myKey.Close()
             myKey = Nothing
             ' Skips the defaults below when all values were read without error.
             GoTo RegNo
         End If
 NoSetting:
+        If myKey IsNot Nothing Then
+            myKey.Close()
+            myKey = Nothing
+        End If
         intLeft = 0
         intTop = 0
         ' Defaults for a first start or an unreadable key: 950 x 600 at the top left corner,
@@ -211,6 +216,7 @@ RegNo:
         Else
             myKey.SetValue("mitGesperrteSollZeiten", 0)
         End If
+        myKey.Close()
         myKey = Nothing
 
     End Sub

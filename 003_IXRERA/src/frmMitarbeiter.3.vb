@@ -377,6 +377,7 @@ Partial Public Class frmMitarbeiter
                     ' check.
                     If TestObMitarbeiterVorhanden(txtKurzzeichen.Text.Trim, intMitarbeiterId) = False Then
                         DialogResult = Windows.Forms.DialogResult.None
+                        myConnM.Dispose()
                         Exit Function
                     End If
 
@@ -396,33 +397,36 @@ Partial Public Class frmMitarbeiter
                     Else
                         strSQL = strSQL & " AbteilungId = NULL,"
                     End If
-                    strSQL = strSQL & " StundenAnsatz1 = " & uneStundenAnsatz1.Value & ","
-                    strSQL = strSQL & " StundenAnsatz2 = " & uneStundenAnsatz2.Value & ","
-                    strSQL = strSQL & " StundenAnsatz3 = " & uneStundenAnsatz3.Value & ","
-                    strSQL = strSQL & " StundenAnsatz4 = " & uneStundenAnsatz4.Value & ","
-                    strSQL = strSQL & " StundenAnsatz5 = " & uneStundenAnsatz5.Value & ","
-                    strSQL = strSQL & " StundenAnsatz6 = " & uneStundenAnsatz6.Value & ","
-                    strSQL = strSQL & " StundenAnsatz7 = " & uneStundenAnsatz7.Value & ","
-                    strSQL = strSQL & " StundenAnsatz8 = " & uneStundenAnsatz8.Value & ","
+                    strSQL = strSQL & " StundenAnsatz1 = @StundenAnsatz1,"
+                    strSQL = strSQL & " StundenAnsatz2 = @StundenAnsatz2,"
+                    strSQL = strSQL & " StundenAnsatz3 = @StundenAnsatz3,"
+                    strSQL = strSQL & " StundenAnsatz4 = @StundenAnsatz4,"
+                    strSQL = strSQL & " StundenAnsatz5 = @StundenAnsatz5,"
+                    strSQL = strSQL & " StundenAnsatz6 = @StundenAnsatz6,"
+                    strSQL = strSQL & " StundenAnsatz7 = @StundenAnsatz7,"
+                    strSQL = strSQL & " StundenAnsatz8 = @StundenAnsatz8,"
                     If dtpEinDat <> dtpLeer Then
-                        strSQL = strSQL & " Eintritt = '" & dtpEinDat & "',"
+                        strSQL = strSQL & " Eintritt = @Eintritt,"
+                        CmdM.Parameters.Add("@Eintritt", SqlDbType.DateTime).Value = dtpEinDat
                     Else
                         strSQL = strSQL & " Eintritt = NULL,"
                     End If
                     If dtpAusDat <> dtpLeer Then
-                        strSQL = strSQL & " Austritt = '" & dtpAusDat & "',"
+                        strSQL = strSQL & " Austritt = @Austritt,"
+                        CmdM.Parameters.Add("@Austritt", SqlDbType.DateTime).Value = dtpAusDat
                     Else
                         strSQL = strSQL & " Austritt = NULL,"
                     End If
                     If dtpDatumVisum1 <> dtpLeer Then
-                        strSQL = strSQL & " DatumVisum1 = '" & dtpDatumVisum1 & "',"
+                        strSQL = strSQL & " DatumVisum1 = @DatumVisum1,"
+                        CmdM.Parameters.Add("@DatumVisum1", SqlDbType.DateTime).Value = dtpDatumVisum1
                     Else
                         strSQL = strSQL & " DatumVisum1 = NULL,"
                     End If
                     ' UpdatedBy is the current user. UpdatedDate is the single timestamp taken at
                     ' the start of the save.
                     strSQL = strSQL & " UpdatedBy = " & gUserId & ","
-                    strSQL = strSQL & " UpdatedDate = '" & strDateValue & "',"
+                    strSQL = strSQL & " UpdatedDate = @UpdatedDate,"
                     If cbMitarbeiterGesperrt.Checked = True Then
                         strSQL = strSQL & " Status = 1"
                     Else
@@ -438,6 +442,15 @@ Partial Public Class frmMitarbeiter
                         CmdM.Parameters.Add("@Bemerkungen2", SqlDbType.VarChar).Value = txtBemerkung2.Text.Trim
                         CmdM.Parameters.Add("@Bemerkungen3", SqlDbType.VarChar).Value = txtBemerkung3.Text.Trim
                         CmdM.Parameters.Add("@Bemerkungen4", SqlDbType.VarChar).Value = txtBemerkung4.Text.Trim
+                        CmdM.Parameters.Add("@StundenAnsatz1", SqlDbType.Float).Value = uneStundenAnsatz1.Value
+                        CmdM.Parameters.Add("@StundenAnsatz2", SqlDbType.Float).Value = uneStundenAnsatz2.Value
+                        CmdM.Parameters.Add("@StundenAnsatz3", SqlDbType.Float).Value = uneStundenAnsatz3.Value
+                        CmdM.Parameters.Add("@StundenAnsatz4", SqlDbType.Float).Value = uneStundenAnsatz4.Value
+                        CmdM.Parameters.Add("@StundenAnsatz5", SqlDbType.Float).Value = uneStundenAnsatz5.Value
+                        CmdM.Parameters.Add("@StundenAnsatz6", SqlDbType.Float).Value = uneStundenAnsatz6.Value
+                        CmdM.Parameters.Add("@StundenAnsatz7", SqlDbType.Float).Value = uneStundenAnsatz7.Value
+                        CmdM.Parameters.Add("@StundenAnsatz8", SqlDbType.Float).Value = uneStundenAnsatz8.Value
+                        CmdM.Parameters.Add("@UpdatedDate", SqlDbType.DateTime).Value = strDateValue
                         CmdM.ExecuteNonQuery()
 
                     Catch ex As Exception
@@ -466,6 +479,7 @@ Partial Public Class frmMitarbeiter
 
                     If TestObMitarbeiterVorhanden(txtKurzzeichen.Text.Trim, intMitarbeiterId) = False Then
                         DialogResult = Windows.Forms.DialogResult.None
+                        myConnM.Dispose()
                         Exit Function
                     End If
 

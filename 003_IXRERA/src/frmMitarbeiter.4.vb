@@ -64,6 +64,7 @@ Partial Public Class frmMitarbeiter
                         ' If the delete fails, validation returns False, so the lock is not saved.
                         bolReturn = False
                         MsgBox("Fehler beim Löschen des Benutzers: " & exc.Message, MsgBoxStyle.Exclamation)
+                        myConn.Close()
                         Exit Function
                     End Try
 

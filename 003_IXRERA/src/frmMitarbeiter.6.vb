@@ -24,7 +24,7 @@ Partial Public Class frmMitarbeiter
             Dim intRow As Integer = DataGridMitarbeiter.CurrentCellAddress.Y
             If intRow >= 0 Then
                 strCode = DataGridMitarbeiter(2, intRow).Value
-            Else
+            ElseIf DataGridMitarbeiter.Rows.Count > 0 Then
                 strCode = DataGridMitarbeiter(2, 0).Value
             End If
         Else
@@ -60,37 +60,6 @@ Partial Public Class frmMitarbeiter
                     End If
                     CMsql.Dispose()
 
-                    'Prüfen ob Mitarbeiter auch als Benutzer verwendet wird, wenn ja, Lösch- und Sperrung
-                    strUser = LesenBenutzerMitarbeiter(intMitarbeiterId)    'Check ob Mitarbeiter als benutzer verwendet wird! 
-                    ' An empty or blank name means no user account is linked to this employee.
-                    If strUser.Trim.Length > 0 Then
-                        Refresh()
-                        ' The name must match "Admin" exactly. The administrator account
-                        ' blocks the delete and is never removed here.
-                        If strUser = "Admin" Then
-                            MsgBox("Mitarbeiter wird als Benutzer 'Administrator' verwendet und kann nicht gelöscht werden!", MsgBoxStyle.Exclamation)
-                            Exit Sub
-                        End If
-
-                        ' Declining leaves both the user and the employee in place.
-                        If MsgBox("Mitarbeiter wird für Benutzer '" & strUser & "' noch verwendet! Soll auch der Benutzer '" & strUser & "' gelöscht werden?", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
-                            Exit Sub
-                        End If
-                        Dim CMsql_Bemu As New System.Data.SqlClient.SqlCommand
-
-                        strSql = "DELETE FROM mBenutzer Where BenutzerName = @BenutzerName "
-                        Try
-                            CMsql_Bemu.Connection = myConnection
-                            CMsql_Bemu.CommandText = strSql
-                            CMsql_Bemu.Parameters.AddWithValue("@BenutzerName", strUser)
-                            CMsql_Bemu.ExecuteNonQuery()
-                            CMsql_Bemu.Dispose()
-                        Catch ex As Exception
-                            MsgBox("Fehler beim Löschen des Benutzers: " & ex.Message, MsgBoxStyle.Exclamation)
-                            Exit Sub
-                        End Try
-                    End If
-
                     'Prüfen ob Mitarbeiter verantwortlich von einem Projekt ist, wenn ja, kann nicht gelöscht werden
                     strSqlCheck = "SELECT ProjekteId,Zustaendig from mProjekte where Zustaendig  = " & intMitarbeiterId & " AND FirmaId = " & gFirma
                     CMsql.Connection = myConnection
@@ -116,6 +85,43 @@ Partial Public Class frmMitarbeiter
                         Exit Sub
                     End If
                     CMsql.Dispose()
+
+                    'Prüfen ob Mitarbeiter auch als Benutzer verwendet wird, wenn ja, Lösch- und Sperrung
+                    strUser = LesenBenutzerMitarbeiter(intMitarbeiterId)    'Check ob Mitarbeiter als benutzer verwendet wird! 
+                    ' An empty or blank name means no user account is linked to this employee.
+                    If strUser.Trim.Length > 0 Then
+                        Refresh()
+                        ' The name must match "Admin" exactly. The administrator account
+                        ' blocks the delete and is never removed here.
+                        If strUser = "Admin" Then
+                            MsgBox("Mitarbeiter wird als Benutzer 'Administrator' verwendet und kann nicht gelöscht werden!", MsgBoxStyle.Exclamation)
+                            myConnection.Close()
+                            myConnection.Dispose()
+                            Exit Sub
+                        End If
+
+                        ' Declining leaves both the user and the employee in place.
+                        If MsgBox("Mitarbeiter wird für Benutzer '" & strUser & "' noch verwendet! Soll auch der Benutzer '" & strUser & "' gelöscht werden?", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
+                            myConnection.Close()
+                            myConnection.Dispose()
+                            Exit Sub
+                        End If
+                        Dim CMsql_Bemu As New System.Data.SqlClient.SqlCommand
+
+                        strSql = "DELETE FROM mBenutzer Where BenutzerName = @BenutzerName "
+                        Try
+                            CMsql_Bemu.Connection = myConnection
+                            CMsql_Bemu.CommandText = strSql
+                            CMsql_Bemu.Parameters.AddWithValue("@BenutzerName", strUser)
+                            CMsql_Bemu.ExecuteNonQuery()
+                            CMsql_Bemu.Dispose()
+                        Catch ex As Exception
+                            MsgBox("Fehler beim Löschen des Benutzers: " & ex.Message, MsgBoxStyle.Exclamation)
+                            myConnection.Close()
+                            myConnection.Dispose()
+                            Exit Sub
+                        End Try
+                    End If
 
                     'Prüfen ob für den Mitarbeiter Solldaten bestehen, wenn ja, auch löschen
                     strSqlCheck = "SELECT MitarbeiterId from mMitarbeiterSollIst where MitarbeiterId  = " & intMitarbeiterId
@@ -148,6 +154,8 @@ Partial Public Class frmMitarbeiter
                         ' Logged times are removed only after a second, explicit confirmation.
                         ' Declining ends the whole delete.
                         If MsgBox("Sollen die Rapportzeiten des Mitarbeiters '" & strCode & "' definitiv gelöscht werden?", MsgBoxStyle.YesNo) <> MsgBoxResult.Yes Then
+                            myConnection.Close()
+                            myConnection.Dispose()
                             Exit Sub
                         End If
                         Dim CMsql_Delete2 As New System.Data.SqlClient.SqlCommand
@@ -161,6 +169,8 @@ Partial Public Class frmMitarbeiter
                             CMsql_Delete2.Dispose()
                         Catch ex As Exception
                             MsgBox("Fehler beim Löschen der Rapportzeiten des Mitarbeiters: " & ex.Message, MsgBoxStyle.Exclamation)
+                            myConnection.Close()
+                            myConnection.Dispose()
                             Exit Sub
                         End Try
                         CMsql.Dispose()

@@ -259,8 +259,12 @@ Partial Public Class frmMitarbeiter
 
         ' This string is converted to a Date with the current culture, so that culture must read
         ' day.month.year.
-        dtmStart = "01.01." & strGJ
-        dtmEnde = "31.12." & strGJ
+        Try
+            dtmStart = "01.01." & strGJ
+            dtmEnde = "31.12." & strGJ
+        Catch ex As InvalidCastException
+            Return 0
+        End Try
 
         Dim cn As New SqlConnection
         Dim cmd As New SqlCommand
@@ -348,8 +352,12 @@ Partial Public Class frmMitarbeiter
         Dim dblMonthSOZE(11) As Double
 
 
-        dtmStart = "01.01." & strGJ
-        dtmEnde = "31.12." & strGJ
+        Try
+            dtmStart = "01.01." & strGJ
+            dtmEnde = "31.12." & strGJ
+        Catch ex As InvalidCastException
+            Return 0
+        End Try
         cn.ConnectionString = myConnectionString
         cn.Open()
 
@@ -423,6 +431,7 @@ Partial Public Class frmMitarbeiter
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Stammdaten des Mitarbeiters: " & ex.Message, MsgBoxStyle.Critical, "NORRATIA")
         End Try
+        cn.Close()
 
         ' The balance is booked hours plus the prior-year carry (Vorjahr) minus the target owed.
         ' For example, 1500 booked plus 20 carried minus 1496 owed gives 24.

@@ -222,6 +222,7 @@ Public Class frmMitarbeiterSollIst
             Catch myerror As Exception
                 MsgBox(myerror.Message, MsgBoxStyle.Critical)
             End Try
+            con.Close()
         End If
 
     End Sub
@@ -309,8 +310,8 @@ Public Class frmMitarbeiterSollIst
         Dim todayDate As String
         Dim intSollZeitId As Integer
 
-        ' The timestamp is kept as text, formatted by the current culture; the update embeds it as
-        ' a literal and the insert hands it to a DateTime parameter.
+        ' The timestamp is kept as text, formatted by the current culture; the update and the
+        ' insert hand it to a DateTime parameter.
         todayDate = Date.Now
         ' Recompute the yearly average from the twelve months before saving, so whatever was typed
         ' directly into uneAnstellung is replaced by the monthly average.
@@ -365,24 +366,24 @@ Public Class frmMitarbeiterSollIst
                             strSQL = strSQL & " SollZeitId = NULL, "
                         End If
 
-                        strSQL = strSQL & " Anstellung = " & uneAnstellung.Value & ","
-                        strSQL = strSQL & " Anstellung1 = " & uneAnstellung1.Value & ","
-                        strSQL = strSQL & " Anstellung2 = " & uneAnstellung2.Value & ","
-                        strSQL = strSQL & " Anstellung3 = " & uneAnstellung3.Value & ","
-                        strSQL = strSQL & " Anstellung4 = " & uneAnstellung4.Value & ","
-                        strSQL = strSQL & " Anstellung5 = " & uneAnstellung5.Value & ","
-                        strSQL = strSQL & " Anstellung6 = " & uneAnstellung6.Value & ","
-                        strSQL = strSQL & " Anstellung7 = " & uneAnstellung7.Value & ","
-                        strSQL = strSQL & " Anstellung8 = " & uneAnstellung8.Value & ","
-                        strSQL = strSQL & " Anstellung9 = " & uneAnstellung9.Value & ","
-                        strSQL = strSQL & " Anstellung10 = " & uneAnstellung10.Value & ","
-                        strSQL = strSQL & " Anstellung11 = " & uneAnstellung11.Value & ","
-                        strSQL = strSQL & " Anstellung12 = " & uneAnstellung12.Value & ","
-                        strSQL = strSQL & " Ferien = " & uneFerien.Value & ","
-                        strSQL = strSQL & " FerienVJ = " & uneFerienVJ.Value & ","
-                        strSQL = strSQL & " Vorjahr = " & uneGleitzeitVJ.Value & ","
+                        strSQL = strSQL & " Anstellung = @Anstellung,"
+                        strSQL = strSQL & " Anstellung1 = @Anstellung1,"
+                        strSQL = strSQL & " Anstellung2 = @Anstellung2,"
+                        strSQL = strSQL & " Anstellung3 = @Anstellung3,"
+                        strSQL = strSQL & " Anstellung4 = @Anstellung4,"
+                        strSQL = strSQL & " Anstellung5 = @Anstellung5,"
+                        strSQL = strSQL & " Anstellung6 = @Anstellung6,"
+                        strSQL = strSQL & " Anstellung7 = @Anstellung7,"
+                        strSQL = strSQL & " Anstellung8 = @Anstellung8,"
+                        strSQL = strSQL & " Anstellung9 = @Anstellung9,"
+                        strSQL = strSQL & " Anstellung10 = @Anstellung10,"
+                        strSQL = strSQL & " Anstellung11 = @Anstellung11,"
+                        strSQL = strSQL & " Anstellung12 = @Anstellung12,"
+                        strSQL = strSQL & " Ferien = @Ferien,"
+                        strSQL = strSQL & " FerienVJ = @FerienVJ,"
+                        strSQL = strSQL & " Vorjahr = @Vorjahr,"
                         strSQL = strSQL & " UpdatedBy = " & gUserId & ","
-                        strSQL = strSQL & " UpdatedDate = " & "'" & todayDate & "',"
+                        strSQL = strSQL & " UpdatedDate = @UpdatedDate,"
                         strSQL = strSQL & " Status = 0"
                         strSQL = strSQL & " Where MitarbeiterSollIstId = " & intSollIstId
                         Try
@@ -391,6 +392,23 @@ Public Class frmMitarbeiterSollIst
                             cmd.Connection = con
                             cmd.CommandText = strSQL
                             cmd.Parameters.AddWithValue("@GJahr", txtGJahr.Text.ToUpper.Trim)
+                            cmd.Parameters.Add("@Anstellung", SqlDbType.Float).Value = uneAnstellung.Value
+                            cmd.Parameters.Add("@Anstellung1", SqlDbType.Float).Value = uneAnstellung1.Value
+                            cmd.Parameters.Add("@Anstellung2", SqlDbType.Float).Value = uneAnstellung2.Value
+                            cmd.Parameters.Add("@Anstellung3", SqlDbType.Float).Value = uneAnstellung3.Value
+                            cmd.Parameters.Add("@Anstellung4", SqlDbType.Float).Value = uneAnstellung4.Value
+                            cmd.Parameters.Add("@Anstellung5", SqlDbType.Float).Value = uneAnstellung5.Value
+                            cmd.Parameters.Add("@Anstellung6", SqlDbType.Float).Value = uneAnstellung6.Value
+                            cmd.Parameters.Add("@Anstellung7", SqlDbType.Float).Value = uneAnstellung7.Value
+                            cmd.Parameters.Add("@Anstellung8", SqlDbType.Float).Value = uneAnstellung8.Value
+                            cmd.Parameters.Add("@Anstellung9", SqlDbType.Float).Value = uneAnstellung9.Value
+                            cmd.Parameters.Add("@Anstellung10", SqlDbType.Float).Value = uneAnstellung10.Value
+                            cmd.Parameters.Add("@Anstellung11", SqlDbType.Float).Value = uneAnstellung11.Value
+                            cmd.Parameters.Add("@Anstellung12", SqlDbType.Float).Value = uneAnstellung12.Value
+                            cmd.Parameters.Add("@Ferien", SqlDbType.Float).Value = uneFerien.Value
+                            cmd.Parameters.Add("@FerienVJ", SqlDbType.Float).Value = uneFerienVJ.Value
+                            cmd.Parameters.Add("@Vorjahr", SqlDbType.Float).Value = uneGleitzeitVJ.Value
+                            cmd.Parameters.Add("@UpdatedDate", SqlDbType.DateTime).Value = CDate(todayDate)
                             cmd.ExecuteNonQuery()
 
 
@@ -400,6 +418,7 @@ Public Class frmMitarbeiterSollIst
                         Catch myerror As Exception
                             con.Close()
                             MsgBox(myerror.Message, MsgBoxStyle.Critical)
+                            Exit Sub
                         End Try
                     End If
 
@@ -487,13 +506,14 @@ Public Class frmMitarbeiterSollIst
                         Catch myerror As Exception
                             MsgBox(myerror.Message, MsgBoxStyle.Critical)
                             con.Close()
+                            Exit Sub
                         End Try
                     End If
 
 
                 End If
             End If
-            ' Every path past the duplicate check ends here, closing with OK.
+            ' Every successful path past the duplicate check ends here, closing with OK.
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         End If

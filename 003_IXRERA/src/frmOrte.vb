@@ -59,6 +59,7 @@ Public Class frmOrte
                 intSpalten(2) = .GetValue("Spalte2w")
                 intSpalten(3) = .GetValue("Spalte3w")
                 intSpalten(4) = .GetValue("Spalte4w")
+                .Close()
             End With
         Else
 L0:
@@ -132,6 +133,7 @@ L0:
                 .SetValue("Spalte2w", intSpalten(2))
                 .SetValue("Spalte3w", intSpalten(3))
                 .SetValue("Spalte4w", intSpalten(4))
+                .Close()
             End With
         Else
             e.Cancel = True
@@ -386,7 +388,8 @@ L0:
 #Region "Orte Bearbeiten"
     ''' <summary>
     ''' Asks only while changes are pending, that is while btnNeu1 reads "Speichern". Returns True
-    ''' only when the user cancels, which tells the caller to abort closing or switching tabs.
+    ''' when the user cancels or the save fails, which tells the caller to abort closing or
+    ''' switching tabs.
     ''' </summary>
     Private Function FunkStop() As Boolean
         Dim bolStopError As Boolean = False
@@ -399,6 +402,7 @@ L0:
                         Call Seite1Sperren()
                     Else
                         'nicht speichern, fehler bim Speichern aufgetreten
+                        bolStopError = True
                         TabControl1.SelectedTab = TabPage2
                     End If
                 Case MsgBoxResult.No
@@ -414,8 +418,8 @@ L0:
 
     ''' <summary>
     ''' Saves the detail fields as an update (strMode "Edit" with an Id) or an insert (strMode
-    ''' "Neu"), refusing a second row with the same Ort and PLZ. Returns False when validation, the
-    ''' duplicate check or the write fails.
+    ''' "Neu", or "Edit" without an Id), refusing a second row with the same Ort and PLZ. Returns
+    ''' False when validation, the duplicate check or the write fails.
     ''' </summary>
     Function DatenSpeichern() As Boolean
         Dim bolGueltig As Boolean = True
@@ -485,6 +489,8 @@ L0:
                     Catch ex As Exception
                         MsgBox("Fehler beim Speichern in dPost: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung")
                         bolGueltig = False
+                        cnSpeichern.Close()
+                        cnSpeichern.Dispose()
                         Return False
                     End Try
                     cnSpeichern.Close()
@@ -492,7 +498,7 @@ L0:
                     Call Seite1Sperren()
                     strMode = ""
                 End If
-            ElseIf strMode = "Neu" Then
+            ElseIf strMode = "Neu" Or strMode = "Edit" Then
                 strSQL1 = "SELECT Id, Ort, PLZ from dPost where Ort = @Ort"
                 strSQL1 = strSQL1 & " AND PLZ = @PLZ"
 
@@ -542,8 +548,10 @@ L0:
 
                     ' The new Id is read back by Ort and PLZ, the same pair the duplicate check
                     ' tested.
-                    intOrtId = OrtIdLesen(txtOrt.Text, txtPLZ.Text)
-                    Call Seite1Sperren()
+                    If bolGueltig = True Then
+                        intOrtId = OrtIdLesen(txtOrt.Text, txtPLZ.Text)
+                        Call Seite1Sperren()
+                    End If
                 End If
             End If
             'Resetieren
@@ -1175,6 +1183,9 @@ L0:
                             cbdel.Dispose()
                         Catch ex As Exception
                             MsgBox("Fehler beim Löschen des Ortes: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung")
+                            cn.Close()
+                            cn.Dispose()
+                            Cursor.Current = Cursors.Default
                             Exit Sub
                         End Try
 

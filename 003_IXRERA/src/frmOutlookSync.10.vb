@@ -107,7 +107,7 @@ Partial Public Class frmOutlookSync
             ' Typed text that matches no item leaves SelectedIndex at -1.
             If cmbSubfolder.SelectedIndex < 0 Then
                 MsgBox("Unterordner für Export nicht vorhanden!", MsgBoxStyle.Critical, "SIEMI")
-                cmbSubfolder.SelectedIndex = 0
+                If cmbSubfolder.Items.Count > 0 Then cmbSubfolder.SelectedIndex = 0
                 cmbSubfolder.Focus()
             Else
                 ' A matched entry is rewritten to the item's display text.

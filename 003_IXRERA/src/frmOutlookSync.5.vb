@@ -41,6 +41,7 @@ Partial Public Class frmOutlookSync
         Dim MAPI As Object
         Dim Kontakte As Object
 
+        Try
         MAPI = CreateObject("Outlook.Application").GetNamespace("MAPI")
         '--- wenn ein Unterordner spezifiziert wurde
         If cmbSubfolder.Text.Trim = "Kein Unterordner" Or cmbSubfolder.Text.Trim = "" Then
@@ -50,6 +51,12 @@ Partial Public Class frmOutlookSync
             ' listing the subfolders in the order Outlook returns them.
             Kontakte = MAPI.GetDefaultFolder(Microsoft.Office.Interop.Outlook.OlDefaultFolders.olFolderContacts).Folders.Item(cmbSubfolder.SelectedIndex + 1)
         End If
+        Catch
+            sw.Close()
+            fs.Close()
+            Cursor.Current = Cursors.Default
+            Throw
+        End Try
 
         '--- bei standard Synchronisation die Kontakte des Default Kontakte Ordner durchsuchen
         Dim objItems As Microsoft.Office.Interop.Outlook.Items
@@ -222,13 +229,20 @@ Partial Public Class frmOutlookSync
 
                     Next k
 
+                    ' A note shorter than 50 characters without a CR goes whole into the first segment.
+                    If Umbruch1 = 0 Then Umbruch1 = KNotizen.Length
+
                     ' A negative difference means the later break was never reached because the
-                    ' note is shorter, so the segment takes up to 50 remaining characters.
+                    ' note is shorter, so the segment takes up to 50 remaining characters. A
+                    ' longer gap is cut to 50, and the next segment starts where this one ends.
                     ' Example: 120 characters with CRs at 30 and 70 gives Umbruch1=30,
-                    ' Umbruch2=70, Umbruch3=0 and Umbruch4=0, so Len1=40, Len2=50 and Len3=0.
-                    If Umbruch2 - Umbruch1 >= 0 Then Len1 = Umbruch2 - Umbruch1 Else Len1 = 50
-                    If Umbruch3 - Umbruch2 >= 0 Then Len2 = Umbruch3 - Umbruch2 Else Len2 = 50
-                    If Umbruch4 - Umbruch3 >= 0 Then Len3 = Umbruch4 - Umbruch3 Else Len3 = 50
+                    ' Umbruch2=70, Umbruch3=0 and Umbruch4=0, so Len1=40, Len2=50 and Len3=50,
+                    ' the last segment being empty.
+                    If Umbruch2 - Umbruch1 > 0 And Umbruch2 - Umbruch1 <= 50 Then Len1 = Umbruch2 - Umbruch1 Else Len1 = 50
+                    Umbruch2 = Umbruch1 + Len1
+                    If Umbruch3 - Umbruch2 > 0 And Umbruch3 - Umbruch2 <= 50 Then Len2 = Umbruch3 - Umbruch2 Else Len2 = 50
+                    Umbruch3 = Umbruch2 + Len2
+                    If Umbruch4 - Umbruch3 > 0 And Umbruch4 - Umbruch3 <= 50 Then Len3 = Umbruch4 - Umbruch3 Else Len3 = 50
 
                     KBemerkung1 = Replace(Replace(fncText(Mid(KNotizen, 1, Umbruch1)), vbCr, " ", 1, -1, vbBinaryCompare), vbLf, "", 1, -1, vbBinaryCompare)
                     ' In VB, Nothing compares equal to "", so this turns a Nothing result into an
@@ -285,6 +299,8 @@ Partial Public Class frmOutlookSync
 
                         Catch ex As SqlException
                             MsgBox(ex.Message)
+                        Finally
+                            mySQLcon.Close()
                         End Try
 
 

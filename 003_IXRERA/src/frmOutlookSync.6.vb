@@ -70,6 +70,9 @@ Partial Public Class frmOutlookSync
             SQLConnection.Close()
         Catch
             MsgBox("Fehler beim Einlesen der Mitarbeiter", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+            If sqlreaderMit IsNot Nothing Then sqlreaderMit.Close()
+            SQLConnection.Close()
+            objExportTxt.Close()
             Exit Sub
         End Try
 
@@ -107,6 +110,9 @@ Partial Public Class frmOutlookSync
                 strProjekteID = Strings.Left(strProjekteID, strProjekteID.Length - 1)
             Else
                 MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+                sqlreaderProj.Close()
+                SQLConnection.Close()
+                objExportTxt.Close()
                 Exit Sub
             End If
             MyCommandProj.Dispose()
@@ -114,6 +120,7 @@ Partial Public Class frmOutlookSync
             SQLConnection.Close()
         Catch
             MsgBox("Fehler beim Einlesen der Projekte!", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+            objExportTxt.Close()
             Exit Sub
         End Try
 
@@ -139,7 +146,7 @@ Partial Public Class frmOutlookSync
             ReDim Preserve arrProjektGruppen(0)
             While sqlreaderProj.Read
                 arrProjektId(intProjektIndex) = sqlreaderProj.Item("ProjekteId")
-                arrProjektGruppen(intProjektIndex) = sqlreaderProj.Item("ProjekteGruppen")
+                arrProjektGruppen(intProjektIndex) = Convert.ToString(sqlreaderProj.Item("ProjekteGruppen"))
                 intProjektIndex = intProjektIndex + 1
                 ReDim Preserve arrProjektId(intProjektIndex)
                 ReDim Preserve arrProjektGruppen(intProjektIndex)
@@ -155,6 +162,7 @@ Partial Public Class frmOutlookSync
                 strProjektGruppeID = GruppenText(arrProjektId, arrProjektGruppen, strProjektegruppen)
                 If strProjektGruppeID = "" Then
                     MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+                    objExportTxt.Close()
                     Exit Sub
                 End If
             End If
@@ -176,7 +184,7 @@ Partial Public Class frmOutlookSync
             SQLString = SQLString & "INNER JOIN mAdressen ON mMitarbeiter.AdressenId = mAdressen.AdressenId "
             SQLString = SQLString & "AND mRapporte.MitarbeiterId in (" & strMitarbeiterID & ") "
             SQLString = SQLString & "AND mProjekte.ProjekteId in (" & strProjektGruppeID & ") "
-            SQLString = SQLString & " and (mRapporte.RapporteDatum >= '" & dtpVonDat.Value & "' and mRapporte.RapporteDatum <= '" & dtpBisDat.Value & "') "
+            SQLString = SQLString & " and (mRapporte.RapporteDatum >= @VonDat and mRapporte.RapporteDatum < @BisDat) "
             ' Only entries with FakturenArt '8' are exported, compared as text.
             SQLString = SQLString & " and mRapporte.FakturenArt = '8'"
 
@@ -184,11 +192,17 @@ Partial Public Class frmOutlookSync
             Dim mycommand As New SqlCommand
             mycommand.Connection = SQLConnection
             mycommand.CommandText = SQLString
+            mycommand.Parameters.AddWithValue("@VonDat", dtpVonDat.Value.Date)
+            mycommand.Parameters.AddWithValue("@BisDat", dtpBisDat.Value.Date.AddDays(1))
 
             Dim dr As SqlDataReader = mycommand.ExecuteReader()
 
             If dr.HasRows = False Then
                 MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+                dr.Close()
+                SQLConnection.Close()
+                OutlookAplication = Nothing
+                objExportTxt.Close()
                 Exit Sub
             End If
             ' Column 0 (LeistungenCode) is read with GetInt32. When it is above 0 it prefixes the

@@ -73,6 +73,9 @@ Partial Public Class frmOutlookSync
             myConnection.Close()
         Catch
             MsgBox("Fehler beim Einlesen der Mitarbeiter", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+            myConnection.Close()
+            SWlog.Close()
+            FS.Close()
             Exit Sub
         End Try
 
@@ -120,6 +123,10 @@ Partial Public Class frmOutlookSync
             Else
                 MsgBox("Keine Daten zu den gewählten Kriterien gefunden!",
                     MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+                myReaderP.Close()
+                myConnection.Close()
+                SWlog.Close()
+                FS.Close()
                 Exit Sub
             End If
             myCommandP.Dispose()
@@ -154,7 +161,7 @@ Partial Public Class frmOutlookSync
             Dim idx As Integer
             Do While myReaderP.Read()
                 projectIdList(idx) = CInt(myReaderP.Item("ProjekteId"))
-                projectGroupList(idx) = CStr(myReaderP.Item("ProjekteGruppen"))
+                projectGroupList(idx) = myReaderP.Item("ProjekteGruppen").ToString()
                 idx = idx + 1
                 ReDim Preserve projectIdList(idx)
                 ReDim Preserve projectGroupList(idx)
@@ -173,6 +180,8 @@ Partial Public Class frmOutlookSync
                 strProjektGruppen = ModuleTools.GruppenText(projectIdList, projectGroupList, projectGrListStr)
                 If strProjektGruppen = "" Then
                     MsgBox("Keine Daten zu den gewählten Kriterien gefunden!", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+                    SWlog.Close()
+                    FS.Close()
                     Exit Sub
                 End If
             End If
@@ -200,10 +209,9 @@ Partial Public Class frmOutlookSync
             ' the SQL cannot run.
             SQLString = SQLString & "AND mRapporte.MitarbeiterId in (" & strMitIds & ") "
             SQLString = SQLString & "AND mProjekte.ProjekteId in (" & strProjektGruppen & ") "
-            ' The date bounds go into the SQL as text in the current culture's format, so SQL
-            ' Server must read that format under the session's language setting. Both ends are
-            ' inclusive.
-            SQLString = SQLString & " and (mRapporte.RapporteDatum >= '" & dtpVonDat.Value & "' and mRapporte.RapporteDatum <= '" & dtpBisDat.Value & "') "
+            ' The date bounds are parameters. The end bound is the day after the last chosen day,
+            ' so that day counts whole.
+            SQLString = SQLString & " and (mRapporte.RapporteDatum >= @VonDat and mRapporte.RapporteDatum < @BisDat) "
             ' The Leistung code must be in 100000..399999 or 900000..999999; "< 400000" equals "<=
             ' 399999" for whole numbers. AND binds tighter than OR, so the outer brackets keep the
             ' two ranges from escaping the other conditions.
@@ -216,11 +224,15 @@ Partial Public Class frmOutlookSync
             cmd.Connection = myConnection
 
             cmd.CommandText = SQLString
+            cmd.Parameters.AddWithValue("@VonDat", dtpVonDat.Value.Date)
+            cmd.Parameters.AddWithValue("@BisDat", dtpBisDat.Value.Date.AddDays(1))
             myReader = cmd.ExecuteReader
             ' Für jeden Termin
             If Not myReader.HasRows Then
                 MsgBox("Keine Daten zu den gewählten Kriterien gefunden!",
                     MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
+                myReader.Close()
+                myConnection.Close()
                 SWlog.Close()
                 FS.Close()
                 SWlog = Nothing
@@ -459,8 +471,10 @@ Partial Public Class frmOutlookSync
             Me.cmbVonPro.DataSource = Me.DsVonProjekt1
             Me.cmbVonProNr.DataSource = Me.DsVonProjekt1
             ' Both combos share one data source, so index 0 is the lowest ProjekteCode in each.
-            Me.cmbVonPro.SelectedIndex = 0
-            Me.cmbVonProNr.SelectedIndex = 0
+            If Me.cmbVonPro.Items.Count > 0 Then
+                Me.cmbVonPro.SelectedIndex = 0
+                Me.cmbVonProNr.SelectedIndex = 0
+            End If
             Me.SqlConnection1.Close()
         Catch ex As SqlException
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message,

@@ -476,6 +476,7 @@ Partial Public Class frmOutlookSync
             Call lbProjektgruppen.Refresh()
         End If
 
+        ProjektGruppen.Dispose()
     End Sub
 
     ''' <summary>
@@ -552,8 +553,9 @@ Partial Public Class frmOutlookSync
 
                 Catch ex As SqlException
                     MsgBox(ex.Message)
+                Finally
+                    contod.Close()
                 End Try
-                contod.Close()
             Else
                 lbProjektgruppen.Items.Clear()
 

@@ -29,8 +29,9 @@ Partial Public Class frmOutlookSync
             Else
                 cmbSubfolder.Text = Me.txtOrdner.Text
             End If
+        Else
+            cmbSubfolder.SelectedIndex = 0
         End If
-        cmbSubfolder.SelectedIndex = 0
         ' Ends the MAPI session opened by GetNamespace above.
         NamespaceObject.Logoff()
         NamespaceObject = Nothing
@@ -110,7 +111,7 @@ Partial Public Class frmOutlookSync
         Else
             Me.cmbVonProNr.Text = Me.cmbVonProNr.Items.Item(cmbVonProNr.SelectedIndex).DisplayText
             Me.cmbVonProNr.Refresh()
-            Me.cmbVonPro.SelectedIndex = cmbVonPro.SelectedIndex
+            Me.cmbVonPro.SelectedIndex = cmbVonProNr.SelectedIndex
         End If
         intLastField = sender.tabindex
     End Sub

@@ -81,6 +81,7 @@ Public Class frmPendenzArten
             intSpalten(13) = regkey.GetValue("Spalte13w")
             intSpalten(14) = regkey.GetValue("Spalte14w")
             intSpalten(15) = regkey.GetValue("Spalte15w")
+            regkey.Close()
             regkey = Nothing
             GoTo abcd
         End If
@@ -141,8 +142,8 @@ abcd:
     End Sub
 
     Private Sub frmPendenzArten_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
-        ' FunkStop returns True only when the user cancels the save prompt. Closing is then
-        ' aborted and no layout is written.
+        ' FunkStop returns True when the user cancels the save prompt or the save fails. Closing
+        ' is then aborted and no layout is written.
         If FunkStop() Then
             e.Cancel = True
             Exit Sub
@@ -178,6 +179,7 @@ abcd:
         regkey.SetValue("Spalte13w", intSpalten(13))
         regkey.SetValue("Spalte14w", intSpalten(14))
         regkey.SetValue("Spalte15w", intSpalten(15))
+        regkey.Close()
 
     End Sub
 
@@ -405,6 +407,7 @@ abcd:
             Select Case MsgBox("Änderungen der Pendenzart speichern?", MsgBoxStyle.YesNoCancel, "SIEMI")
                 Case MsgBoxResult.Yes
                     If Not DatenSpeichern() Then
+                        FunkStop = True
                         TabControl1.SelectedTab = TabPage2
                         Exit Function
                     Else
@@ -423,17 +426,17 @@ abcd:
         End If
     End Function
     ''' <summary>
-    ''' Saves the detail page as an update ("Edit" with a known ID) or an insert ("Neu"). Returns
-    ''' False when validation, the duplicate name check or the database write fails.
+    ''' Saves the detail page as an update ("Edit" with a known ID) or an insert ("Neu", or "Edit"
+    ''' without an ID). Returns False when validation, the duplicate name check or the database
+    ''' write fails.
     ''' </summary>
     Public Function DatenSpeichern() As Boolean
         Dim bol As Boolean
         Dim SqlString1 As String
         Dim SqlString As String
 
-        ' Converted to text in the current culture. The same text is used for the update and the
-        ' insert.
-        Dim UpdatedDate As String = DateTime.Now
+        ' The same time stamp is used for the update and the insert.
+        Dim UpdatedDate As DateTime = DateTime.Now
 
         bol = True
         ' The only rule checked before any database access is a non-blank name.
@@ -547,7 +550,7 @@ abcd:
                         SqlString &= " Dauer = '0',"
                     End If
                     SqlString &= " UpdatedBy = " & gUserId & ","
-                    SqlString &= " UpdatedDate = '" & UpdatedDate & "',"
+                    SqlString &= " UpdatedDate = @UpdatedDate,"
                     ' Every save resets Status to 0.
                     SqlString &= " Status = '0'"
                     SqlString &= " Where PendenzArtenId= " & intPendenzArtenId
@@ -556,11 +559,15 @@ abcd:
                         objCommand.CommandText = SqlString
                         objCommand.Parameters.AddWithValue("@Art", fncText(txtPendenzArt.Text.Trim))
                         objCommand.Parameters.AddWithValue("@PrioritaetDef", cmbPrioritaet.Text)
+                        objCommand.Parameters.Add("@UpdatedDate", SqlDbType.DateTime).Value = UpdatedDate
                         objCommand.ExecuteNonQuery()
                         objCommand.Dispose()
                     Catch objException As Exception
                         MsgBox("Fehler beim Speichern in mPendenzArten: " & objException.Message, MsgBoxStyle.Critical, "SIEMI")
                         bol = False
+                        objConnection.Close()
+                        objConnection.Dispose()
+                        Cursor.Current = Cursors.Default
                         Exit Function
                     End Try
                     objConnection.Close()
@@ -568,7 +575,7 @@ abcd:
                     Seite1Sperren()
                     strMode = ""
                 End If
-            ElseIf strMode = "Neu" Then
+            ElseIf strMode = "Neu" Or strMode = "Edit" Then
                 ' A new name must not exist at all, because a record is later found again by its
                 ' name alone.
                 SqlString1 = "SELECT PendenzArtenId from mPendenzArten where Art = @Art"
@@ -631,9 +638,11 @@ abcd:
                     objCommand.Dispose()
                     objConnection.Close()
                     objConnection.Dispose()
-                    ' The new ID is looked up by name. This relies on the uniqueness check above.
-                    intPendenzArtenId = PendenzArtenIdLesen(txtPendenzArt.Text)
-                    Seite1Sperren()
+                    If bol Then
+                        ' The new ID is looked up by name. This relies on the uniqueness check above.
+                        intPendenzArtenId = PendenzArtenIdLesen(txtPendenzArt.Text)
+                        Seite1Sperren()
+                    End If
                 End If
             End If
             Me.Text = "Pendenzart bearbeiten - " & txtPendenzArt.Text
@@ -660,6 +669,7 @@ abcd:
     ''' </summary>
     Private Sub FelderNeu()
         bolChange = False
+        intPendenzArtenId = 0
         txtPendenzArt.Text = ""
         cbDatumEingang.Checked = False
         cbDatumErfassung.Checked = False
@@ -1348,6 +1358,9 @@ abcd:
                         objCommand.Dispose()
                     Catch objException As Exception
                         MsgBox("Fehler beim Löschen der Pendenzart: " & objException.Message, MsgBoxStyle.Exclamation, "SIEMI")
+                        objConnection.Close()
+                        objConnection.Dispose()
+                        Cursor.Current = Cursors.Default
                         Exit Sub
                     End Try
                     If strPendenzartNext.Trim.Length > 0 Then

@@ -155,7 +155,7 @@ Partial Class frmProjektGruppen
         '
         Me.AcceptButton = Me.btnOK
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-        Me.CancelButton = Me.btnOK
+        Me.CancelButton = Me.btnQuit
         Me.ClientSize = New System.Drawing.Size(692, 369)
         Me.Controls.Add(Me.btnSelAll)
         Me.Controls.Add(Me.btnSelOne)

@@ -70,6 +70,9 @@ Friend Class frmProjektLeistungen
                         sqlReader1.Close()
                     Catch ex As System.Exception
                         MsgBox(ex.Message, MsgBoxStyle.Critical)
+                        If lSelektiert.EndsWith(",") Then
+                            lSelektiert = Strings.Left(lSelektiert, lSelektiert.Length - 1)
+                        End If
                     End Try
 
                     ' The same connection object is closed before it is opened again for the

@@ -49,11 +49,14 @@ Partial Public Class frmProjekte
 
             intSortExpression = key.GetValue("SortExpression", 1)
             strSortDirection = key.GetValue("SortDirection", "1")
+            On Error GoTo 0
 
+            key.Close()
             key = Nothing
         Else
 ' Reached both when no settings are stored for this user and through the error jump above.
 L0:
+            If key IsNot Nothing Then key.Close()
             intFensterLinks = 0
             intFensterOben = 0
             intFensterBreit = 900
@@ -247,10 +250,11 @@ L0:
 
             key = Registry.CurrentUser.OpenSubKey("Software\IXRERA\Projekte", True)
 
-            key.SetValue("Top", Me.Top)
-            key.SetValue("Left", Me.Left)
-            key.SetValue("Width", Me.Width)
-            key.SetValue("Height", Me.Height)
+            Dim rctFenster As Rectangle = If(Me.WindowState = FormWindowState.Minimized, Me.RestoreBounds, Me.Bounds)
+            key.SetValue("Top", rctFenster.Top)
+            key.SetValue("Left", rctFenster.Left)
+            key.SetValue("Width", rctFenster.Width)
+            key.SetValue("Height", rctFenster.Height)
             If Me.WindowState = FormWindowState.Maximized Then
                 key.SetValue("WindowState", 0)
             ElseIf Me.WindowState = FormWindowState.Minimized Then
@@ -273,6 +277,7 @@ L0:
                 key.SetValue("mitGesperrteProjekte", 0)
             End If
 
+            key.Close()
             key = Nothing
         Else
             e.Cancel = True

@@ -74,10 +74,14 @@ Partial Public Class frmProjekte
                 ' The current project id is passed so that the record being edited does not count
                 ' as its own duplicate. A False result ends the save before anything is written.
                 If TestObProjektVorhanden(txtProCode.Text.ToUpper.Trim, intProjekteId, True) = False Then
+                    myWriteConnection.Close()
+                    System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                     Exit Function
                 End If
 
                 If TestObProjektNummerVorhanden(txtProNr.Text.ToUpper.Trim, intProjekteId) = False Then
+                    myWriteConnection.Close()
+                    System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                     Exit Function
                 End If
 
@@ -249,7 +253,7 @@ Partial Public Class frmProjekte
                     returnValue = False
                 End Try
                 ' The parameters are cleared so that myWriteCommand can be reused for the address
-                ' update below. That update is plain SQL text without placeholders.
+                ' update below. That update adds only its own timestamp parameter.
                 myWriteCommand.Parameters.Clear()
 
                 myWriteConnection.Close()
@@ -274,12 +278,13 @@ Partial Public Class frmProjekte
                         If MsgBox("Soll die Adresse '" + strRueckgabeAdrCode + "' auch gesperrt werden?", MsgBoxStyle.YesNo, "NORRATIA") = MsgBoxResult.Yes Then
                             strCommand = "UPDATE mAdressen Set Gesperrt = '1',"
                             strCommand &= " UpdatedBy = " & gUserId & ","
-                            strCommand &= " UpdatedDate = '" & strDate & "' "
+                            strCommand &= " UpdatedDate = @UpdatedDate "
                             strCommand &= " Where AdressenId = " & intAdressenId
 
                             Try
                                 myWriteCommand.Connection = myWriteConnection
                                 myWriteCommand.CommandText = strCommand
+                                myWriteCommand.Parameters.Add("@UpdatedDate", SqlDbType.DateTime, 0, "UpdatedDate").Value = strDate
                                 myWriteCommand.ExecuteNonQuery()
                             Catch ex As Exception
                                 MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "NORRATIA")
@@ -304,12 +309,13 @@ Partial Public Class frmProjekte
                         If MsgBox("Soll die Adresse '" + strRueckgabeAdrCode + "' auch entsperrt werden?", MsgBoxStyle.YesNo, "NORRATIA") = MsgBoxResult.Yes Then
                             strCommand = "UPDATE mAdressen Set Gesperrt = '0',"
                             strCommand &= " UpdatedBy = " & gUserId & ","
-                            strCommand &= " UpdatedDate = '" & strDate & "' "
+                            strCommand &= " UpdatedDate = @UpdatedDate "
                             strCommand &= " Where AdressenId = " & intAdressenId
 
                             Try
                                 myWriteCommand.Connection = myWriteConnection
                                 myWriteCommand.CommandText = strCommand
+                                myWriteCommand.Parameters.Add("@UpdatedDate", SqlDbType.DateTime, 0, "UpdatedDate").Value = strDate
                                 myWriteCommand.ExecuteNonQuery()
                             Catch ex As Exception
                                 MsgBox(ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "NORRATIA")
@@ -340,9 +346,11 @@ Partial Public Class frmProjekte
                 ' A new project has no id yet, so 0 is passed and every existing project counts as
                 ' a possible duplicate.
                 If TestObProjektVorhanden(txtProCode.Text.ToUpper.Trim, 0, True) = False Then
+                    myWriteConnection.Close()
                     Exit Function
                 End If
                 If TestObProjektNummerVorhanden(txtProNr.Text.ToUpper.Trim, 0) = False Then
+                    myWriteConnection.Close()
                     Exit Function
                 End If
 

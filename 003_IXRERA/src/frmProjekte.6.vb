@@ -149,7 +149,8 @@ Partial Public Class frmProjekte
         End If
 
         Dim strB As String
-        strB = DataGridProjekte.DisplayLayout.Rows(0).Cells(1).Value
+        strB = ""
+        If DataGridProjekte.Rows.Count > 0 Then strB = DataGridProjekte.DisplayLayout.Rows(0).Cells(1).Value
         DatenLesen(strB)
         gIntRow = 0
 
@@ -170,7 +171,7 @@ Partial Public Class frmProjekte
             'Grid ist nicht leer
             strB = DataGridProjekte.DisplayLayout.Rows(intA - 1).Cells(1).Value
         Else
-            strB = DataGridProjekte.DisplayLayout.Rows(0).Cells(1).Value
+            strB = ""
         End If
 
         DatenLesen(strB)
@@ -212,6 +213,7 @@ Partial Public Class frmProjekte
             ProjektGruppenLesen(strProGru)
             Seite1Geaendert()
         End If
+        MyForm.Dispose()
     End Sub
 
     Private Sub btnClose1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose1.Click
@@ -235,11 +237,11 @@ Partial Public Class frmProjekte
         Dim strReturn As String
         Dim strXCode As String
         Dim bolFehler As Boolean
-        Dim intQQ As Integer
+        Dim intQQ As Integer = -1
         Dim intAnz As Integer
 
         ' On "Seite1" the code to delete comes from the grid's active row, otherwise from the code
-        ' box. Without a selected active row intQQ keeps its default of 0, so the first grid row
+        ' box. Without a selected active row intQQ stays -1, and the first grid row, if any,
         ' becomes the candidate.
         If strTabWoher = "Seite1" Then
             intAnz = DataGridProjekte.BindingContext(DataGridProjekte.DataSource, DataGridProjekte.DataMember).Count
@@ -363,6 +365,8 @@ Partial Public Class frmProjekte
                     cmdSX.ExecuteNonQuery()
                 Catch myE As Exception
                     MsgBox(myE.Message, MsgBoxStyle.Critical, "SIEMI")
+                    mySqlConnectionXB.Close()
+                    Exit Sub
                 End Try
 
                 ' After the delete, the form moves to a neighbour in code order: first the largest
@@ -371,12 +375,13 @@ Partial Public Class frmProjekte
                 ' cleared.
                 FelderNeu()
                 Try
-                    strSqlString = "SELECT ProjekteCode From mProjekte Where ProjekteCode < @ProjekteCode order by ProjekteCode desc"
+                    strSqlString = "SELECT ProjekteCode From mProjekte Where FirmaId = @FirmaId AND ProjekteCode < @ProjekteCode order by ProjekteCode desc"
                     cmdSX.Connection = mySqlConnectionXB
                     cmdSX.CommandText = strSqlString
                     ' The deleted code is passed as a parameter, so the comparison is done by SQL
                     ' Server on the string value.
                     cmdSX.Parameters.AddWithValue("@ProjekteCode", strXCode)
+                    cmdSX.Parameters.AddWithValue("@FirmaId", gFirma)
                     Dim myReader00 As SqlDataReader
                     myReader00 = cmdSX.ExecuteReader()
                     If myReader00.HasRows Then
@@ -392,10 +397,11 @@ Partial Public Class frmProjekte
                     Else
                         myReader00.Close()
                         Dim cmdSY As New SqlCommand
-                        strSqlString = "SELECT ProjekteCode From mProjekte Where ProjekteCode > @ProjekteCode order by ProjekteCode"
+                        strSqlString = "SELECT ProjekteCode From mProjekte Where FirmaId = @FirmaId AND ProjekteCode > @ProjekteCode order by ProjekteCode"
                         cmdSY.Connection = mySqlConnectionXB
                         cmdSY.CommandText = strSqlString
                         cmdSY.Parameters.AddWithValue("@ProjekteCode", strXCode)
+                        cmdSY.Parameters.AddWithValue("@FirmaId", gFirma)
                         myReader00 = cmdSY.ExecuteReader()
                         bolFehler = False
                         While bolFehler = False And myReader00.Read()

@@ -67,6 +67,8 @@ Partial Public Class frmProjekte
                             If String.Compare(tmpArrayElement.Trim, tmpCurrentProjektGruppe.Trim) = 0 Then
                                 bolRecordDeleted = False
                                 MsgBox(gProjektBezeichnungEZ & "gruppe wird noch verwendet und kann nicht gelöscht werden!", MsgBoxStyle.Exclamation, "NORRATIA")
+                                sqlRead.Close()
+                                sqlConnection2Delete.Close()
                                 Exit Sub
                             End If
                         Next
@@ -264,6 +266,7 @@ Partial Public Class frmProjekte
             ' and not from a bound control.
             Seite1Geaendert()
         End If
+        objFrmPL.Dispose()
     End Sub
 
     Private Sub btnNeu_Click(sender As System.Object, e As System.EventArgs) Handles btnNeu.Click

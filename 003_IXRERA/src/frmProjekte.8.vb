@@ -31,6 +31,7 @@ Partial Public Class frmProjekte
             lbProjektMitarbeiter.Refresh()
             Seite1Geaendert()
         End If
+        frm.Dispose()
 
     End Sub
 

@@ -102,7 +102,7 @@ Public Class frmProjekteGruppen
                 strSQL2 = "SELECT ProjekteGruppenId, Code from mProjekteGruppen where Code = @Code"
                 ' The record being edited is excluded, so saving it under its own code is not
                 ' reported as a duplicate.
-                strSQL2 = strSQL2 & " and ProjekteGruppenId <> " & intProjekteGruppenId
+                strSQL2 = strSQL2 & " and ProjekteGruppenId <> " & intProjekteGruppenId & " and FirmaId = @FirmaId"
                 If myDatabase = "MSSQL" Then
                     Dim myConn As New SqlConnection
                     Dim mySqlCmd As New SqlCommand
@@ -113,6 +113,7 @@ Public Class frmProjekteGruppen
                     myCmd.Connection = myConn
                     myCmd.CommandText = strSQL2
                     myCmd.Parameters.AddWithValue("@Code", txtStelle.Text.Trim & UCase(txtCode.Text.Trim))
+                    myCmd.Parameters.AddWithValue("@FirmaId", gFirma)
                     ' ExecuteScalar returns the ProjekteGruppenId of the first match, so a
                     ' positive value means the code is taken. When there is no row it returns
                     ' Nothing, which compares as not greater than 0.
@@ -219,6 +220,9 @@ Public Class frmProjekteGruppen
                             mySqlCmd.ExecuteNonQuery()
                         Catch ex As Exception
                             MsgBox(ex.Message, MsgBoxStyle.Critical)
+                            myConn.Close()
+                            Cursor.Current = Cursors.Default 'Wechsel Cursor
+                            Exit Sub
                         End Try
                         myConn.Close()
                         Cursor.Current = Cursors.Default 'Wechsel Cursor
@@ -263,6 +267,8 @@ Public Class frmProjekteGruppen
                             mySqlCmd.ExecuteNonQuery()
                         Catch ex As Exception
                             MsgBox(ex.Message, MsgBoxStyle.Critical)
+                            myConn.Close()
+                            Exit Sub
                         End Try
                         myConn.Close()
                     End If
@@ -292,7 +298,7 @@ Public Class frmProjekteGruppen
         strSQL = "UPDATE mProjekte Set ProjekteGruppen = @ProjekteGruppen,"
 
         strSQL = strSQL & " UpdatedBy = " & gUserId & ","
-        strSQL = strSQL & " UpdatedDate = '" & strJetzt & "'"
+        strSQL = strSQL & " UpdatedDate = @UpdatedDate"
 
         strSQL = strSQL & " Where ProjekteId = " & intProjekteId & " AND FirmaId = " & gFirma
 
@@ -300,6 +306,7 @@ Public Class frmProjekteGruppen
             mySqlCmd.Connection = myConn
             mySqlCmd.CommandText = strSQL
             mySqlCmd.Parameters.AddWithValue("@ProjekteGruppen", If(strAdrCode, ""))
+            mySqlCmd.Parameters.Add("@UpdatedDate", SqlDbType.SmallDateTime).Value = CDate(strJetzt)
             mySqlCmd.ExecuteNonQuery()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical)

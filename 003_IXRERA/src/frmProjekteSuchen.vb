@@ -34,8 +34,8 @@ Public Class frmProjekteSuchen
         If funcRegistry("CurrentUser", "ProjekteSuchen", "WindowState", "IXRERA") Then
 
             Dim key As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\IXRERA\ProjekteSuchen", True)
-            ' Any error from here on, including a key that could not be opened, jumps into the
-            ' Else branch and loads the defaults.
+            ' Any error while reading the values, including a key that could not be opened, jumps
+            ' into the Else branch and loads the defaults.
             On Error GoTo Standardwerte
             and_left = key.GetValue("Left")
             and_top = key.GetValue("Top")
@@ -49,6 +49,8 @@ Public Class frmProjekteSuchen
             ' Missing sort values default to column 0 and descending ("2").
             intSortExpression = key.GetValue("SortExpression", 0)
             strSortDirection = key.GetValue("SortDirection", "2")
+            On Error GoTo 0
+            key.Close()
             key = Nothing
 
         Else
@@ -127,11 +129,12 @@ Standardwerte:
         If Me.WindowState = FormWindowState.Maximized Then
             key.SetValue("WindowState", 0)
         Else
+            Dim rctFenster As Rectangle = If(Me.WindowState = FormWindowState.Minimized, Me.RestoreBounds, Me.Bounds)
             key.SetValue("WindowState", 2)
-            key.SetValue("Top", Me.Top)
-            key.SetValue("Left", Me.Left)
-            key.SetValue("Width", Me.Width)
-            key.SetValue("Height", Me.Height)
+            key.SetValue("Top", rctFenster.Top)
+            key.SetValue("Left", rctFenster.Left)
+            key.SetValue("Width", rctFenster.Width)
+            key.SetValue("Height", rctFenster.Height)
         End If
         ' When reading the grid failed, the previously saved widths and sort stay in the registry
         ' instead of being overwritten.
@@ -143,6 +146,7 @@ Standardwerte:
             key.SetValue("SortExpression", intSortExpression)
             key.SetValue("SortDirection", strSortDirection)
         End If
+        key.Close()
         key = Nothing
 
     End Sub

@@ -84,6 +84,7 @@ Public Class frmRapStdAnp
                 cmbVonProNr.SelectedIndex = 0
             End If
         Catch exc As SqlClient.SqlException
+            SqlConnection1.Close()
             MsgBox("Fehler beim Einlesen der Projekte: " & exc.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
         End Try
 
@@ -113,6 +114,7 @@ Public Class frmRapStdAnp
             cmbBisProNr.SelectedIndex = cmbBisProNr.Items.Count - 1
 
         Catch exc As SqlClient.SqlException
+            SqlConnection1.Close()
             MsgBox("Fehler beim Einlesen der Projekte: " & exc.Message, MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")
         End Try
 
@@ -150,7 +152,7 @@ Public Class frmRapStdAnp
 
         End If
         ' The defaults of first and last employee make the initial range cover everyone.
-        cmbVonMit.SelectedIndex = 0
+        If cmbVonMit.Items.Count > 0 Then cmbVonMit.SelectedIndex = 0
         cmbBisMit.SelectedIndex = CInt(cmbBisMit.Items.Count - 1)
     End Sub
 
@@ -183,7 +185,7 @@ Public Class frmRapStdAnp
                         ' btnOK_Click.
                         TmpOut = "000000 - "
                     Else
-                        TmpOut = CStr(dr.GetInt32(0)) & " - "
+                        TmpOut = dr.GetInt32(0).ToString("000000") & " - "
                     End If
 
                     If Not dr.IsDBNull(1) Then
@@ -246,19 +248,19 @@ Public Class frmRapStdAnp
             Dim arrRapId() As Integer
             Dim intRealCount As Integer
             Dim strSQLupd As String
-            Dim strUpdDate As String
 
             System.Windows.Forms.Cursor.Current = Cursors.AppStarting
 
             cn = New SqlClient.SqlConnection
             cn.ConnectionString = myConnectionString
             cn.Open()
+            Try
 
             cmd = New SqlClient.SqlCommand
 
             str = "SELECT MitarbeiterId FROM mMitarbeiter "
             str &= " WHERE Kurzzeichen >= @VonMit AND "
-            str &= " Kurzzeichen <= @BisMit"
+            str &= " Kurzzeichen <= @BisMit AND FirmaId = @FirmaId"
             Try
                 cmd.CommandText = str
                 cmd.Connection = cn
@@ -266,6 +268,7 @@ Public Class frmRapStdAnp
                 cmd.Parameters.Clear()
                 cmd.Parameters.AddWithValue("@VonMit", cmbVonMit.Text.Trim)
                 cmd.Parameters.AddWithValue("@BisMit", cmbBisMit.Text.Trim)
+                cmd.Parameters.AddWithValue("@FirmaId", gFirma)
                 drMit = cmd.ExecuteReader
                 strMit = ""
                 Do While drMit.Read()
@@ -302,6 +305,8 @@ Public Class frmRapStdAnp
                 cmd.Parameters.AddWithValue("@VonPro", cmbVonPro.Text.Trim)
                 cmd.Parameters.AddWithValue("@BisPro", cmbBisPro.Text.Trim)
             End If
+            str &= " AND FirmaId = @FirmaId"
+            cmd.Parameters.AddWithValue("@FirmaId", gFirma)
             Try
                 cmd.CommandText = str
                 cmd.Connection = cn
@@ -398,7 +403,9 @@ Public Class frmRapStdAnp
                 cmd.Parameters.AddWithValue("@Jahr", txtRapZusatz.Text.Trim)
             End If
             ' Both ends of the date range are inclusive.
-            str &= " and (mRapporte.RapporteDatum >= '" & dtpVonDat.Value & "' and mRapporte.RapporteDatum <= '" & dtpBisDat.Value & "') "
+            str &= " and (mRapporte.RapporteDatum >= @VonDat and mRapporte.RapporteDatum <= @BisDat) "
+            cmd.Parameters.AddWithValue("@VonDat", dtpVonDat.Value)
+            cmd.Parameters.AddWithValue("@BisDat", dtpBisDat.Value)
             intRealCount = 0
             ' The array starts with a single slot holding 0, so it is never Nothing. Only
             ' intRealCount > 0 decides below whether any update runs.
@@ -428,7 +435,6 @@ Public Class frmRapStdAnp
             End Try
 
             'Update
-            strUpdDate = CStr(DateTime.Now)
             ' IsNothing is always False here because of the ReDim above, so intRealCount alone
             ' gates the update.
             If Not IsNothing(arrRapId) And intRealCount > 0 Then
@@ -436,13 +442,14 @@ Public Class frmRapStdAnp
                 ' The new rate is added once, before the loop. Each pass only swaps CommandText,
                 ' so every statement reuses this same @AnsatzNeu parameter.
                 cmd.Parameters.AddWithValue("@AnsatzNeu", fncRemoveFormatControl(txtAnsatzNeu.Text))
+                cmd.Parameters.AddWithValue("@UpdDate", DateTime.Now)
                 ' arrRapId always holds one slot more than there are matched reports, so running
                 ' to UBound - 1 visits exactly intRealCount ids. For example, 3 matches give
                 ' UBound 3 and X runs from 0 to 2.
                 For X As Integer = 0 To UBound(arrRapId) - 1
                     strSQLupd = "Update mRapporte set AnsatzBetrag = @AnsatzNeu, "
                     strSQLupd &= " UpdatedBy = " & gUserId & ","
-                    strSQLupd &= " UpdatedDate = '" & strUpdDate & "'"
+                    strSQLupd &= " UpdatedDate = @UpdDate"
                     strSQLupd &= " Where RapporteId =" & CStr(arrRapId(X))
                     Try
                         cmd.CommandText = strSQLupd
@@ -462,6 +469,9 @@ Public Class frmRapStdAnp
             Else
                 MsgBox("Es wurden keine Stundenansätze angepasst!", MsgBoxStyle.Information, "NORRATIA")
             End If
+            Finally
+                cn.Close()
+            End Try
         End If
     End Sub
 

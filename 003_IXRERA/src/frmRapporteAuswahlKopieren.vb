@@ -298,6 +298,11 @@ Public Class frmRapporteAuswahlKopieren
 
                         Catch ex As Exception
                             MsgBox("Fehler beim Lesen der Leistung: " & ex.Message, MsgBoxStyle.Critical, "SIEMI")
+                            readerFindMitarb.Close()
+                            cmdFindMitarb.Dispose()
+                            cnMitarbeiter.Close()
+                            cnMitarbeiter.Dispose()
+                            Continue For
                         End Try
 
                         cmdFindMitarb.Dispose()

@@ -48,6 +48,8 @@ NoRegystryValue:
             gTabAnsBet = False
             gTabLstBez = False
         End If
+        On Error GoTo 0
+        If RO_Key IsNot Nothing Then RO_Key.Close()
 
         bolChange = False
         bolStop = False
@@ -299,6 +301,7 @@ NoRegystryValue:
         RO_Key.SetValue("TabulatorAnsNr", gTabAnsNr)
         RO_Key.SetValue("TabulatorAnsBet", gTabAnsBet)
         RO_Key.SetValue("TabulatorLstBez", gTabLstBez)
+        RO_Key.Close()
 
     End Sub
     ''' <summary>
@@ -392,7 +395,7 @@ NoRegystryValue:
                         ' Column 8 is LeistungenCode. Hours are split into hours and minutes only
                         ' for these codes and only with the hours/minutes option on, e.g. 2.75
                         ' gives 2 h and 45 min.
-                        If myReader.GetInt32(8) < 400000 Or
+                        If myReader.IsDBNull(8) OrElse myReader.GetInt32(8) < 400000 OrElse
                            myReader.GetInt32(8) >= 900000 Then 'Abwesenheit oder negative Codes
                             If mnuZeitStdMin.Checked Then
                                 uneStunden.Text = Math.Floor(myReader.GetDouble(3))
@@ -494,8 +497,11 @@ NoRegystryValue:
                 End If
 
             Catch ex As Exception
+                bolFakturiert = True
                 MsgBox("Daten Lesen: " & ex.Message, vbCritical, "SIEMI")
             End Try
+
+            myConnection.Close()
         End If
 
 

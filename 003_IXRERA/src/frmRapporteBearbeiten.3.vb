@@ -41,12 +41,12 @@ Partial Public Class frmRapporteBearbeiten
 			'' Alles OK. Rapporte updaten / speichern:
 			Dim intProjekteId As Integer = ProjekteIdLesen(cmbProjekteCode.Text.Trim)
 			
-			' The first six characters of the service text are parsed as the numeric service code.
-			' DatenUeberpruefung has already run CInt on the same six characters.
-			Dim intLeistungenId As Integer = LeistungenIdLesen(CInt(Mid(cmbLeistungscode.Text, 1, 6)))
+			' The part before " - " of the service text is parsed as the numeric service code.
+			' DatenUeberpruefung has already run CInt on the same part.
+			Dim intLeistungenId As Integer = LeistungenIdLesen(CInt(Split(cmbLeistungscode.Text, " - ")(0)))
 			Dim intWaehrungId As Integer
-			Dim dblLeistungenFaktor As Double = LeistungenFaktorLesen(CInt(Mid(cmbLeistungscode.Text, 1, 6)))
-			Dim intWMSTId As Integer = LeistungenMWSTIdLesen(CInt(Mid(cmbLeistungscode.Text, 1, 6)))
+			Dim dblLeistungenFaktor As Double = LeistungenFaktorLesen(CInt(Split(cmbLeistungscode.Text, " - ")(0)))
+			Dim intWMSTId As Integer = LeistungenMWSTIdLesen(CInt(Split(cmbLeistungscode.Text, " - ")(0)))
 			
 			Dim dblAnzahl As Double = uneAnzahl.Value
 			Dim dblProAnzahl As Double = uneProAnzahl.Value
@@ -98,8 +98,8 @@ Partial Public Class frmRapporteBearbeiten
 					strSQL &= " UpdatedDate = @UpdatedDate "
 					
 					strSQL &= " Where RapporteId = " & gRapporteId
-					' A failed update only shows a message. Execution continues, so save is
-					' disabled and the dialog still returns OK.
+					' A failed update shows a message and keeps the dialog open without
+					' returning OK.
 					Try
 						cm.Connection = cn
 						cm.CommandText = strSQL
@@ -135,6 +135,11 @@ Partial Public Class frmRapporteBearbeiten
 						cm.Dispose()
 					Catch ex As Exception
 						MsgBox("Fehler beim Updaten der Leistung: " & ex.Message, MsgBoxStyle.Critical, "SIEMI")
+						cn.Close()
+						cn.Dispose()
+						bolStop = True
+						Me.DialogResult = System.Windows.Forms.DialogResult.None
+						Exit Sub
 					End Try
 					cn.Close()
 					cn.Dispose()
@@ -194,6 +199,10 @@ Partial Public Class frmRapporteBearbeiten
 						cm.Dispose()
 					Catch ex As Exception
 						MsgBox("Fehler beim Speichern der neuen Leistung: " & ex.Message, MsgBoxStyle.Critical, "SIEMI")
+						cn.Close()
+						bolStop = True
+						Me.DialogResult = System.Windows.Forms.DialogResult.None
+						Exit Sub
 					End Try
 					cn.Close()
 				End If
@@ -253,9 +262,9 @@ Partial Public Class frmRapporteBearbeiten
 		End If
 		
 		If bolRapOK = True Then
-			' CInt throws if the first six characters are not numeric, so the service text must
-			' start with its code.
-			Dim intLeistungenCode As Integer = CInt(Mid(cmbLeistungscode.Text, 1, 6))
+			' CInt throws if the part before " - " is not numeric, so the service text must start
+			' with its code.
+			Dim intLeistungenCode As Integer = CInt(Split(cmbLeistungscode.Text, " - ")(0))
 			Dim intProjekteId As Integer = ProjekteIdLesen(cmbProjekteCode.Text)
 			If Not LeistungZugelassen(intLeistungenCode, intProjekteId) Then
 				MsgBox("Bitte eine gültige Leistung wählen!", MsgBoxStyle.Exclamation, "SIEMI")

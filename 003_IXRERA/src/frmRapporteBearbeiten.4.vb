@@ -9,11 +9,12 @@ Partial Public Class frmRapporteBearbeiten
         Dim i As Short
         Dim dblFaktor As Double
 
-        ' All eight rates and the factor start at 0, so a blank code or a missing row leaves
-        ' zeros. dblstdAnsLst needs at least eight entries.
+        ' All eight rates, the rate number and the factor start at 0, so a blank code or a missing
+        ' row leaves zeros. dblstdAnsLst needs at least eight entries.
         For i = 0 To 7
             dblstdAnsLst(i) = 0
         Next
+        intStdAnsLstNr = 0
 
         uneFaktorBetrag.Value = 0
 
@@ -155,8 +156,8 @@ Partial Public Class frmRapporteBearbeiten
                 lblAnsVon.Text = "L"
             Else
                 If intStdAnsLstNr > 0 Then
-                    uneAnsatzBetrag.Value = dblstdAnsMit(intStdAnsLstNr - 1)
                     cmbAnsatzNr.Text = CStr(intStdAnsLstNr)
+                    uneAnsatzBetrag.Value = dblstdAnsMit(intStdAnsLstNr - 1)
                     lblAnsVon.Text = "LM"
                 Else
                     uneAnsatzBetrag.Value = dblstdAnsMit(intLeistungsAnsatz)

@@ -370,7 +370,7 @@ Partial Public Class frmRapporteBearbeiten
                 cmbProjekteNummer.SelectedItem = cmbProjekteNummer.Items(Counter)
             End If
         Else
-            cmbProjekteCode.SelectedItem = cmbProjekteCode.Items(0)
+            cmbProjekteNummer.SelectedItem = cmbProjekteNummer.Items(0)
         End If
     End Sub
 End Class

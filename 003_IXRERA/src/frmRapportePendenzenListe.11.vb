@@ -376,6 +376,7 @@ Partial Public Class frmRapportePendenzenListe
             If i > 0 And intRow < 0 Then
                 intRow = 0
             End If
+            strPosR = DataGridPendenzenMit.DisplayLayout.Rows(intRow).Cells(0).Value
         Else
             strPosR = 0
         End If
@@ -481,10 +482,9 @@ Partial Public Class frmRapportePendenzenListe
                     Try
                         ' After the reload, the row above the deleted one is selected. When the
                         ' first row was deleted and more than one row existed, the index jumps to
-                        ' the old last index. For example, with i = 5, deleting row 0 gives -1 and
-                        ' then 4.
+                        ' the last row of the reloaded grid.
                         intRow = intRow - 1
-                        If intRow < 0 And i > 1 Then intRow = i - 1
+                        If intRow < 0 And i > 1 Then intRow = DataGridPendenzenAbt.Rows.Count - 1
                         ' With no row left to select, the detail page is reset and saving is
                         ' disabled until a new task is started.
                         If intRow >= 0 Then
@@ -502,12 +502,17 @@ Partial Public Class frmRapportePendenzenListe
                             btnNeuSave.Enabled = False
                         End If
                     Catch ex As Exception
+                        intPendenzenListeId = 0
+                        Call DatenAnzeigeLoeschen()
+                        Call Seite1Frei()
+                        strMode = ""
+                        btnNeuSave.Enabled = False
+                        MsgBox(ex.Message, MsgBoxStyle.Critical, "SIEMI")
                     End Try
 
                 ElseIf myDatabase = "Pervasive" Then
-
+                    Call DatenAnzeigeLoeschen()
                 End If
-                Call DatenAnzeigeLoeschen()
             End If
         Else
             MsgBox("Bitte zuerst eine Pendenz wählen!", MsgBoxStyle.Information, "SIEMI")

@@ -44,7 +44,8 @@ Partial Public Class frmRapportePendenzenListe
                     "Soll dieser Anhang ersetzt werden?", MsgBoxStyle.YesNo, "NORRATIA") = MsgBoxResult.Yes Then
 
                 ' Both statements run as one batch on one command. A failure only shows its
-                ' message, and the file dialog for the replacement still follows.
+                ' message, and the chosen replacement is still written.
+                If AnhangDateiWaehlen(fdlAnhang) Then
                 strSQLupdate = "DELETE FROM mAnhang Where AnhangDatenId = " & intAnhangDatenId & " "
                 strSQLupdate = strSQLupdate & "DELETE FROM mAnhangDaten Where AnhangDatenId = " & intAnhangDatenId
 
@@ -63,6 +64,9 @@ Partial Public Class frmRapportePendenzenListe
 
                 SQLcommand.Dispose()
                 SQLConnection.Close()
+                Else
+                    blnOpenFile = False
+                End If
 
             ElseIf MsgBox("Soll dieser Anhang an die Datei " & strAnhangDatei & " angefügt werden?" & Chr(13) & _
                     "Bitte beachten, dass nur PDF-Dateien zusammengefügt werden können.", MsgBoxStyle.YesNo, "NORRATIA") = MsgBoxResult.Yes Then
@@ -80,6 +84,7 @@ Partial Public Class frmRapportePendenzenListe
                         SqlBlobRead(intAnhangDatenId, strDateiName, False)
                     End If
 
+                    If AnhangDateiWaehlen(fdlAnhang) Then
                     strSQLupdate = "DELETE FROM mAnhang Where AnhangDatenId = " & intAnhangDatenId & " "
                     strSQLupdate = strSQLupdate & "DELETE FROM mAnhangDaten Where AnhangDatenId = " & intAnhangDatenId
 
@@ -96,6 +101,9 @@ Partial Public Class frmRapportePendenzenListe
                     End Try
                     SQLcommand.Dispose()
                     SQLConnection.Close()
+                    Else
+                        blnOpenFile = False
+                    End If
 
                 Else
                     MsgBox("Es können nur PDF-Dateien zusammengefügt werden!", MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "NORRATIA")
@@ -129,7 +137,7 @@ Partial Public Class frmRapportePendenzenListe
                 .InitialDirectory = strVerzeichnis & "\"
                 .Multiselect = False
 
-                If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                If .FileName.Length > 0 OrElse .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
 
                     strAnhangDatei = .FileName
 
@@ -162,6 +170,16 @@ Partial Public Class frmRapportePendenzenListe
         End If
 
     End Sub
+
+    Private Function AnhangDateiWaehlen(ByVal fdlAnhang As OpenFileDialog) As Boolean
+        With fdlAnhang
+            .CheckFileExists = True
+            .DefaultExt = "PDF"
+            .InitialDirectory = System.IO.Path.GetTempPath() & "\"
+            .Multiselect = False
+            Return .ShowDialog() = System.Windows.Forms.DialogResult.OK
+        End With
+    End Function
 
     Private Sub btnAnhang_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnhang.Click
 

@@ -168,7 +168,9 @@ Partial Public Class frmRapportePendenzenListe
             strSortPro = CStr(regkey.GetValue("SortPro", "pro"))
 
 
+            regkey.Close()
             regkey = Nothing
+            On Error GoTo 0
             ' Skips the defaults so the values just read are kept.
             GoTo REGISTRYBEGINN
 
@@ -530,6 +532,7 @@ PERSONLADEN:
                 regKey.SetValue("SortDirection", strSortDirection)
                 regKey.SetValue("SortPro", strSortPro)
 
+                regKey.Close()
                 regKey = Nothing
 
             Catch exp As Exception
@@ -612,6 +615,8 @@ PERSONLADEN:
             ' Instantiation of the myConnection string
             objConnection.ConnectionString = myConnectionString
 
+            Try
+
             ' Open the Connection
             objConnection.Open()
 
@@ -632,7 +637,7 @@ PERSONLADEN:
                     objCommand.CommandText = SqlString
 
                     ' Execute the Command and store the returned values in the DataReader
-                    Dim objDataReader As SqlDataReader = objCommand.ExecuteReader()
+                    Using objDataReader As SqlDataReader = objCommand.ExecuteReader()
 
                     ' Counts rows up to the first match on the seventh column, compared without
                     ' surrounding spaces.
@@ -650,6 +655,7 @@ PERSONLADEN:
                     ' The reader must be closed before the connection runs another command,
                     ' because an open reader blocks further commands on it.
                     objDataReader.Close()
+                    End Using
 
                 Catch exp As Exception
                     MsgBox(exp.Message, MsgBoxStyle.Critical, "SIEMI")
@@ -695,6 +701,10 @@ PERSONLADEN:
 
             'Format the DataGridPendenzen Column Header Text, Width and Visibility
             FormatDataGridPendenzenListe()
+
+            Finally
+                objConnection.Dispose()
+            End Try
 
         ElseIf myDatabase = "Pervasive" Then
 

@@ -61,6 +61,7 @@ Partial Public Class frmRapportePendenzenListe
             Dim dtrProcess As SqlClient.SqlDataReader
 
             conProcess.ConnectionString = myConnectionString
+            Try
             conProcess.Open()
 
             SqlString = SqlStringPendenzenListePro()
@@ -95,6 +96,7 @@ Partial Public Class frmRapportePendenzenListe
                     dtrProcess.Close()
 
                 Catch myException As Exception
+                    If dtrProcess IsNot Nothing Then dtrProcess.Close()
                     MsgBox(myException.Message, MsgBoxStyle.Critical, "SIEMI")
 
                 End Try
@@ -130,6 +132,10 @@ Partial Public Class frmRapportePendenzenListe
             conProcess.Close()
 
             FormatDataGridPendenzenListePro()
+
+            Finally
+                conProcess.Dispose()
+            End Try
 
         ElseIf myDatabase = "Pervasive" Then
         End If
@@ -181,6 +187,7 @@ Partial Public Class frmRapportePendenzenListe
             Dim conProcess As New SqlClient.SqlConnection
 
             conProcess.ConnectionString = myConnectionString
+            Try
             conProcess.Open()
 
             SqlString = SqlStringPendenzenListeAbt()
@@ -217,6 +224,9 @@ Partial Public Class frmRapportePendenzenListe
                 FormatDataGridPendenzenListeAbt()
             End If
 
+            Finally
+                conProcess.Dispose()
+            End Try
 
         ElseIf myDatabase = "Pervasive" Then
 
@@ -239,7 +249,7 @@ Partial Public Class frmRapportePendenzenListe
 
         adapter.InsertCommand = New SqlCommand("INSERT INTO mPendenzenListe (PendenzenListeId, PendenzArtenId) VALUES (@PendenzenListeId, @PendenzArtenId)", connection)
 
-        adapter.UpdateCommand = New SqlCommand("UPDATE mPendenzenListe SET PendenzArtenId = @PendenzenListeId, PendenzArtenId = @PendenzArtenId WHERE ID = @oldPendenzenListeId", connection)
+        adapter.UpdateCommand = New SqlCommand("UPDATE mPendenzenListe SET PendenzArtenId = @PendenzArtenId WHERE PendenzenListeId = @oldPendenzenListeId", connection)
 
         adapter.DeleteCommand = New SqlCommand("DELETE FROM mPendenzenListe WHERE PendenzenListeId = @PendenzenListeId", connection)
 
@@ -280,8 +290,9 @@ Partial Public Class frmRapportePendenzenListe
             ' Single quotes are doubled so the typed text stays inside the SQL string literal.
             SqlString += " Where M.Kurzzeichen = '" & cmbKurzzeichen.Text.Trim.Replace("'", "''") & "'"
 
-            ' Filter choice: index 1 keeps items without a done date, index 2 also limits them to
-            ' due items, any other index shows all items with status '0'.
+            ' Filter choice: index 1 keeps items without a done date or done within the last
+            ' AusblendenNachTage days, index 2 also limits them to due items, any other index shows
+            ' all items with status '0'.
             If cmbWelchePendenzen.SelectedIndex = 1 Then
 
                 ' The bracket opened here closes at the end of the next line; the two lines have
@@ -289,12 +300,12 @@ Partial Public Class frmRapportePendenzenListe
                 SqlString += " AND (L.DatumErledigt Is Null "
                 ' Date.Today is inserted as text in the current culture's date format, so the
                 ' server has to read that format the same way.
-                SqlString += " OR (L.DatumErledigt Is Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
+                SqlString += " OR (L.DatumErledigt Is Not Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
 
             ElseIf cmbWelchePendenzen.SelectedIndex = 2 Then
 
                 SqlString += " AND (L.DatumErledigt Is Null "
-                SqlString += " OR (L.DatumErledigt Is Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
+                SqlString += " OR (L.DatumErledigt Is Not Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
 
                 ' Due means the deadline lies no more than AnzeigeTageVorher days ahead: with 5
                 ' days and today the 10th, deadlines up to the 15th show, as do overdue items and
@@ -308,7 +319,7 @@ Partial Public Class frmRapportePendenzenListe
         ElseIf cmbWelchePendenzen.SelectedIndex = 1 Then
 
             SqlString += " Where (L.DatumErledigt Is Null "
-            SqlString += " OR (L.DatumErledigt Is Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
+            SqlString += " OR (L.DatumErledigt Is Not Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
             SqlString += " AND L.Status = '0'"
 
         ElseIf cmbWelchePendenzen.SelectedIndex = 2 Then
@@ -352,12 +363,12 @@ Partial Public Class frmRapportePendenzenListe
             If cmbWelchePendenzen2.SelectedIndex = 1 Then
 
                 SqlString += " AND (L.DatumErledigt Is Null "
-                SqlString += " OR (L.DatumErledigt Is Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
+                SqlString += " OR (L.DatumErledigt Is Not Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
 
             ElseIf cmbWelchePendenzen2.SelectedIndex = 2 Then
 
                 SqlString += " AND (L.DatumErledigt Is Null "
-                SqlString += " OR (L.DatumErledigt Is Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
+                SqlString += " OR (L.DatumErledigt Is Not Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
 
                 SqlString += " And ((DATEADD (Day, CONVERT(INT, L.AnzeigeTageVorher), '" & Date.Today & "') >= L.DatumFrist) or L.DatumFrist is Null) "
 
@@ -368,7 +379,7 @@ Partial Public Class frmRapportePendenzenListe
         ElseIf cmbWelchePendenzen2.SelectedIndex = 1 Then
 
             SqlString += " Where (L.DatumErledigt Is Null "
-            SqlString += " OR (L.DatumErledigt Is Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
+            SqlString += " OR (L.DatumErledigt Is Not Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
             SqlString += " AND L.Status = '0'"
 
         ElseIf cmbWelchePendenzen2.SelectedIndex = 2 Then
@@ -412,12 +423,12 @@ Partial Public Class frmRapportePendenzenListe
             If cmbWelchePendenzen3.SelectedIndex = 1 Then
 
                 SqlString += " AND (L.DatumErledigt Is Null "
-                SqlString += " OR (L.DatumErledigt Is Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
+                SqlString += " OR (L.DatumErledigt Is Not Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
 
             ElseIf cmbWelchePendenzen3.SelectedIndex = 2 Then
 
                 SqlString += " AND (L.DatumErledigt Is Null "
-                SqlString += " OR (L.DatumErledigt Is Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
+                SqlString += " OR (L.DatumErledigt Is Not Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
 
                 SqlString += " And ((DATEADD (Day, CONVERT(INT, L.AnzeigeTageVorher), '" & Date.Today & "') >= L.DatumFrist) or L.DatumFrist is Null) "
 
@@ -428,7 +439,7 @@ Partial Public Class frmRapportePendenzenListe
         ElseIf cmbWelchePendenzen3.SelectedIndex = 1 Then
 
             SqlString += " Where (L.DatumErledigt Is Null "
-            SqlString += " OR (L.DatumErledigt Is Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
+            SqlString += " OR (L.DatumErledigt Is Not Null AND  '" & Date.Today & "' <= (DATEADD(Day, CONVERT(INT, L.AusblendenNachTage) , L.DatumErledigt))))"
             SqlString += " AND L.Status = '0'"
 
         ElseIf cmbWelchePendenzen3.SelectedIndex = 2 Then

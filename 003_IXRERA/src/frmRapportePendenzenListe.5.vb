@@ -335,9 +335,9 @@ Partial Public Class frmRapportePendenzenListe
                 If TabControl1.SelectedIndex = 0 Then
                     TabControl1.SelectedTab = TabPage1
                 ElseIf TabControl1.SelectedIndex = 1 Then
-                    Seite2Sperren()
+                    TabControl1.SelectedTab = TabPage2
                 Else
-                    Seite3Sperren()
+                    TabControl1.SelectedIndex = 2
                 End If
 
             End If
@@ -392,6 +392,9 @@ Partial Public Class frmRapportePendenzenListe
         Catch myException As Exception
             MsgBox("Fehler beim Speichern der Pendenzenliste: " & myException.Message, MsgBoxStyle.Critical, "SIEMI")
             bolErfolg = False
+            SQL_Update.Dispose()
+            SQLdb.Close()
+            SQLdb.Dispose()
             ' Exit Function leaves before UpdateGelesen is assigned, so the result is the default
             ' False.
             Exit Function

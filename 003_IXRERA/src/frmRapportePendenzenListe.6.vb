@@ -63,7 +63,16 @@ Partial Public Class frmRapportePendenzenListe
                     sqlCommand3.CommandText = strSQL
                     ' If no row matches, ExecuteScalar returns Nothing, which does not compare as
                     ' greater than zero, so a missing row takes the Else path.
-                    If sqlCommand3.ExecuteScalar > 0 Then
+                    Dim objVorhanden As Object
+                    Try
+                        objVorhanden = sqlCommand3.ExecuteScalar
+                    Catch
+                        sqlCommand3.Dispose()
+                        mConnection1.Close()
+                        mConnection1.Dispose()
+                        Throw
+                    End Try
+                    If objVorhanden > 0 Then
 
                     Else
                         ' The record is gone: close the connection and return False, keeping the
@@ -176,6 +185,10 @@ Partial Public Class frmRapportePendenzenListe
                     Catch ex As Exception
                         MsgBox("Fehler beim Speichern der Pendenzenliste: " & ex.Message, MsgBoxStyle.Critical, "SIEMI")
                         DatenGespeichert = False
+                        sqlCommand2.Dispose()
+                        mConnection1.Close()
+                        mConnection1.Dispose()
+                        Cursor.Current = Cursors.Default
                         Exit Function
                     End Try
                     mConnection1.Close()
@@ -194,6 +207,9 @@ Partial Public Class frmRapportePendenzenListe
                     ' An empty strMode is the state Seite1Geaendert and Seite2Geaendert wait for
                     ' before the next change picks Neu or Edit again.
                     strMode = ""
+                Else
+                    DatenGespeichert = False
+                    MsgBox("Fehler beim Speichern in mPendenzenListe: " & strMode, MsgBoxStyle.Critical, "SIEMI")
                 End If
             ElseIf strMode = "Neu" Then
                 If myDatabase = "MSSQL" Then

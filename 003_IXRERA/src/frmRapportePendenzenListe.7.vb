@@ -25,7 +25,7 @@ Partial Public Class frmRapportePendenzenListe
             btnNeuSave.Text = "&Speichern"
             btnNeuSave.Enabled = True
             btnQuit.Enabled = True
-            Me.CancelButton = btnQuit3
+            Me.CancelButton = btnQuit
             Me.AcceptButton = btnNeuSave
             ' The department filter, the grid and the other page-3 actions stay locked until the
             ' edit is saved or cancelled. This keeps the selection from moving away from unsaved
@@ -238,6 +238,9 @@ Partial Public Class frmRapportePendenzenListe
 
                 'Open the database connection
                 SQLConnection.ConnectionString = myConnectionString
+                ' Errors raised while opening the connection, executing the query or reading
+                ' are shown here.
+                Try
                 SQLConnection.Open()
 
                 'Create A command
@@ -245,9 +248,6 @@ Partial Public Class frmRapportePendenzenListe
                 cmd.Connection = SQLConnection
                 cmd.CommandText = strSQL
                 myReader = cmd.ExecuteReader()
-                ' Only errors raised while reading are shown here. A failure to open the
-                ' connection or execute the query is not caught in this method.
-                Try
                     ' If more than one row came back, the last row's values would remain in the
                     ' fields.
                     Do While myReader.Read()

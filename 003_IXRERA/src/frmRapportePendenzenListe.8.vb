@@ -316,9 +316,9 @@ Partial Public Class frmRapportePendenzenListe
                             ' After the reload, the row above the deleted one is selected, e.g.
                             ' deleting row 3 selects row 2. If the first row was deleted (iZeile
                             ' becomes -1) and more than one row existed before, the index moves to
-                            ' i - 1, taken from the old count.
+                            ' the last row of the reloaded grid.
                             iZeile -= 1
-                            If iZeile < 0 And i > 1 Then iZeile = i - 1
+                            If iZeile < 0 And i > 1 Then iZeile = DataGridPendenzenMit.Rows.Count - 1
                             If iZeile >= 0 Then
                                 DataGridPendenzenMit.Rows(iZeile).Selected = True
                                 DataGridPendenzenMit.Rows(iZeile).Activate()
@@ -333,9 +333,8 @@ Partial Public Class frmRapportePendenzenListe
                         Catch ex As Exception
                         End Try
                     ElseIf myDatabase = "Pervasive" Then
+                        DatenAnzeigeLoeschen()
                     End If
-                    ' The form fields are cleared in every branch after confirming.
-                    DatenAnzeigeLoeschen()
             End Select
         Else
             MsgBox("Bitte zuerst eine Pendenz wählen!", MsgBoxStyle.Information, "SIEMI")

@@ -315,7 +315,7 @@ Partial Public Class frmRapportePendenzenListe
             ' marked nor read, and the tab is still re-enabled.
             If intPendenzenListeId = 0 Then
                 Try
-                    intPendenzenListeId = DataGridPendenzenMit.DisplayLayout.Rows.Item(0).Cells(0).Value
+                    intPendenzenListeId = DataGridPendenzenPro.DisplayLayout.Rows.Item(0).Cells(0).Value
                 Catch myException As Exception
                     intPendenzenListeId = 0
                 End Try

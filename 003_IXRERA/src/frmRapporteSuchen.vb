@@ -84,6 +84,7 @@ Public Class frmRapporteSuchen
             intSortExpression = regKey.GetValue("SortExpression", 0)
             strSortDirection = regKey.GetValue("SortDirection", "2")
 
+            regKey.Close()
             regKey = Nothing
         Else
 
@@ -261,6 +262,7 @@ weiter:
             regKey.SetValue("SortExpression", intSortExpression)
             regKey.SetValue("SortDirection", strSortDirection)
         End If
+        regKey.Close()
         regKey = Nothing
 
     End Sub
@@ -537,13 +539,13 @@ weiter:
                 .DisplayLayout.Bands(0).Columns(2).Header.Caption = gProjektBezeichnungEZ
                 .DisplayLayout.Bands(0).Columns(2).Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Center
                 .DisplayLayout.Bands(0).Columns(2).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Center
-                .DisplayLayout.Bands(0).Columns(2).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Boolean
+                .DisplayLayout.Bands(0).Columns(2).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Default
                 .DisplayLayout.Bands(0).Columns(2).Width = intSpalten(2)
 
                 .DisplayLayout.Bands(0).Columns(3).Header.Caption = gProjektBezeichnungEW & "-Nr."
                 .DisplayLayout.Bands(0).Columns(3).Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Center
                 .DisplayLayout.Bands(0).Columns(3).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Center
-                .DisplayLayout.Bands(0).Columns(3).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Boolean
+                .DisplayLayout.Bands(0).Columns(3).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Default
                 .DisplayLayout.Bands(0).Columns(3).Width = intSpalten(3)
 
                 ' The number column is hidden when project numbers are not in use, matching the
@@ -555,19 +557,19 @@ weiter:
                 .DisplayLayout.Bands(0).Columns(4).Header.Caption = "Kurzz"
                 .DisplayLayout.Bands(0).Columns(4).Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Center
                 .DisplayLayout.Bands(0).Columns(4).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Center
-                .DisplayLayout.Bands(0).Columns(4).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Boolean
+                .DisplayLayout.Bands(0).Columns(4).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Default
                 .DisplayLayout.Bands(0).Columns(4).Width = intSpalten(4)
 
                 .DisplayLayout.Bands(0).Columns(5).Header.Caption = "Code"
                 .DisplayLayout.Bands(0).Columns(5).Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Center
                 .DisplayLayout.Bands(0).Columns(5).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Center
-                .DisplayLayout.Bands(0).Columns(5).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Boolean
+                .DisplayLayout.Bands(0).Columns(5).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Default
                 .DisplayLayout.Bands(0).Columns(5).Width = intSpalten(5)
 
                 .DisplayLayout.Bands(0).Columns(6).Header.Caption = "Bezeichnung"
                 .DisplayLayout.Bands(0).Columns(6).Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Center
                 .DisplayLayout.Bands(0).Columns(6).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Center
-                .DisplayLayout.Bands(0).Columns(6).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Boolean
+                .DisplayLayout.Bands(0).Columns(6).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Default
                 .DisplayLayout.Bands(0).Columns(6).Width = intSpalten(6)
 
                 If gRapportZusatz = "Kostenstelle" Then
@@ -581,26 +583,26 @@ weiter:
                 End If
                 .DisplayLayout.Bands(0).Columns(7).Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Center
                 .DisplayLayout.Bands(0).Columns(7).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Center
-                .DisplayLayout.Bands(0).Columns(7).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Boolean
+                .DisplayLayout.Bands(0).Columns(7).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Default
                 .DisplayLayout.Bands(0).Columns(7).Width = intSpalten(7)
 
                 .DisplayLayout.Bands(0).Columns(8).Header.Caption = "Einh."
                 .DisplayLayout.Bands(0).Columns(8).Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Center
                 .DisplayLayout.Bands(0).Columns(8).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Center
-                .DisplayLayout.Bands(0).Columns(8).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Boolean
+                .DisplayLayout.Bands(0).Columns(8).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Default
                 .DisplayLayout.Bands(0).Columns(8).Width = intSpalten(8)
 
                 .DisplayLayout.Bands(0).Columns(9).Header.Caption = "Anzahl"
                 .DisplayLayout.Bands(0).Columns(9).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Right
                 .DisplayLayout.Bands(0).Columns(9).Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Right
-                .DisplayLayout.Bands(0).Columns(9).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.DoubleNonNegative
+                .DisplayLayout.Bands(0).Columns(9).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Double
                 .DisplayLayout.Bands(0).Columns(9).CellActivation = Infragistics.Win.UltraWinGrid.Activation.AllowEdit
                 .DisplayLayout.Bands(0).Columns(9).Width = intSpalten(9)
 
                 .DisplayLayout.Bands(0).Columns(10).Header.Caption = "Betrag"
                 .DisplayLayout.Bands(0).Columns(10).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Right
                 .DisplayLayout.Bands(0).Columns(10).Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Right
-                .DisplayLayout.Bands(0).Columns(10).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.DoubleNonNegative
+                .DisplayLayout.Bands(0).Columns(10).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Double
                 .DisplayLayout.Bands(0).Columns(10).CellActivation = Infragistics.Win.UltraWinGrid.Activation.AllowEdit
                 .DisplayLayout.Bands(0).Columns(10).Width = intSpalten(10)
 
@@ -612,19 +614,19 @@ weiter:
                 .DisplayLayout.Bands(0).Columns(11).Header.Caption = "Faktura-Nr."
                 .DisplayLayout.Bands(0).Columns(11).Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Center
                 .DisplayLayout.Bands(0).Columns(11).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Center
-                .DisplayLayout.Bands(0).Columns(11).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Boolean
+                .DisplayLayout.Bands(0).Columns(11).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Default
                 .DisplayLayout.Bands(0).Columns(11).Width = intSpalten(11)
 
                 .DisplayLayout.Bands(0).Columns(12).Header.Caption = "Startzeit"
                 .DisplayLayout.Bands(0).Columns(12).Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Center
                 .DisplayLayout.Bands(0).Columns(12).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Center
-                .DisplayLayout.Bands(0).Columns(12).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Boolean
+                .DisplayLayout.Bands(0).Columns(12).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Default
                 .DisplayLayout.Bands(0).Columns(12).Width = intSpalten(12)
 
                 .DisplayLayout.Bands(0).Columns(13).Header.Caption = "Endzeit"
                 .DisplayLayout.Bands(0).Columns(13).Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Center
                 .DisplayLayout.Bands(0).Columns(13).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Center
-                .DisplayLayout.Bands(0).Columns(13).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Boolean
+                .DisplayLayout.Bands(0).Columns(13).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Default
                 .DisplayLayout.Bands(0).Columns(13).Width = intSpalten(13)
 
                 .DisplayLayout.Bands(0).Columns(14).Header.Caption = "Faktor"
@@ -639,13 +641,13 @@ weiter:
                 .DisplayLayout.Bands(0).Columns(15).CellMultiLine = Infragistics.Win.DefaultableBoolean.True
                 .DisplayLayout.Bands(0).Columns(15).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Center
                 .DisplayLayout.Bands(0).Columns(15).CellAppearance.TextVAlign = Infragistics.Win.VAlign.Top
-                .DisplayLayout.Bands(0).Columns(15).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Boolean
+                .DisplayLayout.Bands(0).Columns(15).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Default
                 .DisplayLayout.Bands(0).Columns(15).Width = intSpalten(15)
 
                 .DisplayLayout.Bands(0).Columns(16).Header.Caption = "Rap-Nr."
                 .DisplayLayout.Bands(0).Columns(16).Header.Appearance.TextHAlign = Infragistics.Win.HAlign.Center
                 .DisplayLayout.Bands(0).Columns(16).CellAppearance.TextHAlign = Infragistics.Win.HAlign.Center
-                .DisplayLayout.Bands(0).Columns(16).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Boolean
+                .DisplayLayout.Bands(0).Columns(16).Style = Infragistics.Win.UltraWinGrid.ColumnStyle.Default
                 .DisplayLayout.Bands(0).Columns(16).Width = intSpalten(16)
 
                 .DisplayLayout.Bands(0).Columns(17).Header.Caption = "abgegeben"
@@ -893,9 +895,7 @@ weiter:
         iRow = 0
         iCount = DataGridRapport.BindingContext(DataGridRapport.DataSource, DataGridRapport.DataMember).Count
         If DataGridRapport.Selected.Rows.Count > 0 Then
-            If Not IsNothing(DataGridRapport.ActiveRow) Then
-                iRow = DataGridRapport.ActiveRow.Index
-            End If
+            iRow = DataGridRapport.Selected.Rows(0).Index
         End If
         If iRow >= 0 And iRow < iCount Then
 
@@ -1294,7 +1294,7 @@ weiter:
     ''' </summary>
     Private Sub cmbPro_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbProjekteCode.Leave
         If cmbProjekteCode.Text = "" Then
-            setProjekteNummerItem()
+            cmbProjekteNummer.SelectedIndex = -1
         ElseIf cmbProjekteCode.SelectedIndex < 0 Then
             MsgBox(gProjektBezeichnungEZ & " nicht vorhanden!", MsgBoxStyle.Critical, "SIEMI")
             cmbProjekteCode.Focus()
@@ -1321,7 +1321,11 @@ weiter:
                 setProjekteCodeItem()
             End If
         Else
-            setProjekteCodeItem()
+            If cmbProjekteNummer.SelectedIndex < 0 Then
+                cmbProjekteCode.SelectedIndex = -1
+            Else
+                setProjekteCodeItem()
+            End If
 
         End If
         intLastField = sender.tabindex
@@ -1380,10 +1384,14 @@ weiter:
             If IsNumeric(cmbProjekteNummer.SelectedItem.DataValue) Then
                 Dim intID1 As Integer = cmbProjekteNummer.SelectedItem.DataValue
                 Dim i As Integer = 0
-                Do While cmbProjekteCode.Items(i).DataValue <> intID1
+                Do While i < cmbProjekteCode.Items.Count AndAlso cmbProjekteCode.Items(i).DataValue <> intID1
                     i = i + 1
                 Loop
-                cmbProjekteCode.SelectedItem = cmbProjekteCode.Items(i)
+                If i < cmbProjekteCode.Items.Count Then
+                    cmbProjekteCode.SelectedItem = cmbProjekteCode.Items(i)
+                Else
+                    cmbProjekteCode.SelectedIndex = -1
+                End If
             Else
                 cmbProjekteCode.SelectedItem = cmbProjekteCode.Items(0)
             End If

@@ -862,6 +862,12 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
+        Default Public ReadOnly Property Item(index As Integer) As UltraGridRow
+            Get
+                Return _grid.RowFor(_grid.View.SelectedRows(index).Index)
+            End Get
+        End Property
+
         Public Sub Clear()
             _grid.View.ClearSelection()
         End Sub

@@ -25,9 +25,9 @@ Partial Public Class frmRapporteUebersicht
                 uneAnsatzBetrag.Value = dblstdAnsLst(iAnsNr)
                 lblAnsVon.Text = "L"
             ElseIf intStdAnsLstNr > 0 Then
-                uneAnsatzBetrag.Value = dblstdAnsMit(intStdAnsLstNr - 1)
                 ' Switches the combo to intStdAnsLstNr so the shown number matches the rate taken.
                 cmbAnsatzNr.Text = intStdAnsLstNr
+                uneAnsatzBetrag.Value = dblstdAnsMit(intStdAnsLstNr - 1)
                 lblAnsVon.Text = "LM"
             Else
                 ProjekteStdAns_Nr_Lesen(cmbProjekteCode.Text)

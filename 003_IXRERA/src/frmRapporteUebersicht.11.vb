@@ -245,7 +245,7 @@ Partial Public Class frmRapporteUebersicht
                 strCommand &= " INNER JOIN mLeistungen ON A.LeistungenId = mLeistungen.LeistungenId) "
                 strCommand &= " WHERE A.ProjekteId = " & intProjekteId
                 strCommand &= " AND A.FakturenArt = 0 AND A.RapporteDatum <= @StichDatum"
-                strCommand &= "group by mProjekte.ProjekteCode, mProjekte.ProjekteNummer, mProjekte.ProjekteId "
+                strCommand &= " group by mProjekte.ProjekteCode, mProjekte.ProjekteNummer, mProjekte.ProjekteId "
 
                 ' This reuses the connection opened for the first pass, so it must stay open until
                 ' the Close after this block. The first reader has to be closed before this

@@ -304,6 +304,8 @@ Partial Public Class frmRapporteUebersicht
             btnProSuchen.Enabled = False
         Else
             lblFakturiert.Visible = False
+            ' An approved entry that stays editable (gStatus below 7) keeps its label.
+            lblVisum1abgegeben.Visible = bolVisum1abgegeben
             btnDelete.Enabled = True
             dtpRapDat.Enabled = True
             cmbProjekteCode.Enabled = True

@@ -229,7 +229,7 @@ Partial Public Class frmRapporteUebersicht
     End Sub
 
     Private Sub uneMinuten_onclick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uneMinuten.MouseClick
-        uneStunden.TabIndex = 13
+        uneMinuten.TabIndex = 13
         If sender.tabindex <> intLastField Then
             TextMarkieren(sender)
             intLastField = sender.tabindex
@@ -244,7 +244,7 @@ Partial Public Class frmRapporteUebersicht
     End Sub
 
     Private Sub uneAnzahlFW_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles uneAnzahlFW.MouseClick
-        uneMinuten.TabIndex = 18
+        uneAnzahlFW.TabIndex = 18
         If sender.tabindex <> intLastField Then
             TextMarkieren(sender)
             intLastField = sender.tabindex

@@ -106,10 +106,11 @@ Partial Public Class frmRapporteUebersicht
                     MsgBox("Bitte gültige Zeit erfassen!", vbExclamation, "SIEMI")
                     sender.SelectAll()
                     sender.Focus()
+                    Exit Sub
                 End Try
             End If
         End If
-        ' Saving and the balance run on every leave, whether or not the time check above passed.
+        ' Saving and the balance run only when the time check above passed or was not needed.
         ZeitvonBisSpeichern()
         ZeitVonBisSaldo()
         ' Records the field just left so that the first click on the next field is treated as the
@@ -143,8 +144,10 @@ Partial Public Class frmRapporteUebersicht
         '------------------------------------------------------------
         Dim strDate As String = Date.Now
         Dim strRapDat As String = dtpRapDat.Value
-        ' Only periods 1 and 2 are tested here. Entries only in periods 3 or 4 never start a save.
-        If txtZeit1v.Text.Trim.Length > 1 Or txtZeit1b.Text.Trim.Length > 1 Or txtZeit2v.Text.Trim.Length > 1 Or txtZeit2b.Text.Trim.Length > 1 Then
+        ' All four periods are tested here. An entry in any of them saves the row; with none, only an
+        ' existing row is updated, so clearing every time is saved and no empty row is inserted.
+        Dim bolZeiten As Boolean = txtZeit1v.Text.Trim.Length > 1 Or txtZeit1b.Text.Trim.Length > 1 Or txtZeit2v.Text.Trim.Length > 1 Or txtZeit2b.Text.Trim.Length > 1 Or
+            txtZeit3v.Text.Trim.Length > 1 Or txtZeit3b.Text.Trim.Length > 1 Or txtZeit4v.Text.Trim.Length > 1 Or txtZeit4b.Text.Trim.Length > 1
             If myDatabase = "MSSQL" Then
                 Dim MssqlConnection As New SqlClient.SqlConnection
                 Dim MssqlCommand As New SqlClient.SqlCommand
@@ -158,8 +161,8 @@ Partial Public Class frmRapporteUebersicht
                 ' If several rows match, the loop keeps the id of the last one read.
                 SqlString = "SELECT RapporteZeitId from mRapporteZeit where MitarbeiterId = " & intMitarbeiterId
                 SqlString &= " AND Datum = @Datum"
-                ' An id of 0 means no row was found. This is also the result when the read fails,
-                ' and the insert path then runs.
+                ' An id of 0 means no row was found. When the read fails, nothing is saved and
+                ' the method returns.
                 intRapporteZeiId = 0
 
                 Try
@@ -180,6 +183,9 @@ Partial Public Class frmRapporteUebersicht
                         MssqlDataReader.Close()
                     Catch ex As Exception
                         MsgBox("Fehler beim Lesen der Tageseziten: " & ex.Message, vbCritical, "SIEMI")
+                        MssqlConnection.Close()
+                        MssqlConnection.Dispose()
+                        Exit Sub
                     End Try
 
                     If intRapporteZeiId > 0 Then
@@ -253,7 +259,7 @@ Partial Public Class frmRapporteUebersicht
                             MsgBox("Fehler beim Speichern der Tageszeiten!" & ex.Message, vbCritical, "SIEMI")
                         End Try
 
-                    Else
+                    ElseIf bolZeiten Then
                         ' Unlike the update, an empty field is stored here as an empty string, not
                         ' NULL.
                         SqlString = "INSERT INTO mRapporteZeit (MitarbeiterId, Datum, von1, bis1, von2, bis2, von3, bis3, von4, bis4, UpdatedBy, UpdatedDate) "
@@ -329,7 +335,6 @@ Partial Public Class frmRapporteUebersicht
 
             ElseIf myDatabase = "Pervasive" Then
             End If
-        End If
     End Sub
 
     ''' <summary>
@@ -435,9 +440,15 @@ Partial Public Class frmRapporteUebersicht
             MssqlCommand.Connection = MssqlConnection
             MssqlCommand.CommandText = SqlcommandLine
             MssqlCommand.Parameters.AddWithValue("@RapporteNummer", If(strRapporteNummer, ""))
-            ' ExecuteReader is outside the Try, so a query error here reaches the caller instead
+            ' A query error here closes the connection and then reaches the caller instead
             ' of a message box.
-            MssqlDataReader = MssqlCommand.ExecuteReader
+            Try
+                MssqlDataReader = MssqlCommand.ExecuteReader
+            Catch
+                MssqlConnection.Close()
+                MssqlConnection.Dispose()
+                Throw
+            End Try
             Try
                 ' Rows come in descending id order, so the first non-NULL id is the highest one.
                 Do While MssqlDataReader.Read

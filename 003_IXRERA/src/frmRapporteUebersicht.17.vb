@@ -427,19 +427,6 @@ Partial Public Class frmRapporteUebersicht
                         'in der Datenbank löschen
                         strSQL = "DELETE FROM mAnhang Where AnhangDatenId = @AnhangDatenId "
                         strSQL = strSQL & "DELETE FROM mAnhangDaten Where AnhangDatenId = @AnhangDatenId"
-
-                        Try
-                            objConnection.ConnectionString = myConnectionString
-                            objConnection.Open()
-                            objCommand.Connection = objConnection
-                            objCommand.CommandText = strSQL
-                            objCommand.Parameters.AddWithValue("@AnhangDatenId", intAnhangDatenId)
-                            objCommand.ExecuteNonQuery()
-                        Catch ex As Exception
-                            MsgBox(ex.Message, MsgBoxStyle.Critical, "SIEMI")
-                        End Try
-                        objCommand.Dispose()
-                        objConnection.Close()
                     Else 'undefinierter Dateityp (neu kein DOC, DOCX)
                         MsgBox("Es können nur PDF-Dateien zusammengefügt werden!", MsgBoxStyle.Critical, "SIEMI")
                         bolAnmelden = False
@@ -468,6 +455,20 @@ Partial Public Class frmRapporteUebersicht
                 strDateiName = CStr(dlg.FileName)
                 If Mid(strDateiName, strDateiName.Length - 2, 3).ToUpper = "PDF" Then
                     If System.IO.File.Exists(strDateiName) Then
+                        If strZielDatei.Trim.Length > 0 Then
+                            Try
+                                objConnection.ConnectionString = myConnectionString
+                                objConnection.Open()
+                                objCommand.Connection = objConnection
+                                objCommand.CommandText = strSQL
+                                objCommand.Parameters.AddWithValue("@AnhangDatenId", intAnhangDatenId)
+                                objCommand.ExecuteNonQuery()
+                            Catch ex As Exception
+                                MsgBox(ex.Message, MsgBoxStyle.Critical, "SIEMI")
+                            End Try
+                            objCommand.Dispose()
+                            objConnection.Close()
+                        End If
                         ' strZielDatei is passed on empty except on the append path. When it is
                         ' non-empty, the file opened afterwards is Beleg_ plus the entry id plus
                         ' .pdf in Temp; otherwise it is the chosen file itself.

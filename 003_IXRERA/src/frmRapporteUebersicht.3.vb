@@ -127,11 +127,14 @@ Partial Public Class frmRapporteUebersicht
             Else
                 cbRapportFensterProgrammStartAus.Checked = False
             End If 'If Key.GetValue("RapportFensterProgrammStartAus") = 1 Then
+            Key.Close()
             Key = Nothing
         Else
 ' Also reached by a user with no stored settings. That user gets a 1200 x 700 window at the top
 ' left, window state 2 (Normal), default column widths, all view options off and no sorting.
 NeuesBenutzerFormular:
+            If Key IsNot Nothing Then Key.Close()
+            Key = Nothing
             xLeft = 0
             xTop = 0
             xWidth = 1200
@@ -454,7 +457,7 @@ NeuesBenutzerFormular:
         If FunkStop() = False Then
             'Überprüfung ob die Projektabrechnung als Child-Form geöffnet ist
             If Me.ParentForm.MdiChildren.Length > 0 Then
-                For j = 0 To Me.ParentForm.MdiChildren.Length - 1
+                For j = Me.ParentForm.MdiChildren.Length - 1 To 0 Step -1
                     If Me.ParentForm.MdiChildren(j).Name = "frmRapporteUebersichtProjekt" Then
                         Me.ParentForm.MdiChildren(j).Close()  'Projektabrechnung schließen
                     End If 'If Me.ParentForm.MdiChildren(j).Name = "frmRapporteUebersichtProjekt" Then
@@ -503,12 +506,12 @@ NeuesBenutzerFormular:
                     intSpaltenRap(j) = DataGridRapport.DisplayLayout.Bands(0).Columns(j).Width
                 Next j
                 ' Written to the IXRERA key even when Load read from the NORRATIA2016 key.
-                Key = Registry.CurrentUser.OpenSubKey("Software\IXRERA\RapportUebersicht", True)
-                ' Position, size and LeftRB/TopRB are saved only for a window that is not
-                ' maximized. A maximized close keeps the last normal bounds in the registry.
+                Key = Registry.CurrentUser.CreateSubKey("Software\IXRERA\RapportUebersicht")
+                ' Position, size and LeftRB/TopRB are saved only for a window in the normal
+                ' state. A maximized or minimized close keeps the last normal bounds in the registry.
                 If Me.WindowState = FormWindowState.Maximized Then
                     Key.SetValue("WindowState", 0)
-                Else
+                ElseIf Me.WindowState = FormWindowState.Normal Then
                     Key.SetValue("WindowState", 2)
                     Key.SetValue("Top", Me.Top)
                     Key.SetValue("Left", Me.Left)
@@ -603,6 +606,7 @@ NeuesBenutzerFormular:
                 Else
                     Key.SetValue("RapportFensterProgrammStartAus", 0)
                 End If 'If cbRapportFensterProgrammStartAus.Checked = True Then
+                Key.Close()
                 Key = Nothing
             End If 'If bolMitarbeiter = True Then
         Else

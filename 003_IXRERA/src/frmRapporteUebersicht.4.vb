@@ -81,7 +81,7 @@ Partial Public Class frmRapporteUebersicht
             For i As Integer = 0 To anzahl - 1
                 ' Column 14 is the FakturenArt alias, which holds the invoice number only for
                 ' FakturenArt '1' and a blank otherwise.
-                If DataGridRapport.DisplayLayout.Rows(i).Cells(14).Value > 0 Then
+                If Val(Convert.ToString(DataGridRapport.DisplayLayout.Rows(i).Cells(14).Value)) > 0 Then
                     Me.DataGridRapport.DisplayLayout.Rows(i).CellAppearance.FontData.Italic = Infragistics.Win.DefaultableBoolean.True
                     Me.DataGridRapport.DisplayLayout.Rows(i).CellAppearance.ForeColor = Color.Gray
                 End If

@@ -128,9 +128,9 @@ Partial Public Class frmRapporteUebersicht
                 MsgBox("Bitte Rapport-Nr. eingeben", MsgBoxStyle.Exclamation, "SIEMI")
                 uneRapNr.Value = 1
                 uneRapNr.Focus()
-
+            Else
+                btnQuit.Focus()
             End If
-            btnQuit.Focus()
         End If
         ' The tab index of the control just left is remembered in intLastField.
         intLastField = sender.tabindex
@@ -343,6 +343,7 @@ Partial Public Class frmRapporteUebersicht
                         Dim sqlcd As New SqlCommand
 
                         sqlcn.ConnectionString = myConnectionString
+                        Try
                         sqlcn.Open()
 
                         ' Anhänge löschen
@@ -362,6 +363,12 @@ Partial Public Class frmRapporteUebersicht
                             End If
                         Loop
                         sqlrd.Close()
+                        Catch ex As Exception
+                            MsgBox("Fehler beim Löschen der Anhänge der Leistungen: " & ex.Message, MsgBoxStyle.Exclamation, "SIEMI")
+                            sqlcn.Close()
+                            sqlcn.Dispose()
+                            Exit Sub
+                        End Try
                         If strAnhangIDs.Length > 0 Then
                             strAnhangIDs = Microsoft.VisualBasic.Left(strAnhangIDs, strAnhangIDs.Length - 1)
                             strSql = "DELETE FROM mAnhang Where AnhangDatenId in (" & strAnhangIDs & ")"

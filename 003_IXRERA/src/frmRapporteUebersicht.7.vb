@@ -323,12 +323,12 @@ Partial Public Class frmRapporteUebersicht
 
             ' The bounds are put in ascending order so the >= and <= pair still matches when the
             ' end lies before the start.
-            If Datumbis >= DatumVon Then
-                sSQL = sSQL & " and (RapporteDatum >= " & "'" & DatumVon & "'"
-                sSQL = sSQL & " and RapporteDatum <= " & "'" & Datumbis & "')"
+            If dtpBisDat.Value.Date >= dtpVonDat.Value.Date Then
+                sSQL = sSQL & " and (RapporteDatum >= " & "'" & dtpVonDat.Value.Date & "'"
+                sSQL = sSQL & " and RapporteDatum <= " & "'" & dtpBisDat.Value.Date & "')"
             Else
-                sSQL = sSQL & " and (RapporteDatum >= " & "'" & Datumbis & "'"
-                sSQL = sSQL & " and RapporteDatum <= " & "'" & DatumVon & "')"
+                sSQL = sSQL & " and (RapporteDatum >= " & "'" & dtpBisDat.Value.Date & "'"
+                sSQL = sSQL & " and RapporteDatum <= " & "'" & dtpVonDat.Value.Date & "')"
             End If
 
 

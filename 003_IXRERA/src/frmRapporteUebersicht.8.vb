@@ -59,9 +59,9 @@ Partial Public Class frmRapporteUebersicht
             myDBCommandRapp.Connection = myDBConnectionRapp
             myDBCommandRapp.CommandText = mySQL
             myDBCommandRapp.Parameters.Add("@RapporteId", SqlDbType.Int).Value = gRapporteId
-            myDataReaderRapp = myDBCommandRapp.ExecuteReader()
 
             Try
+                myDataReaderRapp = myDBCommandRapp.ExecuteReader()
                 ' If no row matches, all controls keep their previous contents. If several rows
                 ' came back, the last one read would win.
                 While (myDataReaderRapp.Read() = True)
@@ -341,17 +341,17 @@ Partial Public Class frmRapporteUebersicht
         dblRabattLast = uneRabatt.Value
         strLeistungLast = cmbLeistungscode.Text
 
-        ' The service text must start with the six-digit code. Mid(text, 1, 6) cuts "123456 - ..."
-        ' to "123456" for CInt.
+        ' The service text must start with the code. The part before " - " turns "123456 - ..."
+        ' into 123456 for CInt, and a code of fewer digits as well.
         If DatenUeberpruefung() = True Then
             'Projekte ID lesen
             intProjektId = ProjekteIdLesen(cmbProjekteCode.Text.Trim)
             'Leistungen ID lesen
-            intLeistungenId = LeistungenIdLesen(CInt(Mid(cmbLeistungscode.Text, 1, 6)))
+            intLeistungenId = LeistungenIdLesen(CInt(Split(cmbLeistungscode.Text, " - ")(0)))
             'Leisutngen Faktor lesen
-            sngLeistungFaktor = LeistungenFaktorLesen(CInt(Mid(cmbLeistungscode.Text, 1, 6)))
+            sngLeistungFaktor = LeistungenFaktorLesen(CInt(Split(cmbLeistungscode.Text, " - ")(0)))
             'Leisutngen MWST ID lesen
-            LeistungenMWSTIdLesen(CInt(Mid(cmbLeistungscode.Text, 1, 6)))
+            LeistungenMWSTIdLesen(CInt(Split(cmbLeistungscode.Text, " - ")(0)))
 
             sngAnzahl = uneAnzahl.Value
             sngProAnzahl = uneProAnzahl.Value

@@ -47,7 +47,7 @@ Partial Public Class frmRapporteUebersicht
             MsgBox("Bitte Ansatz-Nr wählen!", MsgBoxStyle.Exclamation, "SIEMI")
             blnDataOk = False
             cmbAnsatzNr.Focus()
-        ElseIf dtpRapDat.Value < gSIEMISperrenBis Then
+        ElseIf dtpRapDat.Value < gSIEMISperrenBis And gStatus > 2 Then
             If gStatus > 2 Then
                 MsgBox("Datum ausserhalb des gültigen Bereiches!", MsgBoxStyle.Exclamation, "SIEMI")
                 blnDataOk = False
@@ -103,10 +103,10 @@ Partial Public Class frmRapporteUebersicht
         End If
         ' Eingegebene Leistung ist erlaubt für das Projekt
         If blnDataOk Then
-            ' Parses the first six characters of the list text, which is built as "code -
+            ' Parses the part before " - " of the list text, which is built as "code -
             ' description"; this is the LeistungenCode, not the LeistungenId held as the item
             ' value. Example: "123456 - Montage" gives 123456.
-            intLeistungId = CInt(Mid(cmbLeistungscode.Text, 1, 6))
+            intLeistungId = CInt(Split(cmbLeistungscode.Text, " - ")(0))
             intProjekteId = ProjekteIdLesen(cmbProjekteCode.Text)
             If LeistungZugelassen(intLeistungId, intProjekteId) = False Then
                 MsgBox("Bitte eine gültige Leistung wählen!", MsgBoxStyle.Exclamation, "SIEMI")
@@ -496,8 +496,7 @@ Partial Public Class frmRapporteUebersicht
         For intI = 0 To 7
             dblstdAnsLst(intI) = 0.0F
         Next
-        ' intStdAnsLstNr is not reset here, so when no row matches it keeps the value from the
-        ' previous service.
+        intStdAnsLstNr = 0
         uneFaktorBetrag.Value = 0
 
         If strCode.Trim.Length > 0 Then

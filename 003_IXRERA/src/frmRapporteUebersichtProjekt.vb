@@ -34,9 +34,8 @@ Public Class frmRapporteUebersichtProjekt
 
         If ModuleTools.funcRegistry("CurrentUser", "RapportUebersichtProjekt", "Left", "IXRERA") = True Then
             Dim RapportUebersichtProjektKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\IXRERA\RapportUebersichtProjekt", True)
-            ' The handler stays armed until the Sub ends. A failing read jumps to the defaults
-            ' below, and so does an error in the steps after the If block. A value missing from an
-            ' existing key converts to 0 instead of raising.
+            ' The handler stays armed until the If block ends. A failing read jumps to the defaults
+            ' below. A value missing from an existing key converts to 0 instead of raising.
             On Error GoTo initialisiereRegistryEntries
             strPosLeft = RapportUebersichtProjektKey.GetValue("Left")
             strPosTop = RapportUebersichtProjektKey.GetValue("Top")
@@ -52,6 +51,7 @@ Public Class frmRapporteUebersichtProjekt
             intSpaltenRap(6) = RapportUebersichtProjektKey.GetValue("Spalte6w")
             intSpaltenRap(7) = RapportUebersichtProjektKey.GetValue("Spalte7w")
             intSpaltenRap(8) = RapportUebersichtProjektKey.GetValue("Spalte8w")
+            RapportUebersichtProjektKey.Close()
             RapportUebersichtProjektKey = Nothing
         Else
 ' The label sits inside the Else so that the missing-key case and the read-error case share the
@@ -72,6 +72,7 @@ initialisiereRegistryEntries:
             intSpaltenRap(7) = 100
             intSpaltenRap(8) = 100
         End If
+        On Error GoTo 0
 
         ' Formularposition
         Me.Left = strPosLeft
@@ -88,7 +89,7 @@ initialisiereRegistryEntries:
     End Sub
 
     Private Sub frmRapporteUebersichtProjekt_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
-        Dim RapportUebersichtProjektKey As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\IXRERA\RapportUebersichtProjekt", True)
+        Dim RapportUebersichtProjektKey As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\IXRERA\RapportUebersichtProjekt")
         RapportUebersichtProjektKey.SetValue("Top", Me.Top)
         RapportUebersichtProjektKey.SetValue("Left", Me.Left)
         RapportUebersichtProjektKey.SetValue("Width", Me.Width)
@@ -114,6 +115,7 @@ initialisiereRegistryEntries:
             RapportUebersichtProjektKey.SetValue("Spalte7w", intSpaltenRap(7))
             RapportUebersichtProjektKey.SetValue("Spalte8w", intSpaltenRap(8))
         End If
+        RapportUebersichtProjektKey.Close()
         RapportUebersichtProjektKey = Nothing
     End Sub
 

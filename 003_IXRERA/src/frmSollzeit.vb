@@ -140,6 +140,7 @@ Public Class frmSollzeit
             Catch Ex As Exception
                 MsgBox(Ex.Message)
             End Try
+            sqlConnection1.Close()
         End If
     End Sub
     ''' <summary>
@@ -187,21 +188,27 @@ Public Class frmSollzeit
                     Dim sqlCommandInsert As New SqlClient.SqlCommand
                     Dim sqlCommandCheck As New SqlClient.SqlCommand
                     sqlConnection1.ConnectionString = myConnectionString
-                    sqlConnection1.Open()
-                    sqlCommandCheck.Connection = sqlConnection1
-                    sqlCommandCheck.CommandText = strSelect
-                    sqlCommandCheck.Parameters.AddWithValue("@SollZeitCode", txtCode.Text.Trim)
-                    ' ExecuteScalar returns the SollZeitId of the first clashing row, or Nothing
-                    ' when there is none, and Nothing > 0 is False. The code is not upper-cased
-                    ' here, but txtCode's CharacterCasing Upper already keeps the text in
-                    ' capitals.
-                    If sqlCommandCheck.ExecuteScalar > 0 Then     'Prüfen ob Code bereits vorhanden ist.
-                        Me.Refresh()
-                        MsgBox("Code bereits vorhanden!", MsgBoxStyle.Critical)
-                        ' Exit Sub keeps the dialog open so the user can change the code.
+                    Try
+                        sqlConnection1.Open()
+                        sqlCommandCheck.Connection = sqlConnection1
+                        sqlCommandCheck.CommandText = strSelect
+                        sqlCommandCheck.Parameters.AddWithValue("@SollZeitCode", txtCode.Text.Trim)
+                        ' ExecuteScalar returns the SollZeitId of the first clashing row, or Nothing
+                        ' when there is none, and Nothing > 0 is False. The code is not upper-cased
+                        ' here, but txtCode's CharacterCasing Upper already keeps the text in
+                        ' capitals.
+                        If sqlCommandCheck.ExecuteScalar > 0 Then     'Prüfen ob Code bereits vorhanden ist.
+                            Me.Refresh()
+                            MsgBox("Code bereits vorhanden!", MsgBoxStyle.Critical)
+                            ' Exit Sub keeps the dialog open so the user can change the code.
+                            sqlConnection1.Close()
+                            Exit Sub
+                        End If
+                    Catch Ex As Exception
+                        MsgBox(Ex.Message)
                         sqlConnection1.Close()
                         Exit Sub
-                    End If
+                    End Try
                     strSqlString = "UPDATE mSollZeit Set SollZeitCode = @SollZeitCode,"
                     strSqlString = strSqlString & " Month1 = @Month1,"
                     strSqlString = strSqlString & " Month2 = @Month2,"
@@ -267,16 +274,22 @@ Public Class frmSollzeit
                     Dim sqlCommandInsert As New SqlClient.SqlCommand
                     Dim sqlCommandCheck As New SqlClient.SqlCommand
                     sqlConnection1.ConnectionString = myConnectionString
-                    sqlConnection1.Open()
-                    sqlCommandCheck.Connection = sqlConnection1
-                    sqlCommandCheck.CommandText = strSelect
-                    sqlCommandCheck.Parameters.AddWithValue("@SollZeitCode", txtCode.Text.Trim)
-                    If sqlCommandCheck.ExecuteScalar > 0 Then
-                        Me.Refresh()
-                        MsgBox("Code für Sollzeit bereits vorhanden!", MsgBoxStyle.Critical)
+                    Try
+                        sqlConnection1.Open()
+                        sqlCommandCheck.Connection = sqlConnection1
+                        sqlCommandCheck.CommandText = strSelect
+                        sqlCommandCheck.Parameters.AddWithValue("@SollZeitCode", txtCode.Text.Trim)
+                        If sqlCommandCheck.ExecuteScalar > 0 Then
+                            Me.Refresh()
+                            MsgBox("Code für Sollzeit bereits vorhanden!", MsgBoxStyle.Critical)
+                            sqlConnection1.Close()
+                            Exit Sub
+                        End If
+                    Catch Ex As Exception
+                        MsgBox(Ex.Message)
                         sqlConnection1.Close()
                         Exit Sub
-                    End If
+                    End Try
                     strSqlString = "Insert Into mSollZeit (SollZeitCode,FirmaId,Month1,Month2,Month3,Month4,Month5,Month6,Month7,Month8,Month9,Month10,Month11,Month12,UpdatedBy,UpdatedDate,Status)"
                     strSqlString = strSqlString & " Values (@SollZeitCode, @FirmaId, @Month1, @Month2, @Month3, @Month4, @Month5, @Month6, @Month7, @Month8, @Month9, @Month10, @Month11, @Month12, @UpdatedBy, @UpdatedDate, @Status) "
                     Try

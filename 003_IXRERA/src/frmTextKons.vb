@@ -61,7 +61,7 @@ Public Class frmTextKons
 
                     myCheck.Connection = SQLConnectionCheck
                     myCheck.CommandText = strCheck
-                    myCheck.Parameters.AddWithValue("@Code", txtCode.Text.Trim)
+                    myCheck.Parameters.Add("@Code", SqlDbType.VarChar, 10).Value = txtCode.Text.Trim
 
                     ' ExecuteScalar returns the TextKonservenId of the first clashing row, so any
                     ' match blocks the save. When no row matches, the result is Nothing, the test
@@ -96,6 +96,8 @@ Public Class frmTextKons
                             .Parameters.Add("@Updatedby", SqlDbType.Int, 8, "UpdatedBy").Value = gUserId
                             .Parameters.Add("@UpdatedDate", SqlDbType.DateTime, 0, "UpdatedDate").Value = updatedDate
                             .ExecuteNonQuery()
+                            ' OK tells the caller that a save was made.
+                            DialogResult = DialogResult.OK
                             .Dispose()
                         Catch exec As Exception
                             MsgBox("Fehler beim Updaten der Leistung: " & exec.Message, MsgBoxStyle.Critical, "NORRATIA")
@@ -107,8 +109,6 @@ Public Class frmTextKons
 
                     'Abmelden und Verbindung schliessen
                     SQLConnectionCheck.Close()
-                    ' OK tells the caller that a save was made.
-                    DialogResult = DialogResult.OK
                 End If
 
             End If
@@ -129,7 +129,7 @@ Public Class frmTextKons
 
                 myCheck.Connection = SQLConnectionCheck
                 myCheck.CommandText = strCheck
-                myCheck.Parameters.AddWithValue("@Code", txtCode.Text.Trim)
+                myCheck.Parameters.Add("@Code", SqlDbType.VarChar, 10).Value = txtCode.Text.Trim
 
                 If myCheck.ExecuteScalar > 0 Then
                     'Artikel ist nicht eindeutig
@@ -149,7 +149,7 @@ Public Class frmTextKons
                         .Connection = SQLConnectionCheck
                         .CommandText = strDefault
                         .Parameters.Add("@FirmaId", SqlDbType.Int, 8, "FirmaId").Value = gFirma
-                        .Parameters.Add("@Code", SqlDbType.VarChar, 10, "Code").Value = fncText(txtCode.Text)
+                        .Parameters.Add("@Code", SqlDbType.VarChar, 10, "Code").Value = fncText(txtCode.Text.Trim)
                         .Parameters.Add("@Text", SqlDbType.VarChar, 3000, "Text").Value = txtKommentar.Text
                         .Parameters.Add("@Anzahl", SqlDbType.Float, 0, "Anzahl").Value = uneAnzahl.Value
                         .Parameters.Add("@Updatedby", SqlDbType.Int, 8, "UpdatedBy").Value = gUserId
@@ -234,6 +234,10 @@ Public Class frmTextKons
                 dr.Close()
             Catch exec As Exception
                 MsgBox(exec.Message)
+            Finally
+                dr.Close()
+                SQLConnection1.Close()
+                SQLConnection1.Dispose()
             End Try
         End If
     End Sub

@@ -63,6 +63,9 @@ Public Class frmWaehrung
                 myReader.Close()
             Catch ex As Exception
                 MsgBox(ex.Message)
+            Finally
+                myReader.Close()
+                mySqlConnection.Close()
             End Try
         End If
 

@@ -15,11 +15,12 @@ Partial Public Class mdiSIEMI
 
         Dim frm As Form
 
-        ' While child windows are open and one of them is active, the handler returns here. As a
-        ' result the status labels are sized only when no child window is open.
+        ' While child windows are open, active or not, the handler returns here. As a result the
+        ' status labels are sized only when no child window is open.
         If MdiChildren.Length > 0 Then
             Try
                 frm = ActiveMdiChild
+                If frm Is Nothing Then Exit Sub
                 Dim name As String = frm.Name
                 Exit Sub
             Catch ex As Exception

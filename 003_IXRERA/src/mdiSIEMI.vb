@@ -50,6 +50,7 @@ Partial Public Class mdiSIEMI
                 gWoerterbuchAus = 0
                 gZoomCrystalReports = 2
             End If
+            rKey.Close()
             rKey = Nothing
         Else
 failed_load:
@@ -108,6 +109,7 @@ failed_load:
             ' A missing value converts to False. A value that cannot be converted jumps to
             ' failedR_load, which also sets False.
             gTabProNr = CBool(UserRKey.GetValue("TabulatorProNr"))
+            UserRKey.Close()
         Else
 failedR_load:
             gTabProNr = False
@@ -291,6 +293,7 @@ failedR_load:
         End If
         rKey.SetValue("DPI", gDPI_Faktor)
 
+        rKey.Close()
         rKey = Registry.CurrentUser.OpenSubKey("Software\IXRERA\Server", True)
         rKey.SetValue("user", gBenutzerName)
 
@@ -300,6 +303,7 @@ failedR_load:
         End If
         rKey.SetValue("Drucker", gDruckerSIEMI)
 
+        rKey.Close()
         rKey = Nothing
 
         ' The user is removed from the login list before the application exits.

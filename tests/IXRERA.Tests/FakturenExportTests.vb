@@ -49,6 +49,16 @@ Public Class FakturenExportTests
         Dim zeilen = Buchungen().Where(Function(z) z("Text").Contains("R3-F06")).ToList()
         Assert.Contains(zeilen, Function(z) z("KtoID") = "1100" AndAlso CDec(z("Betrag")) = 324.3D)
         Assert.Contains(zeilen, Function(z) z("KtoID") = "3200" AndAlso z("SteuerID") = "R3N")
+        ' a payment recorded later is no invoice: transferring the number again books nothing twice
+        Zahlung(nr, 100)
+        Using New MessageBoxes
+            Dim f = Oeffnen(Of frmFakturenExportFibu)(1, session.Main.mnuFakExpFibu)
+            ProgramSession.Click(f.KnopfVerz)
+            f.cmbVonFakNr.Text = CStr(nr) : f.cmbBisFakNr.Text = CStr(nr) : f.txtFibuKontoDebi.Text = "1100"
+            ProgramSession.Click(f.btnOK)
+            f.Close()
+        End Using
+        Assert.Equal(zeilen.Count, Buchungen().Where(Function(z) z("Text").Contains("R3-F06")).Count())
     End Sub
 
     <Fact>

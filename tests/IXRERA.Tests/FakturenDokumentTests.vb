@@ -14,6 +14,7 @@ Public Class FakturenDokumentTests
         Dim nr = NeueFaktura("R1-DOK", 2, 150)
         Dim doc = ordner & "R1-DOK" & Path.DirectorySeparatorChar & "Fakturen" & Path.DirectorySeparatorChar & "RE" & nr & ".DOCX"
         Dim gedruckt = Path.Combine(session.DataFolder, "Druck", "RE" & nr & ".DOCX")
+        session.Scalar("UPDATE mRapporte SET Rabatt = NULL WHERE FakturenNummer = @p0", nr)    ' no discount, as the distribution writes it
         Using m As New MessageBoxes
             Dim f = Bearbeiten(nr)
             f.cbDirektDoc.Checked = True
@@ -93,6 +94,15 @@ Public Class FakturenDokumentTests
             Using d = PdfSharp.Pdf.IO.PdfReader.Open(div, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
                 Assert.Equal(3, d.PageCount)
             End Using
+        End Using
+        Assert.Equal("Div_RE_" & nr & ".pdf", session.Scalar("SELECT a.DateiName FROM mAnhang a INNER JOIN mAnhangDaten d ON d.AnhangDatenId = a.AnhangDatenId WHERE a.FakturenNummer = @p0", nr))
+        ' appending, but cancelling the file dialog, keeps the stored attachment
+        Using m As New MessageBoxes
+            Dim f = Bearbeiten(nr)
+            m.AnswerFor = Function(t) If(t.StartsWith("Soll dieser Anhang an"), DialogResult.Yes, DialogResult.No)
+            FileDialogs.Answer(Nothing)
+            ProgramSession.Click(f.btnAnhangNeu)
+            session.CloseFakturen()
         End Using
         Assert.Equal("Div_RE_" & nr & ".pdf", session.Scalar("SELECT a.DateiName FROM mAnhang a INNER JOIN mAnhangDaten d ON d.AnhangDatenId = a.AnhangDatenId WHERE a.FakturenNummer = @p0", nr))
     End Sub

@@ -87,7 +87,8 @@ Public Class PendenzenTests
         End Using
     End Sub
 
-    ' R-07 Heute and Erledigt on the tab Projekt: Eingang/Erfassung "Heute" put today into the dates, which are saved;
+    ' R-07 Heute and Erledigt on the tab Projekt: Eingang/Erfassung "Heute" put today into the dates (closing the window
+    ' and cancelling its question keeps the edit), which are saved;
     ' Erledigt saves today as the done date and, for a type repeated yearly (no months given), adds the task again
     ' with its deadline and year one year later.
     <Fact>
@@ -102,6 +103,9 @@ Public Class PendenzenTests
                 ProgramSession.Click(f.btnEingang)
                 ProgramSession.Click(f.btnErfassung)
                 Assert.Equal("&Speichern", f.btnNeuSave.Text)
+                boxes.Answer = DialogResult.Cancel : f.Close() : Application.DoEvents()
+                Assert.Equal({"&Speichern", "False"}, {f.btnNeuSave.Text, CStr(f.cmbProjektCodeSuche.Enabled)})
+                boxes.Answer = DialogResult.Yes : boxes.Texts.Clear()
                 ProgramSession.Click(f.btnNeuSave)
                 Assert.Equal(Date.Today, CDate(session.Scalar("SELECT DatumEingang FROM mPendenzenListe WHERE Kommentar = 'R5 Jahresabschluss'")))
                 Assert.Equal(Date.Today, CDate(session.Scalar("SELECT DatumErfassung FROM mPendenzenListe WHERE Kommentar = 'R5 Jahresabschluss'")))

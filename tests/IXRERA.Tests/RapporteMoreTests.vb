@@ -116,7 +116,8 @@ Public Class RapporteMoreTests
     End Sub
 
     ' R-07 Kopieren / Löschen / filter / Erledigt aufheben: a selected task is copied, the copy deleted (kept with
-    ' Status 1); the filter "open only" hides the done task, "all" shows it, and it is opened again.
+    ' Status 1) and the task then selected shown; the filter "open only" hides the done task, "all" shows it, and it is
+    ' opened again; done two days ago with 7 days to keep, "open only" shows it.
     <Fact>
     Public Sub R07_CopyDeleteAndUndoDone()
         session.NewTask("Q1B", "Q1-Alpha", "Q1 Frist", "Q1 Pendenz offen", #5/31/2022#)
@@ -133,6 +134,7 @@ Public Class RapporteMoreTests
                 ProgramSession.Click(f.btnDelete1)
                 Assert.StartsWith("Wollen Sie die Pendenz mit der ID/PendenzArt", boxes.Texts.Last())
                 Assert.Equal(1, count("Kommentar = 'Q1 Pendenz offen' AND Status = '1'"))
+                Assert.Equal(CStr(f.DataGridPendenzenMit.Selected.Rows(0).Cells(7).Value), f.txtKommentar.Text)
                 ProgramSession.TypeInto(f.cmbWelchePendenzen, f.cmbWelchePendenzen.Items(1).DisplayText)
                 Assert.Equal(1, f.DataGridPendenzenMit.Rows.Count)
                 ProgramSession.TypeInto(f.cmbWelchePendenzen, f.cmbWelchePendenzen.Items(0).DisplayText)
@@ -140,6 +142,9 @@ Public Class RapporteMoreTests
                 ProgramSession.SelectRow(f.DataGridPendenzenMit, "Q1 Pendenz erledigt")
                 ProgramSession.Click(f.btnErledigtNein)
                 Assert.Equal(1, count("Kommentar = 'Q1 Pendenz erledigt' AND DatumErledigt IS NULL"))
+                session.Scalar("UPDATE mPendenzenListe SET DatumErledigt = @p0, AusblendenNachTage = 7 WHERE Kommentar = 'Q1 Pendenz erledigt'", Date.Today.AddDays(-2))
+                ProgramSession.TypeInto(f.cmbWelchePendenzen, f.cmbWelchePendenzen.Items(1).DisplayText)
+                Assert.Equal(2, f.DataGridPendenzenMit.Rows.Count)
             Finally
                 f.Close()
             End Try
@@ -225,7 +230,8 @@ Public Class RapporteMoreTests
 
     ' R-07 Anhang: "Anhang anzeigen" without an attachment says so; "Anhang einlesen" stores the chosen PDF under its
     ' name and opens it; "Anhang anzeigen" opens it from the user's Temp folder; a PDF appended to it (not replacing
-    ' it) opens as the merged Pendenz_<id>.pdf, stored under that name.
+    ' it) opens as the merged Pendenz_<id>.pdf, stored under that name; replacing it, with the file dialog cancelled,
+    ' keeps it.
     <Fact>
     Public Sub R07_AttachmentStoredAndReadBack()
         session.NewTask("Q1A", "Q1-Alpha", "Q1 Frist", "Q1 Pendenz Anhang", #7/31/2022#)
@@ -250,6 +256,10 @@ Public Class RapporteMoreTests
                 Using merged = PdfSharp.Pdf.IO.PdfReader.Open(Path.Combine(UserTemp, "Pendenz_" & id & ".pdf"), PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
                     Assert.Equal(3, merged.PageCount)
                 End Using
+                boxes.AnswerFor = Function(t) If(t.StartsWith("Als Anhang"), DialogResult.Yes, DialogResult.No)
+                FileDialogs.Answer(Nothing)
+                ProgramSession.Click(f.btnAnhangNeu)
+                Assert.Equal("Pendenz_" & id & ".pdf", AnhangDatenLesen(id, "P").Split(";"c)(0))
             Finally
                 f.Close()
             End Try

@@ -30,6 +30,7 @@ Public Class RapporteTests
     ' is saved with the service's rate; date and project stay for the next one.
     <Fact>
     Public Sub R01_M06_NewEntryIsSavedAndShown()
+        session.NewService(9401, "P4 Kurz")
         Using boxes As New MessageBoxes
             boxes.Answer = DialogResult.OK
             Dim f = session.MenuChild(Of frmRapporteUebersicht)(session.Main.mnuRapporteBearbeiten)
@@ -47,6 +48,17 @@ Public Class RapporteTests
                 Assert.Equal("1 Eintrag gefunden", f.ToolStripStatusLabel2.Text)
                 Assert.Equal(#3/2/2020#, CDate(f.dtpRapDat.Value))
                 Assert.Equal("P4-Alpha", f.cmbProjekteCode.Text)
+                ' Anzahl 0 is asked about (here refused), also for the administrator before the lock date.
+                ProgramSession.TypeInto(f.cmbLeistungscode, "194001 - P4 Beratung", f.uneAnzahl)
+                ProgramSession.TypeInto(f.uneAnzahl, 0, f.txtKommentar)
+                ProgramSession.Click(f.btnNeuSave)
+                Assert.Equal({"Wollen Sie die Leistung mit Anzahl 0 speichern?"}, boxes.Texts)
+                ' A service code of four digits is saved as that service.
+                ProgramSession.TypeInto(f.cmbLeistungscode, "9401 - P4 Kurz", f.uneAnzahl)
+                ProgramSession.TypeInto(f.uneAnzahl, 1, f.txtKommentar)
+                ProgramSession.TypeInto(f.txtKommentar, "Kurz P4")
+                ProgramSession.Click(f.btnNeuSave)
+                Assert.Equal(9401, CInt(session.Scalar("SELECT LeistungenCode FROM mRapporte INNER JOIN mLeistungen ON mRapporte.LeistungenId = mLeistungen.LeistungenId WHERE Kommentar = 'Kurz P4'")))
             Finally
                 f.Close()
             End Try

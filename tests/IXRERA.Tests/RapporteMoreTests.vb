@@ -282,6 +282,57 @@ Public Class RapporteMoreTests
                 Assert.Equal({pdf}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhangNeu)))
                 Assert.Equal({Path.Combine(UserTemp, Path.GetFileName(pdf))}, ShellOpened(Sub() ProgramSession.Click(f.btnAnhang)))
                 Assert.Empty(boxes.Texts)
+                ' Appending to it, then cancelling the file dialog, keeps the stored attachment.
+                boxes.AnswerFor = Function(t) If(t.StartsWith("Soll dieser Anhang an"), DialogResult.Yes, DialogResult.No)
+                FileDialogs.Answer(Nothing)
+                ProgramSession.Click(f.btnAnhangNeu)
+                Assert.Equal(Path.GetFileName(pdf), AnhangDatenLesen(CInt(session.Scalar("SELECT RapporteId FROM mRapporte WHERE Kommentar = 'Q1 Beleg'")), "R").Split(";"c)(0))
+            Finally
+                f.Close()
+            End Try
+        End Using
+    End Sub
+
+    ' R-01 Projektinfo: with the project info on, choosing a project shows its open hours.
+    <Fact>
+    Public Sub R01_ProjectInfoShowsOpenHours()
+        session.NewProject("Q1-Info", "95003")
+        session.NewEntry("Q1B", 35, #4/14/2020#, "Q1-Info", 195001, 2.5, "Q1 Info")
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = session.MenuChild(Of frmRapporteUebersicht)(session.Main.mnuRapporteBearbeiten)
+            Try
+                ProgramSession.TypeInto(f.cmbKurzzeichen, "Q1B", f.uneRapNr)
+                ProgramSession.TypeInto(f.uneRapNr, 35, f.dtpRapDat)
+                If Not f.mnuProInfoAusEin.Checked Then f.mnuProInfoAusEin.PerformClick() : Application.DoEvents()
+                ProgramSession.TypeInto(f.cmbProjekteCode, "Q1-Info", f.cmbLeistungscode)
+                Dim offen = f.lblProInfo.Text.Split({vbCrLf, vbLf}, StringSplitOptions.None).Single(Function(l) l.StartsWith("offene Std.:"))
+                Assert.Equal(2.5, CDbl(offen.Split(vbTab(0))(1)))
+                Assert.Empty(boxes.Texts)
+            Finally
+                If f.mnuProInfoAusEin.Checked Then f.mnuProInfoAusEin.PerformClick() : Application.DoEvents()
+                f.Close()
+            End Try
+        End Using
+    End Sub
+
+    ' R-01 Tageszeiten: a time in the third period alone is saved, clearing it is saved too, and a time that is
+    ' no time is refused and not saved.
+    <Fact>
+    Public Sub R01_DayTimesSaved()
+        Dim zeit = Function() session.Scalar("SELECT von3 FROM mRapporteZeit WHERE MitarbeiterId = (SELECT MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen = 'Q1B')")
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = session.MenuChild(Of frmRapporteUebersicht)(session.Main.mnuRapporteBearbeiten)
+            Try
+                ProgramSession.TypeInto(f.cmbKurzzeichen, "Q1B", f.uneRapNr)
+                ProgramSession.TypeInto(f.uneRapNr, 36, f.dtpRapDat)
+                ProgramSession.TypeInto(f.dtpRapDat, #4/15/2020#)
+                ProgramSession.TypeInto(f.txtZeit3v, "08:00") : ProgramSession.Leave(f.txtZeit3v)
+                Assert.Equal("08:00", zeit())
+                ProgramSession.TypeInto(f.txtZeit3v, "") : ProgramSession.Leave(f.txtZeit3v)
+                Assert.Equal(DBNull.Value, zeit())
+                ProgramSession.TypeInto(f.txtZeit3v, "25:00") : ProgramSession.Leave(f.txtZeit3v)
+                Assert.Equal({"Bitte gültige Zeit erfassen!"}, boxes.Texts)
+                Assert.Equal(DBNull.Value, zeit())
             Finally
                 f.Close()
             End Try

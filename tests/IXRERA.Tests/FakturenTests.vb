@@ -52,6 +52,7 @@ Public Class FakturenTests
     Public Sub F01_FakturierenPrueftNummerDatumUndOffeneLeistungen()
         Dim pro = session.NewClientProject("P5-F01C")
         session.NewOpenService(pro, 1, 100, 2)
+        session.NewClientProject("P5-F01G")
         Using boxes As New MessageBoxes
             Dim f = session.Fakturieren("P5-F01C")
             f.uneFakNr.Value = Nothing
@@ -64,9 +65,13 @@ Public Class FakturenTests
             ProgramSession.Click(f.btnOK)
             session.Scalar("UPDATE mLeistungen SET LeistungenCode = 700300 WHERE LeistungenCode = 700399")
             ProgramSession.Click(f.btnOK)
+            f.cmbVonPro.Text = "P5-F01G"                            ' a range that holds no project, with a group chosen
+            f.lbProjektgruppen.Items.Add("01A")
+            ProgramSession.Click(f.btnOK)
             session.CloseFakturen()
             Assert.Equal({"Bitte Faktura-Nr. eingeben!", "Von Datum im Zeitbereich ist grösser als bis Datum! Bitte korrigieren.",
-                          "Bitte zuerst Leistungscode 700300 für Rabatte erfassen!", "Keine offenen Leistungen für P5-F01C vorhanden!"}, boxes.Texts)
+                          "Bitte zuerst Leistungscode 700300 für Rabatte erfassen!", "Keine offenen Leistungen für P5-F01C vorhanden!",
+                          "Keine Projekte mit diesen Kriterien vorhanden!"}, boxes.Texts)
         End Using
         Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = 99999")))
     End Sub

@@ -82,10 +82,14 @@ Public Class FakturenTests
         session.NewOpenService(pro, 2, 150, 2)                                                  ' ADM: 300.00
         session.NewEmployee("P5Z")
         session.NewEntry("P5Z", 1, Date.Today.AddDays(-3), "P5-F01Z", 100100, 1, "Arbeit")    ' P5Z: 150.00
-        Dim nr As Integer, verteilung As New List(Of String)
+        Dim nr As Integer, verteilung As New List(Of String), rabatt As Double
         Using boxes As New MessageBoxes,
               vert As New ModalDialog(Of frmFakturenFakturierenUeLstBearbeitenVert)(
                 Sub(d)
+                    d.cmbLeistungscode.Text = d.cmbLeistungscode.Items.Cast(Of Object)().Select(Function(x) x.ToString()).First(Function(x) x.StartsWith("700300"))
+                    ProgramSession.TypeInto(d.uneBetragExklNeu, 400)
+                    ProgramSession.Leave(d.uneBetragExklNeu)         ' 50 below the total of 450: a Rabatt of 50 less its VAT
+                    rabatt = CDbl(d.uneAnzahl.Value)
                     d.cmbLeistungscode.Text = d.cmbLeistungscode.Items.Cast(Of Object)().Select(Function(x) x.ToString()).First(Function(x) x.StartsWith("700100"))
                     ProgramSession.TypeInto(d.uneAnzahl, 30)
                     ProgramSession.Leave(d.uneAnzahl)                ' leaving Anzahl splits the amount across the employees
@@ -106,6 +110,7 @@ Public Class FakturenTests
             ProgramSession.Click(f.btnOK)
             session.CloseFakturen()
         End Using
+        Assert.Equal(46.25, rabatt, 2)
         Assert.Equal({"ADM 66.67 20.00", "P5Z 33.33 10.00"}, verteilung)
         ' one surcharge line per employee; 450.00 + 30.00 = 480.00 net; VAT 8.1 % = 38.88; total 518.88 (to 0.05: 518.90)
         Assert.Equal({"ADM 20", "P5Z 10"}, From k In {"ADM", "P5Z"} Select k & " " & CStr(session.Scalar("SELECT r.Anzahl FROM (mRapporte r INNER JOIN mLeistungen l ON l.LeistungenId = r.LeistungenId) INNER JOIN mMitarbeiter m ON m.MitarbeiterId = r.MitarbeiterId WHERE r.ProjekteId = @p0 AND l.LeistungenCode = 700100 AND r.FakturenNummer = @p1 AND m.Kurzzeichen = @p2", pro, nr, k)))

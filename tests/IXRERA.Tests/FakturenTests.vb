@@ -222,11 +222,13 @@ Public Class FakturenTests
             ProgramSession.Click(f.btnOK)
             f.cmbVonFakNr.Text = CStr(nr)
             ProgramSession.Click(f.btnOK)
+            f.cmbBisFakNr.Text = CStr(nr - 1)                       ' von above bis: no invoice in the range
+            ProgramSession.Click(f.btnOK)
             f.cmbBisFakNr.Text = CStr(nr)
             f.cbFakturen.Checked = True : f.cbLeistungen.Checked = True
             ProgramSession.Click(f.btnOK)
             session.CloseFakturen()
-            Assert.Equal({"Bitte von Faktura wählen!", "Bitte bis Faktura wählen!"}, boxes.Texts.Take(2))
+            Assert.Equal({"Bitte von Faktura wählen!", "Bitte bis Faktura wählen!", "Keine Faktura im gewählten Bereich!"}, boxes.Texts.Take(3))
         End Using
         Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0", nr)))
         Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte WHERE ProjekteId = @p0", pro)))

@@ -91,12 +91,13 @@ Public Class ExtrasTests
 
             Dim ol = New OfficeStandIns.Outlook.Application()
             Dim c As Object = ol.CreateItem(Microsoft.Office.Interop.Outlook.OlItemType.olContactItem)
-            c.FileAs = "P8OLIN" : c.LastName = "Aussen" : c.FirstName = "Olga" : c.MailingAddressCity = "Chur"
+            c.FileAs = "P8OLIN" : c.LastName = "Aussen" : c.FirstName = "Olga" : c.MailingAddressCity = "Chur" : c.Body = "Kurze Notiz"
             c.Save()
             f.rbImport.Checked = True
             f.cmbSubfolder.Text = "Kein Unterordner"
             Assert.Equal({Path.Combine(ExtrasFolder, "Outlook_Adressen_Import.txt")}, ShellOpened(Sub() ProgramSession.Click(f.btnOK)))
             Assert.Equal("Aussen", session.Scalar("SELECT Name FROM mAdressen WHERE Suchschluessel=@p0", "P8OLIN"))
+            Assert.Equal("Kurze Notiz", session.Scalar("SELECT Bemerkung1 FROM mAdressen WHERE Suchschluessel=@p0", "P8OLIN"))
             f.Close()
         End Using
         session.Scalar("UPDATE mFirma2012 SET PfadDokumente=@p0 WHERE FirmaId=1", before)

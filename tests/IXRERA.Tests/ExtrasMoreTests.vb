@@ -109,11 +109,24 @@ Public Class ExtrasMoreTests
             f.cmbVonMit.Text = "Q4M" : f.cmbBisMit.Text = "Q4M"
             f.dtpVonDat.Value = #1/1/2040# : f.dtpBisDat.Value = #1/31/2040#
             ProgramSession.Click(f.btnOK)
+            ' A project group that the project (no groups) lacks: both exports find no data.
+            session.Scalar("INSERT INTO mProjekteGruppen (Code, Beschreibung, FirmaID, UpdatedBy, UpdatedDate) VALUES ('27Q', 'Q4 Gruppe', 1, 1, GETDATE())")
+            Using New ModalDialog(Of frmProjektGruppen)(Sub(d)
+                                                             d.lbAll.SelectedItem = d.lbAll.Items.Cast(Of Object).First(Function(x) CStr(x).StartsWith("27Q"))
+                                                             ProgramSession.Click(d.btnSelOne)
+                                                             ProgramSession.Click(d.btnOK)
+                                                         End Sub)
+                ProgramSession.Click(f.btnProGru)
+            End Using
+            ProgramSession.Click(f.btnOK)
+            f.rbAufgaben.Checked = True
+            ProgramSession.Click(f.btnOK)
             f.rbVerteilerliste.Checked = True
             f.cmbVonAdr.Text = "Q4ZZ1" : f.cmbBisAdr.Text = "Q4ZZ2"
             ProgramSession.Click(f.btnOK)
             f.Close()
-            Assert.Equal({"Fehler beim Einlesen der Mitarbeiter", "Keine Daten zu den gewählten Kriterien gefunden!", "Fehler beim Einlesen der Adressen"}, boxes.Texts.Where(Function(t) Not t.StartsWith("Wollen Sie")))
+            Assert.Equal({"Fehler beim Einlesen der Mitarbeiter", "Keine Daten zu den gewählten Kriterien gefunden!", "Keine Daten zu den gewählten Kriterien gefunden!",
+                          "Keine Daten zu den gewählten Kriterien gefunden!", "Fehler beim Einlesen der Adressen"}, boxes.Texts.Where(Function(t) Not t.StartsWith("Wollen Sie")))
             Assert.Equal(tasks, StoreItems("Tasks").Count + StoreItems("Calendar").Count)
             Assert.DoesNotContain(StoreItems("Contacts"), Function(x) x.Element("DLName")?.Value = "Q4 Leer")
         End Using

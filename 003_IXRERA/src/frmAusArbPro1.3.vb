@@ -243,7 +243,7 @@ Partial Public Class frmAusArbPro1
                 Do While pro_Reader.Read
                     ' x starts at 0 by default, so the first row fills index 0.
                     intProIdsArray(x) = pro_Reader("ProjekteId")
-                    strProGrpsArr(x) = pro_Reader("ProjekteGruppen")
+                    strProGrpsArr(x) = Convert.ToString(pro_Reader("ProjekteGruppen"))
                     x = x + 1
                     ReDim Preserve intProIdsArray(x)
                     ReDim Preserve strProGrpsArr(x)

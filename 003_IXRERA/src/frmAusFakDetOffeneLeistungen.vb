@@ -682,7 +682,7 @@ Init:       rbDetail.Checked = True
             ReDim Preserve pGruppe(0)
             Do While reader.Read()
                 pID(pAnzahl) = CInt(reader("ProjekteId"))
-                pGruppe(pAnzahl) = CStr(reader("ProjekteGruppen"))
+                pGruppe(pAnzahl) = Convert.ToString(reader("ProjekteGruppen"))
                 pAnzahl += 1
                 ReDim Preserve pID(pAnzahl)
                 ReDim Preserve pGruppe(pAnzahl)

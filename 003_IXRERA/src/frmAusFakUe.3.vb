@@ -190,7 +190,7 @@ Partial Public Class frmAusFakUe
             ' EINLESEN ALLE GRUPPENZUORDNUNGEN
             Do While readRdr.Read
                 intProjekteId(intI) = readRdr("ProjekteId")
-                strProjekteGru(intI) = readRdr("ProjekteGruppen")
+                strProjekteGru(intI) = Convert.ToString(readRdr("ProjekteGruppen"))
                 intI += 1
                 ReDim Preserve intProjekteId(0 To intI), strProjekteGru(0 To intI)
             Loop

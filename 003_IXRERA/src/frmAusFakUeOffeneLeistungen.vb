@@ -761,7 +761,7 @@ Exitsub:
                 ' Both arrays grow by one after each row, so n rows give n+1 elements. The last
                 ' element is 0 or Nothing, and GruppenText receives the arrays in that form.
                 ProArray(Count) = dr("ProjekteId")
-                StrArray(Count) = dr("ProjekteGruppen")
+                StrArray(Count) = Convert.ToString(dr("ProjekteGruppen"))
                 Count = Count + 1
 
                 ReDim Preserve ProArray(Count)

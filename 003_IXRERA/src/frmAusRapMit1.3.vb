@@ -168,7 +168,7 @@ Projekte:
 
             While sqlProjekte.Read()
                 intId(i1) = sqlProjekte("ProjekteId")
-                strProGru(i1) = sqlProjekte("ProjekteGruppen")
+                strProGru(i1) = Convert.ToString(sqlProjekte("ProjekteGruppen"))
                 i1 = i1 + 1
                 ReDim Preserve intId(i1)
                 ReDim Preserve strProGru(i1)

@@ -489,7 +489,7 @@ LastDate:
                 ReDim Preserve strProjektGruppen(0)
                 Do While myReader.Read()
                     intProjektId(intGruppenZ) = myReader("ProjekteId")
-                    strProjektGruppen(intGruppenZ) = myReader("ProjekteGruppen")
+                    strProjektGruppen(intGruppenZ) = Convert.ToString(myReader("ProjekteGruppen"))
                     intGruppenZ += 1
                     ReDim Preserve intProjektId(intGruppenZ)
                     ReDim Preserve strProjektGruppen(intGruppenZ)

@@ -265,7 +265,7 @@ Partial Public Class frmOutlookSync
             Do While SADReader.Read
 
                 strProjekteGruppen(intArraydatenPrjGrp) = SADReader.Item("AdressenId")
-                strProjekteGruppenName(intArraydatenPrjGrp) = SADReader.Item("ProjekteGruppen")
+                strProjekteGruppenName(intArraydatenPrjGrp) = Convert.ToString(SADReader.Item("ProjekteGruppen"))
 
                 intArraydatenPrjGrp = intArraydatenPrjGrp + 1
                 ReDim Preserve strProjekteGruppen(intArraydatenPrjGrp)

@@ -215,7 +215,7 @@ Public Class StammdatenMoreTests
 
     <Fact>
     Public Sub ST04_LeistungsgruppeWithServicesAndChecks()
-        Dim name = ProgramSession.Unique("LG "), lst = ProgramSession.Unique("Lst")
+        Dim name = ProgramSession.Unique("LG "), lst = ProgramSession.Unique("Lst"), nachAbbrechen As New List(Of String)
         session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Gesperrt) VALUES (1, @p0, @p1, '0')", 100000 + New Random().Next(800000), lst)
         Using boxes As New MessageBoxes
             Dim f = session.ShowStammdaten(Of frmLeistungen)()
@@ -233,6 +233,9 @@ Public Class StammdatenMoreTests
                                                                    ProgramSession.Click(d.btnSpeichern)
                                                                    ProgramSession.Click(d.btnLeistungen)
                                                                    ProgramSession.Click(d.btnSpeichern)
+                                                                   ' the name changed again and Abbrechen: the saved name comes back
+                                                                   d.txtBezeichnung.Text = n & "x" : ProgramSession.Click(d.btnQuit)
+                                                                   nachAbbrechen.Add(d.txtBezeichnung.Text)
                                                                End Sub)
                     ProgramSession.Click(f.btnLstGruppen)
                 End Using
@@ -240,6 +243,7 @@ Public Class StammdatenMoreTests
             Next
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mLeistungenGruppenLeistungen gl JOIN mLeistungenGruppen g ON g.LeistungenGruppenId=gl.LeistungenGruppenId JOIN mLeistungen l ON l.LeistungenId=gl.LeistungenId WHERE g.Bezeichnung=@p0 AND l.Bezeichnung=@p1", name, lst))
             Assert.Equal({"Bitte zuerst Bezeichnung erfassen!", "Bitte zuerst Bezeichnung erfassen!", "Bezeichnung bereits vorhanden!", "Bitte zuerst die Leistungsgruppe speichern!", "Bezeichnung bereits vorhanden!"}, boxes.Texts)
+            Assert.Equal(name, nachAbbrechen(0))
             f.Close()
         End Using
     End Sub

@@ -57,6 +57,12 @@ Public Class StammdatenTests
             f.txtPLZ.Text = "9" & b.Substring(3, 3) : f.txtOrt.Text = b
             ProgramSession.Click(f.btnDelete1)
             Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM dPost WHERE Ort=@p0", b))
+            ' a place typed on the blank detail page of an empty list is saved as a new one
+            Dim c = ProgramSession.Unique("Ort")
+            f.txtSucheOrt.Text = c : ProgramSession.ClickTab(f.TabControl1, 1)
+            f.txtPLZ.Text = "9" & c.Substring(3, 3) : f.txtOrt.Text = c
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM dPost WHERE Ort=@p0", c))
             f.Close()
         End Using
     End Sub
@@ -111,6 +117,9 @@ Public Class StammdatenTests
             f.txtPendenzArt.Text = ""
             ProgramSession.Click(f.btnNeu1)
             Assert.Equal({"Pendenzart bereits vorhanden!", "Bitte Pendenzart erfassen!"}, boxes.Texts)
+            ' closing with a duplicate name, Yes to saving: the save is refused, so the form stays open
+            f.txtPendenzArt.Text = a : f.Close()
+            Assert.False(f.IsDisposed)
             ProgramSession.Click(f.btnClose1)
             f.txtPendenzArt.Text = b
             ProgramSession.Click(f.btnDelete1)

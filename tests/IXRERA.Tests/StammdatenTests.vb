@@ -212,6 +212,13 @@ Public Class StammdatenTests
             f.txtFunktion.Text = "Chef"
             ProgramSession.Click(f.btnNeu1)
             Assert.Equal("Chef", session.Scalar("SELECT Funktion FROM mMitarbeiter WHERE Kurzzeichen=@p0", b))
+            ' b has a user and is responsible for a project: the delete is refused and the user kept
+            Dim user = ProgramSession.Unique("U")
+            session.Scalar("INSERT INTO mBenutzer (FirmaId, BenutzerName, MitarbeiterId) SELECT 1, @p0, MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen=@p1", user, b)
+            session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, AdressenId, Gesperrt, Zustaendig) SELECT 1, @p0, @p1, '0', MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen=@p2", user, adr, b)
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mBenutzer WHERE BenutzerName=@p0", user))
+            session.Scalar("DELETE FROM mProjekte WHERE ProjekteCode=@p0", user) : session.Scalar("DELETE FROM mBenutzer WHERE BenutzerName=@p0", user)
             ProgramSession.Click(f.btnDrucken)
             Dim druck = session.Main.MdiChildren.OfType(Of frmAusRapMit1)().Single()
             Assert.Equal(b, druck.cmbVonMit.Text)
@@ -225,7 +232,7 @@ Public Class StammdatenTests
             ProgramSession.PickAddress(f.btnAdresse, key)
             ProgramSession.Click(f.btnNeu1)
             ProgramSession.Click(f.btnClose1)
-            Assert.Equal({"Bitte Adresse wählen!", "Mitarbeiter konnte nicht gespeichert werden!", "Kurzzeichen bereits vorhanden!", "Mitarbeiter konnte nicht gespeichert werden!"},
+            Assert.Equal({"Mitarbeiter wird in Projekte noch verwendet und kann nicht gelöscht werden!", "Bitte Adresse wählen!", "Mitarbeiter konnte nicht gespeichert werden!", "Kurzzeichen bereits vorhanden!", "Mitarbeiter konnte nicht gespeichert werden!"},
                          boxes.Texts.Where(Function(t) Not t.StartsWith("Soll ")))
             f.Close()
         End Using

@@ -152,6 +152,14 @@ Public Class StammdatenMoreTests
             Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mProjekte WHERE ProjekteCode=@p0", code))
             Assert.Equal({"Bitte Bezeichnung erfassen!", "Die Sonderzeichen (''/\;:<>*) wurden aus dem Projekt-Code entfernt!", "Bitte Adresse wählen!"},
                          boxes.Texts.Where(Function(t) Not t.StartsWith("Soll ")))
+            ' a filter that leaves the list empty: delete, first and last find no project
+            Dim tc = CType(FindControl(f, "TabControl1"), TabControl)
+            ProgramSession.ClickTab(tc, 0)
+            FindControl(f, "txtProjektCode").Text = code
+            ProgramSession.Click(FindButton(f, "btnDel"))
+            Assert.Equal("Bitte zuerst ein Projekt wählen!", boxes.Texts.Last())
+            ProgramSession.ClickTab(tc, 1)
+            ProgramSession.Click(FindButton(f, "btnFirst1")) : ProgramSession.Click(FindButton(f, "btnLast1"))
             f.Close()
         End Using
     End Sub

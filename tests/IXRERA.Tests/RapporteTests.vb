@@ -115,12 +115,19 @@ Public Class RapporteTests
         ProgramSession.TypeInto(c("dtpVonDat"), von) : ProgramSession.TypeInto(c("dtpBisDat"), bis, c("btnOK"))
     End Sub
 
-    ' R-03: the old hourly rate of open services in the ranges is replaced by the new one; other rates stay.
+    ' R-03: the old hourly rate of open services in the ranges is replaced by the new one; other rates stay, and so
+    ' does an entry of another firm whose employee and project have the same codes. The range starts at a short code.
     <Fact>
     Public Sub R03_RatesReplacedInRanges()
         session.NewEntry("P4B", 31, #5/3/2021#, "P4-Beta", 194002, 2, "P4 Eintrag", ansatz:=180)
         session.NewEntry("P4B", 31, #5/4/2021#, "P4-Beta", 194001, 2, "P4 Eintrag")
         session.NewEntry("P4B", 31, #6/4/2021#, "P4-Beta", 194002, 2, "P4 Eintrag", ansatz:=180)
+        session.Scalar("INSERT INTO mMitarbeiter (FirmaId, Kurzzeichen, Status, UpdatedBy, UpdatedDate) VALUES (2, 'P4B', '0', 1, @p0); " &
+            "INSERT INTO mProjekte (FirmaId, AdressenId, ProjekteCode, Gesperrt, Status, UpdatedBy, UpdatedDate) VALUES (2, 1, 'P4-Beta', '0', '0', 1, @p0); " &
+            "INSERT INTO mRapporte (MitarbeiterId, ProjekteId, LeistungenId, RapporteNummer, RapporteDatum, Anzahl, AnsatzBetrag, FakturenArt, UpdatedBy, UpdatedDate) " &
+            "SELECT (SELECT MAX(MitarbeiterId) FROM mMitarbeiter), (SELECT MAX(ProjekteId) FROM mProjekte), LeistungenId, '39', @p1, 2, 180, '0', 1, @p0 FROM mLeistungen WHERE LeistungenCode = 194002",
+            #1/1/2018#, #5/3/2021#)
+        session.NewService(41, "P4 Kurz")
         Using boxes As New MessageBoxes
             Dim f = session.MenuChild(Of frmRapStdAnp)(session.Main.mnuRapporteStdAnp)
             Try
@@ -131,8 +138,10 @@ Public Class RapporteTests
                 Assert.Contains("Stundenansätze angepasst!", boxes.Texts)
                 Assert.Equal(1, RapCount("Kurzzeichen = 'P4B' AND RapporteNummer = '31' AND AnsatzBetrag = 200 AND RapporteDatum = @p0", #5/3/2021#))
                 Assert.Equal(2, RapCount("Kurzzeichen = 'P4B' AND RapporteNummer = '31' AND AnsatzBetrag <> 200"))
+                Assert.Equal(180.0, CDbl(session.Scalar("SELECT AnsatzBetrag FROM mRapporte WHERE RapporteNummer = '39'")))
             Finally
                 f.Close()
+                session.Scalar("DELETE FROM mRapporte WHERE RapporteNummer = '39'; DELETE FROM mMitarbeiter WHERE FirmaId = 2 AND Kurzzeichen = 'P4B'; DELETE FROM mProjekte WHERE FirmaId = 2 AND ProjekteCode = 'P4-Beta'; DELETE FROM mLeistungen WHERE LeistungenCode = 41")
             End Try
         End Using
     End Sub

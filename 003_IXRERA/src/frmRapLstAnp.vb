@@ -219,10 +219,10 @@ Public Class frmRapLstAnp
         End If
     End Sub
 
-    ''' <summary>The service code of the chosen entry (its first six characters), 0 when none.</summary>
+    ''' <summary>The service code of the chosen entry (its text before " - "), 0 when none.</summary>
     Friend Shared Function LeistungsCode(ByVal cmb As Infragistics.Win.UltraWinEditors.UltraComboEditor) As Integer
         If cmb.Text.Trim.Length = 0 Then Return 0
-        Return fncInteger(Microsoft.VisualBasic.Left(cmb.Text.Trim, 6))
+        Return fncInteger(Split(cmb.Text.Trim, " - ")(0))
     End Function
 
     ''' <summary>Checks that both dates are set and the range is in order ("Datum ..." message).</summary>

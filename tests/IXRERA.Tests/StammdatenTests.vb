@@ -163,6 +163,12 @@ Public Class StammdatenTests
             ProgramSession.Click(f.btnNeu1)
             ProgramSession.Click(f.btnClose1)
             Assert.Equal({"Die ersten drei Banken können nicht gelöscht werden!", "Bitte Fibukonto erfassen!"}, boxes.Texts.Where(Function(t) Not t.StartsWith("Wollen")))
+            ' closing with an edit that can't be saved (the first bank has no Fibukonto): Yes keeps the window open
+            f.txtBankOrt.Text = "Zürich"
+            f.Close()
+            Assert.True(f.Visible)
+            Assert.Equal("Bitte Fibukonto erfassen!", boxes.Texts.Last())
+            boxes.Answer = DialogResult.No
             f.Close()
         End Using
     End Sub

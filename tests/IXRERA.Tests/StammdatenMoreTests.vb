@@ -71,6 +71,11 @@ Public Class StammdatenMoreTests
         Using boxes As New MessageBoxes
             Dim kurz = ProgramSession.Unique("B").Substring(0, 5), name = ProgramSession.Unique("user")
             session.Scalar("INSERT INTO mMitarbeiter (FirmaId, Kurzzeichen, Status) VALUES (1, @p0, '0')", kurz)
+            ' two users whose names differ only where one has a _
+            Dim mitUnterstrich = name & "_1"
+            For Each n In {mitUnterstrich, name & "x1"}
+                session.Scalar("INSERT INTO mBenutzer (BenutzerName, FirmaId, MitarbeiterId, StatusId) VALUES (@p0, 1, 1, 1)", n)
+            Next
             Dim f = session.ShowStammdaten(Of frmBenutzer)()
             ProgramSession.Click(f.btnNeu)
             f.txtBenutzer.Text = name : f.cmbKurzz.Text = kurz : f.cmbStatus.SelectedIndex = f.cmbStatus.FindStringExact("Benutzer")
@@ -91,6 +96,10 @@ Public Class StammdatenMoreTests
             ProgramSession.Click(f.btnClose1)
             ' deleting from the list: the administrator is kept, the new user goes
             f.TabControl1.SelectedIndex = 0 : Application.DoEvents()
+            Dim liste = ProgramSession.FormField(Of DataGridView)(f, "DataGridBenutzer")
+            liste.CurrentCell = liste.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = mitUnterstrich).Cells(1)
+            Assert.Equal(mitUnterstrich, f.txtBenutzer.Text)
+            session.Scalar("DELETE FROM mBenutzer WHERE BenutzerName IN (@p0, @p1)", mitUnterstrich, name & "x1")
             For Each n In {"admin", name}
                 Dim g = ProgramSession.FormField(Of DataGridView)(f, "DataGridBenutzer")
                 g.CurrentCell = g.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = n).Cells(1)

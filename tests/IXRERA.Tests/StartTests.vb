@@ -24,6 +24,15 @@ Public Class StartTests
                     Assert.True(f.Visible)
                 Next
                 Assert.Equal(2, boxes.Texts.Count)
+                ' the right password of a user whose employee is deactivated: refused with a message
+                Dim kurz = ProgramSession.Unique("D").Substring(0, 5), hash = BitConverter.ToString(New HashEncryption_Namespace.HashEncryption().Convert2ByteArray("geheim1"))
+                session.Scalar("INSERT INTO mMitarbeiter (FirmaId, Kurzzeichen, Status) VALUES (1, @p0, '1')", kurz)
+                session.Scalar("INSERT INTO mBenutzer (BenutzerName, FirmaId, MitarbeiterId, Passwort, StatusId) SELECT @p0, 1, MitarbeiterId, @p1, 1 FROM mMitarbeiter WHERE Kurzzeichen = @p0", kurz, hash)
+                f.txtBenutzerName.Text = kurz : f.txtPasswort.Text = "geheim1"
+                ProgramSession.Click(f.btnOK)
+                session.Scalar("DELETE FROM mBenutzer WHERE BenutzerName = @p0", kurz) : session.Scalar("DELETE FROM mMitarbeiter WHERE Kurzzeichen = @p0", kurz)
+                Assert.Equal("Ihr Zugriff wurde deaktiviert! Bitte Administrator kontaktieren.", boxes.Texts.Last())
+                Assert.True(f.Visible)
                 GetType(Control).GetMethod("OnHelpRequested", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {New HelpEventArgs(Point.Empty)}) ' F1: IXRERA.chm is not shipped
                 Assert.True(f.Visible)
                 f.cbFirma.Text = "GibtEsNicht"

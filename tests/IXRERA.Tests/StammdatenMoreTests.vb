@@ -71,6 +71,11 @@ Public Class StammdatenMoreTests
         Using boxes As New MessageBoxes
             Dim kurz = ProgramSession.Unique("B").Substring(0, 5), name = ProgramSession.Unique("user")
             session.Scalar("INSERT INTO mMitarbeiter (FirmaId, Kurzzeichen, Status) VALUES (1, @p0, '0')", kurz)
+            ' two users whose names differ only where one has a _
+            Dim mitUnterstrich = name & "_1"
+            For Each n In {mitUnterstrich, name & "x1"}
+                session.Scalar("INSERT INTO mBenutzer (BenutzerName, FirmaId, MitarbeiterId, StatusId) VALUES (@p0, 1, 1, 1)", n)
+            Next
             Dim f = session.ShowStammdaten(Of frmBenutzer)()
             ProgramSession.Click(f.btnNeu)
             f.txtBenutzer.Text = name : f.cmbKurzz.Text = kurz : f.cmbStatus.SelectedIndex = f.cmbStatus.FindStringExact("Benutzer")
@@ -91,6 +96,10 @@ Public Class StammdatenMoreTests
             ProgramSession.Click(f.btnClose1)
             ' deleting from the list: the administrator is kept, the new user goes
             f.TabControl1.SelectedIndex = 0 : Application.DoEvents()
+            Dim liste = ProgramSession.FormField(Of DataGridView)(f, "DataGridBenutzer")
+            liste.CurrentCell = liste.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = mitUnterstrich).Cells(1)
+            Assert.Equal(mitUnterstrich, f.txtBenutzer.Text)
+            session.Scalar("DELETE FROM mBenutzer WHERE BenutzerName IN (@p0, @p1)", mitUnterstrich, name & "x1")
             For Each n In {"admin", name}
                 Dim g = ProgramSession.FormField(Of DataGridView)(f, "DataGridBenutzer")
                 g.CurrentCell = g.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells(1).Value) = n).Cells(1)
@@ -152,6 +161,14 @@ Public Class StammdatenMoreTests
             Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM mProjekte WHERE ProjekteCode=@p0", code))
             Assert.Equal({"Bitte Bezeichnung erfassen!", "Die Sonderzeichen (''/\;:<>*) wurden aus dem Projekt-Code entfernt!", "Bitte Adresse wählen!"},
                          boxes.Texts.Where(Function(t) Not t.StartsWith("Soll ")))
+            ' a filter that leaves the list empty: delete, first and last find no project
+            Dim tc = CType(FindControl(f, "TabControl1"), TabControl)
+            ProgramSession.ClickTab(tc, 0)
+            FindControl(f, "txtProjektCode").Text = code
+            ProgramSession.Click(FindButton(f, "btnDel"))
+            Assert.Equal("Bitte zuerst ein Projekt wählen!", boxes.Texts.Last())
+            ProgramSession.ClickTab(tc, 1)
+            ProgramSession.Click(FindButton(f, "btnFirst1")) : ProgramSession.Click(FindButton(f, "btnLast1"))
             f.Close()
         End Using
     End Sub
@@ -215,7 +232,7 @@ Public Class StammdatenMoreTests
 
     <Fact>
     Public Sub ST04_LeistungsgruppeWithServicesAndChecks()
-        Dim name = ProgramSession.Unique("LG "), lst = ProgramSession.Unique("Lst")
+        Dim name = ProgramSession.Unique("LG "), lst = ProgramSession.Unique("Lst"), nachAbbrechen As New List(Of String)
         session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Gesperrt) VALUES (1, @p0, @p1, '0')", 100000 + New Random().Next(800000), lst)
         Using boxes As New MessageBoxes
             Dim f = session.ShowStammdaten(Of frmLeistungen)()
@@ -233,6 +250,9 @@ Public Class StammdatenMoreTests
                                                                    ProgramSession.Click(d.btnSpeichern)
                                                                    ProgramSession.Click(d.btnLeistungen)
                                                                    ProgramSession.Click(d.btnSpeichern)
+                                                                   ' the name changed again and Abbrechen: the saved name comes back
+                                                                   d.txtBezeichnung.Text = n & "x" : ProgramSession.Click(d.btnQuit)
+                                                                   nachAbbrechen.Add(d.txtBezeichnung.Text)
                                                                End Sub)
                     ProgramSession.Click(f.btnLstGruppen)
                 End Using
@@ -240,6 +260,7 @@ Public Class StammdatenMoreTests
             Next
             Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mLeistungenGruppenLeistungen gl JOIN mLeistungenGruppen g ON g.LeistungenGruppenId=gl.LeistungenGruppenId JOIN mLeistungen l ON l.LeistungenId=gl.LeistungenId WHERE g.Bezeichnung=@p0 AND l.Bezeichnung=@p1", name, lst))
             Assert.Equal({"Bitte zuerst Bezeichnung erfassen!", "Bitte zuerst Bezeichnung erfassen!", "Bezeichnung bereits vorhanden!", "Bitte zuerst die Leistungsgruppe speichern!", "Bezeichnung bereits vorhanden!"}, boxes.Texts)
+            Assert.Equal(name, nachAbbrechen(0))
             f.Close()
         End Using
     End Sub

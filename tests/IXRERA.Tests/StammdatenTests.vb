@@ -57,6 +57,12 @@ Public Class StammdatenTests
             f.txtPLZ.Text = "9" & b.Substring(3, 3) : f.txtOrt.Text = b
             ProgramSession.Click(f.btnDelete1)
             Assert.Equal(0, session.Scalar("SELECT COUNT(*) FROM dPost WHERE Ort=@p0", b))
+            ' a place typed on the blank detail page of an empty list is saved as a new one
+            Dim c = ProgramSession.Unique("Ort")
+            f.txtSucheOrt.Text = c : ProgramSession.ClickTab(f.TabControl1, 1)
+            f.txtPLZ.Text = "9" & c.Substring(3, 3) : f.txtOrt.Text = c
+            ProgramSession.Click(f.btnNeu1)
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM dPost WHERE Ort=@p0", c))
             f.Close()
         End Using
     End Sub
@@ -111,6 +117,9 @@ Public Class StammdatenTests
             f.txtPendenzArt.Text = ""
             ProgramSession.Click(f.btnNeu1)
             Assert.Equal({"Pendenzart bereits vorhanden!", "Bitte Pendenzart erfassen!"}, boxes.Texts)
+            ' closing with a duplicate name, Yes to saving: the save is refused, so the form stays open
+            f.txtPendenzArt.Text = a : f.Close()
+            Assert.False(f.IsDisposed)
             ProgramSession.Click(f.btnClose1)
             f.txtPendenzArt.Text = b
             ProgramSession.Click(f.btnDelete1)
@@ -154,6 +163,12 @@ Public Class StammdatenTests
             ProgramSession.Click(f.btnNeu1)
             ProgramSession.Click(f.btnClose1)
             Assert.Equal({"Die ersten drei Banken können nicht gelöscht werden!", "Bitte Fibukonto erfassen!"}, boxes.Texts.Where(Function(t) Not t.StartsWith("Wollen")))
+            ' closing with an edit that can't be saved (the first bank has no Fibukonto): Yes keeps the window open
+            f.txtBankOrt.Text = "Zürich"
+            f.Close()
+            Assert.True(f.Visible)
+            Assert.Equal("Bitte Fibukonto erfassen!", boxes.Texts.Last())
+            boxes.Answer = DialogResult.No
             f.Close()
         End Using
     End Sub
@@ -203,6 +218,13 @@ Public Class StammdatenTests
             f.txtFunktion.Text = "Chef"
             ProgramSession.Click(f.btnNeu1)
             Assert.Equal("Chef", session.Scalar("SELECT Funktion FROM mMitarbeiter WHERE Kurzzeichen=@p0", b))
+            ' b has a user and is responsible for a project: the delete is refused and the user kept
+            Dim user = ProgramSession.Unique("U")
+            session.Scalar("INSERT INTO mBenutzer (FirmaId, BenutzerName, MitarbeiterId) SELECT 1, @p0, MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen=@p1", user, b)
+            session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, AdressenId, Gesperrt, Zustaendig) SELECT 1, @p0, @p1, '0', MitarbeiterId FROM mMitarbeiter WHERE Kurzzeichen=@p2", user, adr, b)
+            ProgramSession.Click(f.btnDelete1)
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mBenutzer WHERE BenutzerName=@p0", user))
+            session.Scalar("DELETE FROM mProjekte WHERE ProjekteCode=@p0", user) : session.Scalar("DELETE FROM mBenutzer WHERE BenutzerName=@p0", user)
             ProgramSession.Click(f.btnDrucken)
             Dim druck = session.Main.MdiChildren.OfType(Of frmAusRapMit1)().Single()
             Assert.Equal(b, druck.cmbVonMit.Text)
@@ -216,7 +238,7 @@ Public Class StammdatenTests
             ProgramSession.PickAddress(f.btnAdresse, key)
             ProgramSession.Click(f.btnNeu1)
             ProgramSession.Click(f.btnClose1)
-            Assert.Equal({"Bitte Adresse wählen!", "Mitarbeiter konnte nicht gespeichert werden!", "Kurzzeichen bereits vorhanden!", "Mitarbeiter konnte nicht gespeichert werden!"},
+            Assert.Equal({"Mitarbeiter wird in Projekte noch verwendet und kann nicht gelöscht werden!", "Bitte Adresse wählen!", "Mitarbeiter konnte nicht gespeichert werden!", "Kurzzeichen bereits vorhanden!", "Mitarbeiter konnte nicht gespeichert werden!"},
                          boxes.Texts.Where(Function(t) Not t.StartsWith("Soll ")))
             f.Close()
         End Using

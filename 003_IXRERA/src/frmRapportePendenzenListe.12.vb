@@ -43,30 +43,10 @@ Partial Public Class frmRapportePendenzenListe
             If MsgBox("Als Anhang wurde die Datei " & strAnhangDatei & " eingelesen." & Chr(13) & _
                     "Soll dieser Anhang ersetzt werden?", MsgBoxStyle.YesNo, "NORRATIA") = MsgBoxResult.Yes Then
 
-                ' Both statements run as one batch on one command. A failure only shows its
-                ' message, and the chosen replacement is still written.
-                If AnhangDateiWaehlen(fdlAnhang) Then
+                ' Both statements run as one batch once a file has been chosen below. A failure
+                ' only shows its message, and the chosen replacement is still written.
                 strSQLupdate = "DELETE FROM mAnhang Where AnhangDatenId = " & intAnhangDatenId & " "
                 strSQLupdate = strSQLupdate & "DELETE FROM mAnhangDaten Where AnhangDatenId = " & intAnhangDatenId
-
-                Try
-                    SQLConnection.ConnectionString = myConnectionString
-                    SQLConnection.Open()
-
-                    SQLcommand.Connection = SQLConnection
-                    SQLcommand.CommandText = strSQLupdate
-                    SQLcommand.ExecuteNonQuery()
-
-
-                Catch ex As Exception
-                    MsgBox(ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, "NORRATIA")
-                End Try
-
-                SQLcommand.Dispose()
-                SQLConnection.Close()
-                Else
-                    blnOpenFile = False
-                End If
 
             ElseIf MsgBox("Soll dieser Anhang an die Datei " & strAnhangDatei & " angefügt werden?" & Chr(13) & _
                     "Bitte beachten, dass nur PDF-Dateien zusammengefügt werden können.", MsgBoxStyle.YesNo, "NORRATIA") = MsgBoxResult.Yes Then
@@ -84,26 +64,8 @@ Partial Public Class frmRapportePendenzenListe
                         SqlBlobRead(intAnhangDatenId, strDateiName, False)
                     End If
 
-                    If AnhangDateiWaehlen(fdlAnhang) Then
                     strSQLupdate = "DELETE FROM mAnhang Where AnhangDatenId = " & intAnhangDatenId & " "
                     strSQLupdate = strSQLupdate & "DELETE FROM mAnhangDaten Where AnhangDatenId = " & intAnhangDatenId
-
-                    Try
-                        SQLConnection.ConnectionString = myConnectionString
-                        SQLConnection.Open()
-
-                        SQLcommand.Connection = SQLConnection
-                        SQLcommand.CommandText = strSQLupdate
-                        SQLcommand.ExecuteNonQuery()
-
-                    Catch ex As Exception
-                        MsgBox(ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, "NORRATIA")
-                    End Try
-                    SQLcommand.Dispose()
-                    SQLConnection.Close()
-                    Else
-                        blnOpenFile = False
-                    End If
 
                 Else
                     MsgBox("Es können nur PDF-Dateien zusammengefügt werden!", MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "NORRATIA")
@@ -137,7 +99,24 @@ Partial Public Class frmRapportePendenzenListe
                 .InitialDirectory = strVerzeichnis & "\"
                 .Multiselect = False
 
-                If .FileName.Length > 0 OrElse .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+
+                    ' The old attachment is deleted only now, so a cancelled dialog keeps it.
+                    If strSQLupdate <> "" Then
+                        Try
+                            SQLConnection.ConnectionString = myConnectionString
+                            SQLConnection.Open()
+
+                            SQLcommand.Connection = SQLConnection
+                            SQLcommand.CommandText = strSQLupdate
+                            SQLcommand.ExecuteNonQuery()
+
+                        Catch ex As Exception
+                            MsgBox(ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.Critical, "NORRATIA")
+                        End Try
+                        SQLcommand.Dispose()
+                        SQLConnection.Close()
+                    End If
 
                     strAnhangDatei = .FileName
 
@@ -170,16 +149,6 @@ Partial Public Class frmRapportePendenzenListe
         End If
 
     End Sub
-
-    Private Function AnhangDateiWaehlen(ByVal fdlAnhang As OpenFileDialog) As Boolean
-        With fdlAnhang
-            .CheckFileExists = True
-            .DefaultExt = "PDF"
-            .InitialDirectory = System.IO.Path.GetTempPath() & "\"
-            .Multiselect = False
-            Return .ShowDialog() = System.Windows.Forms.DialogResult.OK
-        End With
-    End Function
 
     Private Sub btnAnhang_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAnhang.Click
 

@@ -402,24 +402,9 @@ Partial Public Class frmFakturenBearbeiten
             If MsgBox("Als Anhang wurde die Datei " & strAnhangDatei & " eingelesen." & Chr(13) & "Soll dieser Anhang ersetzt werden?", MsgBoxStyle.YesNo, "SIEMI") = MsgBoxResult.Yes Then
 
                 ' Both DELETEs run as one batch on the same parameter: the mAnhang rows first,
-                ' then the mAnhangDaten row. From here on the old attachment is gone, even if the
-                ' file dialog below is cancelled.
+                ' then the mAnhangDaten row. They run only once a new PDF has been chosen below.
                 strSql = "DELETE FROM mAnhang Where AnhangDatenId = @AnhangDatenId "
                 strSql = strSql & "DELETE FROM mAnhangDaten Where AnhangDatenId = @AnhangDatenId"
-                Try
-                    myConnection.ConnectionString = Module1.myConnectionString
-                    myConnection.Open()
-                    myCommand.Connection = myConnection
-                    myCommand.CommandText = strSql
-                    myCommand.Parameters.AddWithValue("@AnhangDatenId", intAnhangDatenId)
-                    myCommand.ExecuteNonQuery()
-                Catch exp As Exception
-                    MsgBox(exp.Message, MsgBoxStyle.Critical, "SIEMI")
-                End Try
-                ' These run outside the Try, so the command and connection are released after a
-                ' failed DELETE too.
-                myCommand.Dispose()
-                myConnection.Close()
             ElseIf MsgBox("Soll dieser Anhang an die Datei " & strAnhangDatei & " angefügt werden?" & Chr(13) & "Bitte beachten, dass nur PDF-Dateien zusammengefügt werden können.", MsgBoxStyle.YesNo, "SIEMI") = MsgBoxResult.Yes Then
 
                 ' Wenn Anhang angefuegt wird
@@ -436,18 +421,6 @@ Partial Public Class frmFakturenBearbeiten
                     ' Alten Anhang loeschen!
                     strSql = "DELETE FROM mAnhang Where AnhangDatenId = @AnhangDatenId "
                     strSql = strSql & "DELETE FROM mAnhangDaten Where AnhangDatenId = @AnhangDatenId"
-                    Try
-                        myConnection.ConnectionString = Module1.myConnectionString
-                        myConnection.Open()
-                        myCommand.Connection = myConnection
-                        myCommand.CommandText = strSql
-                        myCommand.Parameters.AddWithValue("@AnhangDatenId", intAnhangDatenId)
-                        myCommand.ExecuteNonQuery()
-                    Catch exp As Exception
-                        MsgBox(exp.Message, MsgBoxStyle.Critical, "SIEMI")
-                    End Try
-                    myCommand.Dispose()
-                    myConnection.Close()
 
                 Else
                     MsgBox("Es können nur PDF-Dateien zusammengefügt werden!", MsgBoxStyle.Critical, "SIEMI")
@@ -478,6 +451,22 @@ Partial Public Class frmFakturenBearbeiten
                 strAnhangDatei = fileInput.FileName
                 ' Handelt es sich um eine PDF-Datei?
                 If Mid(strAnhangDatei, strAnhangDatei.Length - 2, 3).ToUpper = "PDF" Then
+                    If strSql <> "" Then
+                        Try
+                            myConnection.ConnectionString = Module1.myConnectionString
+                            myConnection.Open()
+                            myCommand.Connection = myConnection
+                            myCommand.CommandText = strSql
+                            myCommand.Parameters.AddWithValue("@AnhangDatenId", intAnhangDatenId)
+                            myCommand.ExecuteNonQuery()
+                        Catch exp As Exception
+                            MsgBox(exp.Message, MsgBoxStyle.Critical, "SIEMI")
+                        End Try
+                        ' These run outside the Try, so the command and connection are released
+                        ' after a failed DELETE too.
+                        myCommand.Dispose()
+                        myConnection.Close()
+                    End If
                     If File.Exists(strAnhangDatei) AndAlso ModuleTools.SqlBlobWrite(strAnhangDatei, intFakNr, strAnhangDateiOld, "F") Then
                         ' Wenn Anhang angefuegt wird
                         If strAnhangDateiOld.Trim.Length > 0 Then
@@ -489,10 +478,7 @@ Partial Public Class frmFakturenBearbeiten
                     End If
                 Else
                     MsgBox("Es können nur PDF-Dateien zusammengefügt werden!", MsgBoxStyle.Critical, "SIEMI")
-                    AnhangZurueckschreiben(strAnhangDateiOld, intFakNr)
                 End If
-            Else
-                AnhangZurueckschreiben(strAnhangDateiOld, intFakNr)
             End If
         End If
 
@@ -540,13 +526,6 @@ Partial Public Class frmFakturenBearbeiten
             Me.cmbProjekteNummer.SelectedItem = Me.cmbProjekteNummer.Items(tmpIndex)
         End If
 
-    End Sub
-
-    Private Sub AnhangZurueckschreiben(ByVal strDateiAlt As String, ByVal intFakturaNr As Integer)
-        ' Zuvor gesicherten Anhang wieder einlesen, wenn kein neuer Anhang angefuegt wurde
-        If strDateiAlt.Trim.Length > 0 AndAlso File.Exists(strDateiAlt) Then
-            ModuleTools.SqlBlobWrite(strDateiAlt, intFakturaNr, "", "F")
-        End If
     End Sub
 
     Private Sub AnzeigeAnhang(ByVal intFakNr As Integer)

@@ -381,7 +381,7 @@ Partial Public Class frmRapporteUebersicht
         End If
 
         strAnhangDaten = AnhangDatenLesen(gRapporteId, "R")
-        ' Yes to replace deletes the old attachment and then asks for a new file. No leads to the
+        ' Yes to replace asks for a new file and then deletes the old attachment. No leads to the
         ' append question, which only proceeds when the stored name ends in PDF. Declining that as
         ' well only offers to open the old file and never asks for a new one.
         If strAnhangDaten.Trim.Length > 3 Then 'es gibt schon einen Anhang
@@ -395,22 +395,9 @@ Partial Public Class frmRapporteUebersicht
                 'in der Datenbank löschen
                 strSQL = "DELETE FROM mAnhang Where AnhangDatenId = @AnhangDatenId "
                 ' Both statements run as one batch with the same id, removing the mAnhang and
-                ' mAnhangDaten rows together. A failed delete is only shown; the flow still goes
-                ' on to the file dialog.
+                ' mAnhangDaten rows together once a new PDF has been chosen. A failed delete is
+                ' only shown.
                 strSQL = strSQL & "DELETE FROM mAnhangDaten Where AnhangDatenId = @AnhangDatenId"
-
-                Try
-                    objConnection.ConnectionString = myConnectionString
-                    objConnection.Open()
-                    objCommand.Connection = objConnection
-                    objCommand.CommandText = strSQL
-                    objCommand.Parameters.AddWithValue("@AnhangDatenId", intAnhangDatenId)
-                    objCommand.ExecuteNonQuery()
-                Catch ex As Exception
-                    MsgBox(ex.Message, MsgBoxStyle.Critical, "SIEMI")
-                End Try
-                objCommand.Dispose()
-                objConnection.Close()
             Else 'dateien zusammenfügen
                 If MsgBox("Soll dieser Anhang an die Datei " & strDateiName & " angefügt werden?" & vbCr &
                            "Bitte beachten, dass nur PDF-Dateien zusammengefügt werden können.", MsgBoxStyle.YesNo, "SIEMI") = MsgBoxResult.Yes Then 'nachfragen
@@ -455,7 +442,7 @@ Partial Public Class frmRapporteUebersicht
                 strDateiName = CStr(dlg.FileName)
                 If Mid(strDateiName, strDateiName.Length - 2, 3).ToUpper = "PDF" Then
                     If System.IO.File.Exists(strDateiName) Then
-                        If strZielDatei.Trim.Length > 0 Then
+                        If strSQL <> "" Then
                             Try
                                 objConnection.ConnectionString = myConnectionString
                                 objConnection.Open()

@@ -1,5 +1,5 @@
 ' Stand-in for the PDF merge library's ExpertPdf.MergePdf namespace (not to be had here). Only the
-' members that ModuleTools.9.vb calls. The merge itself is done by PDFsharp: every page of each
+' members that ModuleTools.AnhangRapporte.vb calls. The merge itself is done by PDFsharp: every page of each
 ' appended file is imported in append order and the result is written to the given file.
 ' LicenseKey is accepted and checks nothing.
 Imports PdfSharp.Pdf

@@ -305,7 +305,7 @@ L1:
         End With
     End Sub
 
-    Private Sub frmTextKonsWahl_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub frmPLZOrtWahl_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Resize
         DataGridPLZOrt.Width = Me.Width - (4 * btnOK.Location.X)
         DataGridPLZOrt.Height = Me.Height - (2 * btnOK.Location.Y + (4 * btnOK.Height))
         DataGridPLZOrt.Location = New System.Drawing.Point(btnOK.Location.X, btnOK.Location.Y + 30)

@@ -405,7 +405,7 @@ Partial Public Class frmRapportePendenzenListe
         sender.selectAll()
     End Sub
 
-    Private Sub frmPendenzArten_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+    Private Sub frmRapportePendenzenListe_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         AnzeigePosAnpassen()
     End Sub
 

@@ -1081,12 +1081,12 @@ L0:
     ''' </summary>
     Private Sub btnDelete1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete1.Click
         Dim OrtName, Ortnummer As String
-        Dim OrtetId, intOrtId1 As Integer
+        Dim OrteId, intOrtId1 As Integer
         Dim strSQL As String
         Dim bolGefunden As Boolean
         Dim bolFound As Boolean = True
 
-        OrtetId = 0
+        OrteId = 0
         OrtName = ""
         Ortnummer = ""
         intOrtId1 = 0
@@ -1148,7 +1148,7 @@ L0:
                         If dr.HasRows = True Then
                             ' Looks for the neighbour to show after deleting: the Id of the row
                             ' just before the match, in Ort order only, whatever the grid's
-                            ' current sort or filter. When the deleted row comes first, OrtetId
+                            ' current sort or filter. When the deleted row comes first, OrteId
                             ' stays 0 and the first row of the filtered query is shown instead.
                             While bolGefunden = False And dr.Read
                                 If dr.IsDBNull(0) Or dr.IsDBNull(1) Or dr.IsDBNull(2) Then
@@ -1159,17 +1159,17 @@ L0:
                                         bolGefunden = True
                                         Exit While
                                     End If
-                                    OrtetId = dr.GetInt32(0)
+                                    OrteId = dr.GetInt32(0)
                                 End If
                             End While
                         Else
                             'Keine Datensätze vorhanden
-                            OrtetId = 0
+                            OrteId = 0
                         End If
                         dr.Close()
                         cb.Dispose()
                     Catch ex As Exception
-                        OrtetId = 0
+                        OrteId = 0
                     End Try
 
                     If bolFound = True Then
@@ -1191,8 +1191,8 @@ L0:
 
                         ' Shows the neighbour found above. Without one, the fields are cleared and
                         ' the first record of the filtered list is loaded.
-                        If OrtetId > 0 Then
-                            Call DatenLesen(OrtetId)
+                        If OrteId > 0 Then
+                            Call DatenLesen(OrteId)
                         Else
                             Call FelderNeu()
                             Call btnFirst1_Click(sender, e)

@@ -16,7 +16,7 @@ Partial Public Class frmRapportePendenzenListe
 
         bolMitarbeiter = True
 
-        Dim intX1, intY1, intWidth1, intHeigth1 As Integer
+        Dim intX1, intY1, intWidth1, intHeight1 As Integer
         Dim intPendenzenSortieren As Integer
 
 
@@ -38,7 +38,7 @@ Partial Public Class frmRapportePendenzenListe
             intX1 = CInt(regkey.GetValue("Left"))
             intY1 = CInt(regkey.GetValue("Top"))
             intWidth1 = CInt(regkey.GetValue("Width"))
-            intHeigth1 = CInt(regkey.GetValue("Height"))
+            intHeight1 = CInt(regkey.GetValue("Height"))
 
             intSpalten(0) = CInt(regkey.GetValue("Spalte0w"))
             intSpalten(1) = CInt(regkey.GetValue("Spalte1w"))
@@ -186,7 +186,7 @@ KEINEREGISTRY:
         intX1 = 0
         intY1 = 0
         intWidth1 = 800
-        intHeigth1 = 600
+        intHeight1 = 600
 
         intSpalten(0) = 50          ' Nr.
         intSpalten(1) = 150         ' Projekt
@@ -244,7 +244,7 @@ REGISTRYBEGINN:
         Me.Left = intX1
         Me.Top = intY1
         Me.Width = intWidth1
-        Me.Height = intHeigth1
+        Me.Height = intHeight1
         Me.WindowState = FormWindowState.Normal
 
         ToolStripStatusLabel1.Text = ""

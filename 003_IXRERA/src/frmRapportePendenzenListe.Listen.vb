@@ -16,8 +16,8 @@ Partial Public Class frmRapportePendenzenListe
         Select Case myDatabase
             Case "MSSQL"
                 Dim strSQL As String
-                Dim conPECustomers As New SqlConnection
-                Dim cmdPECustomers As New SqlCommand
+                Dim conPE As New SqlConnection
+                Dim cmdPE As New SqlCommand
 
                 strSQL = "SELECT ProjekteCode, ProjekteNummer, ProjekteId, FirmaId FROM mProjekte WHERE"
                 strSQL = strSQL & " FirmaId= @FirmaId"
@@ -25,17 +25,17 @@ Partial Public Class frmRapportePendenzenListe
                 strSQL = strSQL & " AND Gesperrt = '0'"
 
                 strSQL = strSQL & " order by ProjekteCode asc"
-                conPECustomers.ConnectionString = myConnectionString
+                conPE.ConnectionString = myConnectionString
                 ' Open is outside the Try, so a connection failure goes to the caller instead of
                 ' the message box.
-                conPECustomers.Open()
+                conPE.Open()
                 Try
 
-                    Dim datPeCustomers As SqlDataReader
-                    cmdPECustomers.Connection = conPECustomers
-                    cmdPECustomers.CommandText = strSQL
-                    cmdPECustomers.Parameters.AddWithValue("@FirmaId", gFirma)
-                    datPeCustomers = cmdPECustomers.ExecuteReader
+                    Dim datProjekte As SqlDataReader
+                    cmdPE.Connection = conPE
+                    cmdPE.CommandText = strSQL
+                    cmdPE.Parameters.AddWithValue("@FirmaId", gFirma)
+                    datProjekte = cmdPE.ExecuteReader
                     ' The lists are cleared only after ExecuteReader succeeds, so a failed query
                     ' leaves the previous items in place.
                     cmbProjekteCode.Items.Clear()
@@ -48,37 +48,37 @@ Partial Public Class frmRapportePendenzenListe
                     cmbProjektNummerSuche.Items.Clear()
                     cmbProjektNummerSuche.Items.Add(0, "ALLE")
 
-                    If datPeCustomers.HasRows Then
-                        While datPeCustomers.Read
+                    If datProjekte.HasRows Then
+                        While datProjekte.Read
                             ' A NULL code or number is added as empty text rather than skipped.
                             ' Every combo keeps one item per project, keyed by ProjekteId from
                             ' column 2, so the code and number lists can be matched by value.
-                            If Not datPeCustomers.IsDBNull(0) Then
-                                cmbProjekteCode.Items.Add(datPeCustomers.GetValue(2), datPeCustomers.GetString(0))
+                            If Not datProjekte.IsDBNull(0) Then
+                                cmbProjekteCode.Items.Add(datProjekte.GetValue(2), datProjekte.GetString(0))
 
-                                cmbProjektCodeSuche.Items.Add(datPeCustomers.GetValue(2), datPeCustomers.GetString(0))
+                                cmbProjektCodeSuche.Items.Add(datProjekte.GetValue(2), datProjekte.GetString(0))
                             Else
-                                cmbProjekteCode.Items.Add(datPeCustomers.GetValue(2), "")
+                                cmbProjekteCode.Items.Add(datProjekte.GetValue(2), "")
 
-                                cmbProjektCodeSuche.Items.Add(datPeCustomers.GetValue(2), "")
+                                cmbProjektCodeSuche.Items.Add(datProjekte.GetValue(2), "")
                             End If
-                            If Not datPeCustomers.IsDBNull(1) Then
-                                cmbProjekteNummer.Items.Add(datPeCustomers.GetValue(2), datPeCustomers.GetString(1))
+                            If Not datProjekte.IsDBNull(1) Then
+                                cmbProjekteNummer.Items.Add(datProjekte.GetValue(2), datProjekte.GetString(1))
 
-                                cmbProjektNummerSuche.Items.Add(datPeCustomers.GetValue(2), datPeCustomers.GetString(1))
+                                cmbProjektNummerSuche.Items.Add(datProjekte.GetValue(2), datProjekte.GetString(1))
                             Else
-                                cmbProjekteNummer.Items.Add(datPeCustomers.GetValue(2), "")
+                                cmbProjekteNummer.Items.Add(datProjekte.GetValue(2), "")
 
-                                cmbProjektNummerSuche.Items.Add(datPeCustomers.GetValue(2), "")
+                                cmbProjektNummerSuche.Items.Add(datProjekte.GetValue(2), "")
                             End If
                         End While
                     End If
-                    datPeCustomers.Close()
+                    datProjekte.Close()
                 Catch myException As Exception
                     MsgBox(myException.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "NORRATIA")
                 End Try
-                conPECustomers.Close()
-                conPECustomers.Dispose()
+                conPE.Close()
+                conPE.Dispose()
             Case "Pervasive"
         End Select
     End Sub

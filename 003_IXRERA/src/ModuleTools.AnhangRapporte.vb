@@ -367,7 +367,7 @@ Partial Module ModuleTools
         Dim connection As New SqlConnection()
         Dim command As New SqlCommand()
         Dim intRapId As Integer = 0
-        Dim intIntA As Integer = 0
+        Dim intAnzahl As Integer = 0
 
         connection.ConnectionString = Module1.myConnectionString
         connection.Open()
@@ -388,7 +388,7 @@ Partial Module ModuleTools
             ' match returns 0.
             While reader.Read()
                 intRapId = reader.GetValue(0)
-                intIntA += 1
+                intAnzahl += 1
             End While
             reader.Close()
         Catch ex As Exception
@@ -397,7 +397,7 @@ Partial Module ModuleTools
 
         connection.Close()
 
-        If intIntA > 1 Then
+        If intAnzahl > 1 Then
             MsgBox("Leistung nicht eindeutig! " & Chr(13) & "Bitte Anhänge kontrollieren!", MsgBoxStyle.Critical, "SIEMI")
         End If
 

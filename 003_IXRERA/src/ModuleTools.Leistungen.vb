@@ -319,15 +319,15 @@ Partial Module ModuleTools
     Public Function lesenLetzterLstCode(ds As DataSet, strfilter As String) As Integer
         Dim intRet As Integer = 700000
         Dim row As DataRow
-        Dim stru As Integer
+        Dim i As Integer
         Dim dv As DataView
         dv = ds.Tables(0).DefaultView
         dv.RowFilter = strfilter
         If dv.Count > 0 Then
             ' Each pass overwrites intRet, so the last row in the view's current order wins. That
             ' is the highest code only when the view is sorted by LeistungenCode ascending.
-            For stru = 0 To dv.Count - 1
-                row = dv.Item(stru).Row
+            For i = 0 To dv.Count - 1
+                row = dv.Item(i).Row
                 intRet = row.Item("LeistungenCode")
             Next
         End If

@@ -233,8 +233,7 @@ Partial Module ModuleTools
         'Login 
         Try
             ' A non-zero result means the client could not be opened, and nothing is booked.
-            Dim errornr As Integer = mfmMandantFibu.Login(2, gMandantBuchhaltung, _strPW)
-            If errornr <> 0 Then
+            If mfmMandantFibu.Login(2, gMandantBuchhaltung, _strPW) <> 0 Then
                 MsgBox("Sage 50 Mandant konnte nicht geöffnet werden!", MsgBoxStyle.Critical, "SIEMI")
                 bolFehler = False
                 Exit Function

@@ -448,8 +448,7 @@ Err_Exit:
             ' Login returns 0 on success. In that case gMandantBuchhaltung is replaced by the path
             ' Sage reports, so later calls use that path. Any other result leaves via Exit
             ' Function, and the result stays at its default False.
-            Dim dial As Integer = myMandant.Login(2, gMandantBuchhaltung, strPW)
-            If dial = 0 Then
+            If myMandant.Login(2, gMandantBuchhaltung, strPW) = 0 Then
                 bolOeffnen = True
                 gMandantBuchhaltung = myMandant.Pfad
 

@@ -823,9 +823,9 @@ Partial Module ModuleTools
         Dim strDatum As String = "01.01.1900"
         dteMyDatum = dteDatum
         If IsDate(dteMyDatum) Then
-            intJahr = DatePart("YYYY", CType(dteMyDatum, Date))
-            intMonat = DatePart("m", CType(dteMyDatum, Date))
-            intTag = DatePart("d", CType(dteMyDatum, Date))
+            intJahr = DatePart("YYYY", dteMyDatum)
+            intMonat = DatePart("m", dteMyDatum)
+            intTag = DatePart("d", dteMyDatum)
             strDatum = CType(intJahr, String) & "-"
             If intMonat < 10 Then
                 strDatum = strDatum & "0" & CType(intMonat, String) & "-"
@@ -853,9 +853,9 @@ Partial Module ModuleTools
         Dim strDatum As String = "01.01.1900"
         dteMyDatum = dteDatum
         If IsDate(dteMyDatum) Then
-            intJahr = DatePart("YYYY", CType(dteMyDatum, Date))
-            intMonat = DatePart("m", CType(dteMyDatum, Date))
-            intTag = DatePart("d", CType(dteMyDatum, Date))
+            intJahr = DatePart("YYYY", dteMyDatum)
+            intMonat = DatePart("m", dteMyDatum)
+            intTag = DatePart("d", dteMyDatum)
             strDatum = CType(intJahr, String)
             If intMonat < 10 Then
                 strDatum = strDatum & "0" & CType(intMonat, String)

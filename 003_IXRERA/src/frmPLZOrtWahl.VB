@@ -37,9 +37,9 @@ Public Class frmPLZOrtWahl
         regkey.SetValue("Left", Me.Left)
         regkey.SetValue("Width", Me.Width)
         regkey.SetValue("Height", Me.Height)
-        regkey.SetValue("Spalte0w", DirectCast(intSpalten(0), Integer))
-        regkey.SetValue("Spalte1w", DirectCast(intSpalten(1), Integer))
-        regkey.SetValue("Spalte2w", DirectCast(intSpalten(2), Integer))
+        regkey.SetValue("Spalte0w", intSpalten(0))
+        regkey.SetValue("Spalte1w", intSpalten(1))
+        regkey.SetValue("Spalte2w", intSpalten(2))
     End Sub
 
     Private Sub frmPLZOrtWahl_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

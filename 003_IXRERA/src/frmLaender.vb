@@ -1273,7 +1273,7 @@ L1:
     ''' <summary>
     ''' Every change in a search box runs a new query, so the grid follows each keystroke.
     ''' </summary>
-    Private Sub txtSuchePLZ_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSucheCode.ValueChanged, _
+    Private Sub txtSuche_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtSucheCode.ValueChanged, _
     txtSucheName.ValueChanged
 
         PopulateDataGridLaender()

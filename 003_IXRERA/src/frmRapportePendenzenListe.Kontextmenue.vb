@@ -237,7 +237,7 @@ Partial Public Class frmRapportePendenzenListe
     ''' per employee, 1 per project, any other per department. The handlers below follow the same
     ''' pattern.
     ''' </summary>
-    Private Sub cmDatumEingang_CheckedChanged(sender As Object, e As EventArgs) Handles cmDatumEingang.Click
+    Private Sub cmDatumEingang_Click(sender As Object, e As EventArgs) Handles cmDatumEingang.Click
         ' Checked is flipped by hand on Click. If the item also had CheckOnClick set, the two
         ' flips would cancel out.
         cmDatumEingang.Checked = Not cmDatumEingang.Checked
@@ -250,7 +250,7 @@ Partial Public Class frmRapportePendenzenListe
         End If
     End Sub
 
-    Private Sub cmDatumGebucht_Click(sender As Object, e As EventArgs) Handles cmDatumErfasst.Click
+    Private Sub cmDatumErfasst_Click(sender As Object, e As EventArgs) Handles cmDatumErfasst.Click
         cmDatumErfasst.Checked = Not cmDatumErfasst.Checked
         If TabControl1.SelectedIndex = 0 Then
             PopulateDataGridPendenzenMit()

@@ -636,7 +636,7 @@ Partial Public Class frmRapportePendenzenListe
         End If
     End Sub
 
-    Private Sub cmbWelchePendenzen_CheckedChanged(sender As Object, e As EventArgs) Handles cmbWelchePendenzen.ValueChanged
+    Private Sub cmbWelchePendenzen_ValueChanged(sender As Object, e As EventArgs) Handles cmbWelchePendenzen.ValueChanged
         If bolChange = True Then
             Call PopulateDataGridPendenzenMit()
         End If

@@ -159,7 +159,7 @@ Partial Public Class frmRapportePendenzenListe
         End If
     End Sub
 
-    Private Sub btnClose1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnQuit1.Click
+    Private Sub btnQuit1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnQuit1.Click
         ' The prompt appears only while the button shows "&Speichern". Answering Yes closes the
         ' form only if the save succeeded.
         If btnNeuSave.Enabled = True And btnNeuSave.Text = "&Speichern" Then

@@ -14,7 +14,7 @@ Partial Public Class frmRapportePendenzenListe
 #Region "Seite 2: Projekt"
 
     Private Sub btnQuit2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnQuit2.Click
-        btnClose1_Click(sender, e)
+        btnQuit1_Click(sender, e)
     End Sub
 
     Private Sub cmbProjektCodeSuche_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbProjektCodeSuche.SelectionChanged

@@ -3,7 +3,7 @@ Partial Public Class frmBenutzer
     Inherits System.Windows.Forms.Form
 
     Private Sub frmBenutzer_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim strLeft As Integer, strTop As Integer, strWidth As Integer, strHeight As Integer, strWindowState As Integer
+        Dim intLeft As Integer, intTop As Integer, intWidth As Integer, intHeight As Integer, intWindowState As Integer
         ' Stored settings are used only when the "Left" value exists.
         If funcRegistry("CurrentUser", "Benutzer", "Left", "IXRERA") Then
             Dim regkey As RegistryKey
@@ -13,11 +13,11 @@ Partial Public Class frmBenutzer
             ' defaults below.
             On Error GoTo Fehler
 
-            strLeft = CInt(regkey.GetValue("Left"))
-            strTop = CInt(regkey.GetValue("Top"))
-            strWidth = CInt(regkey.GetValue("Width"))
-            strHeight = CInt(regkey.GetValue("Height"))
-            strWindowState = CInt(regkey.GetValue("WindowState"))
+            intLeft = CInt(regkey.GetValue("Left"))
+            intTop = CInt(regkey.GetValue("Top"))
+            intWidth = CInt(regkey.GetValue("Width"))
+            intHeight = CInt(regkey.GetValue("Height"))
+            intWindowState = CInt(regkey.GetValue("WindowState"))
             'DataGrid1 Einstellungen
             intSpalten(1) = CInt(regkey.GetValue("Spalte1w"))
             intSpalten(2) = CInt(regkey.GetValue("Spalte2w"))
@@ -42,11 +42,11 @@ Partial Public Class frmBenutzer
             regkey = Nothing
         Else
 Fehler:
-            strLeft = 0
-            strTop = 0
-            strWidth = 800
-            strHeight = 600
-            strWindowState = 2
+            intLeft = 0
+            intTop = 0
+            intWidth = 800
+            intHeight = 600
+            intWindowState = 2
             'DataGrid1 Einstellungen
             intSpalten(1) = 200
             intSpalten(2) = 100
@@ -67,13 +67,13 @@ Fehler:
             intSpaltenStatus(13) = 50
         End If
 
-        Left = strLeft
-        Top = strTop
-        Width = strWidth
-        Height = strHeight
+        Left = intLeft
+        Top = intTop
+        Width = intWidth
+        Height = intHeight
         ' The codes must match those written in frmBenutzer_Closing: 0 maximized, 1 minimized, 2
         ' normal. Unknown codes give Normal.
-        Select Case strWindowState
+        Select Case intWindowState
             Case 0
                 Me.WindowState = FormWindowState.Maximized
             Case 1

@@ -167,7 +167,7 @@ Fehler:
 
     Private Sub PopulateDataGrid()
         Dim intRecords As Integer
-        Dim strChange As Boolean
+        Dim bolChangeAlt As Boolean
 
         Cursor.Current = Cursors.AppStarting
         ' The setup runs once. Running it again would add every event handler a second time.
@@ -253,10 +253,10 @@ Fehler:
             ' Events are suppressed while columns are resized and hidden, so CurrentCellChanged
             ' does not load a user and no width is saved. Afterwards the caller's previous state
             ' is restored.
-            strChange = bolChange
+            bolChangeAlt = bolChange
             bolChange = False
             FormatDataGrid()
-            bolChange = strChange
+            bolChange = bolChangeAlt
         ElseIf myDatabase = "Pervasive" Then
         End If
 

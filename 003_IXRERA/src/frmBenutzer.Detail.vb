@@ -643,7 +643,7 @@ Partial Public Class frmBenutzer
         Dim sqlString As String
         Dim strMenuAn As String
         Dim strMenuUn As String
-        Dim strMenuTest As String
+        Dim strMenuUn2 As String
         Dim intId As Integer
         Dim intAnzeige As Integer
         Dim sqlConn As SqlClient.SqlConnection
@@ -707,15 +707,15 @@ Partial Public Class frmBenutzer
                     If sqlReader.IsDBNull(5) And Mid(sqlLevel, 3, 2) = "00" Then
                         strMenuAn = sqlReader.GetString(1)
                         strMenuUn = ""
-                        strMenuTest = ""
+                        strMenuUn2 = ""
                     Else
                         strMenuAn = ""
                         If Mid(sqlLevel, 5, 2) = "00" Then
                             strMenuUn = sqlReader.GetString(1)
-                            strMenuTest = ""
+                            strMenuUn2 = ""
                         Else
                             strMenuUn = ""
-                            strMenuTest = sqlReader.GetString(1)
+                            strMenuUn2 = sqlReader.GetString(1)
                         End If
                     End If
                     ' Admin is fixed at -1 (True) for every menu entry. Only User1 to User9 come
@@ -736,7 +736,7 @@ Partial Public Class frmBenutzer
                         ' The values follow the grid's column order: hidden MenuId, three name
                         ' columns, Admin, then User1 to User9. That makes 14 columns, which
                         ' FormatStatusGrid also expects.
-                        DataGridStatus.Rows.Add(intId, strMenuAn, strMenuUn, strMenuTest, intAdmin, intUser1, intUser2, intUser3, intUser4, intUser5, intUser6, intUser7, intUser8, intUser9)
+                        DataGridStatus.Rows.Add(intId, strMenuAn, strMenuUn, strMenuUn2, intAdmin, intUser1, intUser2, intUser3, intUser4, intUser5, intUser6, intUser7, intUser8, intUser9)
                         intZeilenNr = intZeilenNr + 1
                     End If
 

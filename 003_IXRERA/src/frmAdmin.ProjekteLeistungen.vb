@@ -23,14 +23,14 @@ Partial Public Class frmAdmin
         Dim strSql As String
         Dim strSqlLookup As String
 
-        Dim strOK As Boolean
+        Dim bolOK As Boolean
 
         Dim intmWaehrungId As Integer
         Dim intPersonId As Integer
 
         Dim datDatum As String
 
-        strOK = True
+        bolOK = True
 
         datDatum = CStr(Date.Now())
         ' The new project always gets the currency id of gLeitWaehrung.
@@ -101,7 +101,7 @@ Partial Public Class frmAdmin
                 Catch ex As Exception
                     MsgBox("Fehler beim Erstellen des Projekts " & strSuchschluessel & " :" & ex.Message, MsgBoxStyle.Critical, "SIEMI")
                     MsgBox("Erstellung wird abgebrochen!", MsgBoxStyle.Critical, "SIEMI")
-                    strOK = False
+                    bolOK = False
                 End Try
                 cmdNeu.Dispose()
 
@@ -112,12 +112,12 @@ Partial Public Class frmAdmin
             cmdLookup.Dispose()
             conLookup.Close()
         Catch ex As Exception
-            strOK = False
+            bolOK = False
             cmdLookup.Dispose()
             conLookup.Close()
         End Try
 
-        DatenSpeichernProjekt = strOK
+        DatenSpeichernProjekt = bolOK
 
     End Function
 

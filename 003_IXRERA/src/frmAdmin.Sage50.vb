@@ -34,7 +34,7 @@ Partial Public Class frmAdmin
 
         Dim strInsert As String
 
-        Dim isrOK As Boolean
+        Dim bolOK As Boolean
         Dim intPKNr As Int32
         Dim intKontoNr As Int32
         Dim intAdressID As Int32
@@ -102,7 +102,7 @@ Partial Public Class frmAdmin
                     ' reads. With zero accounts only the header line is written.
                     For intCount As Integer = 0 To DebiContact.AnzPK - 1
 
-                        isrOK = True
+                        bolOK = True
 
                         ' The first pass reads with mode 0 and later passes with mode 3. Each read
                         ' depends on the record position left by the previous call, so the order
@@ -145,7 +145,7 @@ Partial Public Class frmAdmin
                             ' code (the company name) exists is not inserted again below.
                             If ProjekteIdLesen(strAdresse) > 0 Then
                                 txtInfo2.Text = txtInfo2.Text & "- Projekt " & strAdresse & " PK-Nr. " & intPKNr & " bereits vorhanden!" & ControlChars.CrLf
-                                isrOK = False
+                                bolOK = False
 
                             ElseIf intAdressID > 0 Then
 
@@ -188,7 +188,7 @@ Partial Public Class frmAdmin
                                         ' again after the insert.
                                         intAdressenId = AdressenIdLesen(strFirma)
 
-                                        ' An existing address is reused and isrOK stays True, so a
+                                        ' An existing address is reused and bolOK stays True, so a
                                         ' project can still be created and linked to it.
                                         If intAdressenId > 0 Then
                                             txtInfo2.Text = txtInfo2.Text & "- Adresse (Suchschlüssel bereits vorhanden) - " & strFirma & ControlChars.CrLf
@@ -249,17 +249,17 @@ Partial Public Class frmAdmin
                                             Catch ex As Exception
                                                 MsgBox("Fehler beim Schreiben der Adresse: " & ex.Message, MsgBoxStyle.Critical, "SIEMI")
                                                 txtInfo2.Text = txtInfo2.Text & ">>>> Fehler beim Schreiben der Adresse: " & strFirma & ControlChars.CrLf
-                                                ' Clearing isrOK stops the project insert for this
+                                                ' Clearing bolOK stops the project insert for this
                                                 ' account only; the loop moves on to the next
                                                 ' account.
-                                                isrOK = False
+                                                bolOK = False
                                             End Try
                                             cmd = Nothing
                                         End If
 
                                         ' The id is read again after the insert to get the key of
                                         ' the new row, because the insert itself returns no id.
-                                        If isrOK And cbnurAdressen.Checked = False Then
+                                        If bolOK And cbnurAdressen.Checked = False Then
                                             intAdressenId = AdressenIdLesen(strFirma)
 
                                             If ProjekteIdLesen(strFirma) > 0 Then
@@ -315,7 +315,7 @@ Partial Public Class frmAdmin
                                                 Catch ex As Exception
                                                     MsgBox("Fehler beim Speichern des Projekts: " & ex.Message, MsgBoxStyle.Critical, "SIEMI")
                                                     ' A failed project insert is logged but does not
-                                                    ' change isrOK, and the loop continues with the next
+                                                    ' change bolOK, and the loop continues with the next
                                                     ' account.
                                                     txtInfo2.Text = txtInfo2.Text & ">>>> Fehler beim Schreiben des Projekts: " & strAdresse & ControlChars.CrLf
                                                 End Try

@@ -34,7 +34,7 @@ Partial Public Class frmAdmin
         Dim DateiDat = ""
         Dim strDat As String
         ' Field delimiter for the header and every data row.
-        Dim stichting As Char = "¦"c
+        Dim Trennzeichen As Char = "¦"c
 
         If txtVerzExport.Text = "" Or txtDateiExport.Text = "" Then
             MsgBox("Bitte Speicherort und Dateiname für Exportdatei angeben!", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "SIEMI Information")
@@ -91,13 +91,13 @@ Partial Public Class frmAdmin
         conx.Open()
 
         Dim columnnames As String
-        columnnames = "RapporteId" & stichting & "RapporteNummer" & stichting & "MitarbeiterId" & stichting _
-         & "RapporteDatum" & stichting & "ProjekteId" & stichting & "AnsatzNummer" & stichting & "AnsatzBetrag" & stichting
-        columnnames = columnnames & "LeistungenId" & stichting & "LeistungenFlag" & stichting & "LeistungenFaktor" & stichting _
-         & "Jahr" & stichting & "Anzahl" & stichting & "AnzahlFW" & stichting & "WaehrungId" & stichting & "WaehrungFaktor" & stichting _
-         & "Kommentar" & stichting
-        columnnames = columnnames & "ZeitIn" & stichting & "ZeitOut" & stichting & "FixSpesen" & stichting & "FakturenArt" & stichting _
-         & "UpdatedBy" & stichting & "UpdatedDate"
+        columnnames = "RapporteId" & Trennzeichen & "RapporteNummer" & Trennzeichen & "MitarbeiterId" & Trennzeichen _
+         & "RapporteDatum" & Trennzeichen & "ProjekteId" & Trennzeichen & "AnsatzNummer" & Trennzeichen & "AnsatzBetrag" & Trennzeichen
+        columnnames = columnnames & "LeistungenId" & Trennzeichen & "LeistungenFlag" & Trennzeichen & "LeistungenFaktor" & Trennzeichen _
+         & "Jahr" & Trennzeichen & "Anzahl" & Trennzeichen & "AnzahlFW" & Trennzeichen & "WaehrungId" & Trennzeichen & "WaehrungFaktor" & Trennzeichen _
+         & "Kommentar" & Trennzeichen
+        columnnames = columnnames & "ZeitIn" & Trennzeichen & "ZeitOut" & Trennzeichen & "FixSpesen" & Trennzeichen & "FakturenArt" & Trennzeichen _
+         & "UpdatedBy" & Trennzeichen & "UpdatedDate"
 
         Dim strSQL As String
         'der Rest der Felder auf dem 2. Frame "Verrechnung"
@@ -161,61 +161,61 @@ Partial Public Class frmAdmin
                     ' Fields must follow the same order as the header in columnnames. A NULL in a
                     ' nullable column is written as an empty field that still has its delimiter,
                     ' so later fields keep their positions.
-                    sStrLeistDat = sStrLeistDat & reader.GetInt32(0) & stichting
-                    sStrLeistDat = sStrLeistDat & reader.GetString(1) & stichting
-                    sStrLeistDat = sStrLeistDat & reader.GetInt32(2) & stichting
+                    sStrLeistDat = sStrLeistDat & reader.GetInt32(0) & Trennzeichen
+                    sStrLeistDat = sStrLeistDat & reader.GetString(1) & Trennzeichen
+                    sStrLeistDat = sStrLeistDat & reader.GetInt32(2) & Trennzeichen
                     ' Concatenating a DateTime formats it in the current culture, so the file's
                     ' date format depends on the machine that runs the export.
-                    sStrLeistDat = sStrLeistDat & reader.GetDateTime(3) & stichting
-                    sStrLeistDat = sStrLeistDat & reader.GetInt32(4) & stichting
-                    sStrLeistDat = sStrLeistDat & reader.GetInt32(5) & stichting
-                    sStrLeistDat = sStrLeistDat & reader.GetDouble(6) & stichting
-                    sStrLeistDat = sStrLeistDat & reader.GetInt32(7) & stichting
-                    sStrLeistDat = sStrLeistDat & reader.GetString(8) & stichting
-                    sStrLeistDat = sStrLeistDat & reader.GetDouble(9) & stichting
+                    sStrLeistDat = sStrLeistDat & reader.GetDateTime(3) & Trennzeichen
+                    sStrLeistDat = sStrLeistDat & reader.GetInt32(4) & Trennzeichen
+                    sStrLeistDat = sStrLeistDat & reader.GetInt32(5) & Trennzeichen
+                    sStrLeistDat = sStrLeistDat & reader.GetDouble(6) & Trennzeichen
+                    sStrLeistDat = sStrLeistDat & reader.GetInt32(7) & Trennzeichen
+                    sStrLeistDat = sStrLeistDat & reader.GetString(8) & Trennzeichen
+                    sStrLeistDat = sStrLeistDat & reader.GetDouble(9) & Trennzeichen
                     If Not reader.IsDBNull(10) Then
-                        sStrLeistDat = sStrLeistDat & reader.GetString(10) & stichting
+                        sStrLeistDat = sStrLeistDat & reader.GetString(10) & Trennzeichen
                     Else
-                        sStrLeistDat = sStrLeistDat & stichting
+                        sStrLeistDat = sStrLeistDat & Trennzeichen
                     End If
-                    sStrLeistDat = sStrLeistDat & reader.GetDouble(11) & stichting
+                    sStrLeistDat = sStrLeistDat & reader.GetDouble(11) & Trennzeichen
 
                     If Not reader.IsDBNull(12) Then
-                        sStrLeistDat = sStrLeistDat & reader.GetDouble(12) & stichting
+                        sStrLeistDat = sStrLeistDat & reader.GetDouble(12) & Trennzeichen
                     Else
-                        sStrLeistDat = sStrLeistDat & stichting
+                        sStrLeistDat = sStrLeistDat & Trennzeichen
                     End If
 
-                    sStrLeistDat = sStrLeistDat & reader.GetInt32(13) & stichting
+                    sStrLeistDat = sStrLeistDat & reader.GetInt32(13) & Trennzeichen
                     If Not reader.IsDBNull(14) Then
-                        sStrLeistDat = sStrLeistDat & reader.GetDouble(14) & stichting
+                        sStrLeistDat = sStrLeistDat & reader.GetDouble(14) & Trennzeichen
                     Else
-                        sStrLeistDat = sStrLeistDat & stichting
+                        sStrLeistDat = sStrLeistDat & Trennzeichen
                     End If
-                    sStrLeistDat = sStrLeistDat & strDat & stichting
+                    sStrLeistDat = sStrLeistDat & strDat & Trennzeichen
 
                     If Not reader.IsDBNull(16) Then
-                        sStrLeistDat = sStrLeistDat & reader.GetString(16) & stichting
+                        sStrLeistDat = sStrLeistDat & reader.GetString(16) & Trennzeichen
                     Else
-                        sStrLeistDat = sStrLeistDat & stichting
+                        sStrLeistDat = sStrLeistDat & Trennzeichen
                     End If
                     If Not reader.IsDBNull(17) Then
-                        sStrLeistDat = sStrLeistDat & reader.GetString(17) & stichting
+                        sStrLeistDat = sStrLeistDat & reader.GetString(17) & Trennzeichen
                     Else
-                        sStrLeistDat = sStrLeistDat & stichting
+                        sStrLeistDat = sStrLeistDat & Trennzeichen
                     End If
                     If Not reader.IsDBNull(18) Then
-                        sStrLeistDat = sStrLeistDat & reader.GetString(18) & stichting
+                        sStrLeistDat = sStrLeistDat & reader.GetString(18) & Trennzeichen
                     Else
-                        sStrLeistDat = sStrLeistDat & stichting
+                        sStrLeistDat = sStrLeistDat & Trennzeichen
                     End If
                     If Not reader.IsDBNull(19) Then
-                        sStrLeistDat = sStrLeistDat & reader.GetString(19) & stichting
+                        sStrLeistDat = sStrLeistDat & reader.GetString(19) & Trennzeichen
                     Else
-                        sStrLeistDat = sStrLeistDat & stichting
+                        sStrLeistDat = sStrLeistDat & Trennzeichen
                     End If
 
-                    sStrLeistDat = sStrLeistDat & reader.GetInt32(20) & stichting
+                    sStrLeistDat = sStrLeistDat & reader.GetInt32(20) & Trennzeichen
                     sStrLeistDat = sStrLeistDat & reader.GetDateTime(21)
                     '20141215/sb
                     textWriter.WriteLine(sStrLeistDat)

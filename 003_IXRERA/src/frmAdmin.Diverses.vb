@@ -508,9 +508,7 @@ Partial Public Class frmAdmin
         End If
 
         ' Nothing is written unless the user answers Yes.
-        Dim I As Integer = MsgBox(strMeldung, MsgBoxStyle.YesNo, "NORRATIA")
-
-        If I = vbYes Then
+        If MsgBox(strMeldung, MsgBoxStyle.YesNo, "NORRATIA") = vbYes Then
 
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.AppStarting
 

@@ -317,7 +317,6 @@ Fehler:
     ''' </summary>
     Private Function SqlStringBenutzer() As String
         Dim strSelect As String
-        Dim sqlSt As String
         strSelect = "SELECT" & _
         " mBenutzer.BenutzerId," & _
         " mBenutzer.BenutzerName," & _
@@ -352,8 +351,7 @@ Fehler:
             Case Else
                     strSelect = strSelect & " ORDER BY  mBenutzer.BenutzerName " & ", mMitarbeiter.Kurzzeichen"
         End Select
-        sqlSt = strSelect
-        Return sqlSt
+        Return strSelect
     End Function
 
     ''' <summary>

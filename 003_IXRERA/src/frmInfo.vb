@@ -4,7 +4,7 @@ Public Class frmInfo
         InitializeComponent()
     End Sub
 
-    Private Sub Form2_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub frmInfo_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         Me.ToolStripStatusLabel1.Width = Math.Round(Me.Width / 6)
         ' Width 600 splits 100, 382, 100; the middle column gives up 18 pixels.

@@ -39,19 +39,19 @@ Private Sub frmAbteilungen_Load(ByVal sender As System.Object, ByVal e As System
     Dim lHeight As Integer
 
     If funcRegistry("CurrentUser", "Abteilungen", "Left", "IXRERA") Then
-        Dim rkTest As Microsoft.Win32.RegistryKey
-        rkTest = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\IXRERA\Abteilungen", True)
+        Dim rkAbteilungen As Microsoft.Win32.RegistryKey
+        rkAbteilungen = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\IXRERA\Abteilungen", True)
         ' Any error while reading jumps to LoadDefault, so a partly read key still gives the full
-        ' set of defaults rather than a mix. This includes a missing subkey, where rkTest is
+        ' set of defaults rather than a mix. This includes a missing subkey, where rkAbteilungen is
         ' Nothing.
         On Error GoTo LoadDefault
-        lLeft = rkTest.GetValue("Left")
-        lTop = rkTest.GetValue("Top")
-        lWidth = rkTest.GetValue("Width")
-        lHeight = rkTest.GetValue("Height")
-        intSpalten(1) = rkTest.GetValue("Spalte1w")
-        intSpalten(2) = rkTest.GetValue("Spalte2w")
-        rkTest = Nothing
+        lLeft = rkAbteilungen.GetValue("Left")
+        lTop = rkAbteilungen.GetValue("Top")
+        lWidth = rkAbteilungen.GetValue("Width")
+        lHeight = rkAbteilungen.GetValue("Height")
+        intSpalten(1) = rkAbteilungen.GetValue("Spalte1w")
+        intSpalten(2) = rkAbteilungen.GetValue("Spalte2w")
+        rkAbteilungen = Nothing
         GoTo LoadWeiter
     End If
 

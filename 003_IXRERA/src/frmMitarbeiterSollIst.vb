@@ -523,16 +523,16 @@ Public Class frmMitarbeiterSollIst
     ''' The only rule enforced is a non-blank fiscal year; zero or empty amounts are accepted.
     ''' </summary>
     Private Function DatenUeberpruefung() As Boolean
-        Dim Doitt As Boolean
+        Dim blnOk As Boolean
 
-        Doitt = True
+        blnOk = True
         If txtGJahr.Text.Trim.Length = 0 Then
             MsgBox("Bitte Geschäftsjahr erfassen!", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly)
-            Doitt = False
+            blnOk = False
         End If
 
 
-        DatenUeberpruefung = Doitt
+        DatenUeberpruefung = blnOk
     End Function
 
     Private Sub frmMitarbeiterSollIst_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles MyBase.HelpRequested

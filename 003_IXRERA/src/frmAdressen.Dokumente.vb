@@ -129,7 +129,7 @@ Partial Public Class frmAdressen
                             key = ""
                             ' Word is only started when titles are to be shown. Otherwise the
                             ' title column stays empty.
-                            If bolAnzeiteTitel Then
+                            If bolAnzeigeTitel Then
                                 ' Appends ".DOC" when the name lacks it, so Word is given a file
                                 ' name with its extension.
                                 If Mid(strCSI.ToUpper, strCSI.Length - 2, 3) <> "DOC" Then

@@ -18,7 +18,7 @@ Partial Public Class frmAdressen
 
     'Wird vom Windows Form-Designer benötigt.
 
-    Private bolAnzeiteTitel As Boolean = False
+    Private bolAnzeigeTitel As Boolean = False
     Private bolWordOpen As Boolean = False
     ''' <summary>
     ''' VB array bounds are inclusive, so this holds ten entries, indexes 0 to 9.

@@ -84,7 +84,7 @@ Partial Public Class frmAdressen
             If myDatabase = "MSSQL" Then
 
                 Dim SQLConnection1 As New SqlConnection()
-                Dim SQLDataAdapater1 As New SqlDataAdapter()
+                Dim SQLDataAdapter1 As New SqlDataAdapter()
                 Dim SQLCommand1 As New SqlCommand()
                 Dim ChechConnection As New SqlCommand()
 
@@ -287,7 +287,7 @@ Partial Public Class frmAdressen
         If myDatabase = "MSSQL" Then
 
             Dim SQLConnection1 As New SqlConnection()
-            Dim SQLDataAdapater1 As New SqlDataAdapter()
+            Dim SQLDataAdapter1 As New SqlDataAdapter()
             Dim SQLCommand1 As New SqlCommand()
 
             SQLConnection1.ConnectionString = myConnectionString
@@ -329,7 +329,7 @@ Partial Public Class frmAdressen
         If myDatabase = "MSSQL" Then
 
             Dim SQLConnection1 As New SqlConnection()
-            Dim SQLDataAdapater1 As New SqlDataAdapter()
+            Dim SQLDataAdapter1 As New SqlDataAdapter()
             Dim SQLCommand1 As New SqlCommand()
 
             SQLConnection1.ConnectionString = myConnectionString
@@ -433,7 +433,7 @@ Partial Public Class frmAdressen
             If myDatabase = "MSSQL" Then
 
                 Dim SQLConnection1 As New SqlConnection()
-                Dim SQLDataAdapater1 As New SqlDataAdapter()
+                Dim SQLDataAdapter1 As New SqlDataAdapter()
                 Dim SQLCommand1 As New SqlCommand()
 
                 SQLConnection1.ConnectionString = myConnectionString
@@ -496,7 +496,7 @@ Partial Public Class frmAdressen
             If myDatabase = "MSSQL" Then
 
                 Dim SQLConnection1 As New SqlConnection()
-                Dim SQLDataAdapater1 As New SqlDataAdapter()
+                Dim SQLDataAdapter1 As New SqlDataAdapter()
                 Dim resultstring As String
                 Dim SQLstringList() As String
                 Dim myReader As SqlDataReader

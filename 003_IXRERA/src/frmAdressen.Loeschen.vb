@@ -86,107 +86,107 @@ Partial Public Class frmAdressen
                 Dim SQLConnection1 As New SqlConnection()
                 Dim SQLDataAdapter1 As New SqlDataAdapter()
                 Dim SQLCommand1 As New SqlCommand()
-                Dim ChechConnection As New SqlCommand()
+                Dim CheckCommand As New SqlCommand()
 
                 SQLConnection1.ConnectionString = myConnectionString
                 SQLConnection1.Open()
                 ' Mitarbeiter prüfen 
                 SqlString = "SELECT MitarbeiterId, AdressenId from mMitarbeiter where AdressenId  = " & intAdressenId
                 SqlString = SqlString & " AND FirmaId = " & gFirma
-                ChechConnection.Connection = SQLConnection1
-                ChechConnection.CommandText = SqlString
+                CheckCommand.Connection = SQLConnection1
+                CheckCommand.CommandText = SqlString
                 ' ExecuteScalar returns the first column of the first row, or Nothing when no row
                 ' matches. Nothing compares as not greater than 0, so only an existing row with an
                 ' id above 0 blocks the delete.
-                If ChechConnection.ExecuteScalar > 0 Then
+                If CheckCommand.ExecuteScalar > 0 Then
                     Me.Refresh()
                     MsgBox("Adresse wird in den Mitarbeitern noch verwendet und kann nicht gelöscht werden!", MsgBoxStyle.Exclamation, "SIEMI")
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                     SQLConnection1.Close()
                     Exit Sub
                 Else
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                 End If
                 ' Proj prüfen 
                 SqlString = "SELECT ProjekteId, AdressenId from mProjekte where AdressenId  = " & intAdressenId
                 SqlString = SqlString & " AND FirmaId = " & gFirma
-                ChechConnection.Connection = SQLConnection1
-                ChechConnection.CommandText = SqlString
-                If ChechConnection.ExecuteScalar > 0 Then
+                CheckCommand.Connection = SQLConnection1
+                CheckCommand.CommandText = SqlString
+                If CheckCommand.ExecuteScalar > 0 Then
                     Me.Refresh()
                     MsgBox("Adresse wird in den " & gProjektBezeichnungMZ & " noch verwendet und kann nicht gelöscht werden!", MsgBoxStyle.Exclamation, "SIEMI")
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                     SQLConnection1.Close()
                     Exit Sub
                 Else
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                 End If
                 ' Bemerkungen prüfen 
                 SqlString = "SELECT AdressenId from mAdressenBemerkung where AdressenId  = " & intAdressenId
                 SqlString = SqlString & " AND FirmaId = " & gFirma
-                ChechConnection.Connection = SQLConnection1
-                ChechConnection.CommandText = SqlString
-                If ChechConnection.ExecuteScalar > 0 Then
+                CheckCommand.Connection = SQLConnection1
+                CheckCommand.CommandText = SqlString
+                If CheckCommand.ExecuteScalar > 0 Then
                     Me.Refresh()
                     MsgBox("Adresse hat noch Bemerkungen und kann nicht gelöscht werden!", MsgBoxStyle.Exclamation, "SIEMI")
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                     SQLConnection1.Close()
                     Exit Sub
                 Else
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                 End If
                 ' Details prüfen 
                 SqlString = "SELECT AdressenId from mAdressenDetail where AdressenId  = " & intAdressenId
-                ChechConnection.Connection = SQLConnection1
-                ChechConnection.CommandText = SqlString
-                If ChechConnection.ExecuteScalar > 0 Then
+                CheckCommand.Connection = SQLConnection1
+                CheckCommand.CommandText = SqlString
+                If CheckCommand.ExecuteScalar > 0 Then
                     Me.Refresh()
                     MsgBox("Adresse hat noch Details und kann nicht gelöscht werden!", MsgBoxStyle.Exclamation, "SIEMI")
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                     SQLConnection1.Close()
                     Exit Sub
                 Else
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                 End If
                 ' Dokumente prüfen
                 SqlString = "SELECT AdressenId from mAdressenDokumente where AdressenId  = " & intAdressenId
-                ChechConnection.Connection = SQLConnection1
-                ChechConnection.CommandText = SqlString
-                If ChechConnection.ExecuteScalar > 0 Then
+                CheckCommand.Connection = SQLConnection1
+                CheckCommand.CommandText = SqlString
+                If CheckCommand.ExecuteScalar > 0 Then
                     Me.Refresh()
                     MsgBox("Adresse hat noch Dokumente und kann nicht gelöscht werden!", MsgBoxStyle.Exclamation, "SIEMI")
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                     SQLConnection1.Close()
                     Exit Sub
                 Else
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                 End If
                 ' Unteradressen prüfen
                 SqlString = "SELECT UnterAdressenId from mAdressenUnterAdressen where HauptId  = " & intAdressenId
                 SqlString = SqlString & " Or UnterId = " & intAdressenId
-                ChechConnection.Connection = SQLConnection1
-                ChechConnection.CommandText = SqlString
-                If ChechConnection.ExecuteScalar > 0 Then
+                CheckCommand.Connection = SQLConnection1
+                CheckCommand.CommandText = SqlString
+                If CheckCommand.ExecuteScalar > 0 Then
                     Me.Refresh()
                     MsgBox("Adresse hat noch Unteradressen und kann nicht gelöscht werden!", MsgBoxStyle.Exclamation, "SIEMI")
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                     SQLConnection1.Close()
                     Exit Sub
                 Else
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                 End If
                 ' Ansprechpersonen prüfen
                 SqlString = "SELECT AdressenId from mAdressenAnsprechpersonen where AdressenId  = " & intAdressenId
-                ChechConnection.Connection = SQLConnection1
-                ChechConnection.CommandText = SqlString
-                If ChechConnection.ExecuteScalar > 0 Then
+                CheckCommand.Connection = SQLConnection1
+                CheckCommand.CommandText = SqlString
+                If CheckCommand.ExecuteScalar > 0 Then
                     Me.Refresh()
                     MsgBox("Adresse hat noch Ansprechperson(en) und kann nicht gelöscht werden!", MsgBoxStyle.Exclamation, "SIEMI")
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                     SQLConnection1.Close()
                     Exit Sub
                 Else
-                    ChechConnection.Dispose()
+                    CheckCommand.Dispose()
                 End If
 
                 ' Reached only after all seven usage checks found nothing. The delete is limited

@@ -14,7 +14,7 @@ Partial Public Class frmAdressen
         Dim strSelect As String
         ' The timestamp is held as text. The UpdatedDate parameter turns it back into a date when
         ' the insert runs, so fractional seconds are lost.
-        Dim zVBezeichnung As String = DateTime.Now
+        Dim strDateTime As String = DateTime.Now
         Dim intWaehrungId As Integer
 
         ' A negative id means the address has not been saved yet, so there is no AdressenId to
@@ -176,7 +176,7 @@ Partial Public Class frmAdressen
                 myDbCommand.Parameters.Add("@" & "LeistungenGruppenId", SqlDbType.Int, 0, "LeistungenGruppenId").Value = 0
                 myDbCommand.Parameters.Add("@" & "WaehrungId", SqlDbType.Int, 0, "WaehrungId").Value = intWaehrungId
                 myDbCommand.Parameters.Add("@" & "Updatedby", SqlDbType.Int, 0, "UpdatedBy").Value = gUserId
-                myDbCommand.Parameters.Add("@" & "UpdatedDate", SqlDbType.DateTime, 0, "UpdatedDate").Value = zVBezeichnung
+                myDbCommand.Parameters.Add("@" & "UpdatedDate", SqlDbType.DateTime, 0, "UpdatedDate").Value = strDateTime
                 myDbCommand.Parameters.Add("@" & "Status", SqlDbType.VarChar, 1, "Status").Value = "0"
                 myDbCommand.ExecuteNonQuery()
 

@@ -265,26 +265,26 @@ L0:
     Private Function AdressGruppenZuString() As String
         Dim strTotal As String
         Dim intCounter As Integer
-        Dim intGruIdInt As Integer
-        Dim intGruIdStr As String
+        Dim intGruId As Integer
+        Dim strGruId As String
 
         ' Forty dots is the mask with no group set. An empty list returns it unchanged.
         strTotal = "........................................"
-        intGruIdInt = 0
-        intGruIdStr = ""
+        intGruId = 0
+        strGruId = ""
 
         For intCounter = 0 To lbAdressgruppen.Items.Count - 1
             If Not (lbAdressgruppen.Items(intCounter) = "") Then
                 ' The first two characters of the entry must be numeric, or CInt throws
                 ' InvalidCastException.
-                intGruIdInt = CInt(Strings.Left(CStr(lbAdressgruppen.Items(intCounter)), 2))
-                intGruIdStr = Mid(CStr(lbAdressgruppen.Items(intCounter)), 3, 1)
+                intGruId = CInt(Strings.Left(CStr(lbAdressgruppen.Items(intCounter)), 2))
+                strGruId = Mid(CStr(lbAdressgruppen.Items(intCounter)), 3, 1)
             End If
             ' Sets one position of the 40-character mask and keeps its length at 40. An entry
             ' starting "07" with third character c keeps 6 characters, adds c, then keeps the last
             ' 33. The leading number must be 1 to 40, or Strings.Left/Right raise an
             ' ArgumentException. An empty entry writes the previous entry's character again.
-            strTotal = Strings.Left(strTotal, intGruIdInt - 1) & intGruIdStr & Strings.Right(strTotal, 40 - intGruIdInt)
+            strTotal = Strings.Left(strTotal, intGruId - 1) & strGruId & Strings.Right(strTotal, 40 - intGruId)
         Next
 
         Return strTotal

@@ -151,7 +151,7 @@ L0:
                             End If
                             ' Counts only rows that were written. Skipped duplicates and failed
                             ' rows are not included.
-                            If DatenSpeichern(arrAdresse, CShort(byFelder)) Then intAnzahl += 1
+                            If DatenSpeichern(arrAdresse, byFelder) Then intAnzahl += 1
                         End If
                     End If
                 Loop Until strLine Is Nothing

@@ -6,7 +6,7 @@ Public Class frmAusSollIst
     Dim strSortPro As String = ""
 
     Private Sub frmAusSollIstMit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim blance As Short
+        Dim intRegWert As Short
 
         Call PopulateInstalledPrintersCombo()
         dtpVonDat.Value = gBeginnGeschaeftsJahr
@@ -19,40 +19,40 @@ Public Class frmAusSollIst
 
             On Error GoTo L0
             ' Closing stores these values as 0 or 1. Any other value leaves the control unchanged.
-            blance = rkSIEMI.GetValue("Liste")
-            Select Case blance
+            intRegWert = rkSIEMI.GetValue("Liste")
+            Select Case intRegWert
                 Case 0
                     rbBudget.Checked = True
                 Case 1
                     rbAufgaben.Checked = True
             End Select
 
-            blance = rkSIEMI.GetValue("ohneNV")
-            Select Case blance
+            intRegWert = rkSIEMI.GetValue("ohneNV")
+            Select Case intRegWert
                 Case 0
                     cbohneNV.Checked = False
                 Case 1
                     cbohneNV.Checked = True
             End Select
 
-            blance = rkSIEMI.GetValue("ohneBar")
-            Select Case blance
+            intRegWert = rkSIEMI.GetValue("ohneBar")
+            Select Case intRegWert
                 Case 0
                     cbohneBar.Checked = False
                 Case 1
                     cbohneBar.Checked = True
             End Select
 
-            blance = rkSIEMI.GetValue("ProZusammen")
-            Select Case blance
+            intRegWert = rkSIEMI.GetValue("ProZusammen")
+            Select Case intRegWert
                 Case 0
                     cbProZu.Checked = False
                 Case 1
                     cbProZu.Checked = True
             End Select
 
-            blance = rkSIEMI.GetValue("MitZusammen")
-            Select Case blance
+            intRegWert = rkSIEMI.GetValue("MitZusammen")
+            Select Case intRegWert
                 Case 0
                     cbMitZu.Checked = False
                 Case 1

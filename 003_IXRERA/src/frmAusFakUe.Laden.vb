@@ -11,17 +11,17 @@ Partial Public Class frmAusFakUe
     ''' </summary>
     Private Sub frmAusFakUe_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim intRegWert As Integer
-        Dim lyKey As RegistryKey
+        Dim regKey As RegistryKey
 
         Call PopulateInstalledPrintersCombo()
 
         If funcRegistry("CurrentUser", "AuswertungenFakturenUebersicht", "Liste", "IXRERA") = True Then
-            lyKey = Registry.CurrentUser.OpenSubKey("Software\IXRERA\AuswertungenFakturenUebersicht", True)
-            ' Any failure from here on, such as a missing subkey leaving lyKey as Nothing, jumps
+            regKey = Registry.CurrentUser.OpenSubKey("Software\IXRERA\AuswertungenFakturenUebersicht", True)
+            ' Any failure from here on, such as a missing subkey leaving regKey as Nothing, jumps
             ' to Init. Options restored before the failure can then be overwritten by the
             ' defaults.
             On Error GoTo Init
-            intRegWert = lyKey.GetValue("Liste")
+            intRegWert = regKey.GetValue("Liste")
             ' The list codes 1 to 7 must stay in step with the numbers written in
             ' frmAusFakUe_Closing. A missing value reads as 0, and 0 selects no button.
             Select Case intRegWert
@@ -40,7 +40,7 @@ Partial Public Class frmAusFakUe
                 Case 7
                     rbVereinbart.Checked = True
             End Select
-            intRegWert = lyKey.GetValue("Sort")
+            intRegWert = regKey.GetValue("Sort")
             ' The sort codes are 1, 2, 3 and 5, and 4 is not used. Keep them in step with
             ' frmAusFakUe_Closing.
             Select Case intRegWert
@@ -54,33 +54,33 @@ Partial Public Class frmAusFakUe
                     rbSortFakDat.Checked = True
             End Select
             ' A missing value does not equal 1, so the box ends up unchecked.
-            If lyKey.GetValue("MitKommentar") = 1 Then
+            If regKey.GetValue("MitKommentar") = 1 Then
                 cbKomm.Checked = True
             Else
                 cbKomm.Checked = False
             End If
-            If lyKey.GetValue("OhneSpZahlungen") = 1 Then
+            If regKey.GetValue("OhneSpZahlungen") = 1 Then
                 cbohneSpZa.Checked = True
             Else
                 cbohneSpZa.Checked = False
             End If
-            If lyKey.GetValue("NurProjektNummer") = 1 Then
+            If regKey.GetValue("NurProjektNummer") = 1 Then
                 cbNurProNr.Checked = True
             Else
                 cbNurProNr.Checked = False
             End If
-            If lyKey.GetValue("MWSTproLst") = 1 Then
+            If regKey.GetValue("MWSTproLst") = 1 Then
                 cbMWSTLst.Checked = True
             Else
                 cbMWSTLst.Checked = False
             End If
             ' Falls back to "pro" when SortPro has never been saved.
-            strSortPro = lyKey.GetValue("SortPro", "pro")
-            lyKey.Close()
-            lyKey = Nothing
+            strSortPro = regKey.GetValue("SortPro", "pro")
+            regKey.Close()
+            regKey = Nothing
         Else
 Init:
-            If lyKey IsNot Nothing Then lyKey.Close()
+            If regKey IsNot Nothing Then regKey.Close()
             rbAlle.Checked = True
             rbSortFakNr.Checked = True
             cbKomm.Checked = False
@@ -155,7 +155,7 @@ Init:
     Private Sub frmAusFakUe_Closing(ByVal sender As Object, ByVal e As CancelEventArgs) Handles Me.Closing
         Dim intRpt As Integer
         Dim intSort As Integer
-        Dim lyKey As RegistryKey
+        Dim regKey As RegistryKey
 
         ' If no list button is checked, intRpt stays 0. The next load then checks none of the list
         ' buttons.
@@ -185,33 +185,33 @@ Init:
             intSort = 5
         End If
 
-        lyKey = Registry.CurrentUser.OpenSubKey("Software\IXRERA\AuswertungenFakturenUebersicht", True)
-        lyKey.SetValue("Liste", intRpt)
-        lyKey.SetValue("Sort", intSort)
+        regKey = Registry.CurrentUser.OpenSubKey("Software\IXRERA\AuswertungenFakturenUebersicht", True)
+        regKey.SetValue("Liste", intRpt)
+        regKey.SetValue("Sort", intSort)
 
         If cbKomm.Checked = True Then
-            lyKey.SetValue("MitKommentar", 1)
+            regKey.SetValue("MitKommentar", 1)
         Else
-            lyKey.SetValue("MitKommentar", 0)
+            regKey.SetValue("MitKommentar", 0)
         End If
         If cbohneSpZa.Checked = True Then
-            lyKey.SetValue("OhneSpZahlungen", 1)
+            regKey.SetValue("OhneSpZahlungen", 1)
         Else
-            lyKey.SetValue("OhneSpZahlungen", 0)
+            regKey.SetValue("OhneSpZahlungen", 0)
         End If
         If cbNurProNr.Checked = True Then
-            lyKey.SetValue("NurProjektNummer", 1)
+            regKey.SetValue("NurProjektNummer", 1)
         Else
-            lyKey.SetValue("NurProjektNummer", 0)
+            regKey.SetValue("NurProjektNummer", 0)
         End If
         If cbMWSTLst.Checked = True Then
-            lyKey.SetValue("MWSTproLst", 1)
+            regKey.SetValue("MWSTproLst", 1)
         Else
-            lyKey.SetValue("MWSTproLst", 0)
+            regKey.SetValue("MWSTproLst", 0)
         End If
-        lyKey.SetValue("SortPro", strSortPro)
-        lyKey.Close()
-        lyKey = Nothing
+        regKey.SetValue("SortPro", strSortPro)
+        regKey.Close()
+        regKey = Nothing
     End Sub
 
     ''' <summary>

@@ -19,9 +19,9 @@ Partial Public Class frmAusRapMit1
         Dim strMitarbeiter, strProjekte, strLeistungen As String ' Abschluss-Strings fuer Abfrage
         Dim strSelect, strSelectId, strPath, strReportName As String
         Dim strSelection, strReportZeile1, strReportZeile2, strReportZeile3, strCriteria As String
-        Dim FAbuf As SqlClient.SqlDataAdapter          'Tabelle mFakturnArten
-        Dim FAds As DataSet                      'Tabelle mFakturnArten
-        Dim dbLey As SqlClient.SqlConnection
+        Dim daAuswertung As SqlClient.SqlDataAdapter          'Tabelle EmployeePrintRpt
+        Dim dsAuswertung As DataSet                      'Tabelle EmployeePrintRpt
+        Dim sqlConn As SqlClient.SqlConnection
 
         Dim LeiVon, LeiBis, intLanguage As Integer
         Dim sqlLeistungen As SqlClient.SqlDataReader
@@ -37,13 +37,13 @@ Partial Public Class frmAusRapMit1
         System.Windows.Forms.Cursor.Current = Cursors.AppStarting
 
         strSelection = ""
-        FAbuf = New SqlClient.SqlDataAdapter
-        FAds = New DataSet
-        dbLey = New SqlClient.SqlConnection
+        daAuswertung = New SqlClient.SqlDataAdapter
+        dsAuswertung = New DataSet
+        sqlConn = New SqlClient.SqlConnection
         strCriteria = ""
 
-        dbLey.ConnectionString = myConnectionString
-        dbLey.Open()
+        sqlConn.ConnectionString = myConnectionString
+        sqlConn.Open()
 
         Dim cmdLeistungen As SqlClient.SqlCommand = New SqlClient.SqlCommand
 
@@ -56,7 +56,7 @@ Mitarbeiter:
 
         Try
             cmdLeistungen.CommandText = strSelect
-            cmdLeistungen.Connection = dbLey
+            cmdLeistungen.Connection = sqlConn
 
             cmdLeistungen.CommandType = CommandType.Text
             sqlMitarbeiter = cmdLeistungen.ExecuteReader
@@ -76,7 +76,7 @@ Mitarbeiter:
 
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Mitarbeiter: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
-            dbLey.Close()
+            sqlConn.Close()
             Exit Sub
         End Try
 
@@ -95,7 +95,7 @@ Projekte:
 
         Try
             cmdLeistungen.CommandText = strSelect
-            cmdLeistungen.Connection = dbLey
+            cmdLeistungen.Connection = sqlConn
 
             cmdLeistungen.CommandType = CommandType.Text
             sqlProjekte = cmdLeistungen.ExecuteReader
@@ -116,7 +116,7 @@ Projekte:
 
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Projekte: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
-            dbLey.Close()
+            sqlConn.Close()
             Exit Sub
 
         End Try
@@ -125,7 +125,7 @@ Projekte:
         If projekte.Trim.Length = 0 Then
             MsgBox("Keine Leistungen zu den gewählten Kriterien vorhanden! ",
                    MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
-            dbLey.Close()
+            sqlConn.Close()
             Exit Sub
         End If
 
@@ -153,7 +153,7 @@ Projekte:
             Dim strGruppe As String = "Select distinct ProjekteId,ProjekteGruppen From mProjekte where ProjekteId in ( " & projekte & ")"
             Dim cmd As New SqlClient.SqlCommand
             cmd.CommandText = strGruppe
-            cmd.Connection = dbLey
+            cmd.Connection = sqlConn
 
             cmd.CommandType = CommandType.Text
             sqlProjekte = cmd.ExecuteReader
@@ -215,7 +215,7 @@ Leistungen:
 
         Try
             cmdLeistungen.CommandText = strSelect
-            cmdLeistungen.Connection = dbLey
+            cmdLeistungen.Connection = sqlConn
 
             cmdLeistungen.CommandType = CommandType.Text
             sqlLeistungen = cmdLeistungen.ExecuteReader
@@ -232,7 +232,7 @@ Leistungen:
 
         Catch ex As Exception
             MsgBox("Fehler beim Einlesen der Leistungen: " & ex.Message, MsgBoxStyle.Critical, "SIEMI Fehlermeldung!")
-            dbLey.Close()
+            sqlConn.Close()
             Exit Sub
         End Try
 
@@ -382,21 +382,21 @@ Leistungen:
 
         sqlCMDLei = New SqlClient.SqlCommand
         sqlCMDLei.CommandText = strSelect
-        sqlCMDLei.Connection = dbLey
+        sqlCMDLei.Connection = sqlConn
 
         sqlCMDLei.CommandType = CommandType.Text
 
         Try
-            FAbuf.SelectCommand = sqlCMDLei
-            FAbuf.Fill(FAds, "EmployeePrintRpt")
+            daAuswertung.SelectCommand = sqlCMDLei
+            daAuswertung.Fill(dsAuswertung, "EmployeePrintRpt")
 
         Catch Excp As Exception
             MsgBox("Fehler beim Einlesen der Rapporte :" & Excp.Message)
-            dbLey.Close()
+            sqlConn.Close()
             Exit Sub
         End Try
 
-        dbLey.Close()
+        sqlConn.Close()
 
         strReportZeile1 = gFirmaName & strReportZeile2
 
@@ -442,7 +442,7 @@ Leistungen:
 
         ' This check comes after the report layout is chosen, but nothing has been shown yet, so
         ' an empty result just leaves.
-        If FAds.Tables(0).Rows.Count = 0 Then
+        If dsAuswertung.Tables(0).Rows.Count = 0 Then
             MsgBox("Keine Daten vorhanden!")
             Exit Sub
         End If
@@ -458,7 +458,7 @@ Leistungen:
 
         frmReport = New frmAusRapMit1Rpt
         frmReport.Text = "Auswertung: " & strReportName
-        frmReport.DsAuswertung = FAds
+        frmReport.DsAuswertung = dsAuswertung
         If gRapportZusatz = "Kostenstelle" Then
             frmReport.strZusatz = "KST"
         ElseIf gRapportZusatz = "Rapportjahr" Then
@@ -498,9 +498,9 @@ Leistungen:
             frmReport.Show()
         End If
 
-        FAbuf.Dispose()
+        daAuswertung.Dispose()
         sqlCMDLei.Dispose()
-        dbLey.Close()
+        sqlConn.Close()
 
     End Sub
 

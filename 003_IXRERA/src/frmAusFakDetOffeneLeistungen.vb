@@ -527,9 +527,9 @@ Init:       rbDetail.Checked = True
         Dim k As Integer
         ' Forty dots, one per group slot. Each list entry writes its code character into its own
         ' slot.
-        Dim koor As String = "........................................"
+        Dim strGruppen As String = "........................................"
         Dim intAnfang As Integer = 0
-        Dim kktstCode As String = ""
+        Dim strCode As String = ""
         ' ein String von 40 Hochpunkten wird mithilfe von lbProjektgruppen aufgefüllt
         For k = 0 To lbProjektgruppen.Items.Count() - 1
             If Not lbProjektgruppen.Items(k) = "" Then
@@ -537,31 +537,31 @@ Init:       rbDetail.Checked = True
                 ' the slot character, as built by ProjektGruppenLesen from Code, a tab and
                 ' Beschreibung.
                 intAnfang = CInt(Microsoft.VisualBasic.Left(lbProjektgruppen.Items(k), 2))
-                kktstCode = Mid(lbProjektgruppen.Items(k), 3, 1)
+                strCode = Mid(lbProjektgruppen.Items(k), 3, 1)
             End If
-            ' Example: for the entry "05A" plus a tab and text, this builds Left(koor, 4) & "A" &
-            ' Right(koor, 35). The result is still 40 characters, with "A" at position 5.
-            koor = Microsoft.VisualBasic.Left(koor, intAnfang - 1) & kktstCode & Microsoft.VisualBasic.Right(koor, 40 - intAnfang)
+            ' Example: for the entry "05A" plus a tab and text, this builds Left(strGruppen, 4) & "A" &
+            ' Right(strGruppen, 35). The result is still 40 characters, with "A" at position 5.
+            strGruppen = Microsoft.VisualBasic.Left(strGruppen, intAnfang - 1) & strCode & Microsoft.VisualBasic.Right(strGruppen, 40 - intAnfang)
         Next
-        Return koor
+        Return strGruppen
     End Function
 
     Private Function AdressGruppenZuString() As String
         Dim k As Integer
-        Dim koor As String = "........................................"
+        Dim strGruppen As String = "........................................"
         Dim intAnfang As Integer = 0
-        Dim kktstCode As String = ""
+        Dim strCode As String = ""
         '   ein String von 40 Hochpunkten wird mithilfe von lbAdressgruppen aufgefüllt
         For k = 0 To lbAdressgruppen.Items.Count() - 1
             If Not lbAdressgruppen.Items(k) = "" Then
                 intAnfang = CInt(Microsoft.VisualBasic.Left(lbAdressgruppen.Items(k), 2))
-                kktstCode = Mid(lbAdressgruppen.Items(k), 3, 1)
+                strCode = Mid(lbAdressgruppen.Items(k), 3, 1)
             End If
             ' Same slot layout as ProjektGruppenZuString. A 40-character string of dots with one
             ' code character per chosen address group.
-            koor = Microsoft.VisualBasic.Left(koor, intAnfang - 1) & kktstCode & Microsoft.VisualBasic.Right(koor, 40 - intAnfang)
+            strGruppen = Microsoft.VisualBasic.Left(strGruppen, intAnfang - 1) & strCode & Microsoft.VisualBasic.Right(strGruppen, 40 - intAnfang)
         Next
-        Return koor
+        Return strGruppen
     End Function
 
     Private Sub btnQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQuit.Click

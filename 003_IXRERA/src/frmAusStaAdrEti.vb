@@ -176,7 +176,7 @@ defaultwert:
         registryKey.SetValue("Left", CInt(rcFenster.Left))
         registryKey.SetValue("Width", CInt(rcFenster.Width))
         registryKey.SetValue("Height", CInt(rcFenster.Height))
-        registryKey.SetValue("Vorlage", CStr(strVorlage))
+        registryKey.SetValue("Vorlage", strVorlage)
         registryKey.SetValue("Spalte0w", CInt(intSpalten(0)))
         registryKey.SetValue("Spalte1w", CInt(intSpalten(1)))
         registryKey.SetValue("Spalte2w", CInt(intSpalten(2)))

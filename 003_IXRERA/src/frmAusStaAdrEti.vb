@@ -172,10 +172,10 @@ defaultwert:
         If Me.WindowState = FormWindowState.Minimized Then
             rcFenster = Me.RestoreBounds
         End If
-        registryKey.SetValue("Top", CInt(rcFenster.Top))
-        registryKey.SetValue("Left", CInt(rcFenster.Left))
-        registryKey.SetValue("Width", CInt(rcFenster.Width))
-        registryKey.SetValue("Height", CInt(rcFenster.Height))
+        registryKey.SetValue("Top", rcFenster.Top)
+        registryKey.SetValue("Left", rcFenster.Left)
+        registryKey.SetValue("Width", rcFenster.Width)
+        registryKey.SetValue("Height", rcFenster.Height)
         registryKey.SetValue("Vorlage", strVorlage)
         registryKey.SetValue("Spalte0w", CInt(intSpalten(0)))
         registryKey.SetValue("Spalte1w", CInt(intSpalten(1)))

@@ -88,8 +88,8 @@ Public Class frmAusStuMitRpt
                 CRViewer1.Width = CInt(Math.Round((Screen.PrimaryScreen.Bounds.Width / gDPI_Faktor) * 96))
                 CRViewer1.Height = CInt(Math.Round((Screen.PrimaryScreen.Bounds.Height / gDPI_Faktor) * 96))
             Else
-                CRViewer1.Width = CInt(Screen.PrimaryScreen.Bounds.Width)
-                CRViewer1.Height = CInt(Screen.PrimaryScreen.Bounds.Height)
+                CRViewer1.Width = Screen.PrimaryScreen.Bounds.Width
+                CRViewer1.Height = Screen.PrimaryScreen.Bounds.Height
             End If
         Catch exLSR As LoadSaveReportException
             MsgBox("Falscher Pfad in Auswertung beim Laden der Auswertung!", MsgBoxStyle.Critical, "SIEMI FehlerMeldung")

@@ -746,7 +746,7 @@ L0:
         For i = 0 To PrinterSettings.InstalledPrinters.Count - 1
             PrinterName = PrinterSettings.InstalledPrinters.Item(i)
             ComboInstalledPrinters.Items.Add(PrinterName)
-            If PrinterName = gDruckerSIEMI Then ComboInstalledPrinters.SelectedIndex = CInt(i)
+            If PrinterName = gDruckerSIEMI Then ComboInstalledPrinters.SelectedIndex = i
         Next
         If ComboInstalledPrinters.SelectedIndex < 0 Then
             gDruckerSIEMI = PrintDoc.PrinterSettings.PrinterName
@@ -754,7 +754,7 @@ L0:
             For i = 0 To PrinterSettings.InstalledPrinters.Count - 1
                 PrinterName = PrinterSettings.InstalledPrinters.Item(i)
                 ComboInstalledPrinters.Items.Add(PrinterName)
-                If PrinterName = gDruckerSIEMI Then ComboInstalledPrinters.SelectedIndex = CInt(i)
+                If PrinterName = gDruckerSIEMI Then ComboInstalledPrinters.SelectedIndex = i
             Next
             If ComboInstalledPrinters.SelectedIndex < 0 Then ComboInstalledPrinters.SelectedIndex = 0
         End If

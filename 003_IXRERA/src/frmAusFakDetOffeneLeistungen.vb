@@ -719,8 +719,8 @@ Init:       rbDetail.Checked = True
             ReDim Preserve pID(0)
             ReDim Preserve pGruppe(0)
             Do While reader.Read()
-                pID(pAnzahl) = CInt(reader.GetInt32(0))
-                pGruppe(pAnzahl) = CStr(reader.GetString(1))
+                pID(pAnzahl) = reader.GetInt32(0)
+                pGruppe(pAnzahl) = reader.GetString(1)
                 pAnzahl += 1
                 ReDim Preserve pID(pAnzahl)
                 ReDim Preserve pGruppe(pAnzahl)

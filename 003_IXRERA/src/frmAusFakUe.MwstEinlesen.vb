@@ -303,7 +303,7 @@ Partial Public Class frmAusFakUe
                     ' Column 17 is dMWST.InklExkl; "I" means the amount already contains the VAT.
                     If Not rdrResults.IsDBNull(17) Then
                         'dflt = 0 = IncExcl
-                        strFakturenArt = CStr(rdrResults.GetString(17)).ToUpper
+                        strFakturenArt = rdrResults.GetString(17).ToUpper
                     End If
                     ' Column 19 is A.FakturenArt; a value of 2 makes the VAT of the row positive
                     ' below.

@@ -126,7 +126,7 @@ EventExitSub:
                     ' listed.
                     If gEigeneDaten = True Then
 
-                        If CStr(myPervasiveReader.GetString(0)).Trim = gKurzz Then
+                        If myPervasiveReader.GetString(0).Trim = gKurzz Then
                             Me.cmbVonMit.Items.Add(myPervasiveReader.GetString(0))
                             Me.cmbBisMit.Items.Add(myPervasiveReader.GetString(0))
                         End If

@@ -103,6 +103,6 @@ Public Class frmAusArbPro1Rpt
 	End Sub
 
 	Private Sub frmAusArbPro1Rpt_HelpRequested(sender As Object, hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
-		Help.ShowHelp(CType(Me, Control), HilfeDatei, HelpNavigator.Topic, "CrystalReports.Htm")
+		Help.ShowHelp(Me, HilfeDatei, HelpNavigator.Topic, "CrystalReports.Htm")
 	End Sub
 End Class

@@ -186,12 +186,12 @@ Partial Public Class frmAusFakUe
         Dim strSQL As String
         Dim strMWST As String
         Dim intLeistungenCodeStatus As Integer
-        Dim strFakturenArt As Char
+        Dim strInklExkl As Char
 
         Dim cnResults As New SqlClient.SqlConnection
         Dim cmdResults As New SqlClient.SqlCommand
         Dim rdrResults As SqlClient.SqlDataReader
-        Dim intProAnzahl As Integer
+        Dim intFakturenArt As Integer
         'Verbindung öffnen
         cnResults.ConnectionString = myConnectionString
         cnResults.Open()
@@ -219,7 +219,7 @@ Partial Public Class frmAusFakUe
             Try
                 rdrResults = cmdResults.ExecuteReader
                 intMWSTStatus = 0
-                intProAnzahl = 0
+                intFakturenArt = 0
                 dblbetrag = 0
                 dblAnzahlZaehler = 1
                 dblPauschalRabatt = 0
@@ -303,14 +303,14 @@ Partial Public Class frmAusFakUe
                     ' Column 17 is dMWST.InklExkl; "I" means the amount already contains the VAT.
                     If Not rdrResults.IsDBNull(17) Then
                         'dflt = 0 = IncExcl
-                        strFakturenArt = rdrResults.GetString(17).ToUpper
+                        strInklExkl = rdrResults.GetString(17).ToUpper
                     End If
                     ' Column 19 is A.FakturenArt; a value of 2 makes the VAT of the row positive
                     ' below.
                     If Not rdrResults.IsDBNull(19) Then
-                        intProAnzahl = rdrResults.GetValue(19)
+                        intFakturenArt = rdrResults.GetValue(19)
                     Else
-                        intProAnzahl = 0
+                        intFakturenArt = 0
                     End If
                     ' Column 20 is A.ProAnzahl and column 21 is A.Rabatt, a percentage discount.
                     If Not rdrResults.IsDBNull(20) Then
@@ -370,28 +370,28 @@ Partial Public Class frmAusFakUe
                             ' = 7.70.
                             dblMWST = dblMWSTSatz
                             'MWST berechnen
-                            If strFakturenArt = "I" Then
+                            If strInklExkl = "I" Then
                                 'inkl. Porto/Spesen, also rausrechnen
                                 dblbetragMWSTTotal = dblbetrag * dblMWST / (100 + dblMWST)
                                 dblbetrag = dblbetrag - dblbetragMWSTTotal
                             Else
                                 dblbetragMWSTTotal = dblbetrag * dblMWST / 100
                             End If
-                            If intProAnzahl = 2 Then
+                            If intFakturenArt = 2 Then
                                 dblbetragMWSTTotal = Math.Abs(dblbetragMWSTTotal)
                             End If
                             dblMWSTBasis += dblbetragMWSTTotal
                         Else
                             dblMWST = dblSatz
                             'MWST berechnen
-                            If strFakturenArt = "I" Then
+                            If strInklExkl = "I" Then
                                 'inkl. Porto/Spesen, also rausrechnen
                                 dblbetragMWSTTotal = dblbetrag * dblMWST / (100 + dblMWST)
                                 dblbetrag = dblbetrag - dblbetragMWSTTotal
                             Else
                                 dblbetragMWSTTotal = dblbetrag * dblMWST / 100
                             End If
-                            If intProAnzahl = 2 Then
+                            If intFakturenArt = 2 Then
                                 dblbetragMWSTTotal = Math.Abs(dblbetragMWSTTotal)
                             End If
                             dblMWSTZahler += dblbetragMWSTTotal

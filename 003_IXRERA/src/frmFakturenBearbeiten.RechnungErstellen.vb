@@ -1345,7 +1345,7 @@ Partial Public Class frmFakturenBearbeiten
                                 ' Datum
                                 ClearArrayXML()
                                 arrTab(0) = lrandDatum
-                                arrString(0) = strDatumZeile.ToString
+                                arrString(0) = strDatumZeile
                                 ZeileSchreibenXML(1, arrString, hSchrift, arrTab, arrTabArt)
 
                                 ' Einleitung
@@ -1556,7 +1556,7 @@ Partial Public Class frmFakturenBearbeiten
                                 ' regardless of strSprache.
                                 arrString(0) = "Datum"
                                 arrTab(1) = lrandChr1
-                                arrString(1) = strDatumZeile.ToString
+                                arrString(1) = strDatumZeile
                                 arrTab(2) = lrandChr7
                                 arrTabArt(2) = 2
                                 arrString(2) = tMWST

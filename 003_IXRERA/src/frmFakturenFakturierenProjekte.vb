@@ -1213,9 +1213,9 @@ Fehler1:
                 End If
                 dblBetragFWrund = dblTotal
                 dblBetragFW1rund = dblBetragWL
-                dtVonDatumFak = CDate(dtVonDatum)
-                dtBisDatumFak = CDate(dtBisDatum)
-                dtFakDatumFak = CDate(dtFakDatum)
+                dtVonDatumFak = dtVonDatum
+                dtBisDatumFak = dtBisDatum
+                dtFakDatumFak = dtFakDatum
 
                 strCommand = "Insert Into mRechnung (FakturenNummer, FakturenDatum, FakturenBetrag, ProjekteId, MWSTB1, MWSTB2, MWSTB3, DatumVon, DatumBis, WaehrungId, FakturenBetragFW, " &
                                     "FakturenArt, UpdatedBy, UpdatedDate, FakturenText, Kommentar)"

@@ -919,9 +919,9 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
         End If
       End If
       ' The result is rounded to cents, and Math.Round sends a midpoint to the even neighbour.
-      dblZuSch = CDbl(Math.Round(dblZuSch * 100) / 100)
+      dblZuSch = Math.Round(dblZuSch * 100) / 100
 
-      uneAnzahl.Value = CType(dblZuSch, Double)
+      uneAnzahl.Value = dblZuSch
       uneAnzahl.Focus()
 
       AnzahlproMitarbeiter(dblZuSch)
@@ -1075,9 +1075,9 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
           End If
         End If
       End If
-      dblZuSch = CDbl(Math.Round(dblZuSch * 100, 0) / 100)
+      dblZuSch = Math.Round(dblZuSch * 100, 0) / 100
 
-      uneAnzahl.Value = CType(dblZuSch, Double)
+      uneAnzahl.Value = dblZuSch
       uneAnzahl.Focus()
 
       AnzahlproMitarbeiter(dblZuSch)
@@ -1092,7 +1092,7 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
   Private Sub uneAnzahl_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles uneAnzahl.Leave
     Dim dblTotal As Double = uneAnzahl.Value
 
-    AnzahlproMitarbeiter(CDbl(dblTotal))
+    AnzahlproMitarbeiter(dblTotal)
   End Sub
 
   Private Sub uneProz_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles uneProz.Leave
@@ -1104,8 +1104,8 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
       ' rounded to 1235, divided by 20 gives 61.75. Only a positive percentage starts the
       ' calculation; zero or a negative value leaves Anzahl unchanged.
       dblNeu = Math.Round(((dblverrLei / 100) * dblZus) * 20) / 20
-      uneAnzahl.Value = CDbl(dblNeu)
-      AnzahlproMitarbeiter(CDbl(dblNeu))
+      uneAnzahl.Value = dblNeu
+      AnzahlproMitarbeiter(dblNeu)
     End If
   End Sub
 
@@ -1159,7 +1159,7 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
           dblMaxProz = dblAntei(shtZei)
           dblAnteil = (dblTotal / 100) * dblMaxProz
           dblAnteil = System.Math.Round(dblAnteil, 2)
-          DataGridVerteilung.Item(shtZei, 3) = CType(dblAnteil, Double)
+          DataGridVerteilung.Item(shtZei, 3) = dblAnteil
           dblSum += dblAnteil
         End If
       Next

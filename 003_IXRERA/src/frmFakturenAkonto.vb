@@ -935,7 +935,7 @@ ErrorHandler:
     ''' While report suffixes are required, leaving the field empty shows a message and returns
     ''' focus to it.
     ''' </summary>
-    Private Sub txtRapJahr_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRapZusatz.Leave
+    Private Sub txtRapZusatz_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtRapZusatz.Leave
         If gRapportJahr > 0 Then
             If Me.txtRapZusatz.Text.Trim = "" Then
                 MsgBox("Bitte Rapportzusatz erfassen!", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "SIEMI")

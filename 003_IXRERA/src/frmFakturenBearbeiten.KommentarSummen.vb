@@ -501,7 +501,7 @@ Partial Public Class frmFakturenBearbeiten
         tTotalinkl = 0 : tTotaloMWST = 0
     End Sub
 
-    Private Sub cmbVonFakNr_SelectedIndexChanged(sender As Object, e As EventArgs) Handles uneVonFakNr.SelectionChanged
+    Private Sub uneVonFakNr_SelectionChanged(sender As Object, e As EventArgs) Handles uneVonFakNr.SelectionChanged
         ' Reacts only to user selection. Changes made in code, such as clearing the text in
         ' VonProjektAnzeigen, are ignored here.
         If uneVonFakNr.Focused = False Then Exit Sub
@@ -666,7 +666,7 @@ Partial Public Class frmFakturenBearbeiten
 
     End Sub
 
-    Private Sub btnDrucken_Click(sender As Object, e As EventArgs) Handles btnDetail.Click
+    Private Sub btnDetail_Click(sender As Object, e As EventArgs) Handles btnDetail.Click
         Dim FrmARe As frmAusFakDetZuFak
         Cursor.Current = Cursors.AppStarting
         gFakturenNummer = 0

@@ -436,7 +436,7 @@ ExitRegRead:
     Private Sub btnClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnClose.Click
         Me.Close()
     End Sub
-    Private Sub uneProjekteCode_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbProjekteCode.SelectionChanged
+    Private Sub cmbProjekteCode_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbProjekteCode.SelectionChanged
         ' Only selections made while the combo has focus repopulate, so SelectedIndex changes set
         ' in code during load do not trigger a reload.
         If cmbProjekteCode.Focused = True Then

@@ -764,7 +764,7 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
 
   End Function
 
-  Private Sub txtRapNr_Leavae(ByVal sender As Object, ByVal e As System.EventArgs) Handles uneRapNr.Leave
+  Private Sub uneRapNr_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles uneRapNr.Leave
     ' A report number of 0 is rejected and focus returns to the field.
     If uneRapNr.Value = 0 Then
       MsgBox("Bitte eine gültige Rapport-Nr. eingeben", MsgBoxStyle.Critical, "NORRATIA Fehlermeldung!")

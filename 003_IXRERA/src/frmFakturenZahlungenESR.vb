@@ -9,7 +9,7 @@ Imports System.Text
 Public Class frmFakturenZahlungenESR
     Dim strBankDefault As String
 
-    Private Sub btnQuit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
+    Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         Me.Close()
 
     End Sub

@@ -22,7 +22,7 @@ Public Class frmFakturenZahlungenUe
     ''' True until Load has finished. Event handlers return early while it is set.
     ''' </summary>
     Private bolStart As Boolean = True
-    Private Sub frmFakturenZahlungenBearbeiten_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmFakturenZahlungenUe_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim intLeft, intTop, intWidth, intHeight As Integer
         If funcRegistry("CurrentUser", "ZahlungenBearbeiten", "Left", "IXRERA") Then 'Registry-Key vorhanden
             Dim regVerbindungen As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\IXRERA\ZahlungenBearbeiten", True)
@@ -114,7 +114,7 @@ weiter:
     ''' Saves the window position, size and the current widths of grid columns 1 to 11. The grid
     ''' must have been filled for these columns to exist.
     ''' </summary>
-    Private Sub frmFakturenZahlungenBearbeiten_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmFakturenZahlungenUe_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         intSpalten(0) = 0 'ID
         If DataGridZa.ColumnCount > 11 Then
         intSpalten(1) = DataGridZa.Columns(1).Width 'Datum
@@ -782,7 +782,7 @@ weiter:
     Private Sub DataGridZa_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs)
         btnChange_Click(sender, e)
     End Sub
-    Public Sub frmFakturenZahlungenBearbeiten_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+    Public Sub frmFakturenZahlungenUe_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         ' Example with width 1000: labels become 167, 649 and 167 pixels, and Panel1 becomes 1000
         ' - 3 * 12 = 964 wide.
         ToolStripStatusLabel1.Width = Math.Round(Me.Width / 6)

@@ -4,7 +4,7 @@ Public Class frmTextKons
     Dim intTextKonsId As Integer
     Dim intLastField As Integer = 0
 
-    Private Sub txtTextKons_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmTextKons_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Zero means the dictionary is switched on, so the German spell checker is set up.
         If gWoerterbuchAus = 0 Then
             'Rechtschreibprüfung initialisieren

@@ -237,28 +237,28 @@ Partial Public Class frmProjekte
         Dim strReturn As String
         Dim strXCode As String
         Dim bolFehler As Boolean
-        Dim intQQ As Integer = -1
+        Dim intZeile As Integer = -1
         Dim intAnz As Integer
 
         ' On "Seite1" the code to delete comes from the grid's active row, otherwise from the code
-        ' box. Without a selected active row intQQ stays -1, and the first grid row, if any,
+        ' box. Without a selected active row intZeile stays -1, and the first grid row, if any,
         ' becomes the candidate.
         If strTabWoher = "Seite1" Then
             intAnz = DataGridProjekte.BindingContext(DataGridProjekte.DataSource, DataGridProjekte.DataMember).Count
             If DataGridProjekte.Selected.Rows.Count > 0 Then
                 If Not IsNothing(DataGridProjekte.ActiveRow) Then
-                    intQQ = DataGridProjekte.ActiveRow.Index
+                    intZeile = DataGridProjekte.ActiveRow.Index
                 End If
             End If
-            If intQQ < 0 Then
+            If intZeile < 0 Then
                 If intAnz > 0 Then
-                    intQQ = 0
+                    intZeile = 0
                 Else
                     MsgBox("Bitte zuerst ein " & gProjektBezeichnungEZ & " wählen!", MsgBoxStyle.Critical, "SIEMI")
                     Exit Sub
                 End If
             End If
-            strXCode = DataGridProjekte.DisplayLayout.Rows(intQQ).Cells(1).Value
+            strXCode = DataGridProjekte.DisplayLayout.Rows(intZeile).Cells(1).Value
         Else
             strXCode = Me.txtProCode.Text.Trim
         End If

@@ -13,7 +13,7 @@ Partial Public Class frmProjekte
         '                Prüfen, ob ein Projekt der zu löschenden Gruppe noch zugeordnet ist
         '------------------------------------------------------------------------------------
         '
-        Dim i2motdel As Integer
+        Dim intZeile As Integer
         Dim bolRecordDeleted As Boolean
         Dim tmpCurrentProjektGruppe As String
         Dim tmpProjektGruppen As String
@@ -27,20 +27,20 @@ Partial Public Class frmProjekte
 
         ' Y is -1 when the grid has no current cell. In that case the first row is used if any row
         ' exists.
-        i2motdel = DataGridProjektGruppen.CurrentCellAddress.Y
+        intZeile = DataGridProjektGruppen.CurrentCellAddress.Y
         Dim rowCount = DataGridProjektGruppen.BindingContext(DataGridProjektGruppen.DataSource, DataGridProjektGruppen.DataMember).Count
 
-        If (i2motdel < 0) Then
+        If (intZeile < 0) Then
             If (rowCount > 0) Then
-                i2motdel = 0
+                intZeile = 0
             Else
                 MsgBox("Bitte zuerst eine Adressgruppe wählen!", MsgBoxStyle.Critical, "NORRATIA")
                 Exit Sub
             End If
         End If
         ' Guards the row index before the code is read from column 1.
-        If i2motdel >= 0 And i2motdel < rowCount Then
-            tmpCurrentProjektGruppe = DataGridProjektGruppen.Item(1, i2motdel).Value
+        If intZeile >= 0 And intZeile < rowCount Then
+            tmpCurrentProjektGruppe = DataGridProjektGruppen.Item(1, intZeile).Value
             If MsgBox("Wollen Sie die " & gProjektBezeichnungEZ & "gruppe '" & tmpCurrentProjektGruppe & "' wirklich löschen?", MsgBoxStyle.YesNo, "NORRATIA") = MsgBoxResult.Yes Then
                 ' Test ob Projektgruppe weiterhin in den Projekten verwendet wird 
                 sqlConnection2Delete = New System.Data.SqlClient.SqlConnection
@@ -97,9 +97,9 @@ Partial Public Class frmProjekte
 
             ' Selection moves to the row above the old position. When the first row was used, no
             ' row is selected again.
-            If i2motdel > 0 Then
-                DataGridProjektGruppen.CurrentCell = DataGridProjektGruppen.Rows(i2motdel - 1).Cells(1)
-                DataGridProjektGruppen.Rows(i2motdel - 1).Selected = True
+            If intZeile > 0 Then
+                DataGridProjektGruppen.CurrentCell = DataGridProjektGruppen.Rows(intZeile - 1).Cells(1)
+                DataGridProjektGruppen.Rows(intZeile - 1).Selected = True
             End If
         End If
 
@@ -122,7 +122,7 @@ Partial Public Class frmProjekte
 
     Private Sub ZeileMarkierenProjektGruppen(strCode As String)
         Dim tmpCount As Integer
-        Dim i2motanz As Integer
+        Dim intAnzahl As Integer
         ' An empty code leaves the selection unchanged.
         If strCode.Length > 0 Then
             Dim sqlConnection1 As New SqlConnection
@@ -152,11 +152,11 @@ Partial Public Class frmProjekte
                 MsgBox(ex.Message, MsgBoxStyle.Critical, "NORRATIA")
             End Try
             sqlConnection1.Close()
-            i2motanz = DataGridProjektGruppen.BindingContext(DataGridProjektGruppen.DataSource, DataGridProjektGruppen.DataMember).Count
+            intAnzahl = DataGridProjektGruppen.BindingContext(DataGridProjektGruppen.DataSource, DataGridProjektGruppen.DataMember).Count
 
             ' With no match, tmpCount ends at the number of rows read. When the grid shows those
             ' same rows, nothing is selected.
-            If tmpCount < i2motanz Then
+            If tmpCount < intAnzahl Then
                 DataGridProjektGruppen.CurrentCell = DataGridProjektGruppen.Rows(tmpCount).Cells(1)
                 DataGridProjektGruppen.Rows(tmpCount).Selected = True
             End If
@@ -280,15 +280,15 @@ Partial Public Class frmProjekte
     '### Datensatz löschen
     '###############################################################################################################
     Private Sub btnDel_Click(sender As System.Object, e As System.EventArgs) Handles btnDel.Click
-        Dim i2motdel As Integer
-        Dim i2motanz As Integer
-        i2motanz = DataGridProjekte.BindingContext(DataGridProjekte.DataSource, DataGridProjekte.DataMember).Count
+        Dim intZeile As Integer
+        Dim intAnzahl As Integer
+        intAnzahl = DataGridProjekte.BindingContext(DataGridProjekte.DataSource, DataGridProjekte.DataMember).Count
         If DataGridProjekte.Selected.Rows.Count > 0 Then
-            If Not IsNothing(DataGridProjekte.ActiveRow) Then i2motdel = DataGridProjekte.ActiveRow.Index
+            If Not IsNothing(DataGridProjekte.ActiveRow) Then intZeile = DataGridProjekte.ActiveRow.Index
         End If
-        If (i2motdel < 0) Then
-            If (i2motanz > 0) Then
-                i2motdel = 0
+        If (intZeile < 0) Then
+            If (intAnzahl > 0) Then
+                intZeile = 0
             Else
                 MsgBox("Bitte zuerst ein " & gProjektBezeichnungEZ & " wählen!", MsgBoxStyle.Critical, "NORRATIA")
                 Exit Sub

@@ -11,7 +11,7 @@ Partial Public Class frmProjekte
         '================================================================================
         Dim bolContinue As Boolean = True
         Dim strSql As String,
-            stDrAt As String = DateTime.Now
+            strJetzt As String = DateTime.Now
         Dim myConnection As New SqlClient.SqlConnection
         Dim Sqlcmd As New SqlClient.SqlCommand
         Dim SqlInsert As New SqlClient.SqlCommand
@@ -63,7 +63,7 @@ Partial Public Class frmProjekte
                         intTemp = "@FirmaId" & iCount
                         Dim strFieldFirmaId As String = intTemp
                         intTemp = "@ProjketeId" & iCount
-                        Dim strFieldProjketeId As String = intTemp
+                        Dim strFieldProjekteId As String = intTemp
                         intTemp = "@LeistungenId" & iCount
                         Dim strFieldLeistungenId As String = intTemp
                         intTemp = "@UpdatedBy" & iCount
@@ -72,7 +72,7 @@ Partial Public Class frmProjekte
                         Dim strFieldUpdatedDate As String = intTemp
 
                         strSql = "Insert Into mProjekteLeistungen (FirmaId,ProjekteId,LeistungenId,UpdatedBy,UpdatedDate) "
-                        strSql &= " Values (" & strFieldFirmaId & ", " & strFieldProjketeId & ", " & strFieldLeistungenId & ", "
+                        strSql &= " Values (" & strFieldFirmaId & ", " & strFieldProjekteId & ", " & strFieldLeistungenId & ", "
                         strSql &= strFieldUpdatedBy & ", " & strFieldUpdatedDate & ") "
 
                         Try
@@ -80,10 +80,10 @@ Partial Public Class frmProjekte
                             Sqlcmd.CommandText = strSql
 
                             Sqlcmd.Parameters.Add(strFieldFirmaId, SqlDbType.Int, 0, "FirmaId").Value = gFirma
-                            Sqlcmd.Parameters.Add(strFieldProjketeId, SqlDbType.Int, 0, "ProjekteId").Value = intProjekteId
+                            Sqlcmd.Parameters.Add(strFieldProjekteId, SqlDbType.Int, 0, "ProjekteId").Value = intProjekteId
                             Sqlcmd.Parameters.Add(strFieldLeistungenId, SqlDbType.Int, 0, "LeistungenId").Value = intCounter
                             Sqlcmd.Parameters.Add(strFieldUpdatedBy, SqlDbType.Int, 0, "UpdatedBy").Value = gUserId
-                            Sqlcmd.Parameters.Add(strFieldUpdatedDate, SqlDbType.DateTime, 0, "UpdatedDate").Value = stDrAt
+                            Sqlcmd.Parameters.Add(strFieldUpdatedDate, SqlDbType.DateTime, 0, "UpdatedDate").Value = strJetzt
 
                             '== Insert-Statement abarbeiten
                             Sqlcmd.ExecuteNonQuery()
@@ -109,7 +109,7 @@ Partial Public Class frmProjekte
         '================================================================================
         Dim bolContinue As Boolean = True
         Dim strSql As String,
-            stDrAt As String = DateTime.Now
+            strJetzt As String = DateTime.Now
         Dim myConnection As New SqlClient.SqlConnection
         Dim Sqlcmd As New SqlClient.SqlCommand
         Dim SqlInsert As New SqlClient.SqlCommand
@@ -154,7 +154,7 @@ Partial Public Class frmProjekte
                         intTemp = "@FirmaId" & iCount
                         Dim strFieldFirmaId As String = intTemp
                         intTemp = "@ProjketeId" & iCount
-                        Dim strFieldProjketeId As String = intTemp
+                        Dim strFieldProjekteId As String = intTemp
                         intTemp = "@MitarbeiterId" & iCount
                         Dim strFieldMitarbeiterId As String = intTemp
                         intTemp = "@UpdatedBy" & iCount
@@ -163,7 +163,7 @@ Partial Public Class frmProjekte
                         Dim strFieldUpdatedDate As String = intTemp
 
                         strSql = "Insert Into mProjekteMitarbeiter (FirmaId,ProjekteId,MitarbeiterId,UpdatedBy,UpdatedDate) "
-                        strSql &= " Values (" & strFieldFirmaId & ", " & strFieldProjketeId & ", " & strFieldMitarbeiterId & ", "
+                        strSql &= " Values (" & strFieldFirmaId & ", " & strFieldProjekteId & ", " & strFieldMitarbeiterId & ", "
                         strSql &= strFieldUpdatedBy & ", " & strFieldUpdatedDate & ") "
 
                         Try
@@ -171,10 +171,10 @@ Partial Public Class frmProjekte
                             Sqlcmd.CommandText = strSql
 
                             Sqlcmd.Parameters.Add(strFieldFirmaId, SqlDbType.Int, 0, "FirmaId").Value = gFirma
-                            Sqlcmd.Parameters.Add(strFieldProjketeId, SqlDbType.Int, 0, "ProjekteId").Value = intProjekteId
+                            Sqlcmd.Parameters.Add(strFieldProjekteId, SqlDbType.Int, 0, "ProjekteId").Value = intProjekteId
                             Sqlcmd.Parameters.Add(strFieldMitarbeiterId, SqlDbType.Int, 0, "MitarbeiterId").Value = intCounter
                             Sqlcmd.Parameters.Add(strFieldUpdatedBy, SqlDbType.Int, 0, "UpdatedBy").Value = gUserId
-                            Sqlcmd.Parameters.Add(strFieldUpdatedDate, SqlDbType.DateTime, 0, "UpdatedDate").Value = stDrAt
+                            Sqlcmd.Parameters.Add(strFieldUpdatedDate, SqlDbType.DateTime, 0, "UpdatedDate").Value = strJetzt
 
                             '== Insert-Statement abarbeiten
                             Sqlcmd.ExecuteNonQuery()

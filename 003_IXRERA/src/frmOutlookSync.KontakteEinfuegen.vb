@@ -79,7 +79,7 @@ Partial Public Class frmOutlookSync
         Dim strAdressID As String
         Dim SADRCommand As SqlCommand
         Dim SADReader As SqlDataReader
-        Dim zichng As String
+        Dim strAdressenIds As String
         Dim strProjekte As String
 
         Dim strAdressenGruppen() As Integer
@@ -172,20 +172,20 @@ Partial Public Class frmOutlookSync
             SADRCommand.Parameters.AddWithValue("@VonAdr", cmbVonAdr.Text.Trim)
             SADRCommand.Parameters.AddWithValue("@BisAdr", cmbBisAdr.Text.Trim)
             SADReader = SADRCommand.ExecuteReader
-            zichng = ""
+            strAdressenIds = ""
 
             Do While SADReader.Read
                 If SADReader.IsDBNull(0) = False Then
                     ' This collects the IDs as a comma-separated list. It holds only integers read
                     ' with GetInt32, which is what lets it be spliced into the IN clauses below.
-                    zichng = zichng & SADReader.GetInt32(0) & ","
+                    strAdressenIds = strAdressenIds & SADReader.GetInt32(0) & ","
                 End If
             Loop
 
             ' This drops the trailing comma, as in "12,15,40," becoming "12,15,40". With no
             ' matching row the length is -1, Strings.Left throws, and the Catch below shows the
             ' read error and leaves the method.
-            zichng = Strings.Left(zichng, zichng.Length - 1)
+            strAdressenIds = Strings.Left(strAdressenIds, strAdressenIds.Length - 1)
 
             SADRCommand.Dispose()
             SADReader.Close()
@@ -201,7 +201,7 @@ Partial Public Class frmOutlookSync
         If lbAdressgruppen.Items.Count > 0 Then
             myAdressconnection.Open()
             ' This keeps only the IDs already selected by the key range.
-            SQLString = "Select distinct mAdressen.AdressenId,mAdressen.AdressenGruppen From mAdressen where mAdressen.AdressenId in ( " & zichng & ")"
+            SQLString = "Select distinct mAdressen.AdressenId,mAdressen.AdressenGruppen From mAdressen where mAdressen.AdressenId in ( " & strAdressenIds & ")"
             SADRCommand.CommandText = SQLString
             SADRCommand.Connection = myAdressconnection
             SADRCommand.CommandType = CommandType.Text
@@ -242,7 +242,7 @@ Partial Public Class frmOutlookSync
                 Exit Sub
             End If
         Else
-            adressdaten_gefunden = zichng
+            adressdaten_gefunden = strAdressenIds
         End If
 
 

@@ -354,7 +354,7 @@ Partial Public Class frmOutlookSync
         Dim strInhalt As String
 
         If myDatabase = "MSSQL" Then
-            Dim contod As SqlConnection = New SqlConnection()
+            Dim con As SqlConnection = New SqlConnection()
 
             Dim com As SqlCommand = New SqlCommand()
             Dim read As SqlDataReader
@@ -378,13 +378,13 @@ Partial Public Class frmOutlookSync
                 SQLString = "Select AdressenGruppenId, Code, Beschreibung From mAdressenGruppen Where "
                 SQLString &= "FirmaID = " & gFirma & " and Code In (" & strsuch & ") Order By Code"
 
-                contod.ConnectionString = myConnectionString
+                con.ConnectionString = myConnectionString
                 ' Open sits outside the Try, so a connection failure is not caught here and
                 ' reaches the caller.
-                contod.Open()
+                con.Open()
 
                 Try
-                    com.Connection = contod
+                    com.Connection = con
                     com.CommandText = SQLString
                     read = com.ExecuteReader
 
@@ -410,7 +410,7 @@ Partial Public Class frmOutlookSync
                 End Try
                 ' Runs after the Try, so the connection is also closed once the catch has shown
                 ' its message.
-                contod.Close()
+                con.Close()
             Else
                 'hier wird ein string übergeben er ist aber leer, so kann man auch die Gruppen NULL setzen in der ListBox
                 lbAdressgruppen.Items.Clear()
@@ -510,7 +510,7 @@ Partial Public Class frmOutlookSync
         Dim strInhalt As String
 
         If myDatabase = "MSSQL" Then
-            Dim contod As SqlConnection = New SqlConnection()
+            Dim con As SqlConnection = New SqlConnection()
             Dim com As SqlCommand = New SqlCommand()
             Dim read As SqlDataReader
 
@@ -530,11 +530,11 @@ Partial Public Class frmOutlookSync
                 SQLString = "Select ProjekteGruppenId, Code, Beschreibung From mProjekteGruppen Where "
                 SQLString &= "FirmaID = " & gFirma & " and Code In (" & strsuch & ") Order By Code"
 
-                contod.ConnectionString = myConnectionString
-                contod.Open()
+                con.ConnectionString = myConnectionString
+                con.Open()
 
                 Try
-                    com.Connection = contod
+                    com.Connection = con
                     com.CommandText = SQLString
                     read = com.ExecuteReader
                     '11-17-04 hinzugefügt 
@@ -554,7 +554,7 @@ Partial Public Class frmOutlookSync
                 Catch ex As SqlException
                     MsgBox(ex.Message)
                 Finally
-                    contod.Close()
+                    con.Close()
                 End Try
             Else
                 lbProjektgruppen.Items.Clear()

@@ -19,7 +19,7 @@ Public Class frmProjektGruppen
             Dim MyConnection As New System.Data.SqlClient.SqlConnection()
             Dim sqlCommand As New System.Data.SqlClient.SqlCommand()
             Dim SQLReader As System.Data.SqlClient.SqlDataReader
-            Dim strArbei As String = ""
+            Dim strGruppenCodes As String = ""
             Dim strListe As String
             Dim ex As Exception
 
@@ -31,14 +31,14 @@ Public Class frmProjektGruppen
             ' group of the company is loaded into the source list.
             If strProGru = "" Then strProGru = "........................................"
             If strProGru <> "" Then
-                strArbei = ProjektGruppenReturn(strProGru.Trim)
+                strGruppenCodes = ProjektGruppenReturn(strProGru.Trim)
             End If
 
             ' Both queries use the same list, once with In and once with Not In, so each group
             ' ends up in exactly one of the two lists.
-            If strArbei <> "" Then ' Waehle zuerst die vorausgewaehlten Projektgruppen aus
+            If strGruppenCodes <> "" Then ' Waehle zuerst die vorausgewaehlten Projektgruppen aus
                 SqlString = "Select ProjekteGruppenId, Code, Beschreibung From mProjekteGruppen Where "
-                SqlString &= "FirmaID = @FirmaID and Code In (" & strArbei & ") Order By Code"
+                SqlString &= "FirmaID = @FirmaID and Code In (" & strGruppenCodes & ") Order By Code"
                 MyConnection.ConnectionString = myConnectionString
                 MyConnection.Open()
 
@@ -65,7 +65,7 @@ Public Class frmProjektGruppen
                 MyConnection.Close()
 
                 SqlString = "Select ProjekteGruppenId, Code, Beschreibung From mProjekteGruppen Where "
-                SqlString &= "FirmaID = @FirmaID and Code Not In (" & strArbei & ") Order By Code"
+                SqlString &= "FirmaID = @FirmaID and Code Not In (" & strGruppenCodes & ") Order By Code"
                 MyConnection.ConnectionString = myConnectionString
                 MyConnection.Open()
 

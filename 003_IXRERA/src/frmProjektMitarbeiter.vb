@@ -168,11 +168,11 @@ Public Class frmProjektMitarbeiter
         If lbAll.SelectedItems.Count > 0 Then
             ' SelectedItems is copied into an array first because removing entries from lbAll
             ' changes SelectedItems while it would still be enumerated.
-            Dim wizard As Object() = New Object(lbAll.SelectedItems.Count - 1) {}
+            Dim arrSelectedObjects As Object() = New Object(lbAll.SelectedItems.Count - 1) {}
 
             Dim item As Object
-            lbAll.SelectedItems.CopyTo(wizard, 0)
-            For Each item In wizard
+            lbAll.SelectedItems.CopyTo(arrSelectedObjects, 0)
+            For Each item In arrSelectedObjects
                 If Not (item = Nothing) Then
                     lbSelected.Items.Add(item)
                     lbAll.Items.Remove(item)
@@ -185,10 +185,10 @@ Public Class frmProjektMitarbeiter
 
     Private Sub btnDelOne_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelOne.Click
         If lbSelected.SelectedItems.Count > 0 Then
-            Dim Wizard As Object() = New Object(lbSelected.SelectedItems.Count - 1) {}
+            Dim arrSelectedObjects As Object() = New Object(lbSelected.SelectedItems.Count - 1) {}
             Dim item As Object
-            lbSelected.SelectedItems.CopyTo(Wizard, 0)
-            For Each item In Wizard
+            lbSelected.SelectedItems.CopyTo(arrSelectedObjects, 0)
+            For Each item In arrSelectedObjects
                 If Not (item = Nothing) Then
                     lbAll.Items.Add(item)
                     lbSelected.Items.Remove(item)

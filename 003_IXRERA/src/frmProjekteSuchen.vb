@@ -29,7 +29,7 @@ Public Class frmProjekteSuchen
     Private Sub frmProjekteSuchen_Load(sender As Object, e As System.EventArgs) Handles Me.Load
 
         'Läuft beim Start
-        Dim and_left, and_top, and_width, and_height, and_state As Integer
+        Dim intFensterLinks, intFensterOben, intFensterBreit, intFensterHoch, intWindowState As Integer
 
         If funcRegistry("CurrentUser", "ProjekteSuchen", "WindowState", "IXRERA") Then
 
@@ -37,11 +37,11 @@ Public Class frmProjekteSuchen
             ' Any error while reading the values, including a key that could not be opened, jumps
             ' into the Else branch and loads the defaults.
             On Error GoTo Standardwerte
-            and_left = key.GetValue("Left")
-            and_top = key.GetValue("Top")
-            and_width = key.GetValue("Width")
-            and_height = key.GetValue("Height")
-            and_state = key.GetValue("WindowState")
+            intFensterLinks = key.GetValue("Left")
+            intFensterOben = key.GetValue("Top")
+            intFensterBreit = key.GetValue("Width")
+            intFensterHoch = key.GetValue("Height")
+            intWindowState = key.GetValue("WindowState")
             intSpalten(0) = key.GetValue("Spalte0w")
             intSpalten(1) = key.GetValue("Spalte1w")
             intSpalten(2) = key.GetValue("Spalte2w")
@@ -55,11 +55,11 @@ Public Class frmProjekteSuchen
 
         Else
 Standardwerte:
-            and_left = 0
-            and_top = 0
-            and_width = 800
-            and_height = 600
-            and_state = 2
+            intFensterLinks = 0
+            intFensterOben = 0
+            intFensterBreit = 800
+            intFensterHoch = 600
+            intWindowState = 2
             intSpalten(0) = 100
             intSpalten(1) = 200
             intSpalten(2) = 100
@@ -69,13 +69,13 @@ Standardwerte:
 
         End If
 
-        Me.Left = and_left
-        Me.Top = and_top
-        Me.Width = and_width
-        Me.Height = and_height
+        Me.Left = intFensterLinks
+        Me.Top = intFensterOben
+        Me.Width = intFensterBreit
+        Me.Height = intFensterHoch
         ' A saved WindowState of 0 means maximized and every other value opens the form normal.
         ' FormClosing writes only 0 or 2.
-        Select Case and_state
+        Select Case intWindowState
             Case 0
                 Me.WindowState = FormWindowState.Maximized
             Case Else

@@ -62,7 +62,7 @@ Partial Public Class frmOutlookSync
             ' Mitarbeiter kann mit dem nächsten Mitarbeiter identisch sein
             While myReaderM.Read()
                 If Not myReaderM.IsDBNull(0) Then
-                    strMitIds &= CInt(myReaderM.GetInt32(0)) & ","
+                    strMitIds &= myReaderM.GetInt32(0) & ","
                 End If
             End While
             ' With no matching employee the text is empty, so the length passed to Left is -1 and
@@ -114,7 +114,7 @@ Partial Public Class frmOutlookSync
             While myReaderP.Read()
                 ' Projekt kann innerhalb der Gruppen mehrfach sein
                 If Not myReaderP.IsDBNull(0) Then
-                    strProjektIds &= CInt(myReaderP.GetInt32(0)) & ","
+                    strProjektIds &= myReaderP.GetInt32(0) & ","
                 End If
             End While
             ' No project in the range stops the export before any Outlook item is created.
@@ -527,7 +527,7 @@ Partial Public Class frmOutlookSync
                 Me.cmbAbteilung.Items.Add("")
                 While reader.Read()
                     If Not reader.IsDBNull(0) Then
-                        Me.cmbAbteilung.Items.Add(CStr(reader.GetString(0)))
+                        Me.cmbAbteilung.Items.Add(reader.GetString(0))
                     End If
                 End While
                 reader.Close()
@@ -563,12 +563,12 @@ Partial Public Class frmOutlookSync
                     ' compared after trimming.
                     If gEigeneDaten = True Then
                         If reader.GetString(0).Trim = gKurzz Then
-                            cmbVonMit.Items.Add(CStr(reader.GetString(0)))
-                            cmbBisMit.Items.Add(CStr(reader.GetString(0)))
+                            cmbVonMit.Items.Add(reader.GetString(0))
+                            cmbBisMit.Items.Add(reader.GetString(0))
                         End If
                     Else
-                        cmbVonMit.Items.Add(CStr(reader.GetString(0)))
-                        cmbBisMit.Items.Add(CStr(reader.GetString(0)))
+                        cmbVonMit.Items.Add(reader.GetString(0))
+                        cmbBisMit.Items.Add(reader.GetString(0))
                     End If
                 End While
                 reader.Close()

@@ -159,7 +159,7 @@ Friend Class frmProjektLeistungen
         If lbAll.SelectedItems.Count > 0 Then
             ' The selection is copied first because removing items from lbAll changes
             ' SelectedItems while it is being walked.
-            Dim objArr(CInt(lbAll.SelectedItems.Count - 1)) As Object
+            Dim objArr(lbAll.SelectedItems.Count - 1) As Object
             lbAll.SelectedItems.CopyTo(objArr, 0)
             Dim Obj As Object
             For Each Obj In objArr
@@ -177,7 +177,7 @@ Friend Class frmProjektLeistungen
 
         If lbSelected.SelectedItems.Count > 0 Then
             ' Copied first for the same reason as in btnSelOne_Click.
-            Dim objArr(CInt(lbSelected.SelectedItems.Count - 1)) As Object
+            Dim objArr(lbSelected.SelectedItems.Count - 1) As Object
             lbSelected.SelectedItems.CopyTo(objArr, 0)
             Dim Obj As Object
             For Each Obj In objArr

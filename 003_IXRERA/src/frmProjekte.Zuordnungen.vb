@@ -213,7 +213,7 @@ Partial Public Class frmProjekte
 
         If bolContinue Then
             '== Bei Ansaetzen mit Betrag den Ansatztyp 9 zuweisen
-            If CDbl(fncRemoveFormatControl(CStr(txtAnsatzBetrag.Text))) > 0 Then
+            If CDbl(fncRemoveFormatControl(txtAnsatzBetrag.Text)) > 0 Then
                 cmbAnsatz.Text = "9"
             End If
         End If

@@ -603,14 +603,14 @@ Partial Public Class mdiSIEMI
                         ' opens the topic "frmAusUms.htm". The help file must contain a page under
                         ' exactly that name for each form.
                         strName = strName & ".htm"
-                        Help.ShowHelp(CType(Me, System.Windows.Forms.Control), HilfeDatei, HelpNavigator.Topic, strName)
+                        Help.ShowHelp(Me, HilfeDatei, HelpNavigator.Topic, strName)
                 End Select
             Catch excpt As Exception
-                Help.ShowHelp(CType(Me, System.Windows.Forms.Control), HilfeDatei)
+                Help.ShowHelp(Me, HilfeDatei)
             End Try
         Else
             ' With no child window open, the help file opens at its default page.
-            Help.ShowHelp(CType(Me, System.Windows.Forms.Control), HilfeDatei)
+            Help.ShowHelp(Me, HilfeDatei)
         End If
     End Sub
 #End Region

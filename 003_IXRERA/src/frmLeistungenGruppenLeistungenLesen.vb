@@ -42,7 +42,7 @@ Public Class frmLeistungenGruppenLeistungenLesen
                             ' and the description, for example "1040" & Tab & "Montage". Entries
                             ' are plain strings and carry no LeistungenId.
                             strItem = myReader.GetInt32(1)
-                            strItem &= Chr(9)
+                            strItem &= vbTab
                             strItem &= myReader.GetString(2)
                             lbSelected.Items.Add(strItem)
                             strLeistungId &= myReader.GetInt32(0) & ","
@@ -80,7 +80,7 @@ Public Class frmLeistungenGruppenLeistungenLesen
                     lbAll.Items.Clear()
                     Do While myReader.Read
                         strItem = myReader.GetInt32(1)
-                        strItem &= Chr(9)
+                        strItem &= vbTab
                         strItem &= myReader.GetString(2)
                         lbAll.Items.Add(strItem)
                     Loop
@@ -106,7 +106,7 @@ Public Class frmLeistungenGruppenLeistungenLesen
                     lbAll.Items.Clear()
                     Do While myReader.Read
                         strItem = myReader.GetInt32(1)
-                        strItem &= Chr(9)
+                        strItem &= vbTab
                         strItem &= myReader.GetString(2)
                         lbAll.Items.Add(strItem)
                     Loop

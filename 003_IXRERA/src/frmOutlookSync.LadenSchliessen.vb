@@ -205,7 +205,7 @@ L1:
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
 
         ' Syncing only starts after the user confirms; Cancel does nothing.
-        If MsgBox("Wollen Sie wirklich die Daten mit Outlook abgleichen?" & Chr(13) & "Dies kann ein paar Minuten dauern!", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
+        If MsgBox("Wollen Sie wirklich die Daten mit Outlook abgleichen?" & vbCr & "Dies kann ein paar Minuten dauern!", MsgBoxStyle.OkCancel) = MsgBoxResult.Ok Then
 
             ' Export-Button gedrückt
             If rbExport.Checked Then

@@ -397,7 +397,7 @@ Partial Public Class frmOutlookSync
                         ' the ZuString functions read this text by character position.
                         strInhalt = read.GetString(1)
 
-                        strInhalt &= Chr(9)
+                        strInhalt &= vbTab
                         strInhalt &= read.GetString(2)
 
                         lbAdressgruppen.Items.Add(strInhalt)
@@ -543,7 +543,7 @@ Partial Public Class frmOutlookSync
                     While read.Read
                         strInhalt = read.GetString(1)
 
-                        strInhalt &= Chr(9)
+                        strInhalt &= vbTab
                         strInhalt &= read.GetString(2)
 
                         lbProjektgruppen.Items.Add(strInhalt)

@@ -319,10 +319,10 @@ abcd:
     ''' </summary>
     Private Sub FormatDataGridPendenzArten()
         'Grid formatieren
-        Dim init As Boolean
+        Dim bolChangeAlt As Boolean
         ' Saves and restores bolChange, so a call made while tracking is off, such as during Load,
         ' does not switch tracking on early.
-        init = bolChange
+        bolChangeAlt = bolChange
         bolChange = False
         With DataGridPendenzArten
             ' Captions and widths are applied only when rows exist. The sort indicator below is
@@ -391,7 +391,7 @@ abcd:
             DataGridPendenzArten.DisplayLayout.Bands(0).Columns(intSortExpression).SortIndicator = Infragistics.Win.UltraWinGrid.SortIndicator.Descending
         End If
 
-        bolChange = init
+        bolChange = bolChangeAlt
     End Sub
 
     ''' <summary>

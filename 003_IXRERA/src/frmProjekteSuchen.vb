@@ -445,7 +445,7 @@ Standardwerte:
     ''' <summary>
     ''' Resizing does nothing until PopulateDataGrid has created the grid.
     ''' </summary>
-    Private Sub frmRapporteSuchen_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
+    Private Sub frmProjekteSuchen_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
 
         If bolFormatDataGrid Then
             DataGridProjekte.Width = Me.Width - 4

@@ -4,11 +4,11 @@ Public Class frmLeistungenGruppenLeistungenLesen
     Public strLstLeistungen As String
     Private SqlString As String
 
-    Private Sub frmProjektLeistungen_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmLeistungenGruppenLeistungenLesen_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Text = "Leistungen für " & LstGruppenLesen(intLstGruppenId) & " bearbeiten"
         LeistungenLesen(intLstGruppenId)
     End Sub
-    Private Sub LeistungenLesen(ByVal intProID As Integer)
+    Private Sub LeistungenLesen(ByVal intGruppenId As Integer)
         Dim strLeistungId As String = ""
         ' The lists are filled only when myDatabase is "MSSQL".
         If myDatabase = "MSSQL" Then
@@ -20,11 +20,11 @@ Public Class frmLeistungenGruppenLeistungenLesen
 
             ' A group ID of zero or less means an empty target list and every unlocked company
             ' service in the source list.
-            If intProID > 0 Then
+            If intGruppenId > 0 Then
                 '-- Selektierte Einträge
                 SqlString = "Select mLeistungen.LeistungenId, mLeistungen.LeistungenCode, mLeistungen.Bezeichnung From mLeistungen "
                 SqlString += " Inner Join mLeistungenGruppenLeistungen on mLeistungen.LeistungenId = mLeistungenGruppenLeistungen.LeistungenId WHERE"
-                ' Filters by the field intLstGruppenId, not the parameter intProID; Load passes
+                ' Filters by the field intLstGruppenId, not the parameter intGruppenId; Load passes
                 ' the same value to both.
                 SqlString += " mLeistungenGruppenLeistungen.LeistungenGruppenId= " & intLstGruppenId & " Order By mLeistungen.LeistungenCode"
                 cn.ConnectionString = myConnectionString

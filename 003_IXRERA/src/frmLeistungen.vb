@@ -19,14 +19,14 @@ Partial Public Class frmLeistungen
 
         intSpalten(1) = 80 : intSpalten(2) = 300 : intSpalten(3) = 60 : intSpalten(4) = 70 : intSpalten(5) = 70
         If funcRegistry("CurrentUser", "Leistungen", "Left", "IXRERA") Then
-            Dim rkTest As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\IXRERA\Leistungen", True)
+            Dim rkLeistungen As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\IXRERA\Leistungen", True)
             Try
-                lLeft = rkTest.GetValue("Left")
-                lTop = rkTest.GetValue("Top")
-                lWidth = rkTest.GetValue("Width")
-                lHeight = rkTest.GetValue("Height")
+                lLeft = rkLeistungen.GetValue("Left")
+                lTop = rkLeistungen.GetValue("Top")
+                lWidth = rkLeistungen.GetValue("Width")
+                lHeight = rkLeistungen.GetValue("Height")
                 For i As Integer = 1 To 5
-                    intSpalten(i) = rkTest.GetValue("Spalte" & i & "w", intSpalten(i))
+                    intSpalten(i) = rkLeistungen.GetValue("Spalte" & i & "w", intSpalten(i))
                 Next
             Catch ex As Exception
             End Try

@@ -310,7 +310,7 @@ NoRegystryValue:
     ''' </summary>
     Public Sub DatenAnzeigeLoeschen()
         bolChange = False
-        dtpRapDat.Value = CDate(Date.Today)
+        dtpRapDat.Value = Date.Today
         cmbProjekteCode.SelectedIndex = -1
         cmbAnsatzNr.Text = "1"
         uneAnsatzBetrag.Value = 0
@@ -364,7 +364,7 @@ NoRegystryValue:
                 ' previous values.
                 While myReader.Read
                     If myReader.IsDBNull(0) Then
-                        dtpRapDat.Value = CDate(Date.Today)
+                        dtpRapDat.Value = Date.Today
                     Else
                         dtpRapDat.Value = myReader.GetDateTime(0)
                     End If

@@ -96,7 +96,7 @@ Partial Public Class frmRapporteUebersicht
                 If gBudgetProjektdauer = True Then
                     ' Date.Today is midnight, so a RapporteDatum carrying a time later today falls
                     ' outside the filter.
-                    dtStichDatum = CDate(Date.Today)
+                    dtStichDatum = Date.Today
                     strbUmsatz = " AND  (mRapporte.FakturenArt= 0 or  mRapporte.FakturenArt= 1) AND mRapporte.RapporteDatum <= @StichDatum"
                 Else
                     ' The business-year end is the day before the same calendar day one year after
@@ -205,7 +205,7 @@ Partial Public Class frmRapporteUebersicht
                 dblNStunden = 0
 
                 'andere Bedingung
-                dtStichDatum = CDate(Date.Today)
+                dtStichDatum = Date.Today
                 ' The open figures count only FakturenArt 0, up to today, whatever the budget
                 ' setting. The budget pass also counts FakturenArt 1.
                 strbUmsatz = " AND mRapporte.FakturenArt = 0  AND mRapporte.RapporteDatum <= @StichDatum"     'bis Stichdatum

@@ -295,7 +295,7 @@ Partial Public Class frmRapporteUebersicht
     ''' the clipboard after the program ends.
     ''' </summary>
     Private Sub cmsKommentar1_Click(sender As Object, e As EventArgs) Handles cmsKommentar1.Click
-        strSel = CStr(txtKommentar.SelectedText)
+        strSel = txtKommentar.SelectedText
         txtKommentar.SelectedText = ""
         Clipboard.SetDataObject(strSel, True)
     End Sub
@@ -304,7 +304,7 @@ Partial Public Class frmRapporteUebersicht
     ''' Copy only; the comment text stays unchanged.
     ''' </summary>
     Private Sub cmsKommentar2_Click(sender As Object, e As EventArgs) Handles cmsKommentar2.Click
-        strSel = CStr(txtKommentar.SelectedText)
+        strSel = txtKommentar.SelectedText
         Clipboard.SetDataObject(strSel, True)
     End Sub
 
@@ -339,7 +339,7 @@ Partial Public Class frmRapporteUebersicht
         strAnhangDaten = AnhangDatenLesen(gRapporteId, "R")
         If strAnhangDaten.Trim.Length > 0 Then
             strSplit = Split(strAnhangDaten, ";")
-            strDateiName = CStr(strSplit(0))
+            strDateiName = strSplit(0)
             intAnhangDatenId = CInt(strSplit(1))
         End If
 
@@ -387,7 +387,7 @@ Partial Public Class frmRapporteUebersicht
         If strAnhangDaten.Trim.Length > 3 Then 'es gibt schon einen Anhang
             strSplit = Split(strAnhangDaten, ";")
             If strSplit.Length > 0 Then
-                strDateiName = CStr(strSplit(0))
+                strDateiName = strSplit(0)
                 intAnhangDatenId = CInt(strSplit(1))
             End If
             If MsgBox("Als Anhang wurde die Datei " & strDateiName & " eingelesen." & vbCr &
@@ -439,7 +439,7 @@ Partial Public Class frmRapporteUebersicht
 
 
             If dlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                strDateiName = CStr(dlg.FileName)
+                strDateiName = dlg.FileName
                 If Mid(strDateiName, strDateiName.Length - 2, 3).ToUpper = "PDF" Then
                     If System.IO.File.Exists(strDateiName) Then
                         If strSQL <> "" Then

@@ -1022,12 +1022,12 @@ weiter:
     ''' the selection jumps to the next part.
     ''' </summary>
     Private Sub dtpVonDat_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dtpVonDat.KeyUp
-        If e.KeyCode = 37 Then '37=Left, 39=Right
+        If e.KeyCode = Keys.Left Then
             If dtpVonDat.SelectionStart() = 0 Then
                 dtpVonDat.SelectionStart = 6
                 dtpVonDat.SelectionLength = 10
             End If
-        ElseIf e.KeyCode = 39 Then '39=Right
+        ElseIf e.KeyCode = Keys.Right Then
             If dtpVonDat.SelectionStart = 10 Then
                 dtpVonDat.SelectionStart = 0
                 dtpVonDat.SelectionLength = 2
@@ -1097,12 +1097,12 @@ weiter:
     ''' Same part navigation as dtpVonDat_KeyUp.
     ''' </summary>
     Private Sub dtpBisDat_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dtpBisDat.KeyUp
-        If e.KeyCode = 37 Then '37=Left, 39=Right
+        If e.KeyCode = Keys.Left Then
             If dtpBisDat.SelectionStart() = 0 Then
                 dtpBisDat.SelectionStart = 6
                 dtpBisDat.SelectionLength = 10
             End If
-        ElseIf e.KeyCode = 39 Then '39=Right
+        ElseIf e.KeyCode = Keys.Right Then
             If dtpBisDat.SelectionStart = 10 Then
                 dtpBisDat.SelectionStart = 0
                 dtpBisDat.SelectionLength = 2

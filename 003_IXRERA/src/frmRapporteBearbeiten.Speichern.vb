@@ -46,7 +46,7 @@ Partial Public Class frmRapporteBearbeiten
 			Dim intLeistungenId As Integer = LeistungenIdLesen(CInt(Split(cmbLeistungscode.Text, " - ")(0)))
 			Dim intWaehrungId As Integer
 			Dim dblLeistungenFaktor As Double = LeistungenFaktorLesen(CInt(Split(cmbLeistungscode.Text, " - ")(0)))
-			Dim intWMSTId As Integer = LeistungenMWSTIdLesen(CInt(Split(cmbLeistungscode.Text, " - ")(0)))
+			Dim intMWSTId As Integer = LeistungenMWSTIdLesen(CInt(Split(cmbLeistungscode.Text, " - ")(0)))
 			
 			Dim dblAnzahl As Double = uneAnzahl.Value
 			Dim dblProAnzahl As Double = uneProAnzahl.Value

@@ -38,7 +38,7 @@ Partial Public Class frmRapporteUebersicht
         Dim dblSollMonatszeit(11) As Double
 
         Dim sSollzeit As New Double
-        Dim dblGoldZeit As Integer
+        Dim intRapportNr As Integer
 
         Dim iJahr As Integer
         Dim dtpDate1 As Date
@@ -62,9 +62,9 @@ Partial Public Class frmRapporteUebersicht
         Next i
 
         If RBZeitbereich.Checked = True Then
-            dblGoldZeit = 0
+            intRapportNr = 0
         Else
-            dblGoldZeit = uneRapNr1.Value
+            intRapportNr = uneRapNr1.Value
         End If
 
 
@@ -276,8 +276,8 @@ Partial Public Class frmRapporteUebersicht
         Dim SQLCommand2 As New SqlCommand
 
         ' A report number above 0 selects report-number mode. With RBZeitbereich checked,
-        ' dblGoldZeit is 0 and the date range is used.
-        If dblGoldZeit > 0 Then
+        ' intRapportNr is 0 and the date range is used.
+        If intRapportNr > 0 Then
             ' Total für Rapporte mit RapporteNummer
 
             sSQL = "SELECT Sum(Anzahl)AS SumAnzahl from mrapporte,mLeistungen"

@@ -62,9 +62,7 @@ Partial Public Class frmRapporteUebersicht
     End Sub
 
     Private Function FunkStop() As Boolean
-        Dim bolRes As Boolean
-        bolRes = False
-        Return bolRes
+        Return False
     End Function
     Private Sub PopulateMitarbeiter()
         If myDatabase = "MSSQL" Then

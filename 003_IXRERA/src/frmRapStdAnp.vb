@@ -153,7 +153,7 @@ Public Class frmRapStdAnp
         End If
         ' The defaults of first and last employee make the initial range cover everyone.
         If cmbVonMit.Items.Count > 0 Then cmbVonMit.SelectedIndex = 0
-        cmbBisMit.SelectedIndex = CInt(cmbBisMit.Items.Count - 1)
+        cmbBisMit.SelectedIndex = cmbBisMit.Items.Count - 1
     End Sub
 
     Private Sub PopulateLeistungen()

@@ -869,9 +869,9 @@ Public Class frmRapStdAnp
     ''' cmbVonPro, which holds the same table rows.
     ''' </summary>
     Private Sub setVonProjekteCodeItem()
-        Dim strSearchString As Integer = CInt(cmbVonProNr.SelectedItem.DataValue)
+        Dim intProjekteId As Integer = CInt(cmbVonProNr.SelectedItem.DataValue)
         Dim i As Integer = 0
-        While cmbVonPro.Items(i).DataValue <> strSearchString
+        While cmbVonPro.Items(i).DataValue <> intProjekteId
             i = i + 1
         End While
         cmbVonPro.SelectedItem = cmbVonPro.Items(i)
@@ -882,9 +882,9 @@ Public Class frmRapStdAnp
     ''' reason as setVonProjekteCodeItem.
     ''' </summary>
     Private Sub setVonProjekteNummerItem()
-        Dim strSearchString As Integer = CInt(cmbVonPro.SelectedItem.DataValue)
+        Dim intProjekteId As Integer = CInt(cmbVonPro.SelectedItem.DataValue)
         Dim i As Integer = 0
-        While cmbVonProNr.Items(i).DataValue <> strSearchString
+        While cmbVonProNr.Items(i).DataValue <> intProjekteId
             i = i + 1
         End While
         cmbVonProNr.SelectedItem = cmbVonProNr.Items(i)
@@ -894,9 +894,9 @@ Public Class frmRapStdAnp
     ''' This matches the bis code entry to the selected bis number by ProjekteId.
     ''' </summary>
     Private Sub setbisProjekteCodeItem()
-        Dim strSearchString As Integer = CInt(cmbBisProNr.SelectedItem.DataValue)
+        Dim intProjekteId As Integer = CInt(cmbBisProNr.SelectedItem.DataValue)
         Dim i As Integer = 0
-        While cmbBisPro.Items(i).DataValue <> strSearchString
+        While cmbBisPro.Items(i).DataValue <> intProjekteId
             i = i + 1
         End While
         cmbBisPro.SelectedItem = cmbBisPro.Items(i)
@@ -906,9 +906,9 @@ Public Class frmRapStdAnp
     ''' This matches the bis number entry to the selected bis code by ProjekteId.
     ''' </summary>
     Private Sub setBisProjekteNummerItem()
-        Dim strSearchString As Integer = CInt(cmbBisPro.SelectedItem.DataValue)
+        Dim intProjekteId As Integer = CInt(cmbBisPro.SelectedItem.DataValue)
         Dim i As Integer = 0
-        While cmbBisProNr.Items(i).DataValue <> strSearchString
+        While cmbBisProNr.Items(i).DataValue <> intProjekteId
             i = i + 1
         End While
         cmbBisProNr.SelectedItem = cmbBisProNr.Items(i)

@@ -153,7 +153,7 @@ NoRegystryValue:
             PopulateLeistungen()
             If cmbLeistungscode.Items.Count > 0 Then
                 cmbLeistungscode.Text = strLeistungLast
-                cmbAnsatzNr.Text = strStdAnsatzNrLast
+                cmbAnsatzNr.Text = intStdAnsatzNrLast
                 uneAnsatzBetrag.Value = dblStdAnsatzLast
             End If
 
@@ -376,7 +376,7 @@ NoRegystryValue:
                     End If
                     ' The loaded values are kept in the Last variables so Form_Load can select
                     ' them again after the lists are filled.
-                    strStdAnsatzNrLast = cmbAnsatzNr.Text
+                    intStdAnsatzNrLast = cmbAnsatzNr.Text
 
                     If myReader.IsDBNull(2) Then
                         txtRapJahr.Text = ""

@@ -29,10 +29,10 @@ Partial Public Class frmRapporteBearbeiten
     Dim strProjektLast As String
     Dim dblStdAnsatzLast As Double
     ''' <summary>
-    ''' Declared Integer despite the prefix. Text assigned to it is converted under VB rules and
+    ''' Declared Integer. Text assigned to it is converted under VB rules and
     ''' fails on non-numeric input.
     ''' </summary>
-    Dim strStdAnsatzNrLast As Integer
+    Dim intStdAnsatzNrLast As Integer
     Dim bolChange As Boolean
     ''' <summary>
     ''' The explicit 0 matches the Integer default.

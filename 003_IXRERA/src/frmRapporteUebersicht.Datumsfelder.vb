@@ -10,7 +10,7 @@ Partial Public Class frmRapporteUebersicht
     ''' MSSQL, or the read fails. The code is trimmed before the lookup.
     ''' </summary>
     Public Function funkAnzahl(ByVal strLstCode As String) As Double
-        Dim intAnzahl As Double = 0
+        Dim dblAnzahl As Double = 0
         If strLstCode.Trim.Length > 0 Then
             'aktuellen Datensatz Lesen -----------------------------------------
             Dim strSelect As String
@@ -35,7 +35,7 @@ Partial Public Class frmRapporteUebersicht
                     Do While myreader.Read()
                         ' GetDouble expects a float column. Any other type throws, and the
                         ' message box shows while the result keeps what was read so far.
-                        If Not myreader.IsDBNull(2) Then intAnzahl = myreader.GetDouble(2)
+                        If Not myreader.IsDBNull(2) Then dblAnzahl = myreader.GetDouble(2)
                     Loop
                     myreader.Close()
                     mycommand.Dispose()
@@ -48,7 +48,7 @@ Partial Public Class frmRapporteUebersicht
             ElseIf myDatabase = "Pervasive" Then
             End If
         End If
-        Return intAnzahl
+        Return dblAnzahl
     End Function
 
 

@@ -169,12 +169,12 @@ Partial Public Class frmRapporteUebersicht
 
 
     Private Sub uneStunden_Leave(sender As Object, e As EventArgs) Handles uneStunden.Leave
-        Dim lngAnzahl As Double
+        Dim dblAnzahl As Double
 
         Try
             ' Stunden eingegeben - Minuten berechnen oder leer
-            lngAnzahl = uneStunden.Value + (Math.Round(((uneMinuten.Value / 60) * 20)) / 20)
-            uneAnzahl.Value = lngAnzahl
+            dblAnzahl = uneStunden.Value + (Math.Round(((uneMinuten.Value / 60) * 20)) / 20)
+            uneAnzahl.Value = dblAnzahl
         Catch ex As Exception
             MsgBox("Bitte eine gültige Zahl eingeben!", MsgBoxStyle.Exclamation, "SIEMI")
             Me.uneStunden.SelectAll()
@@ -186,11 +186,11 @@ Partial Public Class frmRapporteUebersicht
 
     Private Sub uneMinuten_Leave(sender As Object, e As EventArgs) Handles uneMinuten.Leave
         ' Minuten zu den Stunden addieren
-        Dim lngAnzahl As Double
+        Dim dblAnzahl As Double
 
         Try
-            lngAnzahl = uneStunden.Value + (Math.Round(((uneMinuten.Value / 60) * 20)) / 20)
-            uneAnzahl.Value = lngAnzahl
+            dblAnzahl = uneStunden.Value + (Math.Round(((uneMinuten.Value / 60) * 20)) / 20)
+            uneAnzahl.Value = dblAnzahl
         Catch ex As Exception
             MsgBox("Bitte eine gültige Zahl eingeben!", MsgBoxStyle.Exclamation, "SIEMI")
             Me.uneMinuten.SelectAll()

@@ -27,8 +27,8 @@ Public Class frmRapporteUebersichtProjekt
     Private intSpaltenRap(8) As Integer
 
     Private Sub frmRapporteUebersichtProjekt_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim strPosLeft As Integer
-        Dim strPosTop As Integer
+        Dim intPosLeft As Integer
+        Dim intPosTop As Integer
         Dim intPosWidth As Integer
         Dim intPosHeight As Integer
 
@@ -37,8 +37,8 @@ Public Class frmRapporteUebersichtProjekt
             ' The handler stays armed until the If block ends. A failing read jumps to the defaults
             ' below. A value missing from an existing key converts to 0 instead of raising.
             On Error GoTo initialisiereRegistryEntries
-            strPosLeft = RapportUebersichtProjektKey.GetValue("Left")
-            strPosTop = RapportUebersichtProjektKey.GetValue("Top")
+            intPosLeft = RapportUebersichtProjektKey.GetValue("Left")
+            intPosTop = RapportUebersichtProjektKey.GetValue("Top")
             intPosWidth = RapportUebersichtProjektKey.GetValue("Width")
             intPosHeight = RapportUebersichtProjektKey.GetValue("Height")
 
@@ -57,8 +57,8 @@ Public Class frmRapporteUebersichtProjekt
 ' The label sits inside the Else so that the missing-key case and the read-error case share the
 ' same defaults.
 initialisiereRegistryEntries:
-            strPosLeft = 0
-            strPosTop = 0
+            intPosLeft = 0
+            intPosTop = 0
             intPosWidth = 800
             intPosHeight = 600
             ' Column 0 (RapporteId) is hidden, so its default width is only a placeholder.
@@ -75,8 +75,8 @@ initialisiereRegistryEntries:
         On Error GoTo 0
 
         ' Formularposition
-        Me.Left = strPosLeft
-        Me.Top = strPosTop
+        Me.Left = intPosLeft
+        Me.Top = intPosTop
         Me.Width = intPosWidth
         Me.Height = intPosHeight
         Me.WindowState = FormWindowState.Normal

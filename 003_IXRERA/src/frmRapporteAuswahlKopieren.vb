@@ -91,7 +91,7 @@ Public Class frmRapporteAuswahlKopieren
         Dim strSQl As String
         Dim strNow As String
         Dim intProjekt As Integer
-        Dim strDatum As Date
+        Dim dtDatum As Date
         Dim strJahr As String
         Dim intMitarbeiterId As Integer
         Dim intAnsatzNr As Integer
@@ -201,9 +201,9 @@ Public Class frmRapporteAuswahlKopieren
                                 ' AnsatzNummer to 1, LeistungenFlag to "1", and all others to 0 or
                                 ' "".
                                 If readerFindMitarb.IsDBNull(0) Then
-                                    strDatum = Today
+                                    dtDatum = Today
                                 Else
-                                    strDatum = readerFindMitarb.GetDateTime(0)
+                                    dtDatum = readerFindMitarb.GetDateTime(0)
                                 End If
                                 If readerFindMitarb.IsDBNull(1) Then
                                     intProjekt = 0
@@ -320,9 +320,9 @@ Public Class frmRapporteAuswahlKopieren
                             ' the current culture. For example, 15.3.2023 with -1 gives
                             ' "15.3.2022". 29.2.2020 with +1 gives "29.2.2021", which fails to
                             ' parse, so the date is kept and the loop goes on.
-                            Dim strHelp As String = DateAndTime.Day(strDatum) & "." & Microsoft.VisualBasic.Month(strDatum) & "." & Year(strDatum) + uneJahr.Value
+                            Dim strHelp As String = DateAndTime.Day(dtDatum) & "." & Microsoft.VisualBasic.Month(dtDatum) & "." & Year(dtDatum) + uneJahr.Value
                             Try
-                                strDatum = CType(strHelp, Date)
+                                dtDatum = CType(strHelp, Date)
                             Catch ex As Exception
                                 MsgBox("Fehler beim Bestimmen des neuen Rapportdatums, Jahr nicht angepasst! " & ex.Message, MsgBoxStyle.Critical, "SIEMI")
                             End Try
@@ -332,7 +332,7 @@ Public Class frmRapporteAuswahlKopieren
                         ' year and +1 day becomes 31.12.2024 and then 1.1.2025.
                         If Math.Abs(uneTage.Value) > 0 Then
                             Try
-                                strDatum = strDatum.AddDays(uneTage.Value)
+                                dtDatum = dtDatum.AddDays(uneTage.Value)
                             Catch ex As Exception
                                 MsgBox("Fehler beim Bestimmen des neuen Rapportdatums, Tage nicht angepasst! " & ex.Message, MsgBoxStyle.Critical, "SIEMI")
                                 ' Unlike the year case, a failure here ends the whole run. Entries
@@ -356,8 +356,8 @@ Public Class frmRapporteAuswahlKopieren
                         ' The lock period applies only when gStatus is above 2. A skipped entry is
                         ' neither copied nor deleted, because the delete block sits inside the
                         ' Else. Such an entry also leaves success unchanged.
-                        If strDatum < gSIEMISperrenBis And gStatus > 2 Then
-                            MsgBox("Zieldatum der Leistung vom " & strDatum & " ist ausserhalb des gültigen Zeitbereichs und wird nicht kopiert! ", MsgBoxStyle.Critical, "SIEMI")
+                        If dtDatum < gSIEMISperrenBis And gStatus > 2 Then
+                            MsgBox("Zieldatum der Leistung vom " & dtDatum & " ist ausserhalb des gültigen Zeitbereichs und wird nicht kopiert! ", MsgBoxStyle.Critical, "SIEMI")
                         Else
 
                             ' success turns True only after the INSERT and the attachment handling
@@ -383,7 +383,7 @@ Public Class frmRapporteAuswahlKopieren
                                     ' VarChar(8) size.
                                     .Parameters.Add("@RapporteNummer", SqlDbType.VarChar, 8, "RapporteNummer").Value = gRapporteNr
                                     .Parameters.Add("@MitarbeiterId", SqlDbType.Int, 8, "MitarbeiterId").Value = intMitarbeiterId
-                                    .Parameters.Add("@RapporteDatum", SqlDbType.DateTime, 0, "RapporteDatum").Value = strDatum
+                                    .Parameters.Add("@RapporteDatum", SqlDbType.DateTime, 0, "RapporteDatum").Value = dtDatum
                                     .Parameters.Add("@ProjekteId", SqlDbType.Int, 8, "ProjekteId").Value = intProjekt
                                     .Parameters.Add("@AnsatzNummer", SqlDbType.Int, 0, "AnsatzNummer").Value = intAnsatzNr
                                     .Parameters.Add("@AnsatzBetrag", SqlDbType.Float, 6, "AnsatzBetrag").Value = dblAnsatzBetrag
@@ -423,7 +423,7 @@ Public Class frmRapporteAuswahlKopieren
                                     If strHasAnhang <> ";0" Then
 
                                         'Lese die neue RapporteId
-                                        intNewRapporteId = RapporteIdLesen(gRapporteNr, intMitarbeiterId, strDatum, intProjekt, intLeistungenId, dblAnzahl, strKommentar)
+                                        intNewRapporteId = RapporteIdLesen(gRapporteNr, intMitarbeiterId, dtDatum, intProjekt, intLeistungenId, dblAnzahl, strKommentar)
 
                                         If cbVerschieben.Checked Then
 

@@ -260,7 +260,7 @@ Partial Public Class frmRapporteUebersicht
                             intRows = Me.DataGridRapport.ActiveRow.Index
                         End If
                         strRapporte = strRapporte & CStr(DataGridRapport.DisplayLayout.Rows(k).Cells(0).Value) & ","
-                        Dim strRaDat As Date = CDate(DataGridRapport.DisplayLayout.Rows(k).Cells(1).Value)
+                        Dim dtRapDat As Date = CDate(DataGridRapport.DisplayLayout.Rows(k).Cells(1).Value)
                         ' Unlike the single-row path, the approval flag in column 18 is read here
                         ' whether or not gVisum1 is set. A DBNull flag counts as not approved.
                         If IsDBNull(DataGridRapport.DisplayLayout.Rows(k).Cells(18).Value) Then
@@ -271,7 +271,7 @@ Partial Public Class frmRapporteUebersicht
                         ' A row in a locked period (dated before gSIEMISperrenBis) or with its
                         ' first approval given blocks the whole delete, but only for users whose
                         ' gStatus is above 2. Lower status values may delete such rows.
-                        If strRaDat < gSIEMISperrenBis Or bolVisum1abgegeben Then
+                        If dtRapDat < gSIEMISperrenBis Or bolVisum1abgegeben Then
                             If gStatus > 2 Then
                                 bolNotChange = True
                             End If
@@ -296,7 +296,7 @@ Partial Public Class frmRapporteUebersicht
                     End If
                 Next
                 strRapporte = CStr(intRowsCount)
-                Dim strRaDat As Date = CDate(DataGridRapport.DisplayLayout.Rows(intRows).Cells(1).Value)
+                Dim dtRapDat As Date = CDate(DataGridRapport.DisplayLayout.Rows(intRows).Cells(1).Value)
                 ' The approval flag is only taken into account when gVisum1 is set. Otherwise the
                 ' locked-period date alone decides.
                 If gVisum1 Then
@@ -308,7 +308,7 @@ Partial Public Class frmRapporteUebersicht
                 Else
                     bolVisum1abgegeben = False
                 End If
-                If strRaDat < gSIEMISperrenBis Or bolVisum1abgegeben Then
+                If dtRapDat < gSIEMISperrenBis Or bolVisum1abgegeben Then
                     If gStatus > 2 Then
                         bolNotChange = True
                     End If

@@ -187,7 +187,7 @@ Public Class BetterDateTimePicker
                 ' If CDate throws, the text turns red, focus goes back to the field and isValid
                 ' reports False.
                 dtpDate.Value = CDate(txtDate.Text)
-                strValue = CDate(Me.dtpDate.Value)
+                strValue = Me.dtpDate.Value
             End If
             Me.txtDate.ForeColor = Color.Black
             ValidInput = True
@@ -206,7 +206,7 @@ Public Class BetterDateTimePicker
             ' A date picked from the calendar replaces the text and clears any invalid flag.
             ' Also on ValueChanged: Mono's DateTimePicker raises no TextChanged when Value is set.
             txtDate.Text = getDTPFormatedValue(CStr(Me.dtpDate.Value))
-            strValue = CDate(Me.dtpDate.Value)
+            strValue = Me.dtpDate.Value
             txtDate.ForeColor = Color.Black
             ValidInput = True
         Catch ex As Exception

@@ -136,8 +136,7 @@ Public Class BetterDateTimePicker
             getDTPFormatedValue = val.ToString
         Else
             If val.ToString.Length < 9 Then
-                Dim str1 As String = val.ToString.Insert(0, "0")
-                getDTPFormatedValue = str1.Insert(3, "0")
+                getDTPFormatedValue = val.ToString.Insert(0, "0").Insert(3, "0")
             ElseIf val.ToString.Length < 10 Then
                 If val.ToString.Split("/"c)(0).Length = 1 Then
                     getDTPFormatedValue = val.ToString.Insert(0, "0")

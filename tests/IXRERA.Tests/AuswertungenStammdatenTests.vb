@@ -325,8 +325,7 @@ Public Class AuswertungenStammdatenTests
         End Using
     End Sub
 
-    ' A-07: a text typed into a project combo that is in no project is refused on leaving and the first project taken
-    ' (it crashed the combos' synchronisation with the project numbers before).
+    ' A-07: a text typed into a project combo that is in no project is refused on leaving and the first project taken.
     <Fact>
     Public Sub ProjekteReportRefusesATypedUnknownProjectOnLeave()
         session.Scalar("INSERT INTO mProjekte (FirmaId, ProjekteCode, ProjekteNummer, AdressenId, WaehrungId, Zustaendig, Gesperrt, Status, ProjekteGruppen, UpdatedBy, UpdatedDate) VALUES (1, @p0, @p0, 1, 1, 1, '0', '0', '', 1, GETDATE())", "P6LVP" & Guid.NewGuid().ToString("N").Substring(0, 6))
@@ -391,8 +390,8 @@ Public Class AuswertungenStammdatenTests
         End Using
     End Sub
 
-    ' A-18: with a project group chosen, a project of the range that has no groups at all is left out (reading its empty
-    ' group value stopped the report).
+    ' A-18: with a project group chosen, a project of the range that has no groups at all (an empty group value) is left
+    ' out, and the report shows the others.
     <Fact>
     Public Sub RapporteProjekteReportKeepsTheChosenProjectGroup()
         Dim k = NewRapporte()
@@ -429,8 +428,8 @@ Public Class AuswertungenStammdatenTests
         Return Application.OpenForms.Cast(Of Form).Except(before).ToList()
     End Function
 
-    ' A-09: a service with a four-digit code, chosen from the lists as the user does, is printed (the cut of its entry took
-    ' the separator with it).
+    ' A-09: a service with a four-digit code, chosen from the lists as the user does, is printed (its code is cut from the
+    ' entry without the separator).
     <Fact>
     Public Sub LeistungenReportTakesAFourDigitCode()
         Dim code = 1000 + New Random().Next(8999)

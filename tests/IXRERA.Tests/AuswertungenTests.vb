@@ -461,8 +461,8 @@ Public Class AuswertungenTests
         End Try
     End Sub
 
-    ' A-19: a service code of fewer than six digits is read back whole from its list entry (the separator in the first six
-    ' characters stopped the report with a cast error).
+    ' A-19: a service code of fewer than six digits is read back whole from its list entry, without the separator that
+    ' follows it within the first six characters.
     <Fact>
     Public Sub A19_RapporteLeistungenKurzerCode()
         Seed()

@@ -1,4 +1,0 @@
-Partial Class frmBenutzer
-    Inherits System.Windows.Forms.Form
-
-End Class

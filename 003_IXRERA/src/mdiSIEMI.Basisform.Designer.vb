@@ -1,4 +1,0 @@
-Partial Class mdiSIEMI
-    Inherits System.Windows.Forms.Form
-
-End Class

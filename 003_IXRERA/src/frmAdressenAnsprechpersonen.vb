@@ -298,7 +298,7 @@ Weiter1:
     ''' <summary>
     ''' Status bar split in sixths: at a width of 720 the labels get 115, 460 and 115 pixels.
     ''' </summary>
-    Private Sub frmTextKonsWahl_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+    Private Sub frmAdressenAnsprechpersonen_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         DataGridAnSprechpersonen.Width = Me.Width - 4 * lblCode.Location.X
         DataGridAnSprechpersonen.Height = Me.Height - 2 * lblCode.Location.Y - 30 - (Me.Height - btnSpeichern.Location.Y)
         DataGridAnSprechpersonen.Location = New System.Drawing.Point(lblCode.Location.X, lblCode.Location.Y + 30)

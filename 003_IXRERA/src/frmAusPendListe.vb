@@ -3,7 +3,7 @@ Public Class frmAusPendListe
     Dim intLastField As Integer = 0
     Dim strSortPro As String
 
-    Private Sub frmAusRapLei_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAusPendListe_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         PopulateInstalledPrintersCombo()
 
         dtpVonDat.Value = gBeginnGeschaeftsJahr
@@ -131,7 +131,7 @@ SubKeyListeVorhanden:
         cmbVonMit.Focus()
     End Sub
 
-    Private Sub frmAusRapLei_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmAusPendListe_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim intListe As Integer
         Dim intSortierung As Integer
         Dim intLeistung As Integer

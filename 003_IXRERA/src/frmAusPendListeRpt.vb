@@ -75,7 +75,7 @@ Partial Public Class frmAusPendListeRpt
 
     End Sub
 
-    Private Sub frmAusRapLeiRpt_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub frmAusPendListeRpt_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         If gDruckerSIEMI <> gDefaultDrucker Then SetDefaultPrinter(gDefaultDrucker)
         Me.CRViewer1.Dispose()
     End Sub
@@ -87,7 +87,7 @@ Partial Public Class frmAusPendListeRpt
         oRpt.Dispose()
     End Sub
 
-    Private Sub frmAusRapLeiRpt_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
+    Private Sub frmAusPendListeRpt_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
 
         Call Help.ShowHelp(Me, HilfeDatei, HelpNavigator.Topic, "CrystalReports.Htm")
 

@@ -120,7 +120,7 @@ L0:
     ''' checked, 0 is stored, which Load ignores. OpenSubKey does not create the key, so this
     ''' depends on the key already existing.
     ''' </summary>
-    Private Sub frmAusRapLei_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+    Private Sub frmAusRapArbD_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
         Dim intLeistungen As Integer
         Dim intProjektNr As Integer
         Dim intMonat As Integer

@@ -54,7 +54,7 @@ Weiter:
 
     End Sub
 
-    Private Sub frmAusRapLei_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmAusRapArbU_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' The codes here are the ones frmAusRapArbU_Load reads back, so both lists must change
         ' together. wert stays 0 only if no button is checked.
         Dim wert As Integer

@@ -5,7 +5,7 @@ Public Class frmAusSollIst
     Dim intLastField As Integer = 0
     Dim strSortPro As String = ""
 
-    Private Sub frmAusSollIstMit_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAusSollIst_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim intRegWert As Short
 
         Call PopulateInstalledPrintersCombo()
@@ -118,7 +118,7 @@ L0:
         Exit Sub
     End Sub
 
-    Private Sub frmAusSollIstMit_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmAusSollIst_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim intOhneNV As Integer
         Dim intOhneBar As Integer
         Dim intProZusammen As Integer

@@ -93,7 +93,7 @@ Public Class frmAusStaPendenzArtenRpt
     ''' <summary>
     ''' Despite the frmAusLoginRpt name, Handles binds this to this form's help request.
     ''' </summary>
-    Private Sub frmAusLoginRpt_HelpRequested(sender As Object, hlpevent As HelpEventArgs) Handles Me.HelpRequested
+    Private Sub frmAusStaPendenzArtenRpt_HelpRequested(sender As Object, hlpevent As HelpEventArgs) Handles Me.HelpRequested
         Help.ShowHelp(Me, HilfeDatei, HelpNavigator.Topic, "LoginListe.Htm")
     End Sub
 
@@ -101,7 +101,7 @@ Public Class frmAusStaPendenzArtenRpt
     ''' Restores the default printer whenever the two differ, including after the empty-data exit,
     ''' then releases the viewer.
     ''' </summary>
-    Private Sub frmAusLoginRpt_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
+    Private Sub frmAusStaPendenzArtenRpt_Closing(sender As Object, e As CancelEventArgs) Handles Me.Closing
 
         If gDruckerSIEMI <> gDefaultDrucker Then ' Drucker gesetzt
             ModuleTools.SetDefaultPrinter(gDefaultDrucker)

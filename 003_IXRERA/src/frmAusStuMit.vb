@@ -116,7 +116,7 @@ ini:
 
     End Sub
 
-    Private Sub frmAusArbMit_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmAusStuMit_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim intLeistungen As Integer
         Dim strLst As String = ""
         Dim strLstTemp() As String

@@ -128,7 +128,7 @@ LastDate:
     ''' Stores the same 1 to 5 code that Load reads back, plus the invoice-date flag and the active
     ''' range.
     ''' </summary>
-    Private Sub frmAusArbPro1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmAusStuPro_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim intLeistungen As Integer
 
         If rbAlle.Checked = True Then

@@ -34,7 +34,7 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
   ''' </summary>
   Private intLastField As Integer
 
-  Private Sub frmFakturenFakturierenUeLstBearbeiten_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+  Private Sub frmFakturenFakturierenUeLstBearbeitenVert_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
     'Labels einsetzen
     lblEinheit.Text = gLeitWaehrung
@@ -62,7 +62,7 @@ Public Class frmFakturenFakturierenUeLstBearbeitenVert
 
   End Sub
 
-  Private Sub frmFakturenFakturierenUeLstBearbeiten_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+  Private Sub frmFakturenFakturierenUeLstBearbeitenVert_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
   End Sub
 

@@ -23,7 +23,7 @@ Public Class frmRapporteAuswahlKopieren
     Dim arrRows() As String
     Dim intLastField As Integer = 0
 
-    Private Sub frmRapporteTagKopieren_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmRapporteAuswahlKopieren_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The status strip is split one sixth, four sixths less 18, and one sixth. For example, a
         ' width of 668 gives 111, 427 and 111.

@@ -464,7 +464,7 @@ Partial Public Class frmAdressen
 
     End Sub
 
-    Private Sub btnAlle5_Click(sender As Object, e As EventArgs) Handles btnAlle6.Click
+    Private Sub btnAlle6_Click(sender As Object, e As EventArgs) Handles btnAlle6.Click
 
         txtSucheCode.Text = ""
         txtSucheText.Text = ""

@@ -728,7 +728,7 @@ Weiter1:
         End If
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQuit2.Click
+    Private Sub btnQuit2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQuit2.Click
         Me.DialogResult = DialogResult.None
         DatenLoeschen()
         SeiteSperren()

@@ -1326,7 +1326,7 @@ l1:
 #Enable Warning BC42016 ' Impliziter Konvertierungstyp "DialogResult" in "String".
     '------------------------------------------------------------------------------------------------------
 #Disable Warning BC42016 ' Impliziter Konvertierungstyp "DialogResult" in "String".
-    Private Sub cmbBisPro_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbBisAdr.Leave
+    Private Sub cmbBisAdr_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbBisAdr.Leave
         If cmbBisAdr.Text = "" Then
             If cmbBisAdr.Items.Count > 0 Then
                 MsgBox("Bitte bis Adresse wählen!", vbOKOnly + vbCritical, "NORRATIA")

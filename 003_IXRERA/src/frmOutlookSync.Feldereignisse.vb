@@ -217,11 +217,11 @@ Partial Public Class frmOutlookSync
         intLastField = sender.tabindex
     End Sub
 
-    Private Sub uneVonBetrag_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles uneErrMinuten.MouseClick
+    Private Sub uneErrMinuten_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles uneErrMinuten.MouseClick
         sender.selectall()
     End Sub
 
-    Private Sub uneVonBetrag_Enter(sender As Object, e As EventArgs) Handles uneErrMinuten.Enter
+    Private Sub uneErrMinuten_Enter(sender As Object, e As EventArgs) Handles uneErrMinuten.Enter
         sender.selectall()
     End Sub
 

@@ -398,7 +398,7 @@ Partial Module ModuleTools
         connection.Close()
 
         If intAnzahl > 1 Then
-            MsgBox("Leistung nicht eindeutig! " & Chr(13) & "Bitte Anhänge kontrollieren!", MsgBoxStyle.Critical, "SIEMI")
+            MsgBox("Leistung nicht eindeutig! " & vbCr & "Bitte Anhänge kontrollieren!", MsgBoxStyle.Critical, "SIEMI")
         End If
 
         Return intRapId

@@ -482,11 +482,11 @@ Partial Public Class frmAdmin
         End If
 
         If Me.rbDelFlag.Checked = True Then
-            strMeldung = "Wollen Sie die Kennzeichnungen (Flags) für bereits transferierte Daten der Fakturen " & Me.cmbVonFakNr.Text & " bis " & Me.cmbBisFakNr.Text & Chr(13)
+            strMeldung = "Wollen Sie die Kennzeichnungen (Flags) für bereits transferierte Daten der Fakturen " & Me.cmbVonFakNr.Text & " bis " & Me.cmbBisFakNr.Text & vbCr
             strMeldung &= "zurücksetzen?"
             Flag = "0"
         ElseIf Me.rbSetFlag.Checked = True Then
-            strMeldung = "Wollen Sie die Kennzeichnungen (Flags) für transferierte Daten der Fakturen  " & Me.cmbVonFakNr.Text & " bis " & Me.cmbBisFakNr.Text & Chr(13)
+            strMeldung = "Wollen Sie die Kennzeichnungen (Flags) für transferierte Daten der Fakturen  " & Me.cmbVonFakNr.Text & " bis " & Me.cmbBisFakNr.Text & vbCr
             strMeldung &= "setzen?"
             Flag = "1"
         Else

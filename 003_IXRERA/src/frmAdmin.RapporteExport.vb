@@ -150,7 +150,7 @@ Partial Public Class frmAdmin
                     ' the file. A CRLF pair becomes "##"; for example "a" CR LF "b" is written as
                     ' "a##b".
                     For i = 1 To iStrLaenge
-                        If Mid(sBezeichnung, i, 1) = Chr(13) Or Mid(sBezeichnung, i, 1) = Chr(10) Then
+                        If Mid(sBezeichnung, i, 1) = vbCr Or Mid(sBezeichnung, i, 1) = vbLf Then
                             '20141202/sb Ersetze CR durch #
                             strDat = strDat & "#"
                         Else

@@ -462,7 +462,7 @@ Init:       rbDetail.Checked = True
                     lbAdressgruppen.Items.Clear()
                     While sdr.Read()
                         strTempString = sdr.GetString(1)
-                        strTempString &= Chr(9)
+                        strTempString &= vbTab
                         strTempString &= sdr.GetString(2)
                         lbAdressgruppen.Items.Add(strTempString)
                     End While
@@ -507,7 +507,7 @@ Init:       rbDetail.Checked = True
                     lbProjektgruppen.Items.Clear()
                     While sdr.Read()
                         strTempString = sdr.GetString(1)
-                        strTempString &= Chr(9)
+                        strTempString &= vbTab
                         strTempString &= sdr.GetString(2)
                         lbProjektgruppen.Items.Add(strTempString)
                     End While

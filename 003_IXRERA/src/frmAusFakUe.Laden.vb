@@ -494,7 +494,7 @@ Init:
 
                     While rReader.Read()
                         strPGru = rReader.GetString(1)
-                        strPGru += Chr(9)
+                        strPGru += vbTab
                         strPGru += rReader.GetString(2)
                         lbProjektgruppen.Items.Add(strPGru)
                     End While
@@ -599,7 +599,7 @@ Init:
 
                     While rReader.Read()
                         strPGru = rReader.GetString(1)
-                        strPGru += Chr(9)
+                        strPGru += vbTab
                         strPGru += rReader.GetString(2)
                         lbAdressgruppen.Items.Add(strPGru)
                     End While

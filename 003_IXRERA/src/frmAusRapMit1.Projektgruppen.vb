@@ -130,7 +130,7 @@ Partial Public Class frmAusRapMit1
                         strT = sqlrdr.GetString(1)
                         ' Items are stored as code, tab, description. ProjektGruppenZuString and
                         ' ProjektGruppenAnzeige both parse this layout.
-                        strT = strT + Chr(9)
+                        strT = strT + vbTab
                         strT = strT + sqlrdr.GetString(2)
                         lbProjektgruppen.Items.Add(strT)
 

@@ -447,7 +447,7 @@ Standardfilter:
                         ' Each entry is Code, a tab, then Beschreibung; ProjektGruppenZuString
                         ' reads the position and character from the start of this text.
                         strSQLGruppe = sqlreader.GetString(1)
-                        strSQLGruppe += Chr(9)
+                        strSQLGruppe += vbTab
                         strSQLGruppe += sqlreader.GetString(2)
                         lbProjektgruppen.Items.Add(strSQLGruppe)
                     End While

@@ -815,7 +815,7 @@ LastDate:
 
                     Do While myReader.Read()
                         sTemp = myReader.GetString(1)
-                        sTemp &= Chr(9)
+                        sTemp &= vbTab
                         sTemp &= myReader.GetString(2)
                         ' Item layout is Code, a tab, then Beschreibung. ProjektGruppenZuString
                         ' and ProjektGruppenAnzeige read fixed character positions from this text.
@@ -928,7 +928,7 @@ LastDate:
 
                     Do While myReader.Read()
                         sTemp = myReader.GetString(1)
-                        sTemp &= Chr(9)
+                        sTemp &= vbTab
                         sTemp &= myReader.GetString(2)
                         lbAdressgruppen.Items.Add(sTemp)
                     Loop

@@ -49,14 +49,14 @@ rp1:            txtFrom.Text = ""
 
             txtBetreff.Text = ""
 
-            txtMessage.Text = "Besten Dank für Ihren Auftrag!" + Chr(13) + Chr(10)
-            txtMessage.Text = txtMessage.Text + Chr(13) + Chr(10)
-            txtMessage.Text = txtMessage.Text + "Im Anhang finden Sie die Rechnung für unsere Dienstleistungen." + Chr(13) + Chr(10)
-            txtMessage.Text = txtMessage.Text + Chr(13) + Chr(10)
-            txtMessage.Text = txtMessage.Text + Chr(13) + Chr(10)
-            txtMessage.Text = txtMessage.Text + "Freundliche Grüsse" + Chr(13) + Chr(10)
-            txtMessage.Text = txtMessage.Text + Chr(13) + Chr(10)
-            txtMessage.Text = txtMessage.Text + "Max Muster" + Chr(13) + Chr(10)
+            txtMessage.Text = "Besten Dank für Ihren Auftrag!" + vbCr + vbLf
+            txtMessage.Text = txtMessage.Text + vbCr + vbLf
+            txtMessage.Text = txtMessage.Text + "Im Anhang finden Sie die Rechnung für unsere Dienstleistungen." + vbCr + vbLf
+            txtMessage.Text = txtMessage.Text + vbCr + vbLf
+            txtMessage.Text = txtMessage.Text + vbCr + vbLf
+            txtMessage.Text = txtMessage.Text + "Freundliche Grüsse" + vbCr + vbLf
+            txtMessage.Text = txtMessage.Text + vbCr + vbLf
+            txtMessage.Text = txtMessage.Text + "Max Muster" + vbCr + vbLf
 
             txtClientCertificates.Text = "Max Muster"
             txtCredentials.Text = ""

@@ -399,13 +399,13 @@ Partial Public Class frmFakturenBearbeiten
             End If
 
             ' Bestehenden anhang loeschen
-            If MsgBox("Als Anhang wurde die Datei " & strAnhangDatei & " eingelesen." & Chr(13) & "Soll dieser Anhang ersetzt werden?", MsgBoxStyle.YesNo, "SIEMI") = MsgBoxResult.Yes Then
+            If MsgBox("Als Anhang wurde die Datei " & strAnhangDatei & " eingelesen." & vbCr & "Soll dieser Anhang ersetzt werden?", MsgBoxStyle.YesNo, "SIEMI") = MsgBoxResult.Yes Then
 
                 ' Both DELETEs run as one batch on the same parameter: the mAnhang rows first,
                 ' then the mAnhangDaten row. They run only once a new PDF has been chosen below.
                 strSql = "DELETE FROM mAnhang Where AnhangDatenId = @AnhangDatenId "
                 strSql = strSql & "DELETE FROM mAnhangDaten Where AnhangDatenId = @AnhangDatenId"
-            ElseIf MsgBox("Soll dieser Anhang an die Datei " & strAnhangDatei & " angefügt werden?" & Chr(13) & "Bitte beachten, dass nur PDF-Dateien zusammengefügt werden können.", MsgBoxStyle.YesNo, "SIEMI") = MsgBoxResult.Yes Then
+            ElseIf MsgBox("Soll dieser Anhang an die Datei " & strAnhangDatei & " angefügt werden?" & vbCr & "Bitte beachten, dass nur PDF-Dateien zusammengefügt werden können.", MsgBoxStyle.YesNo, "SIEMI") = MsgBoxResult.Yes Then
 
                 ' Wenn Anhang angefuegt wird
                 If Mid(strAnhangDatei, strAnhangDatei.Length - 2, 3).ToUpper = "PDF" Then

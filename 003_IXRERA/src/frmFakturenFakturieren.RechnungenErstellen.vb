@@ -654,7 +654,7 @@ Partial Public Class frmFakturenFakturieren
                     lbProjektgruppen.Items.Clear()
                     Do While RowsReader.Read()
                         ProjektGruppe = RowsReader.GetString(1) ' Code der Projektgruppe
-                        ProjektGruppe = ProjektGruppe & Chr(9)
+                        ProjektGruppe = ProjektGruppe & vbTab
                         strBez = RowsReader.GetString(2) ' Bezeichnung der Projektgruppe
                         ProjektGruppe = ProjektGruppe & strBez
 

@@ -294,8 +294,8 @@ Public Class frmFakturenZurueckstellen
 
                 If j > 0 Then
                     Dim MyMessageE1 As String
-                    ' Chr(13) puts the question on a new line.
-                    MyMessageE1 = "Die Daten zu dieser Faktura wurden an eine Finanz- oder Debitorenbuchhaltung übergeben!" & Chr(13)
+                    ' vbCr puts the question on a new line.
+                    MyMessageE1 = "Die Daten zu dieser Faktura wurden an eine Finanz- oder Debitorenbuchhaltung übergeben!" & vbCr
                     MyMessageE1 = MyMessageE1 & "Soll sie trotzdem zurückstellt werden?"
 
                     Dim responseR As MsgBoxResult = MsgBox(MyMessageE1, MsgBoxStyle.YesNo, "SIEMI Sicherheitsabfrage")

@@ -40,7 +40,7 @@ Partial Public Class frmRapportePendenzenListe
                 intAnhangDatenId = stTeile(1)
             End If
 
-            If MsgBox("Als Anhang wurde die Datei " & strAnhangDatei & " eingelesen." & Chr(13) & _
+            If MsgBox("Als Anhang wurde die Datei " & strAnhangDatei & " eingelesen." & vbCr & _
                     "Soll dieser Anhang ersetzt werden?", MsgBoxStyle.YesNo, "NORRATIA") = MsgBoxResult.Yes Then
 
                 ' Both statements run as one batch once a file has been chosen below. A failure
@@ -48,7 +48,7 @@ Partial Public Class frmRapportePendenzenListe
                 strSQLupdate = "DELETE FROM mAnhang Where AnhangDatenId = " & intAnhangDatenId & " "
                 strSQLupdate = strSQLupdate & "DELETE FROM mAnhangDaten Where AnhangDatenId = " & intAnhangDatenId
 
-            ElseIf MsgBox("Soll dieser Anhang an die Datei " & strAnhangDatei & " angefügt werden?" & Chr(13) & _
+            ElseIf MsgBox("Soll dieser Anhang an die Datei " & strAnhangDatei & " angefügt werden?" & vbCr & _
                     "Bitte beachten, dass nur PDF-Dateien zusammengefügt werden können.", MsgBoxStyle.YesNo, "NORRATIA") = MsgBoxResult.Yes Then
 
                 ' Mid takes the last three characters, e.g. "Plan.pdf" (length 8) gives Mid(s, 6,

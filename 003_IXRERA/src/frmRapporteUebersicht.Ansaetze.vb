@@ -31,7 +31,7 @@ Partial Public Class frmRapporteUebersicht
             blnDataOk = False
             cmbProjekteCode.Focus()
         ElseIf uneRapNr.Value = 0 Then
-            MsgBox("Bitte Rapport-Nr. wählen!" + Chr(10) + "Die Rapport-Nr. darf nicht 0 sein!", MsgBoxStyle.Exclamation, "SIEMI")
+            MsgBox("Bitte Rapport-Nr. wählen!" + vbLf + "Die Rapport-Nr. darf nicht 0 sein!", MsgBoxStyle.Exclamation, "SIEMI")
             blnDataOk = False
             btnQuit.Focus()
         ElseIf cmbLeistungscode.Text.Trim.Length = 0 Or cmbLeistungscode.SelectedIndex < 0 Then

@@ -579,13 +579,13 @@ Partial Public Class frmRapporteUebersicht
                         If dr.IsDBNull(8) = False Then
                             iMitarbeiter = dr.GetInt32(8)
                             If iMitarbeiter > 0 Then
-                                lblProInfo.Text = lblProInfo.Text & "Zuständig: " & Chr(9) & MitarbeiterLesen(iMitarbeiter) & vbCrLf
+                                lblProInfo.Text = lblProInfo.Text & "Zuständig: " & vbTab & MitarbeiterLesen(iMitarbeiter) & vbCrLf
                             End If
                         End If
                         If dr.IsDBNull(9) = False Then
                             iAbteilung = dr.GetInt32(9)
                             If iAbteilung > 0 Then
-                                lblProInfo.Text = lblProInfo.Text & "Abteilung: " & Chr(9) & AbteilungLesen(iAbteilung) & vbCrLf
+                                lblProInfo.Text = lblProInfo.Text & "Abteilung: " & vbTab & AbteilungLesen(iAbteilung) & vbCrLf
                             End If
                         End If
                         lblProInfo.Text = lblProInfo.Text & vbCrLf
@@ -612,16 +612,16 @@ Partial Public Class frmRapporteUebersicht
                         ' below 6.
                         If gStatus < 6 Then
                             If dr.IsDBNull(12) = False Then
-                                lblProInfo.Text = lblProInfo.Text & "Budget Betrag: " & Chr(9) & fncSetFormatControl(dblBudgetInfo) & vbCrLf
+                                lblProInfo.Text = lblProInfo.Text & "Budget Betrag: " & vbTab & fncSetFormatControl(dblBudgetInfo) & vbCrLf
                             End If
                             If dr.IsDBNull(13) = False Then
-                                lblProInfo.Text = lblProInfo.Text & "Budget Std.: " & Chr(9) & fncSetFormatControl(dr.GetDouble(13)) & vbCrLf
+                                lblProInfo.Text = lblProInfo.Text & "Budget Std.: " & vbTab & fncSetFormatControl(dr.GetDouble(13)) & vbCrLf
                             End If
                             If dr.IsDBNull(14) = False Then
-                                lblProInfo.Text = lblProInfo.Text & "Limite Betrag: " & Chr(9) & fncSetFormatControl(dblLimiteInfo) & vbCrLf
+                                lblProInfo.Text = lblProInfo.Text & "Limite Betrag: " & vbTab & fncSetFormatControl(dblLimiteInfo) & vbCrLf
                             End If
                             If dr.IsDBNull(15) = False Then
-                                lblProInfo.Text = lblProInfo.Text & "Limite Std.: " & Chr(9) & fncSetFormatControl(dr.GetDouble(15)) & vbCrLf
+                                lblProInfo.Text = lblProInfo.Text & "Limite Std.: " & vbTab & fncSetFormatControl(dr.GetDouble(15)) & vbCrLf
                             End If
                             If dr.IsDBNull(18) = False Then
                                 ' Column 18 is ProjekteId, and that value is what gets passed to
@@ -636,7 +636,7 @@ Partial Public Class frmRapporteUebersicht
                         If dr.IsDBNull(16) = False Then
                             intWaehrung = dr.GetInt32(16)
                             If intWaehrung > 0 Then
-                                lblProInfo.Text = lblProInfo.Text & "Währung: " & Chr(9) & WaehrungLesen(intWaehrung)
+                                lblProInfo.Text = lblProInfo.Text & "Währung: " & vbTab & WaehrungLesen(intWaehrung)
                             End If
                         End If
                         If dr.IsDBNull(17) = False Then

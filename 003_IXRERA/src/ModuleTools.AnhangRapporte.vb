@@ -430,7 +430,7 @@ Partial Module ModuleTools
                 If intVisum = 1 Then
                     strSQL = "Update mRapporte Set Visum1 = 1 where RapporteId in " & "(" & strAdd & ")"
                 Else
-                    strSQL = "Update mRapporte Set Visum1 = 1 where RapporteId in " & "(" & strAdd & ")"
+                    strSQL = "Update mRapporte Set Visum2 = 1 where RapporteId in " & "(" & strAdd & ")"
                 End If
 
                 command.Connection = connection

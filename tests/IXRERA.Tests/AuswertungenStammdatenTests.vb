@@ -173,6 +173,17 @@ Public Class AuswertungenStammdatenTests
         Assert.Equal(2, CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte r JOIN mMitarbeiter m ON m.MitarbeiterId = r.MitarbeiterId WHERE m.Kurzzeichen = @p0 AND r.Visum1 = 1", k)))
     End Sub
 
+    ' A-17: marking with the second approval level sets Visum2 of the chosen entries and leaves Visum1.
+    <Fact>
+    Public Sub RapporteVisierenWithTheSecondLevelSetsVisum2()
+        Dim k = NewRapporte()
+        Using boxes As New MessageBoxes
+            RapporteVisieren("SELECT r.RapporteId FROM mRapporte r JOIN mMitarbeiter m ON m.MitarbeiterId = r.MitarbeiterId WHERE m.Kurzzeichen = '" & k & "'", 2)
+            Assert.Empty(boxes.Texts)
+        End Using
+        Assert.Equal(3, CInt(session.Scalar("SELECT COUNT(*) FROM mRapporte r JOIN mMitarbeiter m ON m.MitarbeiterId = r.MitarbeiterId WHERE m.Kurzzeichen = @p0 AND r.Visum2 = 1 AND r.Visum1 = 0", k)))
+    End Sub
+
     ' A-17: closing the form keeps the chosen list, the next opening restores it, Abbrechen closes.
     <Fact>
     Public Sub RapporteMitarbeiterKeepsTheChosenListForTheNextOpening()

@@ -425,6 +425,8 @@ Public Class frmRapporteKopieren
 
                         Catch ex As Exception
                             MsgBox("Fehler beim Speichern der neuen Leistung: " & ex.Message, MsgBoxStyle.Critical, "SIEMI")
+                            ' The uncopied source row stays: its Id in the delete list becomes 0.
+                            strListe = Replace("," & strListe & ",", "," & strRap(X1) & ",", ",0,").Trim(","c)
                         End Try
 
                         sqlleisread.Close()
@@ -438,7 +440,7 @@ Public Class frmRapporteKopieren
                     Call MsgBox("Die Rapporte wurden erfolgreich kopiert!", MsgBoxStyle.Information, "SIEMI")
 
                     ' The delete runs only after every Id has been copied, and it removes only
-                    ' rows whose FakturenArt equals VonKurz. With "Rapporte" as the source,
+                    ' copied rows whose FakturenArt equals VonKurz. With "Rapporte" as the source,
                     ' VonKurz is "0", so rows with FakturenArt "1" are copied but stay in place.
                     ' Example: Ids 12 (art 0) and 15 (art 1) are both copied, and only 12 is
                     ' deleted.

@@ -330,7 +330,7 @@ Partial Public Class frmAdmin
 
 
                                 strSQL = "Insert Into mRapporte " _
-                                & "(RapporteNummer,MitarbeiterId,RapporteDatum,ProjekteId,AnsatzNummer,AnsatzBetrag,LeistungenId,LeistungenFlag,LeistungenFaktor,Jahr,Anzahl,AnzahlFW,WaehrungId,Kommentar,ZeitIn,ZeitOut,FixSpesen,FakturenArt,SternFak,SessionId,Completed,UpdatedBy,UpdatedDate)"
+                                & "(RapporteNummer,MitarbeiterId,RapporteDatum,ProjekteId,AnsatzNummer,AnsatzBetrag,LeistungenId,LeistungenFlag,LeistungenFaktor,Jahr,Anzahl,AnzahlFW,WaehrungId,WaehrungFaktor,Kommentar,ZeitIn,ZeitOut,FixSpesen,FakturenArt,SternFak,SessionId,Completed,UpdatedBy,UpdatedDate)"
                                 strSQL = strSQL & " Values " _
                                     & "(@RapporteNummer" & strPosition _
                                     & ",@MitarbeiterId" & strPosition _
@@ -345,6 +345,7 @@ Partial Public Class frmAdmin
                                     & ",@Anzahl" & strPosition _
                                     & ",@AnzahlFW" & strPosition _
                                     & ",@WaehrungId" & strPosition _
+                                    & ",@WaehrungFaktor" & strPosition _
                                     & ",@Kommentar" & strPosition _
                                     & ",@ZeitIn" & strPosition _
                                     & ",@ZeitOut" & strPosition _

@@ -548,9 +548,7 @@ Public Class frmFirmaBearbeiten
     Private Sub DatenSpeichern()
         Dim strSQLUpdate As String
         Dim strSQLWaehrung As String
-        ' Date.Now is converted to text with the current culture at this point. That text is what
-        ' goes into UpdatedDate.
-        Dim dtpAenderungen As String = Date.Now
+        Dim dtpAenderungen As Date = Date.Now
         Dim dtmSperrenBis As Date = Me.dtpSperrenBis.Value
         Dim dtmGJ As Date = Me.dtpGJ.Value
 
@@ -653,8 +651,8 @@ Public Class frmFirmaBearbeiten
                 strSQLUpdate += " Ort = @Ort,"
                 strSQLUpdate += " Waehrung = @Waehrung,"
 
-                strSQLUpdate += " SiemiSperrenBis = '" & dtmSperrenBis & "',"
-                strSQLUpdate += " BeginnGeschaeftsjahr = '" & dtmGJ & "',"
+                strSQLUpdate += " SiemiSperrenBis = @SiemiSperrenBis,"
+                strSQLUpdate += " BeginnGeschaeftsjahr = @BeginnGeschaeftsjahr,"
                 strSQLUpdate += " ProjektBezeichnungMZ = @ProjektBezeichnungMZ,"
                 strSQLUpdate += " ProjektBezeichnungEZ = @ProjektBezeichnungEZ,"
                 strSQLUpdate += " ProjektBezeichnungEW = @ProjektBezeichnungEW,"
@@ -683,7 +681,7 @@ Public Class frmFirmaBearbeiten
                 End If
 
                 strSQLUpdate += " UpdatedBy = " & gUserId & ","
-                strSQLUpdate += " UpdatedDate = '" & dtpAenderungen & "',"
+                strSQLUpdate += " UpdatedDate = @UpdatedDate,"
                 ' Every save resets Status to '0' on the firm row.
                 strSQLUpdate += " Status = '0'"
 
@@ -696,12 +694,15 @@ Public Class frmFirmaBearbeiten
                     cmd.Parameters.AddWithValue("@PLZ", txtPLZ.Text.Trim)
                     cmd.Parameters.AddWithValue("@Ort", txtOrt.Text.Trim)
                     cmd.Parameters.AddWithValue("@Waehrung", txtWaehrung.Text.Trim)
+                    cmd.Parameters.AddWithValue("@SiemiSperrenBis", dtmSperrenBis)
+                    cmd.Parameters.AddWithValue("@BeginnGeschaeftsjahr", dtmGJ)
                     cmd.Parameters.AddWithValue("@ProjektBezeichnungMZ", txtProBezMZ.Text.Trim)
                     cmd.Parameters.AddWithValue("@ProjektBezeichnungEZ", txtProBezEZ.Text.Trim)
                     cmd.Parameters.AddWithValue("@ProjektBezeichnungEW", txtProBezEW.Text.Trim)
                     cmd.Parameters.AddWithValue("@Rapportzusatz", txtRapportZusatz.Text.Trim)
                     cmd.Parameters.AddWithValue("@PfadDokumente", txtOrdner.Text.Trim)
                     cmd.Parameters.AddWithValue("@MandantBuchhaltung", txtMandantBuchhaltung.Text.Trim)
+                    cmd.Parameters.AddWithValue("@UpdatedDate", dtpAenderungen)
                     ' The date globals are updated only after the row was written. If the update
                     ' throws, they keep their old values.
                     cmd.ExecuteNonQuery()
@@ -717,15 +718,16 @@ Public Class frmFirmaBearbeiten
             ' follows the text in txtWaehrung.
             strSQL = "Update mWaehrung Set Code = @Code,"
             strSQL += " UpdatedBy = " & gUserId & ","
-            strSQL += " UpdatedDate = '" & dtpAenderungen & "'"
+            strSQL += " UpdatedDate = @UpdatedDate"
             strSQL += " Where(WaehrungFlag = 1 And FirmaID = " & gFirma & ")"
             Try
                 cmd.Connection = cn
                 cmd.CommandText = strSQL
                 ' cmd may still hold the firm update's parameters, so they are cleared before
-                ' @Code is added.
+                ' @Code and @UpdatedDate are added.
                 cmd.Parameters.Clear()
                 cmd.Parameters.AddWithValue("@Code", txtWaehrung.Text)
+                cmd.Parameters.AddWithValue("@UpdatedDate", dtpAenderungen)
                 cmd.ExecuteNonQuery()
                 cmd.Dispose()
                 gLeitWaehrung = txtWaehrung.Text

@@ -618,10 +618,10 @@ Public Class frmFirmaBearbeiten
         End If
 
 
-        ' The lead currency code must not equal the code of any other currency. Rows with
-        ' WaehrungFlag = 1 are the lead currency rows and are excluded, so keeping the current
+        ' The lead currency code must not equal the code of any other currency of this firm. Rows
+        ' with WaehrungFlag = 1 are the lead currency rows and are excluded, so keeping the current
         ' code passes.
-        strSQLWaehrung = "Select WaehrungId from mWaehrung Where Code = @Code and WaehrungFlag <> 1 "
+        strSQLWaehrung = "Select WaehrungId from mWaehrung Where Code = @Code and WaehrungFlag <> 1 and FirmaID = @FirmaID "
 
         If myDatabase = "MSSQL" Then
             Dim cn As New System.Data.SqlClient.SqlConnection
@@ -632,6 +632,7 @@ Public Class frmFirmaBearbeiten
             cmdWaehrung.Connection = cn
             cmdWaehrung.CommandText = strSQLWaehrung
             cmdWaehrung.Parameters.AddWithValue("@Code", txtWaehrung.Text.Trim)
+            cmdWaehrung.Parameters.AddWithValue("@FirmaID", gFirma)
             ' On a clash, nothing is written to either table. The connection is closed before
             ' leaving.
             If cmdWaehrung.ExecuteScalar > 0 Then

@@ -205,6 +205,27 @@ Public Class StartTests
         End Using
     End Sub
 
+    ' D-01 with another firm's currency of the same code as this firm's lead currency: only this firm's currencies clash.
+    <Fact>
+    Public Sub D01_FirmaBearbeitenSavesBesideAnotherFirmsCurrencyOfTheSameCode()
+        Using boxes As New MessageBoxes
+            session.ResetLogin()
+            session.Scalar("INSERT INTO mWaehrung (Code, Faktor, FirmaId, WaehrungFlag) VALUES ('CHF', 1, 2, 0)")
+            Dim f = session.MenuChild(Of frmFirmaBearbeiten)(session.Main.mnuFirmaBearbeiten)
+            Try
+                Dim ort = "P1Ort" & Guid.NewGuid().ToString("N").Substring(0, 4)
+                f.txtOrt.Text = ort
+                ProgramSession.Click(f.btnSpeichern)
+                Assert.Empty(boxes.Texts)
+                Assert.Equal(ort, session.Scalar("SELECT Ort FROM mFirma2012 WHERE FirmaId = 1"))
+            Finally
+                f.Close() : f.Dispose()
+                session.Scalar("DELETE FROM mWaehrung WHERE FirmaId = 2")
+                session.ResetLogin() ' closing copies the firm's values into the globals
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub D02_D03_FirmaSichernWritesTheBakAndRefusesInvalidFolderAndOpenWindows()
         Using boxes As New MessageBoxes

@@ -528,12 +528,11 @@ Public Class frmFirmaBearbeiten
     End Sub
 
     ''' <summary>
-    ''' All three Save buttons share this handler. When validation passes, every tab is saved and
+    ''' All three Save buttons share this handler. When validation passes and every tab is saved,
     ''' all three tabs return to the unchanged state.
     ''' </summary>
     Private Sub btnSpeichern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSpeichern.Click, btnSpeichern1.Click, btnSpeichern2.Click
-        If DatenUeberpruefung() Then
-            DatenSpeichern()
+        If DatenUeberpruefung() AndAlso DatenSpeichern() Then
             Seite0sperren()
             Seite1sperren()
             Seite2sperren()
@@ -543,9 +542,10 @@ Public Class frmFirmaBearbeiten
     ''' <summary>
     ''' Copies the dialog into the globals, checks the lead currency, then writes the firm row and
     ''' the lead currency row. The globals are set before the currency check, so they hold the new
-    ''' values even when that check stops the save.
+    ''' values even when that check stops the save. Returns False when that check stops the save
+    ''' or an update fails.
     ''' </summary>
-    Private Sub DatenSpeichern()
+    Private Function DatenSpeichern() As Boolean
         Dim strSQLUpdate As String
         Dim strSQLWaehrung As String
         Dim dtpAenderungen As Date = Date.Now
@@ -640,9 +640,10 @@ Public Class frmFirmaBearbeiten
                 MsgBox("Leitwährung bereits als Währung vorhanden!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
                 cmdWaehrung.Dispose()
                 cn.Close()
-                Exit Sub
+                Exit Function
             End If
             cmdWaehrung.Dispose()
+            DatenSpeichern = True
             ' Only a 2018 database gets the firm row updated. Any other version goes straight to
             ' the currency update.
             If gVersionDB = "2018" Then
@@ -712,6 +713,7 @@ Public Class frmFirmaBearbeiten
                     gSIEMISperrenBis = CDate(dtpSperrenBis.Value)
                 Catch ex As Exception
                     MsgBox("Änderungen konnten nicht in Firma gespeichert werden: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "SIEMI Fehlermeldung")
+                    DatenSpeichern = False
                 End Try
             End If
 
@@ -734,6 +736,7 @@ Public Class frmFirmaBearbeiten
                 gLeitWaehrung = txtWaehrung.Text
             Catch ex As Exception
                 MsgBox("Änderungen konnten nicht in Währung gespeichert werden: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "SIEMI Fehlermeldung")
+                DatenSpeichern = False
             End Try
 
             gstrHauptPfad = txtOrdner.Text
@@ -758,7 +761,7 @@ Public Class frmFirmaBearbeiten
             End If
             cn.Close()
         End If
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Only the first failing rule is reported. Ort must be filled in, and the firm name must not

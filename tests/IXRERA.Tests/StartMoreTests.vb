@@ -64,6 +64,28 @@ Public Class StartMoreTests
         End Using
     End Sub
 
+    ' D-01 refused: a lead currency code that another currency of the firm has is not saved, so its tab stays changed.
+    <Fact>
+    Public Sub D01_ARefusedSaveLeavesTheTabChanged()
+        Using boxes As New MessageBoxes
+            session.ResetLogin()
+            session.Scalar("INSERT INTO mWaehrung (Code, Faktor, FirmaId, WaehrungFlag) VALUES ('Q2W', 1, 1, 0)")
+            Dim f = session.MenuChild(Of frmFirmaBearbeiten)(session.Main.mnuFirmaBearbeiten)
+            Try
+                ProgramSession.ClickTab(f.TabControl, 1)
+                f.txtWaehrung.Text = "Q2W"
+                ProgramSession.Click(f.btnSpeichern1)
+                Assert.Equal({"Leitwährung bereits als Währung vorhanden!"}, boxes.Texts.ToArray())
+                Assert.True(f.btnSpeichern1.Enabled)
+                Assert.Equal("&Abbrechen", f.btnQuit1.Text)
+            Finally
+                f.Close() : f.Dispose()
+                session.Scalar("DELETE FROM mWaehrung WHERE Code = 'Q2W'")
+                session.ResetLogin() ' closing copies the firm's values into the globals
+            End Try
+        End Using
+    End Sub
+
     <Fact>
     Public Sub H02_OnlinehilfeHandsTheUrlToTheOpener()
         Dim opened = ShellOpened(Sub() session.Main.mnuOnlineHilfe.PerformClick())

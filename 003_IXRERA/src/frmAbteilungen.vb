@@ -349,7 +349,7 @@ Function DatenSpeichern() As Boolean
     Dim sqlSelect As String
     Dim sqlInsert As String
     Dim bolOK As Boolean
-    Dim d As String = Date.Now
+    Dim d As Date = Date.Now
 
     bolOK = True
 
@@ -391,7 +391,7 @@ Function DatenSpeichern() As Boolean
                 sqlUpdate = "UPDATE mAbteilung Set AbteilungName = @AbteilungName,"
                 sqlUpdate += " Kommentar = @Kommentar,"
                 sqlUpdate += " UpdatedBy = " & gUserId & ","
-                sqlUpdate += " UpdatedDate = '" & d & "'"
+                sqlUpdate += " UpdatedDate = @UpdatedDate"
                 sqlUpdate += " Where AbteilungId= " & intAbteilungId
 
                 Try
@@ -399,6 +399,7 @@ Function DatenSpeichern() As Boolean
                     cmdMSSQL.CommandText = sqlUpdate
                     cmdMSSQL.Parameters.AddWithValue("@AbteilungName", fncText(txtAbteilungName.Text.Trim))
                     cmdMSSQL.Parameters.AddWithValue("@Kommentar", fncText(txtKommentar.Text))
+                    cmdMSSQL.Parameters.AddWithValue("@UpdatedDate", d)
                     cmdMSSQL.ExecuteNonQuery()
                     cmdMSSQL.Dispose()
                 Catch ex As Exception

@@ -540,14 +540,16 @@ SubKeyListeVorhanden:
             StrKriterien &= "offene Pendenzen, "
         End If
         If IsDate(dtpVonDat.Value) = True And IsDate(dtpBisDat.Value) = True Then
+            thisCommand1.Parameters.AddWithValue("@VonDat", CDate(dtpVonDat.Value).Date)
+            thisCommand1.Parameters.AddWithValue("@BisDat", CDate(dtpBisDat.Value).Date.AddDays(1))
             If rbErfassung.Checked = True Then
-                sqlString &= " and (L.DatumNeu >= '" & dtpVonDat.Value & "' and L.DatumNeu <= '" & dtpBisDat.Value & "') "
+                sqlString &= " and (L.DatumNeu >= @VonDat and L.DatumNeu < @BisDat) "
                 strZeitbereich = "Zeitbereich Erfassung " & dtpVonDat.Value & " - " & dtpBisDat.Value
             ElseIf rbMutiert.Checked = True Then
-                sqlString &= " and (L.UpdatedDate >= '" & dtpVonDat.Value & "' and L.UpdatedDate <= '" & dtpBisDat.Value & "') "
+                sqlString &= " and (L.UpdatedDate >= @VonDat and L.UpdatedDate < @BisDat) "
                 strZeitbereich = "Zeitbereich Änderung " & dtpVonDat.Value & " - " & dtpBisDat.Value
             Else
-                sqlString &= " and (L.DatumFrist >= '" & dtpVonDat.Value & "' and L.DatumFrist <= '" & dtpBisDat.Value & "') "
+                sqlString &= " and (L.DatumFrist >= @VonDat and L.DatumFrist < @BisDat) "
                 strZeitbereich = "Zeitbereich Pendenz " & dtpVonDat.Value & " - " & dtpBisDat.Value
             End If
         End If

@@ -180,6 +180,51 @@ Public Class AuswertungenTests
         End Using
     End Sub
 
+    ' A-23 by change date: a task changed during the last chosen day (at a time of day) is in the list.
+    <Fact>
+    Public Sub A23_PendenzenlisteTakesTheWholeLastDay()
+        Seed()
+        gPendenzenverwaltung = True
+        session.Main.Zugriffsrechte()
+        session.Scalar("INSERT INTO mPendenzenListe (MitarbeiterId, PendenzArtenId, ProjekteId, Bemerkung, DatumNeu, DatumFrist, DatumErledigt, Prioritaet, Status, Neu, UpdatedBy, UpdatedDate) VALUES (@p0, @p1, @p2, 'P7 Nachmittag', @p3, @p4, @p4, '1', '0', 'n', 1, @p3)", ids("Mit"), ids("Art"), ids("Pro"), #6/15/2018 2:30:00 PM#, #1/10/2019#)
+        Try
+            Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+                Dim f = session.MenuChild(Of frmAusPendListe)(session.Main.mnuAusPendenzenListe)
+                f.dtpVonDat.Value = #6/15/2018# : f.dtpBisDat.Value = #6/15/2018#
+                Pick(f.cmbVonMit, "P7X") : Pick(f.cmbBisMit, "P7X")
+                f.rbAlle.Checked = True : f.rbMutiert.Checked = True
+                RunReport(f, f.btnOK)
+                Assert.Empty(boxes.Texts)
+                Assert.Equal({"P7 Nachmittag"}, shownTables(0).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Bemerkung"))))
+            End Using
+        Finally
+            session.Scalar("DELETE FROM mPendenzenListe WHERE Bemerkung = 'P7 Nachmittag'")
+        End Try
+    End Sub
+
+    ' A-23 under a client culture whose dates the server reads otherwise (month first, AM/PM): the range goes as values.
+    <Fact>
+    Public Sub A23_PendenzenlisteUnderAnotherDateCulture()
+        Seed()
+        gPendenzenverwaltung = True
+        session.Main.Zugriffsrechte()
+        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = session.MenuChild(Of frmAusPendListe)(session.Main.mnuAusPendenzenListe)
+            f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
+            Pick(f.cmbVonMit, "P7X") : Pick(f.cmbBisMit, "P7X")
+            f.rbOffene.Checked = True : f.rbFrist.Checked = True
+            Try
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+                RunReport(f, f.btnOK)
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = kultur
+            End Try
+            Assert.Empty(boxes.Texts)
+            Assert.Equal(1, shownTables(0).Rows.Count)
+        End Using
+    End Sub
+
     ' A-24: open (unbilled) services per project: hours, fees and expenses summed.
     <Fact>
     Public Sub A24_UebersichtOffeneLeistungen()

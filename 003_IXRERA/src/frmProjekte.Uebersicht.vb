@@ -218,8 +218,8 @@ L0:
         Dim collection As SortedColumnsCollection
         Dim intI As Integer
 
-        ' FunkStop returns True only when the user cancels the save prompt for a record being
-        ' entered. Closing is then cancelled and no settings are written.
+        ' FunkStop returns True when the user cancels the save prompt for a record being entered
+        ' or its save fails. Closing is then cancelled and no settings are written.
         If Not FunkStop() Then
             'neue Grösse der Spalten ermitteln
 
@@ -593,7 +593,7 @@ L0:
 
     ''' <summary>
     ''' The prompt appears only while btnNeu1 shows "Speichern", which marks a new record in entry.
-    ''' Yes and No both let the caller go on. Only Cancel stops it.
+    ''' Yes with a successful save and No let the caller go on. Cancel or a failed save stops it.
     ''' </summary>
     Private Function FunkStop() As Boolean
         Dim bolFunkStop As Boolean
@@ -606,6 +606,7 @@ L0:
                         strModeP = ""
                     Else
                         ' A failed save keeps the entry page visible.
+                        bolFunkStop = True
                         TabControl1.SelectedTab = TabPage2
                     End If
                 Case MsgBoxResult.No

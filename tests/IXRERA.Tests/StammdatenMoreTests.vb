@@ -174,6 +174,25 @@ Public Class StammdatenMoreTests
     End Sub
 
     <Fact>
+    Public Sub ST03_ProjektClosedWhileInEntryStaysOpenWhenItsSaveFails()
+        Dim key = ProgramSession.Unique("PC"), code = ProgramSession.Unique("Prc")
+        session.NewAddress(key)
+        Using boxes As New MessageBoxes
+            Dim f = session.ShowStammdaten(Of frmProjekte)()
+            ProgramSession.Click(FindButton(f, "btnNeu"))
+            FindControl(f, "txtProCode").Text = code
+            ' Closed with "Änderungen speichern?" answered Yes: without an address the save fails and the form stays
+            f.Close() : Application.DoEvents()
+            Assert.False(f.IsDisposed)
+            Assert.Equal({"Änderungen speichern?", "Bitte Adresse wählen!"}, boxes.Texts)
+            ProgramSession.PickAddress(FindButton(f, "btnAdresse"), key)
+            f.Close() : Application.DoEvents()
+            Assert.True(f.IsDisposed)
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mProjekte WHERE ProjekteCode=@p0", code))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ST03_ProjektGruppeLeistungenMitarbeiterChosenAndSaved()
         Dim key = ProgramSession.Unique("PG"), code = ProgramSession.Unique("Prg"), grp = "Q", lst = ProgramSession.Unique("Lst")
         session.Scalar("INSERT INTO mLeistungen (FirmaId, LeistungenCode, Bezeichnung, Gesperrt) VALUES (1, @p0, @p1, '0')", 100000 + New Random().Next(800000), lst)

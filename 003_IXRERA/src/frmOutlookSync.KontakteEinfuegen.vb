@@ -508,8 +508,9 @@ Partial Public Class frmOutlookSync
 
                         ' The contact created just above is discarded here. An existing contact
                         ' whose FileAs equals the search key is updated instead of duplicated.
-                        ' Find returns only the first such contact.
-                        mycontact = olsSubFolder2.Items.Find("[FileAs] = '" & strSuchSchluessel & "'")
+                        ' Find returns only the first such contact. An apostrophe in the key is
+                        ' doubled, as the filter's quoted value requires.
+                        mycontact = olsSubFolder2.Items.Find("[FileAs] = '" & strSuchSchluessel.Replace("'", "''") & "'")
                         ' Find returns Nothing when no contact matches, and TypeName then gives
                         ' "Nothing".
                         If TypeName(mycontact) <> "Nothing" Then

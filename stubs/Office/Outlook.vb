@@ -151,13 +151,14 @@ Namespace OfficeStandIns.Outlook
             Return New ContactItem With {.Folder = mDir}
         End Function
 
-        ''' <summary>First item matching a filter of the form [Property] = 'value', or Nothing.</summary>
+        ''' <summary>First item matching a filter of the form [Property] = 'value', or Nothing. As in Outlook, an
+        ''' apostrophe inside the value is written twice; a single one makes the filter invalid.</summary>
         Public Function Find(Filter As String) As Object
-            Dim m = Regex.Match(Filter, "^\s*\[(\w+)\]\s*=\s*'(.*)'\s*$")
+            Dim m = Regex.Match(Filter, "^\s*\[(\w+)\]\s*=\s*'((?:[^']|'')*)'\s*$")
             If Not m.Success Then Throw New ArgumentException("Filter not supported: " & Filter)
             For Each it In mItems
                 Dim p = it.GetType.GetProperty(m.Groups(1).Value, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
-                If p IsNot Nothing AndAlso String.Equals(CStr(p.GetValue(it)), m.Groups(2).Value, StringComparison.CurrentCultureIgnoreCase) Then Return it
+                If p IsNot Nothing AndAlso String.Equals(CStr(p.GetValue(it)), m.Groups(2).Value.Replace("''", "'"), StringComparison.CurrentCultureIgnoreCase) Then Return it
             Next
             Return Nothing
         End Function

@@ -103,6 +103,41 @@ Public Class ExtrasTests
         session.Scalar("UPDATE mFirma2012 SET PfadDokumente=@p0 WHERE FirmaId=1", before)
     End Sub
 
+    ''' <summary>Exports the addresses of a search-key range as contacts into Outlook's contacts folder; gives the store's contacts.</summary>
+    Private Function ExtrasKontakteExport(von As String, bis As String, Optional runs As Integer = 1) As List(Of XElement)
+        Dim store = Path.Combine(ExtrasFolder, "outlook")
+        Environment.SetEnvironmentVariable("IXRERA_OUTLOOK_STORE", store)
+        Using boxes As New MessageBoxes
+            boxes.Answer = DialogResult.OK
+            Dim f = ExtrasMenu(Of frmOutlookSync)()
+            f.rbExport.Checked = True : f.rbKontakte.Checked = True
+            f.cmbSubfolder.Text = "Kein Unterordner"
+            f.cmbVonAdr.Text = von : f.cmbBisAdr.Text = bis
+            For i = 1 To runs
+                ShellOpened(Sub() ProgramSession.Click(f.btnOK))
+            Next
+            f.Close()
+            Assert.Empty(boxes.Texts.Where(Function(t) t.StartsWith("Fehler")))
+        End Using
+        Return Directory.GetFiles(Path.Combine(store, "Contacts"), "*.xml").Select(Function(x) XElement.Load(x)).ToList()
+    End Function
+
+    <Fact>
+    Public Sub OutlookSyncExportsAndUpdatesContactsWhoseSearchKeyHoldsAnApostrophe()
+        session.NewAddress("P8D'ALESSANDRO") : session.NewAddress("P8DZ")
+        ' In Germany (group separator ".") the key keeps its apostrophe; the second run updates the contacts of the first.
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Dim kontakte As List(Of XElement)
+        Try
+            kontakte = ExtrasKontakteExport("P8D'ALESSANDRO", "P8DZ", 2)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Single(kontakte, Function(x) x.Element("FileAs").Value = "P8D'ALESSANDRO")
+        Assert.Single(kontakte, Function(x) x.Element("FileAs").Value = "P8DZ")
+    End Sub
+
     <Fact>
     Public Sub UpdateRoutineUpgradesTheDatabaseAndASecondRunChangesNothing()
         Using boxes As New MessageBoxes

@@ -671,7 +671,7 @@ Partial Public Class frmOutlookSync
                                         Contact1.BusinessFaxNumber = strTel1
                                         intKFaxSum = intKFaxSum + 1
                                     End If
-                                ElseIf strTel1B = "N" And intKMobilePhoneSum = 0 Then
+                                ElseIf (strTel1B = "N" Or strTel1B = "M") And intKMobilePhoneSum = 0 Then
                                     Contact1.MobileTelephoneNumber = strTel1
                                     intKMobilePhoneSum = intKMobilePhoneSum + 1
                                 ElseIf strTel1B = "D" And intKAssistPhoneSum = 0 Then
@@ -694,7 +694,7 @@ Partial Public Class frmOutlookSync
                                         Contact1.BusinessFaxNumber = strTel2
                                         intKFaxSum = intKFaxSum + 1
                                     End If
-                                ElseIf strTel2B = "N" And intKMobilePhoneSum = 0 Then
+                                ElseIf (strTel2B = "N" Or strTel2B = "M") And intKMobilePhoneSum = 0 Then
                                     Contact1.MobileTelephoneNumber = strTel2
                                     intKMobilePhoneSum = intKMobilePhoneSum + 1
                                 ElseIf strTel2B = "D" And intKAssistPhoneSum = 0 Then
@@ -717,7 +717,7 @@ Partial Public Class frmOutlookSync
                                         Contact1.BusinessFaxNumber = strTel3
                                         intKFaxSum = intKFaxSum + 1
                                     End If
-                                ElseIf strTel3B = "N" And intKMobilePhoneSum = 0 Then
+                                ElseIf (strTel3B = "N" Or strTel3B = "M") And intKMobilePhoneSum = 0 Then
                                     Contact1.MobileTelephoneNumber = strTel3
                                     intKMobilePhoneSum = intKMobilePhoneSum + 1
                                 ElseIf strTel3B = "D" And intKAssistPhoneSum = 0 Then
@@ -740,7 +740,7 @@ Partial Public Class frmOutlookSync
                                         Contact1.BusinessFaxNumber = strTel4
                                         intKFaxSum = intKFaxSum + 1
                                     End If
-                                ElseIf strTel4B = "N" And intKMobilePhoneSum = 0 Then
+                                ElseIf (strTel4B = "N" Or strTel4B = "M") And intKMobilePhoneSum = 0 Then
                                     Contact1.MobileTelephoneNumber = strTel4
                                     intKMobilePhoneSum = intKMobilePhoneSum + 1
                                 ElseIf strTel4B = "D" And intKAssistPhoneSum = 0 Then

@@ -139,6 +139,14 @@ Public Class ExtrasTests
     End Sub
 
     <Fact>
+    Public Sub OutlookSyncPutsAPhoneOfTypeMIntoTheNewContactsMobileNumber()
+        session.NewAddress("P8MOBIL")
+        session.Scalar("UPDATE mAdressen SET Tel1B='M', Tel1='079 123 45 67' WHERE Suchschluessel='P8MOBIL'")
+        Dim kontakt = ExtrasKontakteExport("P8MOBIL", "P8MOBIL").Single(Function(x) x.Element("FileAs").Value = "P8MOBIL")
+        Assert.Equal("079 123 45 67", kontakt.Element("MobileTelephoneNumber").Value)
+    End Sub
+
+    <Fact>
     Public Sub UpdateRoutineUpgradesTheDatabaseAndASecondRunChangesNothing()
         Using boxes As New MessageBoxes
             Dim f = ExtrasMenu(Of frmAdmin)()

@@ -288,8 +288,9 @@ done:
         sqlString = "SELECT MitarbeiterId FROM mMitarbeiter "
         ' The Kurzzeichen range compares strings under the database collation. From and to select
         ' every shortcut that sorts between them, in the order PopulateMitarbeiter lists them.
-        sqlString &= " WHERE Kurzzeichen >= @VonMit AND "
+        sqlString &= " WHERE FirmaId = @FirmaId AND Kurzzeichen >= @VonMit AND "
         sqlString &= " Kurzzeichen <= @BisMit "
+        myCommand.Parameters.AddWithValue("@FirmaId", gFirma)
         myCommand.Parameters.AddWithValue("@VonMit", cmbVonMit.Text.Trim)
         myCommand.Parameters.AddWithValue("@BisMit", cmbBisMit.Text.Trim)
         ' 0 means no department was chosen (the empty first entry), so no department filter is

@@ -327,6 +327,26 @@ Public Class AuswertungenTests
         End Using
     End Sub
 
+    ' A-29: the employee range takes only this company's employees, even where another company has one in the range.
+    <Fact>
+    Public Sub A29_ArbeitsstatistikMitarbeiterNurDieserFirma()
+        Seed()
+        Dim k = ProgramSession.Unique("AM")
+        session.NewClientProject(k)
+        session.NewEmployee(k & "A") : session.NewEmployee(k & "C")
+        session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (2, @p0, 'Test', @p0, '0', 1, @p1)", "Mitarbeiter " & k & "B", #1/1/2018#)
+        session.Scalar("INSERT INTO mMitarbeiter (FirmaId, AdressenId, Kurzzeichen, Status, Eintritt, UpdatedBy, UpdatedDate) VALUES (2, (SELECT MAX(AdressenId) FROM mAdressen), @p0, '0', @p1, 1, @p1)", k & "B", #1/1/2018#)
+        session.NewEntry(k & "A", 1, #6/4/2018#, k, 100100, 2, "AM")
+        session.NewEntry(k & "B", 1, #6/4/2018#, k, 100100, 5, "AM")
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = session.MenuChild(Of frmAusArbMit)(session.Main.mnuAusArbMit)
+            f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
+            Pick(f.cmbVonMit, k & "A") : Pick(f.cmbBisMit, k & "C")
+            Assert.True(RunReport(f, f.btnOK))
+            Assert.Equal({k & "A"}, shownTables(0).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Kurzzeichen"))).Distinct().ToArray())
+        End Using
+    End Sub
+
     ' A-30: work statistics per project.
     <Fact>
     Public Sub A30_ArbeitsstatistikProjekte()

@@ -527,8 +527,8 @@ ErrorHandler:
                     intLeitwaehrungId = WaehrungIdLesen(gLeitWaehrung)
                     ProjAusland = ProjekteLesenAusland(intProjekteId)
 
-                    ' Both amounts come from uneAnzahl. The separate foreign-currency editor is
-                    ' not read when saving.
+                    ' Both amounts come from uneAnzahl. For a foreign-currency project AnzahlWL
+                    ' takes the amount of uneAnzahlFW below.
                     AnsatzZahl = CDbl(Me.uneAnzahl.Value)
                     AnzahlWL = CDbl(Me.uneAnzahl.Value)
 
@@ -657,12 +657,12 @@ ErrorHandler:
                         MWSTBetrag = 0
                     End If
 
-                    ' The foreign-currency amount is the entered amount times the service factor,
-                    ' so with factor 1 it equals the leading-currency amount, for example 1000.00.
-                    ' WaehrungsFaktor is not part of this product. When the project uses the
-                    ' leading currency, the amount is 0 and WaehrungsFaktor stays 0.
+                    ' The foreign-currency amount is the entered foreign amount times the service
+                    ' factor. WaehrungsFaktor is not part of this product. When the project uses
+                    ' the leading currency, the amount is 0 and WaehrungsFaktor stays 0.
                     If intPWaehrungId <> intLeitwaehrungId Then
                         WaehrungsFaktor = WaehrungFaktorLesen(Me.cmbWaehrung.Text)
+                        AnzahlWL = CDbl(Me.uneAnzahlFW.Value)
                         AnsatzWaehrRap = AnzahlWL * FaktorLeitstg
                     Else
                         AnsatzWaehrRap = 0
@@ -825,6 +825,7 @@ ErrorHandler:
                         Me.uneFakNr.Value = intLetzteFakturaNr
                         Me.txtRapZusatz.Text = ""
                         Me.uneAnzahl.Value = 0
+                        Me.uneAnzahlFW.Value = 0
                         Me.txtKommentar.Text = ""
                         Me.uneFakNr.Focus()
                     Catch myException As SqlClient.SqlException

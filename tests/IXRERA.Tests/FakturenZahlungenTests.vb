@@ -59,6 +59,23 @@ Public Class FakturenZahlungenTests
         Assert.Equal(1, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0", vorhanden)))
     End Sub
 
+    <Fact>
+    Public Sub F02_AkontofakturaInFremdwaehrungNimmtDenBetragFW()
+        Dim pro = session.NewClientProject("R2-F02FW")
+        session.Scalar("UPDATE mProjekte SET WaehrungId = (SELECT WaehrungId FROM mWaehrung WHERE Code = 'EUR') WHERE ProjekteId = @p0", pro)
+        Dim nr As Integer
+        Using mb As New MessageBoxes
+            Dim f = Akonto("R2-F02FW", "800000")
+            nr = CInt(f.uneFakNr.Value)
+            f.uneAnzahl.Value = 1050
+            f.uneAnzahlFW.Value = 1000                       ' the amount in EUR, as the form shows its field
+            ProgramSession.Click(f.btnOK)
+            session.CloseFakturen()
+        End Using
+        Assert.Equal(1000.0, CDbl(session.Scalar("SELECT FakturenBetragFW FROM mRechnung WHERE FakturenNummer = @p0 AND ProjekteId = @p1", nr, pro)), 2)
+        Assert.Equal(1000.0, CDbl(session.Scalar("SELECT AnzahlFW FROM mRapporte WHERE ProjekteId = @p0 AND FakturenNummer = @p1", pro, nr)), 2)
+    End Sub
+
     ' ---- F-05 -------------------------------------------------------------------------------
 
     <Fact>

@@ -171,7 +171,12 @@ Partial Public Class frmFakturenBearbeiten
         Dim dblRateL As Double = 0
 
         ' Wenn Jahresgebuehr oder
-        If cbFix.Checked Then dblBetragEZ = uneBetrag99.Value
+        ' A split under "fix" writes its last instalment into uneBetrag99, so the fixed amount
+        ' is kept in dblBetragFix until another amount is entered there.
+        If cbFix.Checked Then
+            If uneBetrag99.Value <> dblBetragFixL Then dblBetragFix = uneBetrag99.Value
+            dblBetragEZ = dblBetragFix
+        End If
 
         intAnzahl = uneAnzahl.Value
 
@@ -193,6 +198,7 @@ Partial Public Class frmFakturenBearbeiten
         ' uneBetrag receives the regular instalment and uneBetrag99 the last one.
         uneBetrag.Value = dblRate
         uneBetrag99.Value = dblRateL
+        If cbFix.Checked Then dblBetragFixL = uneBetrag99.Value
 
     End Sub ' BerechnenAufteilungEZ
 

@@ -97,7 +97,7 @@ Partial Public Class frmFakturenBearbeiten
     ''' </summary>
     Dim Antwort As MessageBoxButtons
     Dim strSuchschluessel As String
-    Dim dblBetrag, dblBetragX, dblBetragEZ As Double
+    Dim dblBetrag, dblBetragX, dblBetragEZ, dblBetragFix, dblBetragFixL As Double
     Dim dblBetragDB, dblBetragDBFW As Double
 
     ''' <summary>

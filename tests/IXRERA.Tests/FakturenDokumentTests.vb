@@ -213,6 +213,22 @@ Public Class FakturenDokumentTests
         Assert.Equal(CInt(session.Scalar("SELECT BankId FROM dBank WHERE ESR = '01-99999-1'")), CInt(session.Scalar("SELECT BankId FROM mRechnung WHERE FakturenNummer = @p0", nr)))
     End Sub
 
+    <Fact>
+    Public Sub F03_FixerBetragBleibtBeimZweitenVerlassenDerAnzahl()
+        Dim nr = NeueFaktura("R1-FIX", 1, 100)
+        Using m As New MessageBoxes
+            Dim f = Bearbeiten(nr)
+            f.cbFix.Checked = True
+            f.uneBetrag99.Value = 1000                        ' the fixed amount, split into 3 payment slips
+            f.uneAnzahl.Value = 3
+            ProgramSession.Leave(f.uneAnzahl)
+            ProgramSession.Leave(f.uneAnzahl)                 ' left a second time: still 1000 in three
+            Dim rate = CDbl(f.uneBetrag.Value), letzte = CDbl(f.uneBetrag99.Value)
+            session.CloseFakturen()
+            Assert.Equal({333.0, 334.0}, {rate, letzte})
+        End Using
+    End Sub
+
     ' ---- helpers ----------------------------------------------------------------------------
 
     ''' <summary>Opens Fakturen > Fakturen bearbeiten as its menu does, with the invoice, the template Rechnung.ini and a folder of this test.</summary>

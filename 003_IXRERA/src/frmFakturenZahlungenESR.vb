@@ -350,6 +350,9 @@ L1:
                         If Mid(strZahlungsDatei, strZahlungsDatei.Length - 2).ToUpper = "XML" Then
 
                             Try                                                 ' Umfasst folgende Datei einlesen ganze Prozedur
+                                ' The Temp folder is created as in the V11 path, so the log exists
+                                ' for the error handler below too.
+                                Directory.CreateDirectory(gstrHauptPfad & "Temp")
                                 ' Create an instance of StreamWriter to write text to a file.
                                 strFileName = gstrHauptPfad & "Temp\logESR.txt"
                                 ' The log is deleted and recreated on every run, so it only holds

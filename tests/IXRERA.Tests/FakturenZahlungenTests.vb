@@ -123,6 +123,24 @@ Public Class FakturenZahlungenTests
     End Sub
 
     <Fact>
+    Public Sub F05_Camt054OhneTempOrdner()
+        Dim pro = session.NewClientProject("R2-F05D")
+        Dim nr = AkontoFaktura("R2-F05D", 1000)
+        Dim datei = CamtDatei(nr, pro, 400, "xml")
+        If Directory.Exists(Path.Combine(Ordner, "Temp")) Then Directory.Delete(Path.Combine(Ordner, "Temp"), True)
+        Using mb As New MessageBoxes
+            Dim f = EsrEinlesen(datei, 1)
+            Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))
+            session.CloseFakturen()
+            Assert.Empty(mb.Texts)
+            Assert.Equal({Path.Combine(Ordner, "Temp", "logESR.txt")}, geoeffnet)
+        End Using
+        ' the document folder has no Temp folder yet (no V11 file was read before): the camt.054 file is read in all the same
+        Assert.Equal(400.0, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)), 2)
+        Assert.Contains("Transfer OK!", File.ReadAllText(Path.Combine(Ordner, "Temp", "logESR.txt"), Text.Encoding.Default))
+    End Sub
+
+    <Fact>
     Public Sub F05_EsrVerweigertUndFragtBeiUeberzahlung()
         Dim pro = session.NewClientProject("R2-F05R")
         Dim nr = AkontoFaktura("R2-F05R", 100)     ' 108.10 open

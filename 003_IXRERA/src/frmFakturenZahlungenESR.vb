@@ -498,6 +498,10 @@ L1:
                                         lngTotalZahlungen = lngTotalZahlungen + Math.Round(CDbl(Amt), 2)
                                     End If
                                     ' RmtInf
+                                    ' A transaction without a structured reference keeps an all-zero
+                                    ' reference, so it is logged as faulty below and never takes the
+                                    ' reference of the transaction before it.
+                                    RemInfInf = StrDup(27, "0")
                                     For intI2 = 0 To TxDtls.Item("RmtInf").ChildNodes.Count - 1
                                         If TxDtls.Item("RmtInf").ChildNodes(intI2).Name = "Strd" Then        ' "Strd"
                                             Dim objStrd As System.Xml.XmlNode
@@ -1023,7 +1027,7 @@ L1:
                                         ' lngFakturenNummer was set from this reference just
                                         ' above. A non-zero value is an invoice number that
                                         ' RechnungsDetailVorhanden did not find, while zero means
-                                        ' the reference itself held 0.
+                                        ' the reference itself held 0 or there was none.
                                         If lngFakturenNummer > 0 Then
                                             strZeile = "Faktura-Nr. " & lngFakturenNummer & " nicht vorhanden! Betrag CHF " & Amt
                                         Else

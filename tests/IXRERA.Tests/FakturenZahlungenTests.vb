@@ -141,6 +141,43 @@ Public Class FakturenZahlungenTests
     End Sub
 
     <Fact>
+    Public Sub F05_Camt054OhneReferenzBuchtNichtAufVorherigeFaktura()
+        Dim pro = session.NewClientProject("R2-F05O")
+        Dim nr = AkontoFaktura("R2-F05O", 1000)
+        Dim datei = CamtDatei({CamtTx(400, CamtRef(nr, pro)), CamtTx(50, "<RmtInf><Ustrd>Rechnung Juni</Ustrd></RmtInf>")})
+        Using mb As New MessageBoxes
+            Dim f = EsrEinlesen(datei, 1)
+            ShellOpened(Sub() ProgramSession.Click(f.btnOK))
+            session.CloseFakturen()
+            Assert.Empty(mb.Texts)
+        End Using
+        ' the second transaction carries only a text: it is logged as faulty, not booked on the first one's invoice
+        Assert.Equal(400.0, CDbl(session.Scalar("SELECT SUM(FakturenBetrag) FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)), 2)
+        Assert.Contains("Fehler in Transfer Nr. 2", File.ReadAllText(Path.Combine(Ordner, "Temp", "logESR.txt"), Text.Encoding.Default))
+    End Sub
+
+    ''' <summary>A camt.054 transaction (TxDtls) of the amount with its remittance information as given (an RmtInf element, or "" for none).</summary>
+    Private Shared Function CamtTx(betrag As Double, rmtInf As String) As String
+        Return "<TxDtls><Amt Ccy=""CHF"">" & betrag.ToString("0.00", Globalization.CultureInfo.InvariantCulture) & "</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &
+            "<BkTxCd><Domn><Cd>PMNT</Cd><Fmly><Cd>RCDT</Cd><SubFmlyCd>VCOM</SubFmlyCd></Fmly></Domn></BkTxCd>" & rmtInf & "</TxDtls>"
+    End Function
+
+    ''' <summary>The RmtInf element with the ESR reference of the invoice.</summary>
+    Private Shared Function CamtRef(nr As Integer, pro As Integer) As String
+        Return "<RmtInf><Strd><CdtrRefInf><Tp><CdOrPrtry><Prtry>ISR Reference</Prtry></CdOrPrtry></Tp><Ref>" & Referenz(nr, pro) & "</Ref></CdtrRefInf></Strd></RmtInf>"
+    End Function
+
+    ''' <summary>Writes a camt.054 notification with one entry (amount 0) holding the transactions.</summary>
+    Private Function CamtDatei(transaktionen As IEnumerable(Of String)) As String
+        Dim tag = Date.Today.ToString("yyyy-MM-dd")
+        Dim datei = Path.Combine(Ordner, "camt-" & Guid.NewGuid().ToString("N") & ".xml")
+        File.WriteAllText(datei, "<?xml version=""1.0"" encoding=""UTF-8""?><Document xmlns=""urn:iso:std:iso:20022:tech:xsd:camt.054.001.04""><BkToCstmrDbtCdtNtfctn>" &
+            "<GrpHdr><MsgId>R2</MsgId><CreDtTm>" & tag & "T08:00:00</CreDtTm></GrpHdr><Ntfctn><Ntry><Amt Ccy=""CHF"">0.00</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &
+            "<ValDt><Dt>" & tag & "</Dt></ValDt><NtryDtls>" & String.Concat(transaktionen) & "</NtryDtls></Ntry></Ntfctn></BkToCstmrDbtCdtNtfctn></Document>")
+        Return datei
+    End Function
+
+    <Fact>
     Public Sub F05_EsrVerweigertUndFragtBeiUeberzahlung()
         Dim pro = session.NewClientProject("R2-F05R")
         Dim nr = AkontoFaktura("R2-F05R", 100)     ' 108.10 open

@@ -653,7 +653,7 @@ L1:
 
                                         ' Every parameter name ends in the running transaction
                                         ' index. The same ten SqlCommand objects serve all
-                                        ' inserts, and nothing here clears their Parameters
+                                        ' inserts, and only the tenth clears its Parameters
                                         ' collection, so each Add appends to the names a command
                                         ' already holds. The suffix keeps every name unique within
                                         ' a command. Example: transaction 7 adds
@@ -714,7 +714,7 @@ L1:
                                                 ' this row. A command keeps the parameters of every
                                                 ' row it has already run, so spreading rows over ten
                                                 ' commands holds each parameter list to roughly a
-                                                ' hundred rows. Only the values 1 to 10 have a
+                                                ' hundred rows. bytCount stops at 10, the last
                                                 ' branch here.
                                                 If bytCount = 1 Then
                                                     mycmdSql = lcmdSql                                              ' 1. Record
@@ -940,6 +940,9 @@ L1:
 
                                                 ElseIf bytCount = 10 Then
                                                     mycmdSql = rcmdSql                                              ' 10. Record
+                                                    ' The tenth command takes every row from here on, so it
+                                                    ' holds only this row's parameters.
+                                                    mycmdSql.Parameters.Clear()
                                                     mycmdSql.Connection = mcon
                                                     mycmdSql.CommandText = strSql
                                                     mycmdSql.Parameters.Add(strFakturenNummerP, SqlDbType.Int, 0, "FakturenNummer").Value = lngFakturenNummer
@@ -1015,10 +1018,11 @@ L1:
                                         ' Moves on to the next command once the transaction index
                                         ' passes the next multiple of 100. The check runs after
                                         ' the insert, so rows 1 to 101 use the first command, rows
-                                        ' 102 to 201 the second, and so on. It runs for every
-                                        ' matched invoice, including rows the user declined, but
-                                        ' not for entries without an invoice.
-                                        If sIndexAnzahlTransfer > (100 * bytCount) Then
+                                        ' 102 to 201 the second, and so on; from row 902 on all
+                                        ' rows use the tenth. It runs for every matched invoice,
+                                        ' including rows the user declined, but not for entries
+                                        ' without an invoice.
+                                        If sIndexAnzahlTransfer > (100 * bytCount) And bytCount < 10 Then
                                             bytCount = bytCount + 1
                                         End If
                                         lngFakturenNummer = 0

@@ -156,6 +156,21 @@ Public Class FakturenZahlungenTests
         Assert.Contains("Fehler in Transfer Nr. 2", File.ReadAllText(Path.Combine(Ordner, "Temp", "logESR.txt"), Text.Encoding.Default))
     End Sub
 
+    <Fact>
+    Public Sub F05_Camt054MitUeber1000Zahlungen()
+        Dim pro = session.NewClientProject("R2-F05T")
+        Dim nr = AkontoFaktura("R2-F05T", 2000)
+        Dim datei = CamtDatei(Enumerable.Repeat(CamtTx(1, CamtRef(nr, pro)), 1011))
+        Using mb As New MessageBoxes
+            Dim f = EsrEinlesen(datei, 1)
+            ShellOpened(Sub() ProgramSession.Click(f.btnOK))
+            session.CloseFakturen()
+            Assert.Empty(mb.Texts)
+        End Using
+        ' every one of the 1011 partial payments is booked, also those past the thousandth
+        Assert.Equal(1011, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)))
+    End Sub
+
     ''' <summary>A camt.054 transaction (TxDtls) of the amount with its remittance information as given (an RmtInf element, or "" for none).</summary>
     Private Shared Function CamtTx(betrag As Double, rmtInf As String) As String
         Return "<TxDtls><Amt Ccy=""CHF"">" & betrag.ToString("0.00", Globalization.CultureInfo.InvariantCulture) & "</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &

@@ -1307,7 +1307,7 @@ L1:
                             For intI1 = 0 To UBound(arrZeilen, 1) - 1
                                 ' Empty slots, including unfilled ones at the end of the array,
                                 ' are passed over without a log line.
-                                If Not arrZeilen(intI1).Trim = "" Then
+                                If Not Trim(arrZeilen(intI1)) = "" Then
                                     If Not bolCancel Then
                                         ' A record is used only if two conditions hold. The bank's
                                         ' ESR must appear at column 13 over its own length, and

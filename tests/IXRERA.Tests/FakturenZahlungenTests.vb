@@ -101,6 +101,22 @@ Public Class FakturenZahlungenTests
     End Sub
 
     <Fact>
+    Public Sub F05_V11DateiOhneLetztenZeilenumbruch()
+        Dim pro = session.NewClientProject("R2-F05N")
+        Dim nr = AkontoFaktura("R2-F05N", 1000)
+        Dim datei = V11Datei({V11Zahlung(nr, pro, 300)})
+        File.WriteAllText(datei, File.ReadAllText(datei).TrimEnd(ControlChars.Cr, ControlChars.Lf))
+        Using mb As New MessageBoxes
+            Dim f = EsrEinlesen(datei, 0)
+            ShellOpened(Sub() ProgramSession.Click(f.btnOK))
+            session.CloseFakturen()
+            Assert.Empty(mb.Texts)
+        End Using
+        ' the total record ends the file without a line break: the payment before it is booked all the same
+        Assert.Equal(300.0, CDbl(session.Scalar("SELECT FakturenBetrag FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)), 2)
+    End Sub
+
+    <Fact>
     Public Sub F05_Camt054DateiBuchtZahlungNachReferenz()
         Dim pro = session.NewClientProject("R2-F05C")
         Dim nr = AkontoFaktura("R2-F05C", 1000)

@@ -498,11 +498,11 @@ L1:
                                         lngTotalZahlungen = lngTotalZahlungen + Math.Round(CDbl(Amt), 2)
                                     End If
                                     ' RmtInf
-                                    ' A transaction without a structured reference keeps an all-zero
-                                    ' reference, so it is logged as faulty below and never takes the
-                                    ' reference of the transaction before it.
+                                    ' A transaction without a structured reference, or without RmtInf
+                                    ' at all, keeps an all-zero reference, so it is logged as faulty
+                                    ' below and never takes the reference of the transaction before it.
                                     RemInfInf = StrDup(27, "0")
-                                    For intI2 = 0 To TxDtls.Item("RmtInf").ChildNodes.Count - 1
+                                    For intI2 = 0 To If(IsNothing(TxDtls.Item("RmtInf")), 0, TxDtls.Item("RmtInf").ChildNodes.Count) - 1
                                         If TxDtls.Item("RmtInf").ChildNodes(intI2).Name = "Strd" Then        ' "Strd"
                                             Dim objStrd As System.Xml.XmlNode
                                             objStrd = TxDtls.Item("RmtInf").ChildNodes(intI2)

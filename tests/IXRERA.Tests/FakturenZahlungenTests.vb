@@ -187,6 +187,23 @@ Public Class FakturenZahlungenTests
         Assert.Equal(1011, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)))
     End Sub
 
+    <Fact>
+    Public Sub F05_Camt054OhneRmtInfBrichtNichtAb()
+        Dim pro = session.NewClientProject("R2-F05I")
+        Dim nr = AkontoFaktura("R2-F05I", 1000)
+        Dim datei = CamtDatei({CamtTx(400, CamtRef(nr, pro)), CamtTx(50, "")})
+        Using mb As New MessageBoxes
+            Dim f = EsrEinlesen(datei, 1)
+            ShellOpened(Sub() ProgramSession.Click(f.btnOK))
+            session.CloseFakturen()
+            Assert.Empty(mb.Texts)
+        End Using
+        ' a transaction without remittance information is logged as faulty; the run goes on and the file is marked as read in
+        Assert.Equal(400.0, CDbl(session.Scalar("SELECT SUM(FakturenBetrag) FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)), 2)
+        Assert.Contains("Fehler in Transfer Nr. 2", File.ReadAllText(Path.Combine(Ordner, "Temp", "logESR.txt"), Text.Encoding.Default))
+        Assert.False(File.Exists(datei))
+    End Sub
+
     ''' <summary>A camt.054 transaction (TxDtls) of the amount with its remittance information as given (an RmtInf element, or "" for none).</summary>
     Private Shared Function CamtTx(betrag As Double, rmtInf As String) As String
         Return "<TxDtls><Amt Ccy=""CHF"">" & betrag.ToString("0.00", Globalization.CultureInfo.InvariantCulture) & "</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &

@@ -840,7 +840,7 @@ L0:
 
             If strAnsprechpersonenCode.Length > 0 Then
                 If strAnsprechpersonenCode = "alle" Then
-                    strDatenbank = strDatenbank & "Case mAdressenAnsprechpersonen.Code when NULL then A.Zusatz2 else mAdressenAnsprechpersonen.Name end as 'Zusatz2', "
+                    strDatenbank = strDatenbank & "Case when mAdressenAnsprechpersonen.Code is NULL then A.Zusatz2 else mAdressenAnsprechpersonen.Name end as 'Zusatz2', "
                 Else
                     strDatenbank = strDatenbank & "Case mAdressenAnsprechpersonen.Code when @Code then mAdressenAnsprechpersonen.Name else A.Zusatz2 end as 'Zusatz2', "
                 End If
@@ -851,7 +851,7 @@ L0:
 
             If strAnsprechpersonenCode.Length > 0 Then
                 If strAnsprechpersonenCode = "alle" Then
-                    strDatenbank = strDatenbank & "Case mAdressenAnsprechpersonen.Code when NULL then A.Briefanrede1 else mAdressenAnsprechpersonen.Briefanrede end as 'Briefanrede1', "
+                    strDatenbank = strDatenbank & "Case when mAdressenAnsprechpersonen.Code is NULL then A.Briefanrede1 else mAdressenAnsprechpersonen.Briefanrede end as 'Briefanrede1', "
                 Else
                     strDatenbank = strDatenbank & "Case mAdressenAnsprechpersonen.Code when @Code then mAdressenAnsprechpersonen.Briefanrede else A.Briefanrede1 end as 'Briefanrede1', "
                 End If
@@ -912,7 +912,7 @@ L0:
 
             If strAnsprechpersonenCode.Length > 0 Then
                 If strAnsprechpersonenCode = "alle" Then
-                    strDatenbank = strDatenbank & "Case mAdressenAnsprechpersonen.Code when NULL then A.Zusatz2 else mAdressenAnsprechpersonen.Name end as 'Zusatz2', "
+                    strDatenbank = strDatenbank & "Case when mAdressenAnsprechpersonen.Code is NULL then A.Zusatz2 else mAdressenAnsprechpersonen.Name end as 'Zusatz2', "
                 Else
                     strDatenbank = strDatenbank & "Case mAdressenAnsprechpersonen.Code when @Code then mAdressenAnsprechpersonen.Name else A.Zusatz2 end as 'Zusatz2', "
                 End If
@@ -923,7 +923,7 @@ L0:
             strDatenbank = strDatenbank & "A.Strasse,A.AHV,A.AHVN,A.AHVF,A.AHVFN,A.Postfach,A.Land,A.PLZ,A.Ort,mSprache.SpracheName,"
             If strAnsprechpersonenCode.Length > 0 Then
                 If strAnsprechpersonenCode = "alle" Then
-                    strDatenbank = strDatenbank & "Case mAdressenAnsprechpersonen.Code when NULL then A.Briefanrede1 else mAdressenAnsprechpersonen.Briefanrede end as 'Briefanrede1', "
+                    strDatenbank = strDatenbank & "Case when mAdressenAnsprechpersonen.Code is NULL then A.Briefanrede1 else mAdressenAnsprechpersonen.Briefanrede end as 'Briefanrede1', "
                 Else
                     strDatenbank = strDatenbank & "Case mAdressenAnsprechpersonen.Code when @Code then mAdressenAnsprechpersonen.Briefanrede else A.Briefanrede1 end as 'Briefanrede1', "
                 End If

@@ -67,6 +67,21 @@ Public Class ExtrasTests
     End Sub
 
     <Fact>
+    Public Sub ExportWithAllContactCodesKeepsZusatz2AndBriefanredeOfAnAddressWithoutContact()
+        session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Zusatz2, Briefanrede1, SpracheId, Gesperrt, UpdatedBy, UpdatedDate) VALUES (1, 'Ohnekontakt', 'Hans', 'P34EXPAP', 'Abteilung Bau', 'Lieber Hans', 1, '0', 1, GETDATE())")
+        Using boxes As New MessageBoxes
+            Dim f = ExtrasMenu(Of frmAdressenExport)()
+            f.rbAdresse.Checked = True : f.rbAscii.Checked = True
+            f.cmbVonAdr.Text = "P34EXPAP" : f.cmbBisAdr.Text = "P34EXPAP" : f.cmbCode.Text = "alle"
+            f.txtVerzeichnis.Text = ExtrasFolder : f.txtDateiName.Text = "export-alle"
+            ShellOpened(Sub() ProgramSession.Click(f.btnOK))
+            f.Close()
+        End Using
+        Dim felder = IO.File.ReadAllLines(Path.Combine(ExtrasFolder, "export-alle.TXT"), Text.Encoding.Default)(1).Split(";"c)
+        Assert.Equal({"Abteilung Bau", "Lieber Hans"}, {felder(5), felder(11)})
+    End Sub
+
+    <Fact>
     Public Sub OutlookSyncExportsAContactIntoANewFolderAndImportsAContactFromTheStore()
         Dim store = Path.Combine(ExtrasFolder, "outlook")
         Environment.SetEnvironmentVariable("IXRERA_OUTLOOK_STORE", store)

@@ -1186,7 +1186,9 @@ L0:
         'und als text1 konvertiert werden um mit SQL Server zu speichern
         strSQLSuch = Me.rbAdresse.Checked & "¦" & Me.rbAscii.Checked & "¦" & Me.rbExcel.Checked & "¦" & Me.cbZusatz.Checked & "¦" & Me.txtTrennZ.Text & "¦" & Me.txtVerzeichnis.Text & "¦"
         strSQLSuch = strSQLSuch & Me.txtDateiName.Text & "¦" & Me.cmbVonAdr.Text & "¦" & Me.cmbBisAdr.Text & "¦" & Me.cmbCode.Text & "¦" & Me.cbMitGesp.Checked & "¦" & strWerte & "¦" & Me.rboder1.Checked & "¦" & strAdrGru & "¦" & Me.rboder2.Checked & "¦" & strAdrGru2 & "¦"
-        strSQLSuch = strSQLSuch & Me.lbSQL.Text
+        For i = 0 To lbSQL.Items.Count - 1
+            strSQLSuch = strSQLSuch & lbSQL.Items.Item(i) & "¦"
+        Next i
 
         'Eingabe der Bezeichnung, dafür wird ein InputBox benötigt
         strZeile = Me.txtBez.Text
@@ -1314,6 +1316,7 @@ L0:
             Me.lbAdressgruppen.Items.Clear()
             Me.lbAdressGruppen2.Items.Clear()
             Me.lbAdressGruppen3.Items.Clear()
+            Me.lbSQL.Items.Clear()
 
             Me.txtBez.Text = frmAdressenWahlSQLSuchen1.strSQLSuchen
             strSQLSuch = frmAdressenWahlSQLSuchen1.strSQLText
@@ -1410,8 +1413,10 @@ L0:
                                 Next intpos
                             End If
                         End If
-                    Case 16
-                        Me.lbSQL.Text = strSQL(16)
+                    Case Is >= 16
+                        If strSQL(intIndex).Trim.Length > 0 Then
+                            Me.lbSQL.Items.Add(strSQL(intIndex))
+                        End If
 
                 End Select
             Next intIndex

@@ -82,6 +82,26 @@ Public Class ExtrasTests
     End Sub
 
     <Fact>
+    Public Sub ExportSettingsSavedAndChosenAgainBringBackEveryLineOfTheCriteriaList()
+        Using boxes As New MessageBoxes, input As New InputBoxAnswer("P34 Kriterien")
+            Dim f = ExtrasMenu(Of frmAdressenExport)()
+            f.lbSQL.Items.Add("AND mAdressen.Name ='Meier'")
+            f.lbSQL.Items.Add("OR mAdressen.Name ='Huber'")
+            ProgramSession.Click(f.btnSaveFunk)
+            f.Close()
+            f = ExtrasMenu(Of frmAdressenExport)()
+            Using New ModalDialog(Of frmAdressenWahlSQLSuchen)(Sub(w)
+                                                                   w.txtBezeichnung.Text = "P34 Kriterien"
+                                                                   ProgramSession.Click(w.btnOK)
+                                                               End Sub)
+                ProgramSession.Click(f.btnWahl)
+            End Using
+            Assert.Equal({"AND mAdressen.Name ='Meier'", "OR mAdressen.Name ='Huber'"}, f.lbSQL.Items.Cast(Of String)())
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OutlookSyncExportsAContactIntoANewFolderAndImportsAContactFromTheStore()
         Dim store = Path.Combine(ExtrasFolder, "outlook")
         Environment.SetEnvironmentVariable("IXRERA_OUTLOOK_STORE", store)

@@ -143,15 +143,20 @@ Public Class frmAdressenGruppen
                                 Else
                                     strAdrGr = dr.GetString(1)
                                 End If
+                                ' A member has the old letter at the old Stelle. That position
+                                ' becomes "." and the new letter goes to the new Stelle, so the
+                                ' members keep the group when its Stelle changes too. Any other
+                                ' address keeps its letters, but its row is still written back
+                                ' with new UpdatedBy and UpdatedDate.
+                                strAdrCode = Mid(strAdrGr, CInt(Strings.Left(strAltCode.Trim, 2)), 1)
+                                If strAdrCode = Strings.Right(strAltCode.Trim, 1) Then
+                                    strAdrGr = Strings.Left(strAdrGr, CInt(Strings.Left(strAltCode.Trim, 2)) - 1) & "." & Strings.Right(strAdrGr, 40 - CInt(Strings.Left(strAltCode.Trim, 2)))
+                                End If
                                 ' The group string has one character per position, 40 in all. For
-                                ' Stelle 5: strWo is chars 1 to 4, strAdrCode is char 5, strHinten
+                                ' Stelle 5: strWo is chars 1 to 4, strAdrCode2 is char 5, strHinten
                                 ' is the last 35 chars, so 4 + 1 + 35 rebuilds 40.
                                 strWo = Strings.Left(strAdrGr, CInt(txtStelle.Text.Trim) - 1)
-                                strAdrCode = Mid(strAdrGr, CInt(txtStelle.Text.Trim), 1)
-                                ' Only the old code letter is swapped for the new one. An address
-                                ' with another letter at this position keeps it, but its row is
-                                ' still written back with new UpdatedBy and UpdatedDate.
-                                strAdrCode2 = Replace(strAdrCode, Strings.Right(strAltCode.Trim, 1), txtCode.Text.ToUpper.Trim, 1, -1)
+                                strAdrCode2 = If(strAdrCode = Strings.Right(strAltCode.Trim, 1), txtCode.Text.ToUpper.Trim, Mid(strAdrGr, CInt(txtStelle.Text.Trim), 1))
                                 strHinten = Strings.Right(strAdrGr, 40 - CInt(txtStelle.Text.Trim))
                                 strAdrGr = strWo & strAdrCode2 & strHinten
                                 AdressenGruppenUpdate(intAdrId, strAdrGr)

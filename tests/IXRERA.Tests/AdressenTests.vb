@@ -485,6 +485,26 @@ Public Class AdressenTests
     End Sub
 
     <Fact>
+    Public Sub AdressgruppeAufAndereStelleVerschobenBehaeltIhreAdressen()
+        session.Scalar("INSERT INTO mAdressenGruppen (FirmaID, Code, Beschreibung) VALUES (1, '36S', 'P34 Gruppe')")
+        session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Suchschluessel, SpracheId, Gesperrt, AdressenGruppen, UpdatedBy, UpdatedDate) VALUES (1, 'Mitglied', 'P34 MITGLIED', 1, '0', @p0, 1, GETDATE())", New String("."c, 35) & "S....")
+        Using boxes As New MessageBoxes
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
+            ProgramSession.ClickTab(f.TabControl1, 6)
+            f.txtSucheCode.Text = "36S"
+            Using New ModalDialog(Of frmAdressenGruppen)(Sub(d)
+                                                             d.txtStelle.Text = "35"
+                                                             ProgramSession.Click(d.btnSpeichern)
+                                                         End Sub)
+                ProgramSession.Click(f.btnChange6)
+            End Using
+            Assert.Empty(boxes.Texts)
+            Assert.Equal(New String("."c, 34) & "S.....", session.Scalar("SELECT AdressenGruppen FROM mAdressen WHERE Suchschluessel = 'P34 MITGLIED'"))
+            ProgramSession.CloseAdressen(f, boxes)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnsprechpersonAendernMarkiertIhreZeileUndSpeichert()
         Using boxes As New MessageBoxes
             Dim f = session.ShowStammdaten(Of frmAdressen)()

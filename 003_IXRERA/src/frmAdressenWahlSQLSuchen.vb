@@ -60,10 +60,12 @@ Gelesen:
 
     Private Sub frmAdressenWahlSQLSuchen_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         Dim WORegistry As RegistryKey
-        ' The columns are read back from the grid so widths set by dragging are kept. This needs
-        ' the three query columns to exist.
-        intSpalten(1) = DataGridSQLSuchen.Columns(1).Width
-        intSpalten(2) = DataGridSQLSuchen.Columns(2).Width
+        ' The columns are read back from the grid so widths set by dragging are kept. When the
+        ' query failed the grid has no columns, and the widths read at load are kept.
+        If DataGridSQLSuchen.ColumnCount > 0 Then
+            intSpalten(1) = DataGridSQLSuchen.Columns(1).Width
+            intSpalten(2) = DataGridSQLSuchen.Columns(2).Width
+        End If
         ' The key is only opened, never created here, so it must already exist when the dialog
         ' closes.
         WORegistry = Registry.CurrentUser.OpenSubKey("Software\IXRERA\ExtrasAdressenExportFunktionen", True)

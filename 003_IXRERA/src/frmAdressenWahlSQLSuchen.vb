@@ -235,9 +235,10 @@ Gelesen:
         'wird in allen Fällen abgearbeitet, auch bei OK
         Cursor.Current = Cursors.AppStarting
         Dim count, row As Integer
-        ' The count is the number of bound rows. CurrentCellAddress.Y is -1 when there is no
-        ' current cell, which falls through to the first row.
-        count = Me.DataGridSQLSuchen.BindingContext(DataGridSQLSuchen.DataSource, DataGridSQLSuchen.DataMember).Count
+        ' The count is the number of bound rows, none when the query failed and bound nothing.
+        ' CurrentCellAddress.Y is -1 when there is no current cell, which falls through to the
+        ' first row.
+        count = If(DataGridSQLSuchen.DataSource Is Nothing, 0, Me.DataGridSQLSuchen.BindingContext(DataGridSQLSuchen.DataSource, DataGridSQLSuchen.DataMember).Count)
         row = DataGridSQLSuchen.CurrentCellAddress.Y
         If (row >= 0 And row < count) Then
             strSQLSuchen = DataGridSQLSuchen(1, row).Value
@@ -266,7 +267,7 @@ Gelesen:
 
         Dim intRowCount As Integer, row As Integer
         Dim bolNext As Boolean
-        intRowCount = Me.DataGridSQLSuchen.BindingContext(DataGridSQLSuchen.DataSource, DataGridSQLSuchen.DataMember).Count
+        intRowCount = If(DataGridSQLSuchen.DataSource Is Nothing, 0, Me.DataGridSQLSuchen.BindingContext(DataGridSQLSuchen.DataSource, DataGridSQLSuchen.DataMember).Count)
         row = DataGridSQLSuchen.CurrentCellAddress.Y
         If (row >= 0 And row < intRowCount) Then
             'Löschen erlaubt

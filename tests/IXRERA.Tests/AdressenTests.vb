@@ -427,6 +427,25 @@ Public Class AdressenTests
     End Sub
 
     <Fact>
+    Public Sub AuswahlSuchenOkNachFehlgeschlagenerAbfrageVerlangtEinenEintrag()
+        Dim verbindung = myConnectionString, main = session.Main
+        myConnectionString = New SqlClient.SqlConnectionStringBuilder(verbindung) With {.DataSource = "127.0.0.1,1", .ConnectTimeout = 2}.ConnectionString
+        Try
+            Using boxes As New MessageBoxes
+                Using w As New frmAdressenWahlSQLSuchen With {.strFenster = "frmAdressenWahlSQL"}
+                    w.Show(main)
+                    ProgramSession.Click(w.btnOK)
+                    ProgramSession.Click(w.btnDel3)
+                    w.Close()
+                End Using
+                Assert.Equal({"Fehler beim Einlesen der Einträge!", "Bitte zuerst einen Eintrag wählen!", "Bitte zuerst einen Eintrag wählen!"}, boxes.Texts)
+            End Using
+        Finally
+            myConnectionString = verbindung
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub PlzMitMehrerenOrtenWaehltOrtschaft()
         session.Scalar("INSERT INTO dPost (PLZ, Ort, Land) VALUES ('3999', 'P2 Oberdorf', 'CH'), ('3999', 'P2 Unterdorf', 'CH')")
         Using boxes As New MessageBoxes

@@ -120,7 +120,7 @@ Public Class FakturenZahlungenTests
     Public Sub F05_Camt054DateiBuchtZahlungNachReferenz()
         Dim pro = session.NewClientProject("R2-F05C")
         Dim nr = AkontoFaktura("R2-F05C", 1000)
-        Dim datei = CamtDatei(nr, pro, 400, "xml")
+        Dim datei = CamtDatei({CamtTx(400, CamtRef(nr, pro))}, 400)
         Using mb As New MessageBoxes
             Dim f = EsrEinlesen(datei, 1)
             Dim geoeffnet = ShellOpened(Sub() ProgramSession.Click(f.btnOK))
@@ -142,7 +142,7 @@ Public Class FakturenZahlungenTests
     Public Sub F05_Camt054OhneTempOrdner()
         Dim pro = session.NewClientProject("R2-F05D")
         Dim nr = AkontoFaktura("R2-F05D", 1000)
-        Dim datei = CamtDatei(nr, pro, 400, "xml")
+        Dim datei = CamtDatei({CamtTx(400, CamtRef(nr, pro))}, 400)
         If Directory.Exists(Path.Combine(Ordner, "Temp")) Then Directory.Delete(Path.Combine(Ordner, "Temp"), True)
         Using mb As New MessageBoxes
             Dim f = EsrEinlesen(datei, 1)
@@ -215,12 +215,12 @@ Public Class FakturenZahlungenTests
         Return "<RmtInf><Strd><CdtrRefInf><Tp><CdOrPrtry><Prtry>ISR Reference</Prtry></CdOrPrtry></Tp><Ref>" & Referenz(nr, pro) & "</Ref></CdtrRefInf></Strd></RmtInf>"
     End Function
 
-    ''' <summary>Writes a camt.054 notification with one entry (amount 0) holding the transactions.</summary>
-    Private Function CamtDatei(transaktionen As IEnumerable(Of String)) As String
+    ''' <summary>Writes a camt.054 notification with one entry of the amount given holding the transactions.</summary>
+    Private Function CamtDatei(transaktionen As IEnumerable(Of String), Optional summe As Double = 0) As String
         Dim tag = Date.Today.ToString("yyyy-MM-dd")
         Dim datei = Path.Combine(Ordner, "camt-" & Guid.NewGuid().ToString("N") & ".xml")
         File.WriteAllText(datei, "<?xml version=""1.0"" encoding=""UTF-8""?><Document xmlns=""urn:iso:std:iso:20022:tech:xsd:camt.054.001.04""><BkToCstmrDbtCdtNtfctn>" &
-            "<GrpHdr><MsgId>R2</MsgId><CreDtTm>" & tag & "T08:00:00</CreDtTm></GrpHdr><Ntfctn><Ntry><Amt Ccy=""CHF"">0.00</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &
+            "<GrpHdr><MsgId>R2</MsgId><CreDtTm>" & tag & "T08:00:00</CreDtTm></GrpHdr><Ntfctn><Ntry><Amt Ccy=""CHF"">" & summe.ToString("0.00", Globalization.CultureInfo.InvariantCulture) & "</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &
             "<ValDt><Dt>" & tag & "</Dt></ValDt><NtryDtls>" & String.Concat(transaktionen) & "</NtryDtls></Ntry></Ntfctn></BkToCstmrDbtCdtNtfctn></Document>")
         Return datei
     End Function
@@ -333,21 +333,6 @@ Public Class FakturenZahlungenTests
         Dim ende = ("999" & BankEsr1.Substring(2, 9) & New String("9"c, 27) & total.ToString("000000000000") & zeilen.Length.ToString("000000000000") & Date.Today.ToString("yyMMdd")).PadRight(126)
         Dim datei = Path.Combine(Ordner, "esr-" & Guid.NewGuid().ToString("N") & ".v11")
         File.WriteAllText(datei, String.Join(vbCrLf, zeilen.Concat({ende})) & vbCrLf)
-        Return datei
-    End Function
-
-    ''' <summary>Writes a camt.054 notification with one entry and one transaction for the invoice.</summary>
-    Private Function CamtDatei(nr As Integer, pro As Integer, betrag As Double, endung As String) As String
-        Dim amt = betrag.ToString("0.00", Globalization.CultureInfo.InvariantCulture)
-        Dim tag = Date.Today.ToString("yyyy-MM-dd")
-        Dim xml = "<?xml version=""1.0"" encoding=""UTF-8""?><Document xmlns=""urn:iso:std:iso:20022:tech:xsd:camt.054.001.04""><BkToCstmrDbtCdtNtfctn>" &
-            "<GrpHdr><MsgId>R2-" & nr & "</MsgId><CreDtTm>" & tag & "T08:00:00</CreDtTm></GrpHdr><Ntfctn><Ntry><Amt Ccy=""CHF"">" & amt & "</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &
-            "<ValDt><Dt>" & tag & "</Dt></ValDt><NtryDtls><TxDtls><Amt Ccy=""CHF"">" & amt & "</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &
-            "<BkTxCd><Domn><Cd>PMNT</Cd><Fmly><Cd>RCDT</Cd><SubFmlyCd>VCOM</SubFmlyCd></Fmly></Domn></BkTxCd>" &
-            "<RmtInf><Strd><CdtrRefInf><Tp><CdOrPrtry><Prtry>ISR Reference</Prtry></CdOrPrtry></Tp><Ref>" & Referenz(nr, pro) & "</Ref></CdtrRefInf></Strd></RmtInf>" &
-            "</TxDtls></NtryDtls></Ntry></Ntfctn></BkToCstmrDbtCdtNtfctn></Document>"
-        Dim datei = Path.Combine(Ordner, "camt-" & Guid.NewGuid().ToString("N") & "." & endung)
-        File.WriteAllText(datei, xml)
         Return datei
     End Function
 End Class

@@ -1057,12 +1057,12 @@ Fehler1:
                                 End If
                                 If intMWSTId = 2 Or intMWSTId = 4 Then dblMWST1 = dblMWST1 + -1 * (dblSatz / 100) * dblRabatt
                                 If intMWSTId = 3 Or intMWSTId = 5 Then dblMWST2 = dblMWST2 + -1 * (dblSatz / 100) * dblRabatt
-                                If intMWSTId = 8 Then dblMWST3 = dblMWST3 + dblRabattSpezial
+                                If intMWSTId = 8 Then dblMWST3 = dblMWST3 - dblRabattSpezial
                                 dtAn1 = -1 * (dblSatz / 100) * dblRabatt
                                 dblBetrag = dblBetrag + dtAn1
                             Else
                                 dblRabatt = dblRabattSpezial
-                                dblMWST3 = dblMWST3 + dblRabattSpezial
+                                dblMWST3 = dblMWST3 - dblRabattSpezial
                             End If
                             If Math.Abs(dblAnzahlSpezial) > 0 Then
                                 intRapporteIdSpezial = SpezialleistungenSpeichern(dtRapDatum, intProjektRechIdF,
@@ -1173,12 +1173,12 @@ Fehler1:
                                 End If
                                 If intMWSTId = 2 Or intMWSTId = 4 Then dblMWST1 = dblMWST1 + -1 * (dblSatz / 100) * dblSkonto
                                 If intMWSTId = 3 Or intMWSTId = 5 Then dblMWST2 = dblMWST2 + -1 * (dblSatz / 100) * dblSkonto
-                                If intMWSTId = 8 Then dblMWST3 = dblMWST3 + dblSkontoSpezial
+                                If intMWSTId = 8 Then dblMWST3 = dblMWST3 - dblSkontoSpezial
                                 dtAn1 = -1 * (dblSatz / 100) * dblSkonto
                                 dblBetrag = dblBetrag + dtAn1
                             Else
                                 dblSkonto = dblSkontoSpezial
-                                dblMWST3 = dblMWST3 + dblSkontoSpezial
+                                dblMWST3 = dblMWST3 - dblSkontoSpezial
                             End If
                             If Math.Abs(dblAnzahlSpezial) > 0 Then
                                 intRapporteIdSpezial = SpezialleistungenSpeichern(dtRapDatum, intProjektRechIdF,

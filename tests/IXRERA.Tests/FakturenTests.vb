@@ -134,6 +134,18 @@ Public Class FakturenTests
         Assert.Equal({9.0, 15.45, 5.85}, {700000, 700300, 700400}.Select(Function(c) CDbl(session.Scalar("SELECT r.Anzahl FROM mRapporte r INNER JOIN mLeistungen l ON l.LeistungenId = r.LeistungenId WHERE r.ProjekteId = @p0 AND l.LeistungenCode = @p1 AND r.FakturenNummer = @p2", pro, c, nr))))
     End Sub
 
+    <Fact>
+    Public Sub F01_AuslandprojektRabattUndSkontoMindernMwstb3()
+        Dim pro = session.NewClientProject("P5-F01A")
+        session.Scalar("UPDATE mProjekte SET MWSTBerechnen = '1' WHERE ProjekteId = @p0", pro)     ' foreign: no VAT, all into MWSTB3
+        session.NewOpenService(pro, 2, 150, 2)                          ' 300.00 net
+        session.NewInvoiceServices("P5 Normalsatz", 51, rabatt:=5, skonto:=2)
+        Dim nr = session.Faktura("P5-F01A")
+        session.NewInvoiceServices("P5 Normalsatz", 51)
+        ' Rabatt 5 % of 300 = 15.00; Skonto 2 % of 285 = 5.70: base 300 - 15 - 5.70 = 279.30
+        Assert.Equal(279.3, CDbl(session.Scalar("SELECT MWSTB3 FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '1'", nr)), 2)
+    End Sub
+
     ' ---- F-04 -------------------------------------------------------------------------------
 
     <Fact>

@@ -92,8 +92,8 @@ Private Sub frmAbteilungen_Closing(ByVal sender As System.Object, _
  ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
     Dim rkAbteilungen As Microsoft.Win32.RegistryKey
 
-    ' FunkStop returns True only when the user chooses Cancel. In that case closing is stopped and
-    ' nothing is written to the registry.
+    ' FunkStop returns True when the user chooses Cancel or the save fails. In that case closing is
+    ' stopped and nothing is written to the registry.
     If Not FunkStop() Then
         intSpalten(1) = DataGridAbteilungen.Columns(1).Width
         intSpalten(2) = DataGridAbteilungen.Columns(2).Width
@@ -306,8 +306,7 @@ Private Sub FormatDataGridAbteilungen()
 End Sub
 
 ''' <summary>
-''' Returns True only on Cancel. After Yes with a failed save, it switches to the detail tab but
-''' still returns False.
+''' Returns True on Cancel and after Yes with a failed save; both switch to the detail tab.
 ''' </summary>
 Private Function FunkStop() As Boolean
     Dim bolReturn As Boolean
@@ -323,6 +322,7 @@ Private Function FunkStop() As Boolean
                     strMode = ""
                     Seite1Sperren()
                 Else
+                    bolReturn = True
                     TabControl1.SelectedTab = TabPage2
                 End If
 

@@ -32,6 +32,24 @@ Public Class StammdatenTests
             f.Close()
         End Using
     End Sub
+    <Fact>
+    Public Sub ST05_AbteilungClosedWhileInEntryStaysOpenWhenItsSaveFails()
+        Dim a = ProgramSession.Unique("A"), b = ProgramSession.Unique("B")
+        session.Scalar("INSERT INTO mAbteilung (FirmaId, AbteilungName, Kommentar) VALUES (1, @p0, '')", a)
+        Using boxes As New MessageBoxes
+            Dim f = session.ShowStammdaten(Of frmAbteilungen)()
+            ProgramSession.Click(f.btnNeu)
+            f.txtAbteilungName.Text = a
+            ' Closed with "Änderungen der Abteilung speichern?" answered Yes: the name is taken, the save fails and the form stays
+            f.Close() : Application.DoEvents()
+            Assert.False(f.IsDisposed)
+            Assert.Equal({"Änderungen der Abteilung speichern?", "Abteilung bereits vorhanden!"}, boxes.Texts)
+            f.txtAbteilungName.Text = b
+            f.Close() : Application.DoEvents()
+            Assert.True(f.IsDisposed)
+            Assert.Equal(1, session.Scalar("SELECT COUNT(*) FROM mAbteilung WHERE AbteilungName=@p0", b))
+        End Using
+    End Sub
     ' ST-05 change under a client culture whose dates the server reads otherwise (month first, AM/PM): the change date goes as a value.
     <Fact>
     Public Sub ST05_AbteilungChangeSavesUnderAnotherDateCulture()

@@ -333,14 +333,14 @@ done:
         ' cbFakDat switches the date range from the report date to the invoice date, both here and
         ' in the detail query.
         If cbFakDat.Checked = True Then
-            strDatum = "  (FakturenDatum >= '" & dtpVonDat.Value & "' and FakturenDatum <= '" & dtpBisDat.Value & "' )"
+            strDatum = "  (FakturenDatum >= @VonDat and FakturenDatum <= @BisDat )"
             If strAuswahl.Length > 0 Then
                 strAuswahl &= ", Zeitbereich nach Fakturadatum"
             Else
                 strAuswahl &= "Auswahl: Zeitbereich nach Fakturadatum"
             End If
         Else
-            strDatum = "  (RapporteDatum >= '" & dtpVonDat.Value & "' and RapporteDatum <= '" & dtpBisDat.Value & "' )"
+            strDatum = "  (RapporteDatum >= @VonDat and RapporteDatum <= @BisDat )"
         End If
 
         ' FakturenArt values follow the option labels: 0 open, 1 invoiced, 8 tasks, 9 budget. Each
@@ -405,6 +405,8 @@ done:
         mymyCommand.CommandText = sqlString
         mymyCommand.Connection = myConnection
         mymyCommand.CommandType = CommandType.Text
+        mymyCommand.Parameters.AddWithValue("@VonDat", CDate(dtpVonDat.Value))
+        mymyCommand.Parameters.AddWithValue("@BisDat", CDate(dtpBisDat.Value))
         myReader = mymyCommand.ExecuteReader()
         Dim dblWert As Double
 
@@ -492,17 +494,18 @@ done:
             End If
 
             If cbFakDat.Checked = True Then
-                sqlString = sqlString & " and mrapporte.FakturenDatum >= '" & dtpVonDat.Value & "'"
-                sqlString = sqlString & " and mrapporte.FakturenDatum <= '" & dtpBisDat.Value & "'"
+                sqlString = sqlString & " and mrapporte.FakturenDatum >= @VonDat"
+                sqlString = sqlString & " and mrapporte.FakturenDatum <= @BisDat"
             Else
-                sqlString = sqlString & " and mrapporte.RapporteDatum >= '" & dtpVonDat.Value & "'"
-                sqlString = sqlString & " and mrapporte.RapporteDatum <= '" & dtpBisDat.Value & "'"
+                sqlString = sqlString & " and mrapporte.RapporteDatum >= @VonDat"
+                sqlString = sqlString & " and mrapporte.RapporteDatum <= @BisDat"
             End If
 
             If txtRapZusatz.Text.Trim.Length > 0 Then
                 sqlString = sqlString & " and mrapporte.Jahr = @Jahr"
-                ' mymyCommand is reused from the aggregate query. @Jahr is added only after that
-                ' query has run, so it binds to the detail query alone.
+                ' mymyCommand is reused from the aggregate query, so @VonDat and @BisDat carry over.
+                ' @Jahr is added only after that query has run, so it binds to the detail query
+                ' alone.
                 mymyCommand.Parameters.AddWithValue("@Jahr", txtRapZusatz.Text.Trim)
                 If strAuswahl.Length > 0 Then
                     strAuswahl &= ", " & lblRapZusatz.Text & " = " & txtRapZusatz.Text

@@ -347,6 +347,27 @@ Public Class AuswertungenTests
         End Using
     End Sub
 
+    ' A-29 under a client culture whose dates the server reads otherwise (month first, AM/PM): the range goes as values.
+    <Fact>
+    Public Sub A29_ArbeitsstatistikMitarbeiterUnderAnotherDateCulture()
+        Seed()
+        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
+        Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
+            Dim f = session.MenuChild(Of frmAusArbMit)(session.Main.mnuAusArbMit)
+            f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
+            Pick(f.cmbVonMit, "P7X") : Pick(f.cmbBisMit, "P7X")
+            Try
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+                Assert.True(RunReport(f, f.btnOK))
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = kultur
+            End Try
+            Assert.Empty(boxes.Texts)
+            Assert.Contains("TotalAnzahl: 9.5", shownLines) : Assert.Contains("TotalBetrag: 1505", shownLines)
+            Assert.Equal(4, shownTables(0).Rows.Count)
+        End Using
+    End Sub
+
     ' A-30: work statistics per project.
     <Fact>
     Public Sub A30_ArbeitsstatistikProjekte()

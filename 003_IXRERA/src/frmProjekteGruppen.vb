@@ -183,6 +183,11 @@ Public Class frmProjekteGruppen
                                 myRDR.Close()
                             Catch ex As Exception
                                 MsgBox(ex.Message, MsgBoxStyle.Critical)
+                                ' The group keeps its old code and the dialog stays open, so
+                                ' Speichern can rewrite the projects still holding the old letter.
+                                myConn.Close()
+                                Cursor.Current = Cursors.Default 'Wechsel Cursor
+                                Exit Sub
                             End Try
                             myConn.Close()
                         End If
@@ -282,7 +287,8 @@ Public Class frmProjekteGruppen
         End If
     End Sub
     ''' <summary>
-    ''' Writes the complete group string of one project, limited to the current company.
+    ''' Writes the complete group string of one project, limited to the current company. A failure
+    ''' is passed on, so the save stops before the group's code is changed.
     ''' </summary>
     Private Sub ProjekteGruppenUpdate(ByVal intProjekteId As Integer, ByVal strAdrCode As String)
         Dim strSQL As String
@@ -309,7 +315,8 @@ Public Class frmProjekteGruppen
             mySqlCmd.Parameters.Add("@UpdatedDate", SqlDbType.SmallDateTime).Value = CDate(strJetzt)
             mySqlCmd.ExecuteNonQuery()
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Critical)
+            myConn.Close()
+            Throw
         End Try
         myConn.Close()
     End Sub

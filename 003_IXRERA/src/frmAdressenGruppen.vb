@@ -164,10 +164,15 @@ Public Class frmAdressenGruppen
                             dr.Close()
                         Catch ex As Exception
                             MsgBox(ex.Message)
+                            ' The group keeps its old code and the dialog stays open, so
+                            ' Speichern can rewrite the addresses still holding the old letter.
+                            myConnection.Close()
+                            Cursor.Current = Cursors.Default
+                            Exit Sub
                         End Try
                         myConnection.Close()
                     End If
-                    ' The group row itself is updated whether or not the addresses were rewritten.
+                    ' The group row itself is updated once the addresses were rewritten.
                     strSQL2 = "UPDATE mAdressenGruppen Set FirmaId = " & gFirma & ","
                     strSQL2 = strSQL2 & " Code = @Code,"
                     strSQL2 = strSQL2 & " Beschreibung = @Beschreibung,"
@@ -243,7 +248,7 @@ Public Class frmAdressenGruppen
 
     ''' <summary>
     ''' Writes one address's full group string and stamps it with the current user and time, on its
-    ''' own connection.
+    ''' own connection. A failure is passed on, so the save stops before the group's code is changed.
     ''' </summary>
     Private Sub AdressenGruppenUpdate(intAdressenId As Int32, strAdrCode As String)
         Dim strSQL As String
@@ -265,7 +270,8 @@ Public Class frmAdressenGruppen
             myCommand.Parameters.Add("@AdressenGruppen", SqlDbType.VarChar).Value = strAdrCode
             myCommand.ExecuteNonQuery()
         Catch ex As Exception
-            MsgBox(ex.Message)
+            myConnection.Close()
+            Throw
         End Try
         myConnection.Close()
     End Sub

@@ -1152,9 +1152,11 @@ L1:
                             Finally                                                     ' Mit oder ohne Fehler
                                 ' Runs on success, on error and on Exit Sub. The writer may
                                 ' already be closed here, and closing a StreamWriter again has no
-                                ' effect.
-                                sWriter.Close()
-                                sWriter.Dispose()
+                                ' effect. It is still Nothing when the log could not be created.
+                                If Not sWriter Is Nothing Then
+                                    sWriter.Close()
+                                    sWriter.Dispose()
+                                End If
                                 ds.Clear()
                                 ds.Dispose()
                             End Try
@@ -1892,9 +1894,9 @@ L1:
 
 
                 Catch err As Exception                                      ' Fehlermeldung
-                    ' An unexpected error in the V11 path disposes all commands, closes the log
-                    ' and opens it as written so far. Rows inserted before stay written, and the
-                    ' bank file is not renamed.
+                    ' An unexpected error in the V11 path disposes all commands, closes the log,
+                    ' if it was created, and opens it as written so far. Rows inserted before stay
+                    ' written, and the bank file is not renamed.
                     lcmdSql.Dispose()
                     jmycmdSql.Dispose()
                     kcmdSql.Dispose()
@@ -1908,8 +1910,10 @@ L1:
 
                     MsgBox("Fehler beim Einlesen der Zahlungen" & err.Message, MsgBoxStyle.Critical, "SIEMI")
 
-                    sWriter.Close()
-                    fs.Close()
+                    If Not sWriter Is Nothing Then
+                        sWriter.Close()
+                        fs.Close()
+                    End If
                     Process.Start(gstrHauptPfad & "Temp\logBesr.txt")       ' log Datei starten
                     Exit Sub
                 End Try

@@ -204,6 +204,35 @@ Public Class FakturenZahlungenTests
         Assert.False(File.Exists(datei))
     End Sub
 
+    <Fact>
+    Public Sub F05_OhneLogDateiMeldetFehler()
+        Dim pro = session.NewClientProject("R2-F05L")
+        Dim nr = AkontoFaktura("R2-F05L", 1000)
+        Dim camt = CamtDatei({CamtTx(400, CamtRef(nr, pro))}, 400)
+        Dim v11 = V11Datei({V11Zahlung(nr, pro, 400)})
+        Dim temp = Path.Combine(Ordner, "Temp")
+        If Directory.Exists(temp) Then Directory.Delete(temp, True)
+        File.WriteAllText(temp, "")                     ' a file where the log folder belongs: the log cannot be written
+        Try
+            Using mb As New MessageBoxes
+                Dim f = EsrEinlesen(camt, 1)
+                ShellOpened(Sub() ProgramSession.Click(f.btnOK))
+                f.txtFileName.Text = v11 : f.rbFormat.Items.ValueList.SelectedIndex = 0
+                ShellOpened(Sub() ProgramSession.Click(f.btnOK))
+                session.CloseFakturen()
+                Assert.Equal(3, mb.Texts.Count)
+                Assert.StartsWith("Fehler beim Einlesen der Zahlungen", mb.Texts(0))
+                Assert.StartsWith("Bitte Verzeichnis ", mb.Texts(1))
+                Assert.StartsWith("Fehler beim Einlesen der Zahlungen", mb.Texts(2))
+            End Using
+        Finally
+            File.Delete(temp)
+        End Try
+        ' both runs end with their error message; nothing is booked and both files stay
+        Assert.Equal(0, CInt(session.Scalar("SELECT COUNT(*) FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3'", nr)))
+        Assert.True(File.Exists(camt) And File.Exists(v11))
+    End Sub
+
     ''' <summary>A camt.054 transaction (TxDtls) of the amount with its remittance information as given (an RmtInf element, or "" for none).</summary>
     Private Shared Function CamtTx(betrag As Double, rmtInf As String) As String
         Return "<TxDtls><Amt Ccy=""CHF"">" & betrag.ToString("0.00", Globalization.CultureInfo.InvariantCulture) & "</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &

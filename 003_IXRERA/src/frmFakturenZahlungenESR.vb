@@ -602,16 +602,14 @@ L1:
                                             dblNettoB1 = 0
                                         End If
                                         If IsNumeric(arrTransfer(2)) = True Then
-                                            ' CInt makes the third and fourth fields whole
-                                            ' numbers, with halves going to the even neighbour.
-                                            ' The second field above is taken as it is, with its
-                                            ' decimals.
-                                            dblMwSTB1 = CInt(arrTransfer(2))                ' Brutto 1
+                                            ' The third and fourth fields are taken with their
+                                            ' cents, as the second field above.
+                                            dblMwSTB1 = CDbl(arrTransfer(2))                ' Brutto 1
                                         Else
                                             dblMwSTB1 = 0
                                         End If
                                         If IsNumeric(arrTransfer(3)) = True Then
-                                            dblFakturenBetrag = CInt(arrTransfer(3))        ' Brutto 2
+                                            dblFakturenBetrag = CDbl(arrTransfer(3))        ' Brutto 2
                                         Else
                                             dblFakturenBetrag = 0
                                         End If
@@ -1335,20 +1333,19 @@ L1:
                                                         lngProjekteId1 = 0
                                                     End If
                                                     If IsNumeric(arrTransfer(1)) = True Then
-                                                        ' On this path all three amounts pass through CInt.
-                                                        ' The second, third and fourth fields are therefore
-                                                        ' whole numbers before the proportion is taken.
-                                                        dblNettoB1 = CInt(arrTransfer(1))               ' Netto 1
+                                                        ' The second, third and fourth fields are taken with
+                                                        ' their cents, as in the camt path.
+                                                        dblNettoB1 = CDbl(arrTransfer(1))               ' Netto 1
                                                     Else
                                                         dblNettoB1 = 0
                                                     End If
                                                     If IsNumeric(arrTransfer(2)) = True Then
-                                                        dblMwSTB1 = CInt(arrTransfer(2))                ' Brutto 1
+                                                        dblMwSTB1 = CDbl(arrTransfer(2))                ' Brutto 1
                                                     Else
                                                         dblMwSTB1 = 0
                                                     End If
                                                     If IsNumeric(arrTransfer(3)) = True Then
-                                                        dblFakturenBetrag = CInt(arrTransfer(3))        ' Brutto 2
+                                                        dblFakturenBetrag = CDbl(arrTransfer(3))        ' Brutto 2
                                                     Else
                                                         dblFakturenBetrag = 0
                                                     End If

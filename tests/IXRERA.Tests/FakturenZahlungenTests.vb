@@ -233,6 +233,25 @@ Public Class FakturenZahlungenTests
         Assert.True(File.Exists(camt) And File.Exists(v11))
     End Sub
 
+    <Fact>
+    Public Sub F05_SteueranteilMitRappen()
+        Dim pro = session.NewClientProject("R2-F05M")
+        Dim nr = AkontoFaktura("R2-F05M", 100)         ' 108.10, VAT 8.10
+        Dim camt = CamtDatei({CamtTx(50, CamtRef(nr, pro))}, 50)
+        Dim v11 = V11Datei({V11Zahlung(nr, pro, 30)})
+        Using mb As New MessageBoxes
+            Dim f = EsrEinlesen(camt, 1)
+            ShellOpened(Sub() ProgramSession.Click(f.btnOK))
+            f.txtFileName.Text = v11 : f.rbFormat.Items.ValueList.SelectedIndex = 0
+            ShellOpened(Sub() ProgramSession.Click(f.btnOK))
+            session.CloseFakturen()
+            Assert.Empty(mb.Texts)
+        End Using
+        ' the VAT share follows the invoice with its cents: 50 * 8.10 / 108.10 = 3.7465 -> 3.75, 30 * 8.10 / 108.10 = 2.2479 -> 2.25
+        Assert.Equal(3.75, CDbl(session.Scalar("SELECT MWSTB1 FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3' AND FakturenBetrag = 50", nr)), 2)
+        Assert.Equal(2.25, CDbl(session.Scalar("SELECT MWSTB1 FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3' AND FakturenBetrag = 30", nr)), 2)
+    End Sub
+
     ''' <summary>A camt.054 transaction (TxDtls) of the amount with its remittance information as given (an RmtInf element, or "" for none).</summary>
     Private Shared Function CamtTx(betrag As Double, rmtInf As String) As String
         Return "<TxDtls><Amt Ccy=""CHF"">" & betrag.ToString("0.00", Globalization.CultureInfo.InvariantCulture) & "</Amt><CdtDbtInd>CRDT</CdtDbtInd>" &

@@ -255,7 +255,7 @@ Partial Module ModuleTools
 
     ''' <summary>
     ''' Sums all rows that share the invoice number rather than taking a single one. A null amount
-    ''' counts as 0.
+    ''' counts as 0. The sum is rounded to cents, so paying the exact rest leaves 0 open.
     ''' </summary>
     Function FakturenBetragLesenOffen(intFakNr As Integer) As Double
         Dim myFakturenBetrag As Double = 0
@@ -318,7 +318,7 @@ Partial Module ModuleTools
             myConnection.Close()
         End If
 
-        Return myFakturenBetrag2
+        Return Math.Round(myFakturenBetrag2, 2)
 
     End Function
 

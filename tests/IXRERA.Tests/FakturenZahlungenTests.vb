@@ -238,7 +238,7 @@ Public Class FakturenZahlungenTests
         Dim pro = session.NewClientProject("R2-F05M")
         Dim nr = AkontoFaktura("R2-F05M", 100)         ' 108.10, VAT 8.10
         Dim camt = CamtDatei({CamtTx(50, CamtRef(nr, pro))}, 50)
-        Dim v11 = V11Datei({V11Zahlung(nr, pro, 30)})
+        Dim v11 = V11Datei({V11Zahlung(nr, pro, 58.1)})
         Using mb As New MessageBoxes
             Dim f = EsrEinlesen(camt, 1)
             ShellOpened(Sub() ProgramSession.Click(f.btnOK))
@@ -247,9 +247,10 @@ Public Class FakturenZahlungenTests
             session.CloseFakturen()
             Assert.Empty(mb.Texts)
         End Using
-        ' the VAT share follows the invoice with its cents: 50 * 8.10 / 108.10 = 3.7465 -> 3.75, 30 * 8.10 / 108.10 = 2.2479 -> 2.25
+        ' the V11 payment is the exact rest (108.10 - 50), so no overpayment is asked about;
+        ' the VAT share follows the invoice with its cents: 50 * 8.10 / 108.10 = 3.7465 -> 3.75, 58.10 * 8.10 / 108.10 = 4.3535 -> 4.35
         Assert.Equal(3.75, CDbl(session.Scalar("SELECT MWSTB1 FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3' AND FakturenBetrag = 50", nr)), 2)
-        Assert.Equal(2.25, CDbl(session.Scalar("SELECT MWSTB1 FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3' AND FakturenBetrag = 30", nr)), 2)
+        Assert.Equal(4.35, CDbl(session.Scalar("SELECT MWSTB1 FROM mRechnung WHERE FakturenNummer = @p0 AND FakturenArt = '3' AND FakturenBetrag = 58.1", nr)), 2)
     End Sub
 
     ''' <summary>A camt.054 transaction (TxDtls) of the amount with its remittance information as given (an RmtInf element, or "" for none).</summary>

@@ -175,6 +175,23 @@ Public Class AdressenTests
         End Using
     End Sub
 
+    ''' <summary>Opens the address group of the code with "Ändern" on the group tab, makes the change there and saves it with no message.</summary>
+    Private Sub AdressgruppeAendern(code As String, aenderung As Action(Of frmAdressenGruppen))
+        Using boxes As New MessageBoxes
+            Dim f = session.ShowStammdaten(Of frmAdressen)()
+            ProgramSession.ClickTab(f.TabControl1, 6)
+            f.txtSucheCode.Text = code
+            Using New ModalDialog(Of frmAdressenGruppen)(Sub(d)
+                                                             aenderung(d)
+                                                             ProgramSession.Click(d.btnSpeichern)
+                                                         End Sub)
+                ProgramSession.Click(f.btnChange6)
+            End Using
+            Assert.Empty(boxes.Texts)
+            ProgramSession.CloseAdressen(f, boxes)
+        End Using
+    End Sub
+
     Private Function AdressenId(key As String) As Integer
         Return CInt(session.Scalar("SELECT AdressenId FROM mAdressen WHERE Suchschluessel = @p0", key))
     End Function
@@ -506,40 +523,16 @@ Public Class AdressenTests
     <Fact>
     Public Sub AdressgruppeAendernTrotzGleichemCodeEinerAnderenFirma()
         session.Scalar("INSERT INTO mAdressenGruppen (FirmaID, Code, Beschreibung) VALUES (2, '38R', 'P3 andere Firma'), (1, '38R', 'P3 Gruppe')")
-        Using boxes As New MessageBoxes
-            Dim f = session.ShowStammdaten(Of frmAdressen)()
-            ProgramSession.ClickTab(f.TabControl1, 6)
-            f.txtSucheCode.Text = "38R"
-            Using New ModalDialog(Of frmAdressenGruppen)(Sub(d)
-                                                             d.txtBeschreibung.Text = "P3 Gruppe neu"
-                                                             ProgramSession.Click(d.btnSpeichern)
-                                                         End Sub)
-                ProgramSession.Click(f.btnChange6)
-            End Using
-            Assert.Empty(boxes.Texts)
-            Assert.Equal("P3 Gruppe neu", session.Scalar("SELECT Beschreibung FROM mAdressenGruppen WHERE Code = '38R' AND FirmaID = 1"))
-            ProgramSession.CloseAdressen(f, boxes)
-        End Using
+        AdressgruppeAendern("38R", Sub(d) d.txtBeschreibung.Text = "P3 Gruppe neu")
+        Assert.Equal("P3 Gruppe neu", session.Scalar("SELECT Beschreibung FROM mAdressenGruppen WHERE Code = '38R' AND FirmaID = 1"))
     End Sub
 
     <Fact>
     Public Sub AdressgruppeAufAndereStelleVerschobenBehaeltIhreAdressen()
         session.Scalar("INSERT INTO mAdressenGruppen (FirmaID, Code, Beschreibung) VALUES (1, '36S', 'P34 Gruppe')")
         session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Suchschluessel, SpracheId, Gesperrt, AdressenGruppen, UpdatedBy, UpdatedDate) VALUES (1, 'Mitglied', 'P34 MITGLIED', 1, '0', @p0, 1, GETDATE())", New String("."c, 35) & "S....")
-        Using boxes As New MessageBoxes
-            Dim f = session.ShowStammdaten(Of frmAdressen)()
-            ProgramSession.ClickTab(f.TabControl1, 6)
-            f.txtSucheCode.Text = "36S"
-            Using New ModalDialog(Of frmAdressenGruppen)(Sub(d)
-                                                             d.txtStelle.Text = "35"
-                                                             ProgramSession.Click(d.btnSpeichern)
-                                                         End Sub)
-                ProgramSession.Click(f.btnChange6)
-            End Using
-            Assert.Empty(boxes.Texts)
-            Assert.Equal(New String("."c, 34) & "S.....", session.Scalar("SELECT AdressenGruppen FROM mAdressen WHERE Suchschluessel = 'P34 MITGLIED'"))
-            ProgramSession.CloseAdressen(f, boxes)
-        End Using
+        AdressgruppeAendern("36S", Sub(d) d.txtStelle.Text = "35")
+        Assert.Equal(New String("."c, 34) & "S.....", session.Scalar("SELECT AdressenGruppen FROM mAdressen WHERE Suchschluessel = 'P34 MITGLIED'"))
     End Sub
 
     <Fact>

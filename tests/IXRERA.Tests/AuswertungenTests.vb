@@ -59,6 +59,18 @@ Public Class AuswertungenTests
         Return t.Select(filter).Sum(Function(r) If(r(col) Is DBNull.Value, 0.0, CDbl(r(col))))
     End Function
 
+    ''' <summary>A client project k with employees kA and kC of this company and kB of company 2 between them, kA and kB each with an entry on 4.6.2018; returns k.</summary>
+    Private Function MitarbeiterAuchEinerAnderenFirma(prefix As String) As String
+        Dim k = ProgramSession.Unique(prefix)
+        session.NewClientProject(k)
+        session.NewEmployee(k & "A") : session.NewEmployee(k & "C")
+        session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (2, @p0, 'Test', @p0, '0', 1, @p1)", "Mitarbeiter " & k & "B", #1/1/2018#)
+        session.Scalar("INSERT INTO mMitarbeiter (FirmaId, AdressenId, Kurzzeichen, Status, Eintritt, UpdatedBy, UpdatedDate) VALUES (2, (SELECT MAX(AdressenId) FROM mAdressen), @p0, '0', @p1, 1, @p1)", k & "B", #1/1/2018#)
+        session.NewEntry(k & "A", 1, #6/4/2018#, k, 100100, 2, prefix)
+        session.NewEntry(k & "B", 1, #6/4/2018#, k, 100100, 5, prefix)
+        Return k
+    End Function
+
     ' Chooses an entry of a criteria combo as the user does (by its text).
     Private Shared Sub Pick(c As Infragistics.Win.UltraWinEditors.UltraComboEditor, startsWith As String)
         For i = 0 To c.Items.Count - 1
@@ -208,18 +220,12 @@ Public Class AuswertungenTests
         Seed()
         gPendenzenverwaltung = True
         session.Main.Zugriffsrechte()
-        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
             Dim f = session.MenuChild(Of frmAusPendListe)(session.Main.mnuAusPendenzenListe)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             Pick(f.cmbVonMit, "P7X") : Pick(f.cmbBisMit, "P7X")
             f.rbOffene.Checked = True : f.rbFrist.Checked = True
-            Try
-                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
-                RunReport(f, f.btnOK)
-            Finally
-                Threading.Thread.CurrentThread.CurrentCulture = kultur
-            End Try
+            ProgramSession.UnderCulture("en-US", Sub() RunReport(f, f.btnOK))
             Assert.Empty(boxes.Texts)
             Assert.Equal(1, shownTables(0).Rows.Count)
         End Using
@@ -331,13 +337,7 @@ Public Class AuswertungenTests
     <Fact>
     Public Sub A29_ArbeitsstatistikMitarbeiterNurDieserFirma()
         Seed()
-        Dim k = ProgramSession.Unique("AM")
-        session.NewClientProject(k)
-        session.NewEmployee(k & "A") : session.NewEmployee(k & "C")
-        session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (2, @p0, 'Test', @p0, '0', 1, @p1)", "Mitarbeiter " & k & "B", #1/1/2018#)
-        session.Scalar("INSERT INTO mMitarbeiter (FirmaId, AdressenId, Kurzzeichen, Status, Eintritt, UpdatedBy, UpdatedDate) VALUES (2, (SELECT MAX(AdressenId) FROM mAdressen), @p0, '0', @p1, 1, @p1)", k & "B", #1/1/2018#)
-        session.NewEntry(k & "A", 1, #6/4/2018#, k, 100100, 2, "AM")
-        session.NewEntry(k & "B", 1, #6/4/2018#, k, 100100, 5, "AM")
+        Dim k = MitarbeiterAuchEinerAnderenFirma("AM")
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
             Dim f = session.MenuChild(Of frmAusArbMit)(session.Main.mnuAusArbMit)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
@@ -351,17 +351,11 @@ Public Class AuswertungenTests
     <Fact>
     Public Sub A29_ArbeitsstatistikMitarbeiterUnderAnotherDateCulture()
         Seed()
-        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
             Dim f = session.MenuChild(Of frmAusArbMit)(session.Main.mnuAusArbMit)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#
             Pick(f.cmbVonMit, "P7X") : Pick(f.cmbBisMit, "P7X")
-            Try
-                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
-                Assert.True(RunReport(f, f.btnOK))
-            Finally
-                Threading.Thread.CurrentThread.CurrentCulture = kultur
-            End Try
+            ProgramSession.UnderCulture("en-US", Sub() Assert.True(RunReport(f, f.btnOK)))
             Assert.Empty(boxes.Texts)
             Assert.Contains("TotalAnzahl: 9.5", shownLines) : Assert.Contains("TotalBetrag: 1505", shownLines)
             Assert.Equal(4, shownTables(0).Rows.Count)
@@ -576,13 +570,7 @@ Public Class AuswertungenTests
     <Fact>
     Public Sub A32_StundenkontrolleMitarbeiterNurDieserFirma()
         Seed()
-        Dim k = ProgramSession.Unique("SM")
-        session.NewClientProject(k)
-        session.NewEmployee(k & "A") : session.NewEmployee(k & "C")
-        session.Scalar("INSERT INTO mAdressen (FirmaId, Name, Vorname, Suchschluessel, Gesperrt, UpdatedBy, UpdatedDate) VALUES (2, @p0, 'Test', @p0, '0', 1, @p1)", "Mitarbeiter " & k & "B", #1/1/2018#)
-        session.Scalar("INSERT INTO mMitarbeiter (FirmaId, AdressenId, Kurzzeichen, Status, Eintritt, UpdatedBy, UpdatedDate) VALUES (2, (SELECT MAX(AdressenId) FROM mAdressen), @p0, '0', @p1, 1, @p1)", k & "B", #1/1/2018#)
-        session.NewEntry(k & "A", 1, #6/4/2018#, k, 100100, 2, "SM")
-        session.NewEntry(k & "B", 1, #6/4/2018#, k, 100100, 5, "SM")
+        Dim k = MitarbeiterAuchEinerAnderenFirma("SM")
         Using boxes As New MessageBoxes With {.Answer = DialogResult.OK}
             Dim f = session.MenuChild(Of frmAusStuMit)(session.Main.mnuAusStuMit)
             f.dtpVonDat.Value = #1/1/2018# : f.dtpBisDat.Value = #12/31/2018#

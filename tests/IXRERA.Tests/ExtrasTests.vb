@@ -161,14 +161,8 @@ Public Class ExtrasTests
     Public Sub OutlookSyncExportsAndUpdatesContactsWhoseSearchKeyHoldsAnApostrophe()
         session.NewAddress("P8D'ALESSANDRO") : session.NewAddress("P8DZ")
         ' In Germany (group separator ".") the key keeps its apostrophe; the second run updates the contacts of the first.
-        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-        Dim kontakte As List(Of XElement)
-        Try
-            kontakte = ExtrasKontakteExport("P8D'ALESSANDRO", "P8DZ", 2)
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = culture
-        End Try
+        Dim kontakte As List(Of XElement) = Nothing
+        ProgramSession.UnderCulture("de-DE", Sub() kontakte = ExtrasKontakteExport("P8D'ALESSANDRO", "P8DZ", 2))
         Assert.Single(kontakte, Function(x) x.Element("FileAs").Value = "P8D'ALESSANDRO")
         Assert.Single(kontakte, Function(x) x.Element("FileAs").Value = "P8DZ")
     End Sub

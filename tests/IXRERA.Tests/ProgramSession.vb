@@ -101,6 +101,17 @@ Public Class ProgramSession
         Return f
     End Function
 
+    ''' <summary>Runs a step under the named client culture (whose dates the server may read otherwise) and restores the culture after it, also when it fails.</summary>
+    Public Shared Sub UnderCulture(name As String, action As Action)
+        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(name)
+        Try
+            action()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = kultur
+        End Try
+    End Sub
+
     ''' <summary>Clicks a button as the user does and lets the form handle what follows.</summary>
     Public Shared Sub Click(b As Button)
         b.PerformClick()

@@ -53,7 +53,6 @@ Public Class StammdatenTests
     ' ST-05 change under a client culture whose dates the server reads otherwise (month first, AM/PM): the change date goes as a value.
     <Fact>
     Public Sub ST05_AbteilungChangeSavesUnderAnotherDateCulture()
-        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
         Using boxes As New MessageBoxes
             Dim f = session.ShowStammdaten(Of frmAbteilungen)()
             Dim a = ProgramSession.Unique("A")
@@ -62,13 +61,10 @@ Public Class StammdatenTests
                 f.txtAbteilungName.Text = a : f.txtKommentar.Text = "K " & a
                 ProgramSession.Click(f.btnNeu1)
                 f.txtKommentar.Text = "geaendert"
-                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
-                ProgramSession.Click(f.btnNeu1)
-                Threading.Thread.CurrentThread.CurrentCulture = kultur
+                ProgramSession.UnderCulture("en-US", Sub() ProgramSession.Click(f.btnNeu1))
                 Assert.Empty(boxes.Texts)
                 Assert.Equal("geaendert", session.Scalar("SELECT Kommentar FROM mAbteilung WHERE AbteilungName=@p0", a))
             Finally
-                Threading.Thread.CurrentThread.CurrentCulture = kultur
                 f.Close()
             End Try
         End Using

@@ -184,21 +184,17 @@ Public Class StartTests
     ' D-01 under a client culture whose dates the server reads otherwise (month first, AM/PM): the dates go as values.
     <Fact>
     Public Sub D01_FirmaBearbeitenSavesUnderAnotherDateCulture()
-        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
         Using boxes As New MessageBoxes
             session.ResetLogin()
             Dim f = session.MenuChild(Of frmFirmaBearbeiten)(session.Main.mnuFirmaBearbeiten)
             Try
                 Dim ort = "P1Ort" & Guid.NewGuid().ToString("N").Substring(0, 4)
                 f.txtOrt.Text = ort
-                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
-                ProgramSession.Click(f.btnSpeichern)
-                Threading.Thread.CurrentThread.CurrentCulture = kultur
+                ProgramSession.UnderCulture("en-US", Sub() ProgramSession.Click(f.btnSpeichern))
                 Assert.Empty(boxes.Texts)
                 Assert.Equal(ort, session.Scalar("SELECT Ort FROM mFirma2012 WHERE FirmaId = 1"))
                 Assert.Equal(CDate(f.dtpGJ.Value), CDate(session.Scalar("SELECT BeginnGeschaeftsjahr FROM mFirma2012 WHERE FirmaId = 1")))
             Finally
-                Threading.Thread.CurrentThread.CurrentCulture = kultur
                 f.Close() : f.Dispose()
                 session.ResetLogin() ' closing copies the firm's values into the globals
             End Try
